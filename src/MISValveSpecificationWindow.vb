@@ -1,0 +1,3 @@
+Partial Class MISValveSpecificationWindow
+    Inherits CodeBase.BranchSpecificationWindow
+End Class

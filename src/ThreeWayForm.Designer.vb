@@ -1,0 +1,56 @@
+Partial Class ThreeWayForm
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents FRM_Elevation As System.Windows.Forms.GroupBox
+    Public WithEvents TXT_JctNumber As System.Windows.Forms.TextBox
+    Public WithEvents BTN_OK As System.Windows.Forms.Button
+    Public WithEvents CMB_SameAs As CodeBase.AFTComboBox
+    Public WithEvents BTN_Jump As System.Windows.Forms.Button
+    Public WithEvents CMB_Name As CodeBase.AFTComboBox
+    Public WithEvents BTN_Cancel As System.Windows.Forms.Button
+    Public WithEvents BTN_Help As System.Windows.Forms.Button
+    Public WithEvents CMB_CustomList As CodeBase.AFTComboBox
+    Public WithEvents CMB_PctOpen As AFTComboBox
+    Public WithEvents CMB_Pipes_Combined As CodeBase.AFTComboBox
+    Public WithEvents CMB_Pipes_Split2 As CodeBase.AFTComboBox
+    Public WithEvents CMB_Pipes_Split1 As CodeBase.AFTComboBox
+    Public WithEvents TXT_Loss2 As System.Windows.Forms.TextBox
+    Public WithEvents BTN_ShowCVOpenPctGraph As System.Windows.Forms.Button
+    Public WithEvents CMB_FlowAreaUnits As CodeBase.AFTComboBox
+    Public WithEvents TXT_CheckOpenPct As System.Windows.Forms.TextBox
+    Public WithEvents PIC_EditPctOpenGrid As System.Windows.Forms.PictureBox
+    Public WithEvents GRD_PctOpen As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic
+    Public WithEvents BTN_EditPctOpenGrid As System.Windows.Forms.Button
+    Public WithEvents LBL_OpenPctOptionalData As System.Windows.Forms.Label
+    Public WithEvents LBL_FlowAreaUnits As System.Windows.Forms.Label
+    Public WithEvents FRM_OpenPct As System.Windows.Forms.GroupBox
+    Public WithEvents TXT_Loss1 As System.Windows.Forms.TextBox
+    Public WithEvents LBL_PctOpenUnits As System.Windows.Forms.Label
+    Public WithEvents LBL_SplitPipe2Header As System.Windows.Forms.Label
+    Public WithEvents LBL_SplitPipe1Header As System.Windows.Forms.Label
+    Public WithEvents LBL_CombinedPipeHeader As System.Windows.Forms.Label
+    Public WithEvents LBL_Loss2 As System.Windows.Forms.Label
+    Public WithEvents LBL_PctOpen As System.Windows.Forms.Label
+    Public WithEvents LBL_Loss1 As System.Windows.Forms.Label
+    Public WithEvents _FRM_TabFolder_0 As System.Windows.Forms.Panel
+    Public WithEvents TAB_LossModel As C1.Win.C1Command.C1DockingTabPage
+    Public WithEvents OPT_ApplyTransient_None As System.Windows.Forms.RadioButton
+    Public WithEvents OPT_ApplyTransient_Ignore As System.Windows.Forms.RadioButton
+    Public WithEvents FRM_ApplyTransient As System.Windows.Forms.GroupBox
+    Public WithEvents OPT_StartTransient_DualCyclic As System.Windows.Forms.RadioButton
+    Public WithEvents OPT_StartTransient_Time As System.Windows.Forms.RadioButton
+    Public WithEvents OPT_StartTransient_Single As System.Windows.Forms.RadioButton
+    Public WithEvents OPT_StartTransient_DualSequential As System.Windows.Forms.RadioButton
+    Public WithEvents CMB_EventParameter_FirstEvent As AFTComboBox
+    Public WithEvents CMB_EventValueUnits_FirstEvent As AFTComboBox
+    Public WithEvents TXT_EventValue_FirstEvent As System.Windows.Forms.TextBox
+    Public WithEvents CMB_EventFirstLocation_FirstEvent As AFTComboBox
+    Public WithEvents CMB_EventFirstObject_FirstEvent As AFTComboBox
+    Public WithEvents CMB_EventSecondLocation_FirstEvent As AFTComboBox
+    Public WithEvents CMB_EventSecondObject_FirstEvent As AFTComboBox
+    Public WithEvents CMB_EventOperator_FirstEvent As AFTComboBox
+    Public WithEvents LBL_EventParameter_FirstEvent As System.Windows.Forms.Label
+    Public WithEvents LBL_EventValue_FirstEvent As System.Windows.Forms.Label
+    Public WithEvents LBL_EventFirstObject_FirstEvent As System.Windows.Forms.Label
+    Public WithEvents LBL_EventSecondObject_FirstEvent As System.Windows.Forms.Label
+End Class

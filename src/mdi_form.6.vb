@@ -1,0 +1,5 @@
+Option Explicit On
+
+Partial Class MDI_Form
+    Inherits System.Windows.Forms.Form
+End Class
