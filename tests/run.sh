@@ -1,0 +1,19 @@
+#!/usr/bin/env bash
+# Installs what is missing (Mono, Xvfb), builds the program, its stand-ins and the tests, and runs the tests.
+set -euo pipefail
+cd "$(dirname "$0")/.."
+if ! command -v mono >/dev/null || ! command -v xvfb-run >/dev/null; then
+  apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq mono-devel xvfb >/dev/null
+fi
+dotnet build tests/CodeBase.Tests/CodeBase.Tests.vbproj -nologo -v:q -clp:ErrorsOnly
+runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
+out="$(mktemp -d)"
+MONO_IOMAP=all xvfb-run -a -s "-screen 0 1600x1000x24" mono "$runner" \
+  tests/CodeBase.Tests/bin/Debug/net48/CodeBase.Tests.dll -noshadow -xml "$out/results.xml" || true
+python3 - "$out/results.xml" <<'P'
+import sys, xml.etree.ElementTree as ET
+a = ET.parse(sys.argv[1]).getroot().find('assembly')
+total, failed, skipped = int(a.get('total')), int(a.get('failed')) + int(a.get('errors')), int(a.get('skipped'))
+print(f"{total - failed - skipped} passed, {failed} failed, {skipped} skipped")
+sys.exit(1 if failed or total == 0 else 0)
+P
