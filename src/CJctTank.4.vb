@@ -15,7 +15,6 @@ Partial Friend Class CJctTank
 
 #Region "Properties"
 
-    Public Property TransientSpecialCondition As Integer
 
 #End Region 'Properties
 

@@ -263,7 +263,6 @@ Partial Friend Class CScenario
 	
 	'open flag for that scenario
 	
-    Public Property DisconnectedFlag As Boolean
 
 
 	

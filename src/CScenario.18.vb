@@ -415,10 +415,6 @@ Partial Friend Class CScenario
 
 #End Region
 
-    ''' <summary>
-    ''' When True, both update routines list every setting, as for the base scenario.
-    ''' </summary>
-    Public Property DisconnectedFlag As Boolean
 
 #Region "Optimization Data"
 #End Region

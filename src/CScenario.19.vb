@@ -6,7 +6,6 @@ Imports RENVEVIADiagramControl
 
 Partial Friend Class CScenario
 
-	Public Property DisconnectedFlag As Boolean
 
 	Public Sub UpdateCurrentScenarioGSCCtrl(Optional ByRef ForceFullBuild As Boolean = False)
 

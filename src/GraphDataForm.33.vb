@@ -54,7 +54,6 @@ Partial Friend Class GraphDataForm
         ''' </summary>
         grdForceSetGraphColMax = grdForceSetGraphColAmbientPressure
     End Enum
-    Private Property DirtySet As Boolean
 
     Private Sub tvw_PFAPipeStationSelect_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles tvw_PFAPipeStationSelect.AfterSelect
 

@@ -3,9 +3,7 @@ Partial Friend Class GraphDataForm
 
     ' The following variable is used to suppress repetitive checking of the pump curve at full speed check box
 
-    Public Property LoadingTab As Boolean
 
-    Private Property DirtySet As Boolean
 
     Private Sub chklst_PvSMultiplePumps_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chklst_PvSMultiplePumps.SelectedIndexChanged
         ' While this flag is set the whole handler is skipped, so bulk changes to the checked

@@ -80,8 +80,8 @@ Partial Class GraphForm
 #Region "Rectangle Section"
     Friend PipeAxisXIndex As New List(Of Integer)
 
-    Friend Property SeriesPipesAndSections As New List(Of PipeAndSection)
-    Friend Property PFARecords As New List(Of SeriesAndPointIndex)
+    Private _SeriesPipesAndSections As New List(Of PipeAndSection)
+    Private _PFARecords As New List(Of SeriesAndPointIndex)
 #End Region
 
     Private AnnotationsSaved As New List(Of DevExpress.XtraCharts.TextAnnotation)

@@ -31,16 +31,6 @@ Partial Class GraphForm
     Friend Property docTabMain() As DevExpress.XtraBars.Docking2010.Views.BaseDocument
     Friend Property docGraphTiler As GraphTilerUC
     Friend Property DocPanel As DevExpress.XtraBars.Docking.DockPanel
-    ''' <summary>
-    ''' No initializer is given, so the list is Nothing until assigned. Adding a message before then
-    ''' fails.
-    ''' </summary>
-    Friend Property ErrorMessages As List(Of String)
-    Friend Property GraphGrTransObj As cGraphTransient
-    ''' <summary>
-    ''' This list is also Nothing until assigned.
-    ''' </summary>
-    Friend Property GraphsAll As List(Of GraphForm)
 
 #End Region
 End Class

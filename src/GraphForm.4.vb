@@ -24,15 +24,8 @@ Partial Friend Class GraphForm
 
 
 
-    Friend Property GraphsToAnimate As List(Of GraphForm)
 #End Region
 #Region "Time Settings"
-    Friend Property TimeLabelDecimals As Integer
-    Friend Property TimeLabelUnits As String
-    Friend Property TimeLabelFontSize As Integer
-    Friend Property TimeLabelLocX As Integer
-    Friend Property TimeLabelLocY As Integer
-    Friend Property TimeLabelShow As Boolean
 
     Public Sub TimeSettingsApply()
         lblTimeDecimals.Text = TimeLabelDecimals
@@ -67,16 +60,10 @@ Partial Friend Class GraphForm
 #End Region
 
 #Region "Axis Scaling"
-    Friend Property AutoScaleX As Boolean
-    Friend Property AutoScaleY As Boolean
-    Friend Property AutoScaleY2 As Boolean
 
 #End Region
 
 #Region "Graph Options"
-    Friend Property GraphFormatIndexes As List(Of Integer)
-    Friend Property PrintPReview As Boolean
-    Friend Property GenerationDetails
 
 #End Region
 
@@ -375,7 +362,6 @@ Partial Friend Class GraphForm
     End Sub
 #End Region
 #Region "junction labels"
-    Friend Property JunctionLabels As List(Of JunctionLabelData)
 
     ''' <summary>
     ''' Add junction ticks and labels to log axis 

@@ -18,7 +18,6 @@ Partial Friend Class MDI_Form
     Friend Property Loaded As Boolean = False
     Public ts_LIST As New List(Of ToolStripItem)
     Private LastCaption As String = ""
-    Public Property DockLayer As New MDIFormDockLayer
     Private BackgroundColor As Brush = Brushes.Transparent
     Private TextColor As Brush = Brushes.Black
     Private AlertText As String = ""

@@ -11,7 +11,6 @@ Imports DevExpress.XtraCharts
 
 Partial Friend Class MDI_Form
     Inherits System.Windows.Forms.Form
-    Friend Property Loaded As Boolean
 
     Public Property SlurryModulesAccess() As slurrymodulesAccessEnum
 

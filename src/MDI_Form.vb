@@ -503,7 +503,7 @@ Partial Friend Class MDI_Form
     Private MainFormsLoaded As Boolean
 
 
-    Private _DockLayer As MDIFormDockLayer
+    Private _DockLayer As New MDIFormDockLayer
 
     ''' <summary>
     ''' Nothing until assigned, so setting Text through it before then throws.

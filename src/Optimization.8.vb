@@ -21,31 +21,6 @@ Partial Module Optimization
     '
     ' ===============================================================================
 
-    ' Orifice, Control Valve, Pump, Pipe code limits
-    Public NumberOfProjectPipeSizeRanges As Integer
-    Public PipeSizeRange( ) As PipeSizeRangeData
-    Public NumberOfProjectCVLists As Integer
-    Public CVLists( ) As CVListData
-    Public NumberOfProjectPumpLists As Integer
-    Public PumpLists( ) As PumpListData
-
-    ' Cost related
-    Public CostSettings As CostInfoType
-
-    ' Optimization Data
-    Public OptimizationData As OptimizationInfo
-
-    ' Optimization.Method
-    Private Method As Integer '0=none, 1=DOT, 2=GA, 3=GSC
-    ' Counts
-    Private NumConstraints As Integer
-    Private NumDesignVariables As Integer
-    Private ContinuousObjective As Double
-    Private FunctionCalls As Integer
-    Private BestFeasibleContinuousObjective As Single
-    Private BestFeasibleDiscreteObjective As Single
-    Public InitialObjectiveValue As Double
-    Public InitialObjectiveFeasible As Boolean
 
     Public Sub LoadOptControlDefaults(ByRef LocalUDT As OptimizationInfo, _
                              Optional ByRef MethodDataOnly As Boolean = False, _

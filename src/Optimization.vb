@@ -55,7 +55,7 @@ Partial Module Optimization
     Private IWK_Base0() As Integer
 
     Private NumObjectives As Integer
-    Private Method As Integer
+    Private Method As Integer '0=none, 1=DOT, 2=GA, 3=GSC
     ''' <summary>
     ''' These are upper bounds, not counts: RPRM and IPRM have 21 elements, 0 to 20.
     ''' </summary>
