@@ -747,10 +747,4 @@ Partial Friend Class CJctControlValve
         End Set
     End Property
 
-    Public ReadOnly Property EventSecondLocation(ByVal Index As Int32) As Int32
-        Get
-            EventSecondLocation = mvarEventSecondLocation(Index)
-        End Get
-    End Property
-
 End Class

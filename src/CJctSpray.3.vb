@@ -740,11 +740,14 @@ Partial Friend Class CJctSpray
         End Set
     End Property
 
-    Public ReadOnly Property RepeatTransient(ByVal Index As Integer) As Boolean
+    Public Property RepeatTransient(ByVal Index As Integer) As Boolean
         Get
             ' CBool turns any nonzero flag into True. Repeat tables store -1.
             Return CBool(mvarRepeatTransient(Index))
         End Get
+        Set(ByVal Value As Boolean)
+            mvarRepeatTransient(Index) = Value
+        End Set
     End Property
 
 End Class

@@ -43,12 +43,6 @@ Partial Friend Class CJctSpray
     'local copy of MaxNumConnPipe from Jct Common
     'local data for mass change of property defaults
 
-    Public WriteOnly Property RepeatTransient(ByVal Index As Integer) As Boolean
-        Set
-            mvarRepeatTransient(Index) = Value
-        End Set
-    End Property
-
     'calculate sprinkler CdA
     'sprinklerCdA = Qtotal / sqrt(DPjct/ 62.4)
     ' where Q is ft3/sec

@@ -260,10 +260,6 @@ Partial Friend Class CJctSpray
         JctTypeVerNum = 8
     End Sub
 
-    Public Sub New()
-        Class_Initialize_Renamed()
-    End Sub
-
     ''' <summary>
     ''' Builds the multi-design parameter list in three parts. The first NumBefore entries of
     ''' CommonArray come first, then the 9 spray items, then the next NumAfter entries of

@@ -96,6 +96,7 @@ Partial Friend Class CJctSpray
 
     Public Sub New()
         MyBase.New()
+        Class_Initialize_Renamed()
         mvarMaxNumPipes = 2     ' Sprays accomodate two pipes
     End Sub
 

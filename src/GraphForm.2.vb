@@ -80,8 +80,6 @@ Partial Class GraphForm
 #Region "Rectangle Section"
     Friend PipeAxisXIndex As New List(Of Integer)
 
-    Private _SeriesPipesAndSections As New List(Of PipeAndSection)
-    Private _PFARecords As New List(Of SeriesAndPointIndex)
 #End Region
 
     Private AnnotationsSaved As New List(Of DevExpress.XtraCharts.TextAnnotation)

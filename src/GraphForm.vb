@@ -187,9 +187,9 @@ Partial Friend Class GraphForm
 
 #Region "Selecting Points in Pipe"
 
-    Private _SeriesPipesAndSections As List(Of PipeAndSection)
+    Private _SeriesPipesAndSections As New List(Of PipeAndSection)
 
-    Private _PFARecords As List(Of SeriesAndPointIndex)
+    Private _PFARecords As New List(Of SeriesAndPointIndex)
 
 #End Region
 

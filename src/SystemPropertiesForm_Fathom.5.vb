@@ -9,47 +9,6 @@ Imports RENVEVIA_Fathom.UNITS
 Partial Friend Class SystemPropertiesForm_Fathom
     Inherits System.Windows.Forms.Form
 
-    'Internal Use In Module ----------------------------------------------------------------
-    Private CurrentFluidObj As CFluid ' The fluid that is being displayed.
-    Private LoadFlag As Boolean
-
-    ' Private Fluid List specifically for ChemPak
-    Private TempCPFluidname() As String
-    Private TempCPFluidnameAlias() As String
-    Private NumFluidAlias As Integer
-
-    Dim FormDisplayMode As formmodeEnum
-
-    Public WithEvents BTN_SameAsParent As Button
-    Public WithEvents CHK_ViscosityOverrideAdv As CheckBox
-    Public WithEvents TXT_SlurryViscosityAdv As TextBox
-    Public WithEvents TXT_ThermalConductivity As TextBox
-    Public WithEvents CMB_ThermalConductivityUnits As RENVEVIAComboBox
-    Public WithEvents TXT_SpecificHeat As TextBox
-    Public WithEvents CMB_SpecificHeatUnits As RENVEVIAComboBox
-    Public WithEvents TXT_BulkModulus As TextBox
-    Public WithEvents CMB_BulkModulusUnits As RENVEVIAComboBox
-    Public WithEvents FRM_Constant As GroupBox
-    Public WithEvents _FRM_TabFolder_0 As Panel
-    Public WithEvents CMB_SlurryDensityUnits As RENVEVIAComboBox
-    Public WithEvents CMB_SlurryViscosityUnits As RENVEVIAComboBox
-    Public WithEvents TXT_PureFluidViscosity As TextBox
-    Public WithEvents TXT_PureFluidDensity As TextBox
-    Public WithEvents TXT_PureFluidVP As TextBox
-    Public WithEvents CMB_SlurryVPUnits As RENVEVIAComboBox
-    Public WithEvents TXT_SlurryViscosity As TextBox
-    Public WithEvents TXT_SlurryDensity As TextBox
-    Public WithEvents TXT_SlurryVP As TextBox
-    Public WithEvents CMB_SlurryConcType As RENVEVIAComboBox
-    Public WithEvents CMB_SolidConcentrationUnits As RENVEVIAComboBox
-    Public WithEvents OPT_TermVelParam_K As RadioButton
-    Public WithEvents OPT_TermVelParam_Xi As RadioButton
-    Public WithEvents TXT_SolidTermVelParam As TextBox
-    Public WithEvents CHK_SolidTermVelParamOverride As CheckBox
-    Public WithEvents FRM_SolidProps As GroupBox
-    Public WithEvents TVW_ProjectFluids As TreeView
-    Public WithEvents LVW_AvailableFluids As ListView
-    Public WithEvents TXT_SlurryBulkModulusAdv As TextBox
 
     Private Sub CHK_SolidTermVelParamOverride_CheckStateChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles CHK_SolidTermVelParamOverride.CheckStateChanged
         ' Skipped while loading, so that setting the check box from stored data does not reset the
