@@ -76,7 +76,7 @@ Public Class AFTToolstripRendererXP
     Inherits System.Windows.Forms.ToolStripProfessionalRenderer
 
     Public Sub New()
-        MyBase.New(New AFTColorTableXP)
+        MyBase.New(New RENVEVIAColorTableXP)
     End Sub
 End Class
 

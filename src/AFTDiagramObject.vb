@@ -10,7 +10,7 @@ Friend Interface AFTDiagramObject
     Property AFTLabelAlign() As AFTDiagramAlign
     ReadOnly Property AFTType() As AFTDiagramObjectType
     Sub AFTAlignLabel(ByVal alignment As AFTDiagramAlign)
-    Sub AFTSnapToGrid(ByVal view As AFTDiagram)
+    Sub AFTSnapToGrid(ByVal view As RENVEVIADiagram)
     Property AFTJunctionType As GlobalMod.JunctionTypeEnum
     Property AFTJunction As CJctCommon
     Property AFTPipe As CPipe

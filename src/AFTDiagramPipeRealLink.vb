@@ -32,7 +32,7 @@ Imports Northwoods.Go
 
       If Not Me.AFTCornerRectangle.IsEmpty Then
         Dim p As Pen
-        If My.Computer.Keyboard.ShiftKeyDown And FORMWorkspace.DiagramWS.AFTPipeDrawStyle <> AFTDiagram.AFTPipeDrawStyleEnum.Isometric Then
+        If My.Computer.Keyboard.ShiftKeyDown And FORMWorkspace.DiagramWS.AFTPipeDrawStyle <> RENVEVIADiagram.AFTPipeDrawStyleEnum.Isometric Then
           p = New Pen(Brushes.Red)
           p.Width = 1
           p.DashStyle = System.Drawing.Drawing2D.DashStyle.Dash
@@ -40,10 +40,10 @@ Imports Northwoods.Go
           g.DrawRectangle(p, Me.AFTCornerRectangle.X, Me.AFTCornerRectangle.Y, Me.AFTCornerRectangle.Width, Me.AFTCornerRectangle.Height)
         End If
       End If
-      If FORMWorkspace.DiagramWS.AFTPipeDrawStyle = AFTDiagram.AFTPipeDrawStyleEnum.Isometric Then
-        If TypeOf view Is AFTDiagram Then
-          Dim myview As AFTDiagram
-          myview = CType(view, AFTDiagram)
+      If FORMWorkspace.DiagramWS.AFTPipeDrawStyle = RENVEVIADiagram.AFTPipeDrawStyleEnum.Isometric Then
+        If TypeOf view Is RENVEVIADiagram Then
+          Dim myview As RENVEVIADiagram
+          myview = CType(view, RENVEVIADiagram)
           ' Iso guides are drawn only while this link is being dragged with the left button and
           ' the view is not scrolling.
           If myview.AFTMouseDownAFTDiagramPipeRealLinks.Contains(Me) Then
@@ -80,8 +80,8 @@ Imports Northwoods.Go
       Loop
 
       ' does the current "view" belong to this AFTDiagram
-      If TypeOf view Is AFTDiagram Then
-        If (CType(view, AFTDiagram)).TimerAnimate.Enabled Then
+      If TypeOf view Is RENVEVIADiagram Then
+        If (CType(view, RENVEVIADiagram)).TimerAnimate.Enabled Then
           Animate(g)
         End If
       End If
@@ -280,7 +280,7 @@ Imports Northwoods.Go
       End Try
     ElseIf Document.Name.Trim = "" Then
       MyBase.SetPoint(i, p)
-    ElseIf My.Computer.Keyboard.ShiftKeyDown And FORMWorkspace.DiagramWS.AFTPipeDrawStyle <> AFTDiagram.AFTPipeDrawStyleEnum.Isometric Then ' SHIFT is held down - Start Orthogonal Sketch
+    ElseIf My.Computer.Keyboard.ShiftKeyDown And FORMWorkspace.DiagramWS.AFTPipeDrawStyle <> RENVEVIADiagram.AFTPipeDrawStyleEnum.Isometric Then ' SHIFT is held down - Start Orthogonal Sketch
       Try
 
         ' The orthogonal sketch applies only when this pipe is the sole selection and the moved
@@ -295,7 +295,7 @@ Imports Northwoods.Go
             pt2 = Me.GetPoint(i + 1)
 
             Dim mycornerrectangle As RectangleF
-            mycornerrectangle = AFTDiagram.AFTGetRectangleFrom2Points(pt1, pt2)
+            mycornerrectangle = RENVEVIADiagram.AFTGetRectangleFrom2Points(pt1, pt2)
 
             Me.AFTCornerRectangle = mycornerrectangle
 

@@ -49,7 +49,7 @@ Public Class AFTViewGrid
 	Public Overrides Function SnapPoint(ByVal p As System.Drawing.PointF, ByVal obj As Northwoods.Go.GoObject, ByVal view As Northwoods.Go.GoView) As System.Drawing.PointF
 		'must not snap to orthogonal axis when in Iso drawing mode
 
-		If CType(view, AFTDiagram).AFTPipeDrawStyle = AFTDiagram.AFTPipeDrawStyleEnum.Isometric Then
+		If CType(view, RENVEVIADiagram).AFTPipeDrawStyle = RENVEVIADiagram.AFTPipeDrawStyleEnum.Isometric Then
 			Return GetIsoGridPoint(p)
 		Else
 			Return MyBase.SnapPoint(p, obj, view)
@@ -289,7 +289,7 @@ Public Class AFTViewGrid
 	''' OverflowException. Calculatepoints needs at least 3 lines.
 	''' </summary>
 	Friend Sub InitializeIsoGridPoints()
-		Dim GSize As Integer = CInt(CType(Me.View, AFTDiagram).GridCellSize.Width)
+		Dim GSize As Integer = CInt(CType(Me.View, RENVEVIADiagram).GridCellSize.Width)
 		Dim Corner1 As New Point(-20000, 10000)
 		Dim Corner2 As New Point(20000, 30000)
 		Dim Corner3 As New Point(20000, -10000)
@@ -299,8 +299,8 @@ Public Class AFTViewGrid
 	End Sub
 
 	Protected Overrides Sub DrawGridLines(ByVal g As System.Drawing.Graphics, ByVal view As Northwoods.Go.GoView, ByVal clipRect As System.Drawing.RectangleF)
-		If CType(Me.View, AFTDiagram).AFTPipeDrawStyle = AFTDiagram.AFTPipeDrawStyleEnum.Isometric Then
-			DrawIsoGrid(g, CType(view, AFTDiagram).GridLineColor, CType(view, AFTDiagram).GridLineDashStyle)
+		If CType(Me.View, RENVEVIADiagram).AFTPipeDrawStyle = RENVEVIADiagram.AFTPipeDrawStyleEnum.Isometric Then
+			DrawIsoGrid(g, CType(view, RENVEVIADiagram).GridLineColor, CType(view, RENVEVIADiagram).GridLineDashStyle)
 		Else
 			MyBase.DrawGridLines(g, view, clipRect)
 		End If

@@ -185,7 +185,7 @@ ProcessOK:
         Or ((OrigFileAppNum = GlobalMod.appNumbers.appNumberArrow) And (OrigFileVer <= 3)) Then
             'note: changed the Fathom Gas Junction icon (used for Gas Junction and Biphase Separator Drum) 
             '  from #20 (now used for Biphase Mixing Tee) to #21 for version 6 of Fathom 6...for version 6/4 of Arrow
-            If JctType = 21 Then IconIndex = ToolboxData(21).AFTDefaultIcon
+            If JctType = 21 Then IconIndex = ToolboxData(21).RENVEVIADefaultIcon
         End If
 
         GetBooleanData(DataString, localsep, sepchar, Defined, error_number)

@@ -160,21 +160,21 @@ Partial Friend Class CJctCommon
         If WSLabelDefaultLocation = True Then
             Select Case WorkspacePref.JctLabelLoc
                 Case labelLocationEnum.labelAbove
-                    GoJunction.RENVEVIAAlignLabel(RENVEVIADiagramAlign.TopCenter)
+                    GoJunction.RENVEVIAAlignLabel(AFTDiagramAlign.TopCenter)
                 Case labelLocationEnum.labelAboveRight
-                    GoJunction.RENVEVIAAlignLabel(RENVEVIADiagramAlign.TopRight)
+                    GoJunction.RENVEVIAAlignLabel(AFTDiagramAlign.TopRight)
                 Case labelLocationEnum.labelRight
-                    GoJunction.RENVEVIAAlignLabel(RENVEVIADiagramAlign.Right)
+                    GoJunction.RENVEVIAAlignLabel(AFTDiagramAlign.Right)
                 Case labelLocationEnum.labelBelowRight
-                    GoJunction.RENVEVIAAlignLabel(RENVEVIADiagramAlign.BottomRight)
+                    GoJunction.RENVEVIAAlignLabel(AFTDiagramAlign.BottomRight)
                 Case labelLocationEnum.labelBelow
-                    GoJunction.RENVEVIAAlignLabel(RENVEVIADiagramAlign.BottomCenter)
+                    GoJunction.RENVEVIAAlignLabel(AFTDiagramAlign.BottomCenter)
                 Case labelLocationEnum.labelBelowLeft
-                    GoJunction.RENVEVIAAlignLabel(RENVEVIADiagramAlign.BottomLeft)
+                    GoJunction.RENVEVIAAlignLabel(AFTDiagramAlign.BottomLeft)
                 Case labelLocationEnum.labelLeft
-                    GoJunction.RENVEVIAAlignLabel(RENVEVIADiagramAlign.Left)
+                    GoJunction.RENVEVIAAlignLabel(AFTDiagramAlign.Left)
                 Case labelLocationEnum.labelAboveLeft
-                    GoJunction.RENVEVIAAlignLabel(RENVEVIADiagramAlign.TopLeft)
+                    GoJunction.RENVEVIAAlignLabel(AFTDiagramAlign.TopLeft)
             End Select
         Else
         End If

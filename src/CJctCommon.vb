@@ -7,8 +7,8 @@ Imports Northwoods.Go
 Partial Friend Class CJctCommon
 
 #Region "Private Variables"
-    Private mGoJunction As RENVEVIADiagramJunction ' Junction Link
-    Private _VRObject As RENVEVIADiagramJunction
+    Private mGoJunction As AFTDiagramJunction ' Junction Link
+    Private _VRObject As AFTDiagramJunction
 
     ' General Data
     Public JctType As Integer
@@ -318,16 +318,16 @@ Partial Friend Class CJctCommon
 #End Region
 
 #Region "RENVEVIA Public Properties"
-    Public Property VRObject() As RENVEVIADiagramJunction
+    Public Property VRObject() As AFTDiagramJunction
         Get
             Return _VRObject
         End Get
-        Set(ByVal value As RENVEVIADiagramJunction)
+        Set(ByVal value As AFTDiagramJunction)
             _VRObject = value
         End Set
     End Property
 
-    Public ReadOnly Property GoJunction() As RENVEVIADiagramJunction
+    Public ReadOnly Property GoJunction() As AFTDiagramJunction
         Get
             Return mGoJunction
         End Get

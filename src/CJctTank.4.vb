@@ -339,7 +339,7 @@ Partial Friend Class CJctTank
     ''' after it. Each item's value is its parameter code, not its position, which is why the list
     ''' order differs from the code order.
     ''' </summary>
-    Public Sub FillJctTypeMDSelection(ByRef LocalList As RENVEVIACheckedListBox, ByRef InsertLineNum As Integer)
+    Public Sub FillJctTypeMDSelection(ByRef LocalList As AFTCheckedListBox, ByRef InsertLineNum As Integer)
 
         If EXE_Mode Then On Error Resume Next
 

@@ -3299,7 +3299,7 @@ Module COMPDATA
 
     End Sub
 
-    Public Sub SetListIndexToUnits(ByRef ListBox As RENVEVIAComboBox, ByRef InputUnits As String)
+    Public Sub SetListIndexToUnits(ByRef ListBox As AFTComboBox, ByRef InputUnits As String)
 
         ' Sets the list box index to the appropriate unit. This function is really to set the
         ' list box index to the appropriate unit when in SI or user unit system.  If in BE unit
@@ -3463,7 +3463,7 @@ Module COMPDATA
 
         If (JctObj(JctIndex) Is Nothing) Then Exit Sub
 
-        Dim GoJct As RENVEVIADiagramJunction = JctObj(JctIndex).GoJunction
+        Dim GoJct As AFTDiagramJunction = JctObj(JctIndex).GoJunction
 
         Dim PipeIndex As Integer, FromJctIndex As Integer, ToJctIndex As Integer, JctType As Integer,
             JctTypeIndex As Integer, NumberOfSuchType As Integer, JctIndx As Integer, JctPumpIndex As Integer, DelInputStat As Boolean
@@ -3475,11 +3475,11 @@ Module COMPDATA
 
             If RemoveGoJunction Then
 
-                For Each GoPipe As RENVEVIADiagramPipe In GoJct.DestinationLinks
+                For Each GoPipe As AFTDiagramPipe In GoJct.DestinationLinks
                     GoJct.Port.RemoveLink(GoPipe)
                     GoPipe.FromPort = Nothing
                 Next
-                For Each GoPipe As RENVEVIADiagramPipe In GoJct.SourceLinks
+                For Each GoPipe As AFTDiagramPipe In GoJct.SourceLinks
 
                     GoJct.Port.RemoveLink(GoPipe)
                     GoPipe.ToPort = Nothing

@@ -160,7 +160,7 @@ Partial Class CPipe
         Next i
         ' A new link object replaces the removed one. It is pointed back at this pipe before its
         ' points are added.
-        mGoPipe = New RENVEVIADiagramPipe("")
+        mGoPipe = New AFTDiagramPipe("")
         mGoPipe.RENVEVIAPipe = Me
         For i = 0 To ReversedPipes.Length - 1
             CType(mGoPipe.RealLink, Northwoods.Go.GoStroke).AddPoint(ReversedPipes(i))

@@ -230,7 +230,7 @@ Partial Friend Class CScenario
 				LoadAndSetupJctIcon(NewJctIndex, FORMWorkspace.DiagramWS, True, 0)
 				SetupObjectLabel(JctObj(NewJctIndex).GoJunction)
 				JctObj(NewJctIndex).GoJunction.RENVEVIALabel.Text = JctObj(NewJctIndex).LabelText
-				JctObj(NewJctIndex).GoJunction.RENVEVIAAlignLabel(RENVEVIADiagramAlign.TopCenter)
+				JctObj(NewJctIndex).GoJunction.RENVEVIAAlignLabel(AFTDiagramAlign.TopCenter)
 				JctObj(NewJctIndex).UpdateJctLabel(True)
 				FORMWorkspace.MorphJunction(JctObj(CurJctIndex), JctObj(NewJctIndex))
 				NewJctIndex = MaxJctIndex

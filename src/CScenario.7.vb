@@ -329,7 +329,7 @@ DataReadError:
         If (OrigFileAppNum = GlobalMod.appNumbers.appNumberFathom And OrigFileVer <= 7.0!) Or (OrigFileAppNum = GlobalMod.appNumbers.appNumberImpulse And OrigFileVer <= 4.0!) Then
             'If AnalysisType for project is Std Dsgn convert from 0 to next
             For CommTxt = 1 To mvarNumSettingsLines
-                If ToUpperRENVEVIA(mvarSettingsDataName(CommTxt)) = "ANALYSISTYPE" Then
+                If ToUpperAFT(mvarSettingsDataName(CommTxt)) = "ANALYSISTYPE" Then
                     ' Only an exact "0" value is replaced, and the replacement depends on which
                     ' product wrote the file.
                     If mvarSettingsDataLine(CommTxt) = "0" Then
@@ -346,7 +346,7 @@ DataReadError:
         'renumber checklist flags
         If OrigFileAppNum = GlobalMod.appNumbers.appNumberImpulse And OrigFileVer <= 4.0! Then
             For CommTxt = 1 To mvarNumSettingsLines
-                If ToUpperRENVEVIA(mvarSettingsDataName(CommTxt)) = "CHECKLISTFLAGS" Then
+                If ToUpperAFT(mvarSettingsDataName(CommTxt)) = "CHECKLISTFLAGS" Then
                     'read checklist data
                     ReDim CheckListArray(8)
                     READMOD.GetIntArray(mvarSettingsDataLine(CommTxt), 0, 6, CheckListArray, index, ErrLocation, False)
@@ -423,7 +423,7 @@ DataReadError:
         'convert legacy files converted to line style data input
         If ((OrigFileAppNum = GlobalMod.appNumbers.appNumberFathom And OrigFileVer <= 7.0!) Or (OrigFileAppNum = GlobalMod.appNumbers.appNumberArrow And OrigFileVer <= 4.0!) Or (OrigFileAppNum = GlobalMod.appNumbers.appNumberImpulse And OrigFileVer <= 4.0!) Or (OrigFileAppNum = GlobalMod.appNumbers.appNumberMercury And OrigFileVer <= 7.0!) Or (OrigFileAppNum = GlobalMod.appNumbers.appNumberTitan And OrigFileVer <= 4.0!)) Then
             For count = 1 To mvarNumVRLines
-                If ToUpperRENVEVIA(mvarVRDataName(count)) = "VRTITLELOCATION" Then
+                If ToUpperAFT(mvarVRDataName(count)) = "VRTITLELOCATION" Then
                     ReadXYValues(mvarVRDataLine(count), xval, yval, ErrLocation)
                     ' Only positions with both coordinates positive are taken as twips and
                     ' converted. Others keep their values, but every matching line is still
@@ -434,7 +434,7 @@ DataReadError:
                     End If
                     mvarVRDataLine(count) = xval.ToString & "," & yval.ToString
                 End If
-                If ToUpperRENVEVIA(mvarVRDataName(count)) = "VRLEGENDLOCATION" Then
+                If ToUpperAFT(mvarVRDataName(count)) = "VRLEGENDLOCATION" Then
                     ReadXYValues(mvarVRDataLine(count), xval, yval, ErrLocation)
                     If xval > 0.0! And yval > 0.0! Then
                         xval = Support.TwipsToPixelsX(xval)

@@ -6,7 +6,7 @@ Imports DevExpress.XtraEditors
 Partial Module CommonControls
 
 #Region "Common_Controls Functions"
-    Public Sub ListSelect(ByVal Setting As Integer, ByRef List1 As RENVEVIACheckedListBox, Optional ByRef ItemDataIsObjIndex As Boolean = True)
+    Public Sub ListSelect(ByVal Setting As Integer, ByRef List1 As AFTCheckedListBox, Optional ByRef ItemDataIsObjIndex As Boolean = True)
         'Settings: Check All(-1), Uncheck All(0), Toggle(1), Check items based on selected pipes(2), Check items based on selected junctions(3)
         Dim i As Integer
         With List1
@@ -119,8 +119,8 @@ Partial Module CommonControls
         End If
         ' The prefix check and strip work on an upper-cased copy, so a "[FONT: ...]" string
         ' reaches the parser upper-cased. Everything after the first ": " is kept.
-        If ToUpperRENVEVIA(FontString).StartsWith("[FONT:") Then FontString = Mid(ToUpperRENVEVIA(FontString), InStr(ToUpperRENVEVIA(FontString), ": ") + 2)
-        If ToUpperRENVEVIA(FontString).EndsWith("]") Then FontString = Mid(ToUpperRENVEVIA(FontString), 1, Len(FontString) - 1)
+        If ToUpperAFT(FontString).StartsWith("[FONT:") Then FontString = Mid(ToUpperAFT(FontString), InStr(ToUpperAFT(FontString), ": ") + 2)
+        If ToUpperAFT(FontString).EndsWith("]") Then FontString = Mid(ToUpperAFT(FontString), 1, Len(FontString) - 1)
         Try
             Dim s() As String = (FontString.Split(","c))
             Dim i As String
@@ -130,7 +130,7 @@ Partial Module CommonControls
             Dim style As FontStyle
             For Each i In s
                 a = (i.Split("="c))
-                Select Case ToUpperRENVEVIA(a(0)).Trim
+                Select Case ToUpperAFT(a(0)).Trim
                     Case "NAME"
                         name = New FontFamily((a(1).Trim))
                     Case "SIZE"
@@ -214,7 +214,7 @@ Partial Module CommonControls
         Next
     End Sub
 
-    Public Function GetSelectedItemData_DEAD(ByRef Combo1 As RENVEVIAComboBox) As Integer
+    Public Function GetSelectedItemData_DEAD(ByRef Combo1 As AFTComboBox) As Integer
     End Function
 
     Public Sub CheckParameterMagnitude(ByRef TXT_Parameter As Control, ByVal Description As String, ByVal MinValue As Single, ByVal MinValueType As magnitudeValueTypeEnum, ByVal MaxValue As Single, ByVal MaxValueType As magnitudeValueTypeEnum, Optional ByRef Failed As Boolean = False, Optional ByRef StringMustExist As Boolean = False)
@@ -265,7 +265,7 @@ Partial Module CommonControls
         Exit Sub
 
 err1:   Cursor.Current = Cursors.Default
-        MsgBox(msg, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+        MsgBox(msg, MsgBoxStyle.Exclamation, AFTAppName)
         With TXT_Parameter
             ' After the warning, a negative entry is flipped to its positive value. This runs for
             ' every failure, including "value must be entered", where .Text may be empty.
@@ -289,7 +289,7 @@ err1:   Cursor.Current = Cursors.Default
         Next
     End Function
 
-    Public Function IsAtleastOneItemChecked(ByRef LocalList As RENVEVIACheckedListBox) As Boolean
+    Public Function IsAtleastOneItemChecked(ByRef LocalList As AFTCheckedListBox) As Boolean
         If EXE_Mode = True Then On Error Resume Next
         IsAtleastOneItemChecked = False
         If LocalList.CheckedItems.Count > 0 Then IsAtleastOneItemChecked = True
@@ -305,7 +305,7 @@ err1:   Cursor.Current = Cursors.Default
         End With
     End Function
 
-    Public Function ListItemDataIsSelected(ByRef List1 As RENVEVIAListBox, Optional ByRef Item1 As Integer = Nothing, Optional ByRef NewText As String = "") As Boolean
+    Public Function ListItemDataIsSelected(ByRef List1 As AFTListBox, Optional ByRef Item1 As Integer = Nothing, Optional ByRef NewText As String = "") As Boolean
         Dim index As Integer
         ListItemDataIsSelected = False
         With List1
@@ -332,22 +332,22 @@ err1:   Cursor.Current = Cursors.Default
     Public Function ItemIsInList(ByRef ListCombo1 As Control, ByRef NewText As String) As Boolean
         'Determines if NewText is in the list box, checked list box or combo box
         ItemIsInList = True
-        Dim subs As RENVEVIACheckedListBox
-        Dim list As RENVEVIAListBox
-        If TypeOf ListCombo1 Is RENVEVIAListBox Then
+        Dim subs As AFTCheckedListBox
+        Dim list As AFTListBox
+        If TypeOf ListCombo1 Is AFTListBox Then
             list = ListCombo1
             If Find_ListBox_ListIndex(list, NewText) >= 0 Then Exit Function 'If found in list, let it go through
-        ElseIf TypeOf ListCombo1 Is RENVEVIACheckedListBox Then
+        ElseIf TypeOf ListCombo1 Is AFTCheckedListBox Then
             subs = ListCombo1
             If Find_ListBox_ListIndex(subs, NewText) >= 0 Then Exit Function 'If found in list, let it go through
-        ElseIf TypeOf ListCombo1 Is RENVEVIAComboBox Then
+        ElseIf TypeOf ListCombo1 Is AFTComboBox Then
             If Find_ComboBox_ListIndex(ListCombo1, NewText) >= 0 Then Exit Function 'If found in list, let it go through
         End If
         ' Control types other than the three list types always give False.
         ItemIsInList = False
     End Function
 
-    Public Sub SelectItemInList(ByRef List1 As RENVEVIAListBox, Optional ByRef NewText As String = "", Optional ByRef ItemData1 As Integer = 0, Optional ByRef SelectState As Boolean = True)
+    Public Sub SelectItemInList(ByRef List1 As AFTListBox, Optional ByRef NewText As String = "", Optional ByRef ItemData1 As Integer = 0, Optional ByRef SelectState As Boolean = True)
         Dim idx As Integer
         With List1
             ' NewText takes precedence over ItemData1. If no item is found, nothing changes.
@@ -360,7 +360,7 @@ err1:   Cursor.Current = Cursors.Default
         End With
     End Sub
 
-    Public Sub SelectItemInList(ByRef List1 As RENVEVIACheckedListBox, Optional ByRef NewText As String = "", Optional ByRef ItemData1 As Integer = 0, Optional ByRef SelectState As Boolean = True)
+    Public Sub SelectItemInList(ByRef List1 As AFTCheckedListBox, Optional ByRef NewText As String = "", Optional ByRef ItemData1 As Integer = 0, Optional ByRef SelectState As Boolean = True)
         Dim idx As Integer
         With List1
             If Len(NewText) > 0 Then
@@ -372,7 +372,7 @@ err1:   Cursor.Current = Cursors.Default
         End With
     End Sub
 
-    Public Sub ClearListBoxSelections(ByRef List1 As RENVEVIACheckedListBox, Optional ByRef State As Boolean = False)
+    Public Sub ClearListBoxSelections(ByRef List1 As AFTCheckedListBox, Optional ByRef State As Boolean = False)
         'ClearListBoxSelections: sets the selected state of every item to State; by default this UNSELECTS all items
         'Assumes  : goes through entire list
         Dim i As Integer
@@ -383,7 +383,7 @@ err1:   Cursor.Current = Cursors.Default
         End With
     End Sub
 
-    Public Sub ClearListBoxSelections(ByRef List1 As RENVEVIAListBox, Optional ByRef State As Boolean = False)
+    Public Sub ClearListBoxSelections(ByRef List1 As AFTListBox, Optional ByRef State As Boolean = False)
         'ClearListBoxSelections: sets the selected state of every item to State; by default this UNSELECTS all items
         'Assumes  : goes through entire list
         Dim i As Integer
@@ -432,13 +432,13 @@ err1:   Cursor.Current = Cursors.Default
         Failed = True
         If DisplayMessage Then
             Cursor.Current = Cursors.Default
-            MsgBox(msg, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+            MsgBox(msg, MsgBoxStyle.Exclamation, AFTAppName)
         Else
             msgString = msg
         End If
     End Sub
 
-    Public Sub FillComboNumbers(ByRef Combo1 As RENVEVIAComboBox, ByRef StartNumber As Integer, ByRef EndNumber As Integer, Optional ByRef Increment As Integer = 1, Optional ByRef LeadingText As String = "", Optional ByRef ClearList As Boolean = True)
+    Public Sub FillComboNumbers(ByRef Combo1 As AFTComboBox, ByRef StartNumber As Integer, ByRef EndNumber As Integer, Optional ByRef Increment As Integer = 1, Optional ByRef LeadingText As String = "", Optional ByRef ClearList As Boolean = True)
         Dim s As String
         If Len(LeadingText) > 0 Then s = LeadingText & " " Else s = ""
         With Combo1
@@ -455,7 +455,7 @@ err1:   Cursor.Current = Cursors.Default
         End With
     End Sub
 
-    Public Sub FillComboNumbersValue(ByRef Combo1 As RENVEVIAComboBox, ByRef StartNumber As Integer, ByRef EndNumber As Integer, Optional ByRef Increment As Integer = 1, Optional ByRef LeadingText As String = "", Optional ByRef ClearList As Boolean = True)
+    Public Sub FillComboNumbersValue(ByRef Combo1 As AFTComboBox, ByRef StartNumber As Integer, ByRef EndNumber As Integer, Optional ByRef Increment As Integer = 1, Optional ByRef LeadingText As String = "", Optional ByRef ClearList As Boolean = True)
         Dim s As String
         If Len(LeadingText) > 0 Then s = LeadingText & " " Else s = ""
         With Combo1
@@ -488,7 +488,7 @@ err1:   Cursor.Current = Cursors.Default
         End If
         List1.Items.AddRange(lines.ToArray)
     End Sub
-    Public Sub AddStringArrayToListBox(ByRef List1 As RENVEVIAListBox, ByRef InString As String, Optional ByRef AllowBlankLines As Boolean = True)
+    Public Sub AddStringArrayToListBox(ByRef List1 As AFTListBox, ByRef InString As String, Optional ByRef AllowBlankLines As Boolean = True)
         Dim str, lineText As String, pos As Integer
         str = InString
         pos = InStr(str, vbNewLine)

@@ -23,7 +23,7 @@ Module Dialog
     ''' </summary>
     Public Sub SaveOutputPDFFile(ByVal FileName As String)
         Dim LocalPrintForm As New PrinterForm
-        Dim LocalDiagram As New AFTDiagram
+        Dim LocalDiagram As New RENVEVIADiagram
         Dim LocalPrintFormat As PrintFormatProps = FORMOutput.PrintFormat
         Dim TopMargin As Single = 10 ' mm default first time page 1
         FORMOutput.SetupPrintFormatting()

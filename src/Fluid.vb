@@ -272,21 +272,21 @@ Module FLUID
             ' GetCPVersionFromFile returns "0" when the file cannot be read, so that case gets the
             ' missing-files message.
             If ver = "0" Or Len(ver) = 0 Then
-                Msg = "Cannot find the Chempak data files. Please check the path listed for 'ChempakDataPath' in the 'control.renvevia' file and restart " & RENVEVIAAppName & "."
+                Msg = "Cannot find the Chempak data files. Please check the path listed for 'ChempakDataPath' in the 'control.renvevia' file and restart " & AFTAppName & "."
             Else
-                Msg = RENVEVIAAppName & " cannot work with the version of Chempak currently installed."
+                Msg = AFTAppName & " cannot work with the version of Chempak currently installed."
                 Msg = Msg & vbCrLf & vbCrLf & "Required version: " & ChempakVersionRequired
                 Msg = Msg & vbCrLf & "Installed version: " & ver
                 ' The full strings are compared as numbers only to choose which product the user
                 ' is told to update.
                 If CommonNumbers.CSingle(ver, False, False) > CommonNumbers.CSingle(ChempakVersionRequired, False, False) Then
-                    Msg = Msg & vbCrLf & vbCrLf & "Please install an updated version of " & RENVEVIAAppName & "."
+                    Msg = Msg & vbCrLf & vbCrLf & "Please install an updated version of " & AFTAppName & "."
                 Else
                     Msg = Msg & vbCrLf & vbCrLf & "Please install an updated version of Chempak."
                 End If
             End If
             ' The check only warns. What happens on False is up to the caller.
-            Call MsgBox(Msg, MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxHelp, RENVEVIAAppName)
+            Call MsgBox(Msg, MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxHelp, AFTAppName)
         End If
 
         CheckChempakVersion = retVal
@@ -408,7 +408,7 @@ Module FLUID
 
 SubError:
         Call MsgBox("Error Routine " & "FindProjectFluidIndex" & ": " & Err.Description & ".", MsgBoxStyle.Exclamation,
-                    RENVEVIAAppName)
+                    AFTAppName)
 
     End Function
 
@@ -607,7 +607,7 @@ SubError:
         FileOpen(CPInfoRF, CPFluidInfoFilename, OpenMode.Random, , , 40)
         If Err.Number > 0 Then
             msgText = "Cannot find Chempak data file " & CPFluidInfoFilename & ". Chempak fluids cannot be loaded."
-            MsgBox(msgText, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+            MsgBox(msgText, MsgBoxStyle.Exclamation, AFTAppName)
             ' Leaves the list empty so that later loops over NumChempakFluids do nothing.
             NumChempakFluids = 0
             Exit Sub
@@ -622,7 +622,7 @@ SubError:
         FileOpen(CPConstRF, CPConstantsFilename, OpenMode.Random, , , 2)
         If Err.Number > 0 Then
             msgText = "Cannot find Chempak data file " & CPConstantsFilename & ". Chempak fluids cannot be loaded."
-            MsgBox(msgText, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+            MsgBox(msgText, MsgBoxStyle.Exclamation, AFTAppName)
             NumChempakFluids = 0
             Exit Sub
         End If

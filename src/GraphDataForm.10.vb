@@ -9,7 +9,7 @@ Partial Friend Class GraphDataForm
     ''' their position. The selected value is captured first so it can be restored after the
     ''' rebuild.
     ''' </summary>
-    Public Sub UpdateRENVEVIAListBox(lst As RENVEVIAListBox, ByVal newlist As SortedDictionary(Of Integer, String))
+    Public Sub UpdateRENVEVIAListBox(lst As AFTListBox, ByVal newlist As SortedDictionary(Of Integer, String))
         'This routine updates the RENVEVIAListBox to add and delete items based on the
         'contents of the newlist sorted dictionary
         Dim i As Integer
@@ -52,7 +52,7 @@ Partial Friend Class GraphDataForm
     ''' Same add, rename and delete pass as the plain list box, but check marks are carried over by
     ''' value.
     ''' </summary>
-    Public Sub UpdateRENVEVIACheckedListBox(lst As RENVEVIACheckedListBox, ByVal newlist As SortedDictionary(Of Integer, String))
+    Public Sub UpdateRENVEVIACheckedListBox(lst As AFTCheckedListBox, ByVal newlist As SortedDictionary(Of Integer, String))
         Dim i As Integer
         ' This sub is used to update the list box lst with the 
         ' contents of newlist dictionary structure.
@@ -62,7 +62,7 @@ Partial Friend Class GraphDataForm
 
         ' Record the checked values before the list changes, because indices shift once items are
         ' added or deleted.
-        For Each itm As RENVEVIAListItem In lst.CheckedItems
+        For Each itm As AFTListItem In lst.CheckedItems
             gList.Add(itm.Value)
         Next
 
@@ -746,7 +746,7 @@ Quitloop:
         Return DrawSeries
 ErrHandler:
         ErrorFlag = True
-        MsgBoxtoErrorMsg(Err.Description, vbExclamation, RENVEVIAAppName)
+        MsgBoxtoErrorMsg(Err.Description, vbExclamation, AFTAppName)
         Resume Quitloop
     End Function
 

@@ -28,7 +28,7 @@ Partial Friend Class GraphDataForm
         Dim J As Integer
         Dim SectionCount As Integer
         Dim PointString As String
-        Dim Group As RENVEVIAListItem
+        Dim Group As AFTListItem
         Dim GroupCount As Integer
         Dim GroupIndex As Integer
         Dim PFileNum As Integer
@@ -45,12 +45,12 @@ Partial Friend Class GraphDataForm
         Dim ItemCount As Integer
         Dim ObjTypeVal As Integer
         Dim XTSObjectNum As Integer
-        Dim cmb As RENVEVIAComboBox
+        Dim cmb As AFTComboBox
         Dim SelectedIndexCount As Integer
         Dim SelectedParameterCount As Integer
         Dim i_lst As Integer
-        Dim cmb2 As RENVEVIAComboBox
-        Dim cmb3 As RENVEVIAComboBox
+        Dim cmb2 As AFTComboBox
+        Dim cmb3 As AFTComboBox
         Dim iCount As Integer
         Dim DoForce2 As Integer
 
@@ -189,9 +189,9 @@ Partial Friend Class GraphDataForm
                     ' The check is made on the upper-cased name, so "Inlet" and "INLET" match
                     ' alike. An inlet is always station 0, and an outlet is station NSections of
                     ' that pipe.
-                    If CommonStrings.ToUpperRENVEVIA(Group.Name).Contains("INLET") Then
+                    If CommonStrings.ToUpperAFT(Group.Name).Contains("INLET") Then
                         PointString = ", Sta. 0 (Inlet)"
-                    ElseIf CommonStrings.ToUpperRENVEVIA(Group.Name).Contains("OUTLET") Then
+                    ElseIf CommonStrings.ToUpperAFT(Group.Name).Contains("OUTLET") Then
                         PointString = ", Sta. " & (SectionCount).ToString & " (Outlet)"
                     Else
                         ' IndexOf is zero-based and Mid is one-based, so +2 starts just after the
@@ -202,7 +202,7 @@ Partial Friend Class GraphDataForm
 
                     ' The legend uses HeaderNoUnits, while the axis titles further down use
                     ' OutputCtrlName.
-                    NumSetTitles(GroupCount) = COMPDATA.PipeTransOutputParams(cmb_TransientPipeParameters.RENVEVIAListSelectedValue).HeaderNoUnits & " - P" & PFileNum & " " & PointString
+                    NumSetTitles(GroupCount) = COMPDATA.PipeTransOutputParams(cmb_TransientPipeParameters.AFTListSelectedValue).HeaderNoUnits & " - P" & PFileNum & " " & PointString
                     GroupCount = GroupCount + 1
 
                 Next
@@ -225,20 +225,20 @@ Partial Friend Class GraphDataForm
                 End If
                 ' Second-axis titles repeat the same stations in the same order for the Y2
                 ' parameter. They follow all Y1 titles, including the Y1 alert titles.
-                If cmb_TransientPipeParametersY2.RENVEVIAListSelectedValue > -1 Then ' gives pos number if something is selected
+                If cmb_TransientPipeParametersY2.AFTListSelectedValue > -1 Then ' gives pos number if something is selected
                     For Each Group In lst_TransientPipeSections.Items
                         PFileNum = CInt(Mid(Group.Name.Replace("P", ""), 1, Group.Name.IndexOf(Chr(9)))) ' gets the P file number
                         SectionCount = GlobalMod.PipeObj(PipeIndexFromTag(PFileNum)).NSections
 
-                        If CommonStrings.ToUpperRENVEVIA(Group.Name).Contains("INLET") Then
+                        If CommonStrings.ToUpperAFT(Group.Name).Contains("INLET") Then
                             PointString = ", Sta. 0 (Inlet)"
-                        ElseIf CommonStrings.ToUpperRENVEVIA(Group.Name).Contains("OUTLET") Then
+                        ElseIf CommonStrings.ToUpperAFT(Group.Name).Contains("OUTLET") Then
                             PointString = ", Sta. " & (SectionCount).ToString & " (Outlet)"
                         Else
                             PointString = ", Sta. " & Mid(Group.Name, (Group.Name.IndexOf(Chr(9)) + 2))
                         End If
 
-                        NumSetTitles(GroupCount) = COMPDATA.PipeTransOutputParams(cmb_TransientPipeParametersY2.RENVEVIAListSelectedValue).HeaderNoUnits & " - P" & PFileNum & " " & PointString
+                        NumSetTitles(GroupCount) = COMPDATA.PipeTransOutputParams(cmb_TransientPipeParametersY2.AFTListSelectedValue).HeaderNoUnits & " - P" & PFileNum & " " & PointString
                         GroupCount = GroupCount + 1
 
                     Next
@@ -265,14 +265,14 @@ Partial Friend Class GraphDataForm
                 With cmb
                     If .SelectedIndex > -1 Then ' gives pos number if something is selected
                         ' TempPipeLabel is set only when a Y1 parameter is selected.
-                        TempPipeLabel = COMPDATA.PipeTransOutputParams(cmb_TransientPipeParameters.RENVEVIAListSelectedValue).OutputCtrlName
+                        TempPipeLabel = COMPDATA.PipeTransOutputParams(cmb_TransientPipeParameters.AFTListSelectedValue).OutputCtrlName
                     End If
                 End With
                 Me.TempGraphTitle = LanguageObj.GetLangString(LangGroupEnum.langgroupGRAPH_INFO, TempPipeLabel)
                 ' The Y2 name is added to the graph title only when it differs from Y1, so one
                 ' parameter on both axes is not named twice.
-                If cmb_TransientPipeParametersY2.RENVEVIAListSelectedValue > -1 And cmb_TransientPipeParametersY2.RENVEVIAListSelectedValue <> Me.cmb_TransientPipeParameters.RENVEVIAListSelectedValue Then
-                    Me.TempGraphTitle = Me.TempGraphTitle & ", " & LanguageObj.GetLangString(LangGroupEnum.langgroupGRAPH_INFO, COMPDATA.PipeTransOutputParams(cmb_TransientPipeParametersY2.RENVEVIAListSelectedValue).OutputCtrlName)
+                If cmb_TransientPipeParametersY2.AFTListSelectedValue > -1 And cmb_TransientPipeParametersY2.AFTListSelectedValue <> Me.cmb_TransientPipeParameters.AFTListSelectedValue Then
+                    Me.TempGraphTitle = Me.TempGraphTitle & ", " & LanguageObj.GetLangString(LangGroupEnum.langgroupGRAPH_INFO, COMPDATA.PipeTransOutputParams(cmb_TransientPipeParametersY2.AFTListSelectedValue).OutputCtrlName)
                 End If
                 Me.TempGraphTitle = Me.TempGraphTitle & " " & LanguageObj.GetLangString(LangGroupEnum.langgroupGRAPH_INFO, "vs.") & " " & LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, "Time")
                 Me.TempBottomTitle = LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, "Time")
@@ -293,10 +293,10 @@ Partial Friend Class GraphDataForm
 
                 cmb2 = cmb_TransientPipeParametersY2
                 With cmb2
-                    If cmb_TransientPipeParametersY2.RENVEVIAListSelectedValue > -1 Then ' gives pos number if something is selected
+                    If cmb_TransientPipeParametersY2.AFTListSelectedValue > -1 Then ' gives pos number if something is selected
                         ' TempPipeLabel is reused here. When no Y2 parameter is selected, it still
                         ' holds the Y1 label, and the right title shows that.
-                        TempPipeLabel = COMPDATA.PipeTransOutputParams(cmb_TransientPipeParametersY2.RENVEVIAListSelectedValue).OutputCtrlName
+                        TempPipeLabel = COMPDATA.PipeTransOutputParams(cmb_TransientPipeParametersY2.AFTListSelectedValue).OutputCtrlName
                     End If
                 End With
                 TempRightTitle = TempPipeLabel
@@ -324,7 +324,7 @@ Partial Friend Class GraphDataForm
 
                 cmb = cmb_TransientJunctionsParameter
                 With cmb
-                    TempPipeLabel = COMPDATA.JctTransGraphOutputParams(cmb_TransientJunctionsParameter.RENVEVIAListSelectedValue).OutputCtrlName
+                    TempPipeLabel = COMPDATA.JctTransGraphOutputParams(cmb_TransientJunctionsParameter.AFTListSelectedValue).OutputCtrlName
                 End With
 
                 Me.TempGraphTitle = TempPipeLabel & " " & LanguageObj.GetLangString(LangGroupEnum.langgroupGRAPH_INFO, "vs.") & " " & LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, "Time")
@@ -362,15 +362,15 @@ Partial Friend Class GraphDataForm
 
                 ' SelectedIndex 0 does not count as a Y2 choice here. The Y2 block runs only for a
                 ' later item that also differs from the Y1 parameter.
-                If Me.cmb_TransientJunctionsParameterY2.SelectedIndex > 0 And cmb_TransientJunctionsParameterY2.RENVEVIAListSelectedValue <> Me.cmb_TransientJunctionsParameter.RENVEVIAListSelectedValue Then
+                If Me.cmb_TransientJunctionsParameterY2.SelectedIndex > 0 And cmb_TransientJunctionsParameterY2.AFTListSelectedValue <> Me.cmb_TransientJunctionsParameter.AFTListSelectedValue Then
                     NumSetTitles(GroupCount) = cmb_TransientJunctionsParameterY2.SelectedItem.name & " - " & NumSetTitles(GroupCount)
                     ' When Y2 is active, the graph title names both parameters, replacing the
                     ' single-parameter title set above.
-                    Me.TempGraphTitle = COMPDATA.JctTransGraphOutputParams(cmb_TransientJunctionsParameter.RENVEVIAListSelectedValue).OutputCtrlName & ", " & COMPDATA.JctTransGraphOutputParams(cmb_TransientJunctionsParameterY2.RENVEVIAListSelectedValue).OutputCtrlName & " " & LanguageObj.GetLangString(LangGroupEnum.langgroupGRAPH_INFO, "vs.") & " " & LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, "Time")
+                    Me.TempGraphTitle = COMPDATA.JctTransGraphOutputParams(cmb_TransientJunctionsParameter.AFTListSelectedValue).OutputCtrlName & ", " & COMPDATA.JctTransGraphOutputParams(cmb_TransientJunctionsParameterY2.AFTListSelectedValue).OutputCtrlName & " " & LanguageObj.GetLangString(LangGroupEnum.langgroupGRAPH_INFO, "vs.") & " " & LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, "Time")
 
                     cmb3 = cmb_TransientJunctionsParameterY2
                     With cmb3
-                        TempPipeLabel = COMPDATA.JctTransGraphOutputParams(cmb_TransientJunctionsParameterY2.RENVEVIAListSelectedValue).OutputCtrlName
+                        TempPipeLabel = COMPDATA.JctTransGraphOutputParams(cmb_TransientJunctionsParameterY2.AFTListSelectedValue).OutputCtrlName
                     End With
 
                     With Me.cmb_TransientJunctionsY2Units
@@ -407,7 +407,7 @@ Partial Friend Class GraphDataForm
                 NumTitlesPerSeries = 1
                 ' With a Y2 parameter, every plot and group gets a second title, which doubles the
                 ' block.
-                If cmb_ProfileParametersY2.RENVEVIAListSelectedValue > -1 Then
+                If cmb_ProfileParametersY2.AFTListSelectedValue > -1 Then
                     NumTitlesPerSeries = 2
                 End If
 
@@ -715,7 +715,7 @@ Partial Friend Class GraphDataForm
                 'For y1 parameter:
                 NumPlots = CalcNumPlots(ErrorFlag)
                 NumTitlesPerSeries = 1
-                If cmb_XTSParameterY2.RENVEVIAListSelectedValue = -1 Then
+                If cmb_XTSParameterY2.AFTListSelectedValue = -1 Then
                 Else
                     'The axis has data for plotting:
                     NumPlots = NumPlots * 2
@@ -794,7 +794,7 @@ Partial Friend Class GraphDataForm
                 ' The right title stays as plain "Force" unless Y2 units apply.
                 TempRightTitle = TempPipeLabel
 
-                If cmb_YUnits_ForcesY2.RENVEVIAListSelectedValue <> -1 Then
+                If cmb_YUnits_ForcesY2.AFTListSelectedValue <> -1 Then
                     If UnitsExist(cmb_YUnits_ForcesY2.Text) Then
                         TempRightTitle = TempRightTitle & " " & AddParen(cmb_YUnits_ForcesY2.Text)
                         DoForce2 = 2

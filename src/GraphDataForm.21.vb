@@ -142,7 +142,7 @@ Partial Friend Class GraphDataForm
         Dim K As Integer
 
         With cmb_ProfileParameters
-            .RENVEVIAList.Clear()
+            .AFTList.Clear()
 
             tvw_ProfileParameters.ParametersClear()
             tvw_ProfileParameters.RENVEVIADefaultParameter = 6
@@ -150,20 +150,20 @@ Partial Friend Class GraphDataForm
                 cResult = LanguageObj.GetLangString(LangGroupEnum.langgroupGRAPH_INFO, PipeProfileParameters(I).Description, "", "", "", "")
                 ' The item value is the index I, so a selection maps straight back to
                 ' PipeProfileParameters.
-                .RENVEVIAListAdd(cResult, I)
+                .AFTListAdd(cResult, I)
                 UnitType = COMPDATA.PipeOutputParams(PipeProfileParameters(I).InletPipeOutputType).UnitType
                 tvw_ProfileParameters.ParametersAdd(cResult, I, UnitType)
             Next
         End With
 
         With cmb_ProfileParametersY2
-            .RENVEVIAList.Clear()
+            .AFTList.Clear()
             ' The Y2 list starts with "(none)" valued -1, so its positions are one ahead of the
             ' primary list.
-            .RENVEVIAListAdd("(none)", -1)
+            .AFTListAdd("(none)", -1)
 
             For I = 0 To NumPipeProfileParameters - 1
-                .RENVEVIAListAdd(LanguageObj.GetLangString(LangGroupEnum.langgroupGRAPH_INFO, PipeProfileParameters(I).Description, "", "", "", ""), I)
+                .AFTListAdd(LanguageObj.GetLangString(LangGroupEnum.langgroupGRAPH_INFO, PipeProfileParameters(I).Description, "", "", "", ""), I)
             Next
         End With
 

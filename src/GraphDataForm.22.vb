@@ -58,7 +58,7 @@ Partial Friend Class GraphDataForm
             Else
                 ErrMsg = ErrMsg & " Cannot create Graph."
             End If
-            MsgBoxtoErrorMsg(ErrMsg, vbExclamation, RENVEVIAAppName)
+            MsgBoxtoErrorMsg(ErrMsg, vbExclamation, AFTAppName)
             ErrorFlag = True
             ' Both branches leave with ErrorFlag True. Only the GoTo path runs CloseFile.
             If CalcNumPlotsOnly = False Then
@@ -74,7 +74,7 @@ Partial Friend Class GraphDataForm
             Else
                 ErrMsg = ErrMsg & " Cannot create Graph."
             End If
-            MsgBoxtoErrorMsg(ErrMsg, vbExclamation, RENVEVIAAppName)
+            MsgBoxtoErrorMsg(ErrMsg, vbExclamation, AFTAppName)
             ErrorFlag = True
             If CalcNumPlotsOnly = False Then
                 GoTo EXIT_SUB
@@ -93,7 +93,7 @@ Partial Friend Class GraphDataForm
             Else
                 ErrMsg = ErrMsg & " Cannot create Graph."
             End If
-            MsgBoxtoErrorMsg(ErrMsg, vbExclamation, RENVEVIAAppName)
+            MsgBoxtoErrorMsg(ErrMsg, vbExclamation, AFTAppName)
             ErrorFlag = True
             If CalcNumPlotsOnly = False Then
                 GoTo EXIT_SUB
@@ -115,7 +115,7 @@ Partial Friend Class GraphDataForm
                     ' counts as a failure.
                     If Len(ErrMsg) > 0 Then
                         ErrorFlag = True
-                        MsgBoxtoErrorMsg(ErrMsg, vbExclamation, RENVEVIAAppName)
+                        MsgBoxtoErrorMsg(ErrMsg, vbExclamation, AFTAppName)
                         If CalcNumPlotsOnly = False Then
                             GoTo EXIT_SUB
                         Else
@@ -141,7 +141,7 @@ Partial Friend Class GraphDataForm
 
             GraphProfile = cmb_ProfileParameters.SelectedItem.Value
 
-            If cmb_ProfileParametersY2.RENVEVIAListSelectedValue > -1 Then
+            If cmb_ProfileParametersY2.AFTListSelectedValue > -1 Then
                 PipeParameter = cmb_ProfileParametersY2.SelectedItem.Value
             Else
                 ' With no Y2 parameter selected, -1 is passed to SetupGraph for the Y2 axis.
@@ -438,7 +438,7 @@ Partial Friend Class GraphDataForm
                 If FORMGraph.GraphGrTransObj.NumProfilePlots = 0 Then
                     ErrorFlag = True
                     ErrMsg = "You need to select a Parameter (Max/Min, Animation, Steady-State) to show a graph."
-                    MsgBoxtoErrorMsg(ErrMsg, vbExclamation, RENVEVIAAppName)
+                    MsgBoxtoErrorMsg(ErrMsg, vbExclamation, AFTAppName)
                     If CalcNumPlotsOnly = False Then
                         GoTo EXIT_SUB
                     Else
@@ -468,7 +468,7 @@ EXIT_SUB:
 ERROR_HANDLER:
         Call TransOutFile.CloseFile(False)  'close the file.. due to a previous error
         ErrorFlag = True
-        MsgBoxtoErrorMsg(Err.Description, vbExclamation, RENVEVIAAppName)
+        MsgBoxtoErrorMsg(Err.Description, vbExclamation, AFTAppName)
         Resume EXIT_SUB
     End Sub
 

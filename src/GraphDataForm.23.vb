@@ -49,7 +49,7 @@ Partial Friend Class GraphDataForm
             Else
                 ErrorMssg = ErrorMssg & " Cannot create Graph."
             End If
-            MsgBoxtoErrorMsg(ErrorMssg, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+            MsgBoxtoErrorMsg(ErrorMssg, MsgBoxStyle.Exclamation, AFTAppName)
             ErrorFlag = True
             ' Count-only callers leave at once. Otherwise Err_L1 closes the transient output file
             ' before returning.
@@ -62,7 +62,7 @@ Partial Friend Class GraphDataForm
             Else
                 ErrorMssg = ErrorMssg & " Cannot create Graph."
             End If
-            MsgBoxtoErrorMsg(ErrorMssg, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+            MsgBoxtoErrorMsg(ErrorMssg, MsgBoxStyle.Exclamation, AFTAppName)
             ErrorFlag = True
             If CalcNumPlotsOnly Then Exit Sub
             GoTo Err_L1
@@ -74,7 +74,7 @@ Partial Friend Class GraphDataForm
             Else
                 ErrorMssg = ErrorMssg & " Cannot create Graph."
             End If
-            MsgBoxtoErrorMsg(ErrorMssg, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+            MsgBoxtoErrorMsg(ErrorMssg, MsgBoxStyle.Exclamation, AFTAppName)
             ErrorFlag = True
             If CalcNumPlotsOnly Then Exit Sub
             GoTo Err_L1
@@ -89,7 +89,7 @@ Partial Friend Class GraphDataForm
                     Call FindFlowPath(SelectedPipeAry, NumFittings, PipeAry, JctAry, ErrString, False)
                     If Len(ErrString) > 0 Then
                         ErrorFlag = True
-                        MsgBoxtoErrorMsg(ErrString, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+                        MsgBoxtoErrorMsg(ErrString, MsgBoxStyle.Exclamation, AFTAppName)
                         If Not CalcNumPlotsOnly Then
                             GoTo Err_L1
                         Else
@@ -133,7 +133,7 @@ Partial Friend Class GraphDataForm
                     FORMGraph.GraphGrTransObj.NumStaticPlots = PlotVariableStartIndex
                     ' Parameter item 1 adds one static plot for the path. Group mode at 203 adds
                     ' one per selected group instead.
-                    If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(1) Then
+                    If chklst_GradelineParameters.AFTListItemDataIsChecked(1) Then
                         FORMGraph.GraphGrTransObj.NumStaticPlots = FORMGraph.GraphGrTransObj.NumStaticPlots + 1
                     End If
                     ' Either Max or Min is enough here to reserve two slots each for EGL and HGL.
@@ -143,9 +143,9 @@ Partial Friend Class GraphDataForm
                         TotalStatic = PlotVariableStartIndex
                         ' Example: EGL, HGL and item 1 all checked gives 2 + 2 + 1 = 5 slots.
                         ' Slots 1-2 are EGL, 3-4 are HGL and 5 is item 1.
-                        If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(0) = True Then TotalStatic = TotalStatic + 2
-                        If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(3) = True Then TotalStatic = TotalStatic + 2
-                        If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(1) = True Then TotalStatic = TotalStatic + 1
+                        If chklst_GradelineParameters.AFTListItemDataIsChecked(0) = True Then TotalStatic = TotalStatic + 2
+                        If chklst_GradelineParameters.AFTListItemDataIsChecked(3) = True Then TotalStatic = TotalStatic + 2
+                        If chklst_GradelineParameters.AFTListItemDataIsChecked(1) = True Then TotalStatic = TotalStatic + 1
                         FORMGraph.GraphGrTransObj.NumGradelinePlots = TotalStatic
                         For i = 1 To TotalStatic
                             FORMGraph.GraphGrTransObj.GradelineFlowPathIndexForPlot(i) = 0
@@ -162,26 +162,26 @@ Partial Friend Class GraphDataForm
                         ' Plot slots are 1-based. i is raised before each write, so slot 0 is
                         ' never filled.
                         i = 0
-                        If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(0) = True Then
+                        If chklst_GradelineParameters.AFTListItemDataIsChecked(0) = True Then
                             i = i + 2
                             FORMGraph.GraphGrTransObj.GradelineParameterForPlot(i - 1) = EglMaxparam
                             FORMGraph.GraphGrTransObj.GradelineParameterForPlot(i) = EglMaxparam
                         End If
-                        If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(3) = True Then
+                        If chklst_GradelineParameters.AFTListItemDataIsChecked(3) = True Then
                             i = i + 2
                             FORMGraph.GraphGrTransObj.GradelineParameterForPlot(i - 1) = HglMaxparam
                             FORMGraph.GraphGrTransObj.GradelineParameterForPlot(i) = HglMaxparam
                         End If
-                        If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(1) = True Then
+                        If chklst_GradelineParameters.AFTListItemDataIsChecked(1) = True Then
                             i = i + 1
                             FORMGraph.GraphGrTransObj.GradelineParameterForPlot(i) = PressureParam
                         End If
                     Else
                         ' calculate without min or max specified
                         TotalStatic = PlotVariableStartIndex
-                        If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(0) = True Then TotalStatic = TotalStatic + 1
-                        If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(3) = True Then TotalStatic = TotalStatic + 1
-                        If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(1) = True Then TotalStatic = TotalStatic + 1
+                        If chklst_GradelineParameters.AFTListItemDataIsChecked(0) = True Then TotalStatic = TotalStatic + 1
+                        If chklst_GradelineParameters.AFTListItemDataIsChecked(3) = True Then TotalStatic = TotalStatic + 1
+                        If chklst_GradelineParameters.AFTListItemDataIsChecked(1) = True Then TotalStatic = TotalStatic + 1
                         FORMGraph.GraphGrTransObj.NumGradelinePlots = TotalStatic
                         For i = 1 To TotalStatic
                             FORMGraph.GraphGrTransObj.GradelineFlowPathIndexForPlot(i) = 0
@@ -194,15 +194,15 @@ Partial Friend Class GraphDataForm
                         End If
 
                         i = 0
-                        If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(0) = True Then
+                        If chklst_GradelineParameters.AFTListItemDataIsChecked(0) = True Then
                             i = i + 1
                             FORMGraph.GraphGrTransObj.GradelineParameterForPlot(i) = EglMaxparam
                         End If
-                        If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(3) = True Then
+                        If chklst_GradelineParameters.AFTListItemDataIsChecked(3) = True Then
                             i = i + 1
                             FORMGraph.GraphGrTransObj.GradelineParameterForPlot(i) = HglMaxparam
                         End If
-                        If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(1) = True Then
+                        If chklst_GradelineParameters.AFTListItemDataIsChecked(1) = True Then
                             i = i + 1
                             FORMGraph.GraphGrTransObj.GradelineParameterForPlot(i) = PressureParam
                         End If
@@ -216,14 +216,14 @@ Partial Friend Class GraphDataForm
                     FORMGraph.GraphGrTransObj.GradelineGroups.Clear()
                     TotalStatic = 0
                     FORMGraph.GraphGrTransObj.NumStaticPlots = 0
-                    If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(1) Then
+                    If chklst_GradelineParameters.AFTListItemDataIsChecked(1) Then
                         FORMGraph.GraphGrTransObj.NumStaticPlots = NumberOfSelectedItemsInGrid(GRD_GradelinePipes, 0)
                     End If
                     If (chk_GradelineMax.Checked And chk_GradelineMin.Checked) Then
                         ' calculate each parameter using min and max values
-                        If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(0) = True Then TotalStatic = TotalStatic + 2
-                        If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(3) = True Then TotalStatic = TotalStatic + 2
-                        If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(1) = True Then TotalStatic = TotalStatic + 1
+                        If chklst_GradelineParameters.AFTListItemDataIsChecked(0) = True Then TotalStatic = TotalStatic + 2
+                        If chklst_GradelineParameters.AFTListItemDataIsChecked(3) = True Then TotalStatic = TotalStatic + 2
+                        If chklst_GradelineParameters.AFTListItemDataIsChecked(1) = True Then TotalStatic = TotalStatic + 1
                         ' Every selected group gets the same set of slots. Example: 5 slots per
                         ' group with 3 groups checked gives 15.
                         TotalStatic = TotalStatic * NumberOfSelectedItemsInGrid(GRD_GradelinePipes, 0)
@@ -236,21 +236,21 @@ Partial Friend Class GraphDataForm
                             For j = 1 To .Rows - 1
                                 If .Cell(CellPropertySettings.flexcpChecked, j, 0, j, 0) = CellCheckedSettings.flexChecked Then
                                     FORMGraph.GraphGrTransObj.GradelineGroups.Add(j)
-                                    If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(0) = True Then
+                                    If chklst_GradelineParameters.AFTListItemDataIsChecked(0) = True Then
                                         i = i + 2
                                         FORMGraph.GraphGrTransObj.GradelineFlowPathIndexForPlot(i - 1) = j
                                         FORMGraph.GraphGrTransObj.GradelineFlowPathIndexForPlot(i) = j
                                         FORMGraph.GraphGrTransObj.GradelineParameterForPlot(i - 1) = EglMaxparam
                                         FORMGraph.GraphGrTransObj.GradelineParameterForPlot(i) = EglMaxparam
                                     End If
-                                    If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(3) = True Then
+                                    If chklst_GradelineParameters.AFTListItemDataIsChecked(3) = True Then
                                         i = i + 2
                                         FORMGraph.GraphGrTransObj.GradelineFlowPathIndexForPlot(i - 1) = j
                                         FORMGraph.GraphGrTransObj.GradelineFlowPathIndexForPlot(i) = j
                                         FORMGraph.GraphGrTransObj.GradelineParameterForPlot(i - 1) = HglMaxparam
                                         FORMGraph.GraphGrTransObj.GradelineParameterForPlot(i) = HglMaxparam
                                     End If
-                                    If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(1) = True Then
+                                    If chklst_GradelineParameters.AFTListItemDataIsChecked(1) = True Then
                                         i = i + 1
                                         FORMGraph.GraphGrTransObj.GradelineFlowPathIndexForPlot(i) = j
                                         FORMGraph.GraphGrTransObj.GradelineParameterForPlot(i) = PressureParam
@@ -261,9 +261,9 @@ Partial Friend Class GraphDataForm
                     Else
                         ' calculate without min or max specified
                         TotalStatic = 0
-                        If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(0) = True Then TotalStatic = TotalStatic + 1
-                        If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(3) = True Then TotalStatic = TotalStatic + 1
-                        If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(1) = True Then TotalStatic = TotalStatic + 1
+                        If chklst_GradelineParameters.AFTListItemDataIsChecked(0) = True Then TotalStatic = TotalStatic + 1
+                        If chklst_GradelineParameters.AFTListItemDataIsChecked(3) = True Then TotalStatic = TotalStatic + 1
+                        If chklst_GradelineParameters.AFTListItemDataIsChecked(1) = True Then TotalStatic = TotalStatic + 1
                         TotalStatic = TotalStatic * NumberOfSelectedItemsInGrid(GRD_GradelinePipes, 0)
                         FORMGraph.GraphGrTransObj.NumGradelinePlots = TotalStatic
                         i = 0
@@ -271,17 +271,17 @@ Partial Friend Class GraphDataForm
                             For j = 1 To .Rows - 1
                                 If .Cell(CellPropertySettings.flexcpChecked, j, 0, j, 0) = CellCheckedSettings.flexChecked Then
                                     FORMGraph.GraphGrTransObj.GradelineGroups.Add(j)
-                                    If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(0) = True Then
+                                    If chklst_GradelineParameters.AFTListItemDataIsChecked(0) = True Then
                                         i = i + 1
                                         FORMGraph.GraphGrTransObj.GradelineFlowPathIndexForPlot(i) = j
                                         FORMGraph.GraphGrTransObj.GradelineParameterForPlot(i) = EglMaxparam
                                     End If
-                                    If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(3) = True Then
+                                    If chklst_GradelineParameters.AFTListItemDataIsChecked(3) = True Then
                                         i = i + 1
                                         FORMGraph.GraphGrTransObj.GradelineFlowPathIndexForPlot(i) = j
                                         FORMGraph.GraphGrTransObj.GradelineParameterForPlot(i) = HglMaxparam
                                     End If
-                                    If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(1) = True Then
+                                    If chklst_GradelineParameters.AFTListItemDataIsChecked(1) = True Then
                                         i = i + 1
                                         FORMGraph.GraphGrTransObj.GradelineFlowPathIndexForPlot(i) = j
                                         FORMGraph.GraphGrTransObj.GradelineParameterForPlot(i) = PressureParam
@@ -322,36 +322,36 @@ Partial Friend Class GraphDataForm
                 ' added.
                 FORMGraph.GraphGrTransObj.GradelinePlots.Clear()
                 FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.None)
-                If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(1) = True Then
+                If chklst_GradelineParameters.AFTListItemDataIsChecked(1) = True Then
                     FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.Elevation)
                 End If
                 If OPT_GradelineAnimateOutput.Checked Then
-                    If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(0) = True Then FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.EGLAnimateOutfile)
-                    If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(3) = True Then FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.HGLAnimateOutfile)
+                    If chklst_GradelineParameters.AFTListItemDataIsChecked(0) = True Then FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.EGLAnimateOutfile)
+                    If chklst_GradelineParameters.AFTListItemDataIsChecked(3) = True Then FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.HGLAnimateOutfile)
                 End If
 
                 If chk_GradelineMax.Checked And chk_GradelineMin.Checked Then
-                    If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(0) = True Then
+                    If chklst_GradelineParameters.AFTListItemDataIsChecked(0) = True Then
                         FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.EGLMax)
                         FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.EGLMin)
                     End If
-                    If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(3) = True Then
+                    If chklst_GradelineParameters.AFTListItemDataIsChecked(3) = True Then
                         FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.HGLMax)
                         FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.HGLMin)
                     End If
                 End If
                 If chk_GradelineMax.Checked Then
-                    If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(0) = True Then FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.EGLMax)
-                    If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(3) = True Then FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.HGLMax)
+                    If chklst_GradelineParameters.AFTListItemDataIsChecked(0) = True Then FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.EGLMax)
+                    If chklst_GradelineParameters.AFTListItemDataIsChecked(3) = True Then FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.HGLMax)
                 End If
 
                 If chk_GradelineMin.Checked Then
-                    If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(0) = True Then FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.EGLMin)
-                    If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(3) = True Then FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.HGLMin)
+                    If chklst_GradelineParameters.AFTListItemDataIsChecked(0) = True Then FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.EGLMin)
+                    If chklst_GradelineParameters.AFTListItemDataIsChecked(3) = True Then FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.HGLMin)
                 End If
                 If chk_GradelineSteadyState.Checked Then
-                    If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(0) = True Then FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.EGLSteadyState)
-                    If chklst_GradelineParameters.RENVEVIAListItemDataIsChecked(3) = True Then FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.HGLSteadyState)
+                    If chklst_GradelineParameters.AFTListItemDataIsChecked(0) = True Then FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.EGLSteadyState)
+                    If chklst_GradelineParameters.AFTListItemDataIsChecked(3) = True Then FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.HGLSteadyState)
                 End If
                 FORMGraph.GraphGrTransObj.GradeLinePlotMaxDesignAlert = False
                 FORMGraph.GraphGrTransObj.GradeLinePlotMinDesignAlert = False
@@ -361,7 +361,7 @@ Partial Friend Class GraphDataForm
                 If FORMGraph.GraphGrTransObj.NumGradelinePlots = 1 Then
                     ErrorFlag = True
                     ErrString = "You need to select a Parameter (Max/Min, Animation, Steady-State) to show a graph."
-                    MsgBoxtoErrorMsg(ErrString, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+                    MsgBoxtoErrorMsg(ErrString, MsgBoxStyle.Exclamation, AFTAppName)
                     If Not CalcNumPlotsOnly Then
                         GoTo Err_L1
                     Else
@@ -382,7 +382,7 @@ Partial Friend Class GraphDataForm
                         ErrorMssg = "EGL/HGL parameters may be inconsistent for variable density models."
                         ErrorMssg = ErrorMssg & " A default density of " & ToSTR(SystemData.Density) & " " & SystemData.DensityUnits
                         ErrorMssg = ErrorMssg & " was used for head/pressure conversions."
-                        MsgBoxtoErrorMsg(ErrorMssg, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+                        MsgBoxtoErrorMsg(ErrorMssg, MsgBoxStyle.Exclamation, AFTAppName)
                     End If
                 End If
 
@@ -398,7 +398,7 @@ Err_L1:
 Err_Handler1:
         TransOutFile.CloseFile(False)
         ErrorFlag = True
-        MsgBoxtoErrorMsg(Err.Description, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+        MsgBoxtoErrorMsg(Err.Description, MsgBoxStyle.Exclamation, AFTAppName)
         Resume Err_L1
     End Sub
     ''' <summary>

@@ -180,15 +180,15 @@ Partial Friend Class GraphDataForm
 			Row = 0
 			' All three lists are cleared first, so entries from the previous component type do
 			' not stay mixed in with the new ones.
-			chklst_SolutionsComponents.RENVEVIAList.Clear()
-			cmb_SolutionsXUnits.RENVEVIAList.Clear()
-			cmb_SolutionsYUnits.RENVEVIAList.Clear()
+			chklst_SolutionsComponents.AFTList.Clear()
+			cmb_SolutionsXUnits.AFTList.Clear()
+			cmb_SolutionsYUnits.AFTList.Clear()
 
             JUNCTION.LoadJctsIntoList(chklst_SolutionsComponents, 0, False, 0, True, False, True, True)
 
             ' The X axis gets a single entry for the component number, with value 3, and index 0
             ' selects it.
-            cmb_SolutionsXUnits.RENVEVIAListAdd(GlobalMod.LanguageObj.GetLangString(LangGroupEnum.langgroupGRAPH_INFO, "Junction Number", "", "", "", ""), 3)
+            cmb_SolutionsXUnits.AFTListAdd(GlobalMod.LanguageObj.GetLangString(LangGroupEnum.langgroupGRAPH_INFO, "Junction Number", "", "", "", ""), 3)
             cmb_SolutionsXUnits.SelectedIndex = 0
             Load_ListBoxes()
             DirtySet = True
@@ -197,14 +197,14 @@ Partial Friend Class GraphDataForm
         If cmb_SolutionsComponentsFilter.SelectedIndex = 0 Then 
 
             Row = 0
-            chklst_SolutionsComponents.RENVEVIAList.Clear()
-            cmb_SolutionsXUnits.RENVEVIAList.Clear()
-            cmb_SolutionsYUnits.RENVEVIAList.Clear()
+            chklst_SolutionsComponents.AFTList.Clear()
+            cmb_SolutionsXUnits.AFTList.Clear()
+            cmb_SolutionsYUnits.AFTList.Clear()
 
             'load pipe numbers into listbox
             PIPEMod.LoadPipesIntoList(chklst_SolutionsComponents, True, True, False)
 
-            cmb_SolutionsXUnits.RENVEVIAListAdd(GlobalMod.LanguageObj.GetLangString(LangGroupEnum.langgroupGRAPH_INFO, "Pipe Number", "", "", "", ""), 3)
+            cmb_SolutionsXUnits.AFTListAdd(GlobalMod.LanguageObj.GetLangString(LangGroupEnum.langgroupGRAPH_INFO, "Pipe Number", "", "", "", ""), 3)
             cmb_SolutionsXUnits.SelectedIndex = 0
             Load_ListBoxes()
             DirtySet = True
@@ -406,8 +406,8 @@ Partial Friend Class GraphDataForm
 		' Runs after Y2 is loaded, so "(none)" with value -1 is the first entry. Selecting -1
 		' leaves the second Y axis empty after every filter change, and any earlier Y2 choice is
 		' lost.
-		cmb_XTSParameterY2.RENVEVIAList.Insert(0, New RENVEVIAListItem("(none)", -1))
-		cmb_XTSParameterY2.RENVEVIAListSetSelectedItem(-1)
+		cmb_XTSParameterY2.AFTList.Insert(0, New AFTListItem("(none)", -1))
+		cmb_XTSParameterY2.AFTListSetSelectedItem(-1)
 		
 		' Runs after both Y lists are loaded, using the first one.
 		Call LoadXTSParameters(cmb_XTSParameterY)

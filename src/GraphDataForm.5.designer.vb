@@ -14,10 +14,10 @@ Partial Class GraphDataForm
     Public WithEvents txt_SystemFlowStart As System.Windows.Forms.TextBox
     Public WithEvents txt_SystemFlowEnd As System.Windows.Forms.TextBox
     Public WithEvents LBL_SystemFlowUnits As System.Windows.Forms.Label
-    Public WithEvents cmb_SystemYUnits As RENVEVIAComboBox
-    Public WithEvents cmb_SystemXUnits As RENVEVIAComboBox
+    Public WithEvents cmb_SystemYUnits As AFTComboBox
+    Public WithEvents cmb_SystemXUnits As AFTComboBox
     Public WithEvents chk_SystemValveStateChanges As System.Windows.Forms.CheckBox
-    Public WithEvents cmb_SystemDataPoints As RENVEVIAComboBox
+    Public WithEvents cmb_SystemDataPoints As AFTComboBox
     Public WithEvents lbl_SystemDataPoints As System.Windows.Forms.Label
     Public WithEvents lbl_SystemValveStateChanges As System.Windows.Forms.Label
     Public WithEvents lbl_SystemJunctions As System.Windows.Forms.Label
@@ -29,13 +29,13 @@ Partial Class GraphDataForm
     Friend WithEvents cmb_SystemFlowType As System.Windows.Forms.ComboBox
     Friend WithEvents cmb_SystemPressureType As System.Windows.Forms.ComboBox
     Friend WithEvents cmb_SystemSearchMethod As System.Windows.Forms.ComboBox
-    Friend WithEvents cmb_SystemJunctions As RENVEVIAComboBox
+    Friend WithEvents cmb_SystemJunctions As AFTComboBox
     Public WithEvents lbl_SlurryDataPoints As System.Windows.Forms.Label
     Public WithEvents lbl_SlurryPumpCurve As System.Windows.Forms.Label
     Public WithEvents lbl_SlurryWaterSystemCurve As System.Windows.Forms.Label
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
-    Friend WithEvents lbl_XTSParameters As RENVEVIATableLayoutLabelWithButton
-    Public WithEvents cmb_XTSTypes As RENVEVIAComboBox
+    Friend WithEvents lbl_XTSParameters As AFTTableLayoutLabelWithButton
+    Public WithEvents cmb_XTSTypes As AFTComboBox
     Friend WithEvents lbl_XTSTypes As System.Windows.Forms.Label
     Friend WithEvents pnl_XTSObjectsRight As System.Windows.Forms.Panel
     Friend WithEvents pnl_XTSObjectsCommands As System.Windows.Forms.Panel
@@ -45,7 +45,7 @@ Partial Class GraphDataForm
     Friend WithEvents pnl_XTSTimeRangeOption As System.Windows.Forms.Panel
     Friend WithEvents lbl_XTSParameterFilter As System.Windows.Forms.Label
     Public WithEvents lbl_XTSTimeRange As System.Windows.Forms.Label
-    Public WithEvents cmb_XTSParameterY As RENVEVIAComboBox
+    Public WithEvents cmb_XTSParameterY As AFTComboBox
     Friend WithEvents cmb_XTSParameterFilter As System.Windows.Forms.ComboBox
     Friend WithEvents pnl_ProfilePipes As System.Windows.Forms.Panel
     Friend WithEvents pnl_GradelinePipes As System.Windows.Forms.Panel
@@ -54,13 +54,13 @@ Partial Class GraphDataForm
     Friend WithEvents pnl_PVSControlValves As System.Windows.Forms.Panel
     Friend WithEvents pnl_Apply As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents lbl_Error As System.Windows.Forms.Label
-    Friend WithEvents tl_Profile As RENVEVIATableLayout
-    Friend WithEvents tl_Gradeline As RENVEVIATableLayout
-    Friend WithEvents tl_PvS As RENVEVIATableLayout
-    Friend WithEvents tl_XTS As RENVEVIATableLayout
-    Friend WithEvents tl_System As RENVEVIATableLayout
-    Friend WithEvents tl_Slurry As RENVEVIATableLayout
-    Friend WithEvents tl_Solutions As RENVEVIATableLayout
+    Friend WithEvents tl_Profile As AFTTableLayout
+    Friend WithEvents tl_Gradeline As AFTTableLayout
+    Friend WithEvents tl_PvS As AFTTableLayout
+    Friend WithEvents tl_XTS As AFTTableLayout
+    Friend WithEvents tl_System As AFTTableLayout
+    Friend WithEvents tl_Slurry As AFTTableLayout
+    Friend WithEvents tl_Solutions As AFTTableLayout
     Friend WithEvents pnl_PVS As System.Windows.Forms.Panel
     Friend WithEvents pnl_SystemCurve As System.Windows.Forms.Panel
     Friend WithEvents pnl_Profile As System.Windows.Forms.Panel

@@ -157,8 +157,8 @@ Partial Friend Class GraphDataForm
         Dim CurrentUnits As String
         Dim param_unittype As Integer
         Dim ChangeOK As Boolean
-        Dim cmbParam As RENVEVIAComboBox
-        Dim cmd_Units As RENVEVIAComboBox
+        Dim cmbParam As AFTComboBox
+        Dim cmd_Units As AFTComboBox
 
         DirtyLeftTitle = True
         DirtyLegend = True
@@ -285,11 +285,11 @@ LoadDone:
     ''' is not an RENVEVIAComboBox.
     ''' </summary>
     Private Sub cmb_TransientJunctionsParameter_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmb_TransientJunctionsParameter.SelectedIndexChanged, cmb_TransientJunctionsParameterY2.SelectedIndexChanged
-        Dim cmb As RENVEVIAComboBox = DirectCast(eventSender, RENVEVIAComboBox)
+        Dim cmb As AFTComboBox = DirectCast(eventSender, AFTComboBox)
         Dim param As Integer
         Dim JctOldTransUnits As String
         Dim param_unittype As Integer
-        Dim cmbUnits As RENVEVIAComboBox
+        Dim cmbUnits As AFTComboBox
 
         Dim change_occurred As Boolean
         Dim ChangeOK As Boolean
@@ -345,8 +345,8 @@ LoadDone:
         Dim ChangeOK As Boolean
         Dim L_Stem As String
 
-        Dim cmb1 As RENVEVIAComboBox
-        Dim cmb2 As RENVEVIAComboBox
+        Dim cmb1 As AFTComboBox
+        Dim cmb2 As AFTComboBox
 
         DirtyLeftTitle = True
         DirtyLegend = True
@@ -367,7 +367,7 @@ LoadDone:
         If cmb1.Items.Count = 0 Then
             cmb_TransientPipeYUnits.RENVEVIAList.Clear()
 
-            cmb_TransientPipeYUnitsY2.RENVEVIAList.Clear()
+            cmb_TransientPipeYUnitsY2.AFTList.Clear()
 
             Exit Sub
         End If
@@ -406,7 +406,7 @@ LoadDone:
         Dim param As Integer
         Dim DisplayAll As Boolean
 
-        chklst_SolutionsParameters.RENVEVIAList.Clear()
+        chklst_SolutionsParameters.AFTList.Clear()
 
         ' Index 0 lists only parameters with DisplayStatus above 0. Index 1 also lists those at 0.
         ' Negative statuses are never listed. Any other index acts as 0.
@@ -426,7 +426,7 @@ LoadDone:
                                 ' These pipe parameters are never offered in this list.
                                 Case 56, 57, 114
                                 Case Else
-                                    chklst_SolutionsParameters.RENVEVIAListAdd(.OutputCtrlName, param)
+                                    chklst_SolutionsParameters.AFTListAdd(.OutputCtrlName, param)
                             End Select
                         End If
                     End With
@@ -439,7 +439,7 @@ LoadDone:
                                 ' These junction parameters are never offered in this list.
                                 Case 31, 32, 40
                                 Case Else
-                                    chklst_SolutionsParameters.RENVEVIAListAdd(.OutputCtrlName, param)
+                                    chklst_SolutionsParameters.AFTListAdd(.OutputCtrlName, param)
                             End Select
                         End If
                     End With
@@ -504,7 +504,7 @@ LoadDone:
         If lst_PvSSinglePumps.Items.Count = 0 Then Exit Sub
 
         Dim selection_index As Integer
-        Dim i As RENVEVIAListItem
+        Dim i As AFTListItem
 
         ' The visibility of the multiple-pump list decides whether the checked pumps or the single
         ' selection are read.
@@ -565,8 +565,8 @@ LoadDone:
     ''' selected, or a negative one, it exits before any dirty flag is set.
     ''' </summary>
     Private Sub cmb_XTSParameterY_SelectedIndexChanged(ByVal Sender As Object, ByVal eventArgs As EventArgs) Handles cmb_XTSParameterY.SelectedIndexChanged, cmb_XTSParameterY2.SelectedIndexChanged
-        Dim obj1 As RENVEVIAComboBox
-        Dim obj2 As RENVEVIAComboBox
+        Dim obj1 As AFTComboBox
+        Dim obj2 As AFTComboBox
 
         ' Populate the appropriate controls
         If Sender Is cmb_XTSParameterY Then

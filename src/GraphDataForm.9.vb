@@ -230,8 +230,8 @@ Partial Friend Class GraphDataForm
                 ' The Y2 force axis gets a "none" entry with value -1 at the top and selects it,
                 ' so a second axis is optional.
                 With cmb_YUnits_ForcesY2
-                    .RENVEVIAList.Insert(0, New RENVEVIAListItem("none", -1))
-                    .RENVEVIAListSetSelectedItem(-1)
+                    .AFTList.Insert(0, New AFTListItem("none", -1))
+                    .AFTListSetSelectedItem(-1)
                 End With
 
                 With GRD_ForcesGraphData

@@ -495,7 +495,7 @@ ErrorHandler:
 end_process:
         CompositePumpCurveData = Nothing
         ErrorFlag = True
-        MsgBoxtoErrorMsg(Err.Description, vbExclamation, RENVEVIAAppName)
+        MsgBoxtoErrorMsg(Err.Description, vbExclamation, AFTAppName)
         Resume ErrorHandler
     End Function
 

@@ -37,19 +37,19 @@ Partial Friend Class GraphDataForm
     Public WithEvents chk_PvSValveStateChanges As System.Windows.Forms.CheckBox
     Public WithEvents btn_PvSSelectAllControlValves As System.Windows.Forms.Button
     Public WithEvents btn_PvSSelectNoneControlValves As System.Windows.Forms.Button
-    Public WithEvents cmb_PvSXUnits As RENVEVIAComboBox
-    Public WithEvents chklst_PvSMultiplePumps As RENVEVIACheckedListBox
-    Public WithEvents cmb_PvSDataPoints As RENVEVIAComboBox
-    Public WithEvents chklst_PvSControlValves As RENVEVIACheckedListBox
+    Public WithEvents cmb_PvSXUnits As AFTComboBox
+    Public WithEvents chklst_PvSMultiplePumps As AFTCheckedListBox
+    Public WithEvents cmb_PvSDataPoints As AFTComboBox
+    Public WithEvents chklst_PvSControlValves As AFTCheckedListBox
     Public WithEvents btn_PvSSelectAllPumps As System.Windows.Forms.Button
     Public WithEvents btn_PvSSelectNonePumps As System.Windows.Forms.Button
-    Public WithEvents lst_PvSSinglePumps As RENVEVIAListBox
+    Public WithEvents lst_PvSSinglePumps As AFTListBox
     Public WithEvents lbl_PvSDataPoints As System.Windows.Forms.Label
     Public WithEvents tab_PvS As DevExpress.XtraTab.XtraTabPage
     Public WithEvents tab_SystemCurve As DevExpress.XtraTab.XtraTabPage
-    Public WithEvents cmb_TransientPipeYUnits As RENVEVIAComboBox
-    Public WithEvents cmb_TransientPipeXUnits As RENVEVIAComboBox
-    Public WithEvents lst_TransientPipeSections As RENVEVIAListBox
+    Public WithEvents cmb_TransientPipeYUnits As AFTComboBox
+    Public WithEvents cmb_TransientPipeXUnits As AFTComboBox
+    Public WithEvents lst_TransientPipeSections As AFTListBox
     Public WithEvents btn_TransientPipeSelectAddPipe As System.Windows.Forms.Button
     Public WithEvents btn_TransientPipeSelectRemovePipe As System.Windows.Forms.Button
     Public WithEvents btn_TransientPipeSelectClearPipes As System.Windows.Forms.Button

@@ -16,9 +16,9 @@ Partial Friend Class GraphDataForm
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents RenveviaTableLayout1 As CodeBase.RENVEVIATableLayout
-    Friend WithEvents RenveviaTableLayout2 As CodeBase.RENVEVIATableLayout
-    Friend WithEvents RenveviaTableLayout4 As CodeBase.RENVEVIATableLayout
+    Friend WithEvents RenveviaTableLayout1 As CodeBase.AFTTableLayout
+    Friend WithEvents RenveviaTableLayout2 As CodeBase.AFTTableLayout
+    Friend WithEvents RenveviaTableLayout4 As CodeBase.AFTTableLayout
     Friend WithEvents pnl_PFAPipeStationSelectCmds As System.Windows.Forms.Panel
     Friend WithEvents pnl_PFAPipeStationSelectedList As System.Windows.Forms.Panel
     Friend WithEvents mnuSeparator As System.Windows.Forms.ToolStripSeparator

@@ -1036,7 +1036,7 @@ GetTheHellOutOfHere:
         CompositePumpCurveData = Nothing
 
         ErrorFlag = True
-        MsgBoxtoErrorMsg(Err.Description, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+        MsgBoxtoErrorMsg(Err.Description, MsgBoxStyle.Exclamation, AFTAppName)
         Resume GetTheHellOutOfHere
 
     End Function

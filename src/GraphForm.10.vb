@@ -44,7 +44,7 @@ Partial Friend Class GraphForm
             End If
 
             If recorder Is Nothing Then
-                recorder = New RENVEVIAScreenRecorder
+                recorder = New AFTScreenRecorder
             End If
 
             recordBounds = docGraphTiler.ClientRectangle
@@ -529,7 +529,7 @@ Partial Friend Class GraphForm
         With Me.GRA_Data
             .SetBounds(VB6.TwipsToPixelsX(240), VB6.TwipsToPixelsY(360), 0, 0, BoundsSpecified.X Or BoundsSpecified.Y)
             .Series.Clear()
-            .Text = RENVEVIAAppName & " Graph"
+            .Text = AFTAppName & " Graph"
             .Dock = Windows.Forms.DockStyle.Fill
             .BringToFront()
         End With

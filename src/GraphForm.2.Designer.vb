@@ -36,18 +36,18 @@ Partial Class GraphForm
     Friend WithEvents cmGraphObject As C1.Win.C1Command.C1ContextMenu
     Friend WithEvents tb_gr_LegendAlignLink As C1.Win.C1Command.C1CommandLink
     Friend WithEvents tb_gr_LegendAlign As C1.Win.C1Command.C1CommandControl
-    Friend WithEvents caMC As CodeBase.AFTContentAlign
+    Friend WithEvents caMC As CodeBase.RENVEVIAContentAlign
     Friend WithEvents tb_GR_LegendLink As C1.Win.C1Command.C1CommandLink
     Friend WithEvents pnlLegend As System.Windows.Forms.Panel
     Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
-    Friend WithEvents caMR As CodeBase.AFTContentAlign
-    Friend WithEvents caML As CodeBase.AFTContentAlign
-    Friend WithEvents caTC As CodeBase.AFTContentAlign
-    Friend WithEvents caBC As CodeBase.AFTContentAlign
-    Friend WithEvents caBR As CodeBase.AFTContentAlign
-    Friend WithEvents caBL As CodeBase.AFTContentAlign
-    Friend WithEvents caTR As CodeBase.AFTContentAlign
-    Friend WithEvents caTL As CodeBase.AFTContentAlign
+    Friend WithEvents caMR As CodeBase.RENVEVIAContentAlign
+    Friend WithEvents caML As CodeBase.RENVEVIAContentAlign
+    Friend WithEvents caTC As CodeBase.RENVEVIAContentAlign
+    Friend WithEvents caBC As CodeBase.RENVEVIAContentAlign
+    Friend WithEvents caBR As CodeBase.RENVEVIAContentAlign
+    Friend WithEvents caBL As CodeBase.RENVEVIAContentAlign
+    Friend WithEvents caTR As CodeBase.RENVEVIAContentAlign
+    Friend WithEvents caTL As CodeBase.RENVEVIAContentAlign
     Friend WithEvents pnlFont As System.Windows.Forms.Panel
     Friend WithEvents tbL As CodeBase.AFTTrackBar
     Friend WithEvents lblFont As System.Windows.Forms.Label

@@ -82,7 +82,7 @@ Partial Class GraphForm
     End Sub
 
     'Make sure the 2 groups of content align buttons work together, selecting one deselects the other
-    Private Sub AftContentAlign1_ValueChanged(ByVal o As AFTContentAlign) Handles _
+    Private Sub AftContentAlign1_ValueChanged(ByVal o As RENVEVIAContentAlign) Handles _
         caML.ValueChanged, _
         caTL.ValueChanged, _
         caTC.ValueChanged, _
@@ -169,8 +169,8 @@ Partial Class GraphForm
         ' Only AFTContentAlign children of TableLayoutPanel1 are reset. Other controls in the
         ' panel are skipped.
         For Each c As Control In TableLayoutPanel1.Controls
-            If TypeOf c Is AFTContentAlign Then
-                CType(c, AFTContentAlign).Value = -1
+            If TypeOf c Is RENVEVIAContentAlign Then
+                CType(c, RENVEVIAContentAlign).Value = -1
             End If
         Next
     End Sub

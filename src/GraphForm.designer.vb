@@ -178,15 +178,15 @@ Partial Friend Class GraphForm
         Me.lblFont = New System.Windows.Forms.Label()
         Me.pnlLegend = New System.Windows.Forms.Panel()
         Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
-        Me.caBR = New AFTContentAlign()
-        Me.caMC = New AFTContentAlign()
-        Me.caBL = New AFTContentAlign()
-        Me.caTR = New AFTContentAlign()
-        Me.caMR = New AFTContentAlign()
-        Me.caML = New AFTContentAlign()
-        Me.caTL = New AFTContentAlign()
-        Me.caTC = New AFTContentAlign()
-        Me.caBC = New AFTContentAlign()
+        Me.caBR = New RENVEVIAContentAlign()
+        Me.caMC = New RENVEVIAContentAlign()
+        Me.caBL = New RENVEVIAContentAlign()
+        Me.caTR = New RENVEVIAContentAlign()
+        Me.caMR = New RENVEVIAContentAlign()
+        Me.caML = New RENVEVIAContentAlign()
+        Me.caTL = New RENVEVIAContentAlign()
+        Me.caTC = New RENVEVIAContentAlign()
+        Me.caBC = New RENVEVIAContentAlign()
         Me.pnlGraph = New System.Windows.Forms.Panel()
         Me.lblError = New System.Windows.Forms.Label()
         Me.lblFormat = New System.Windows.Forms.Label()
@@ -1541,7 +1541,7 @@ Partial Friend Class GraphForm
         '
         'caBR
         '
-        Me.caBR.AFTAlignSelectStyle = AFTContentAlign.AFTAlignSelectEnum.One
+        Me.caBR.AFTAlignSelectStyle = RENVEVIAContentAlign.AFTAlignSelectEnum.One
         Me.caBR.BackColor = System.Drawing.SystemColors.ActiveBorder
         Me.caBR.ButtonColor = System.Drawing.Color.Empty
         Me.caBR.ButtonSelectedForeColor = System.Drawing.Color.White
@@ -1555,7 +1555,7 @@ Partial Friend Class GraphForm
         '
         'caMC
         '
-        Me.caMC.AFTAlignSelectStyle = AFTContentAlign.AFTAlignSelectEnum.ContentAlignment
+        Me.caMC.AFTAlignSelectStyle = RENVEVIAContentAlign.AFTAlignSelectEnum.ContentAlignment
         Me.caMC.BackColor = System.Drawing.SystemColors.ActiveBorder
         Me.caMC.ButtonColor = System.Drawing.SystemColors.Control
         Me.caMC.ButtonSelectedForeColor = System.Drawing.Color.White
@@ -1569,7 +1569,7 @@ Partial Friend Class GraphForm
         '
         'caBL
         '
-        Me.caBL.AFTAlignSelectStyle = AFTContentAlign.AFTAlignSelectEnum.One
+        Me.caBL.AFTAlignSelectStyle = RENVEVIAContentAlign.AFTAlignSelectEnum.One
         Me.caBL.BackColor = System.Drawing.SystemColors.ActiveBorder
         Me.caBL.ButtonColor = System.Drawing.Color.Empty
         Me.caBL.ButtonSelectedForeColor = System.Drawing.Color.White
@@ -1583,7 +1583,7 @@ Partial Friend Class GraphForm
         '
         'caTR
         '
-        Me.caTR.AFTAlignSelectStyle = AFTContentAlign.AFTAlignSelectEnum.One
+        Me.caTR.AFTAlignSelectStyle = RENVEVIAContentAlign.AFTAlignSelectEnum.One
         Me.caTR.BackColor = System.Drawing.SystemColors.ActiveBorder
         Me.caTR.ButtonColor = System.Drawing.Color.Empty
         Me.caTR.ButtonSelectedForeColor = System.Drawing.Color.White
@@ -1597,7 +1597,7 @@ Partial Friend Class GraphForm
         '
         'caMR
         '
-        Me.caMR.AFTAlignSelectStyle = AFTContentAlign.AFTAlignSelectEnum.VerticalAlignment
+        Me.caMR.AFTAlignSelectStyle = RENVEVIAContentAlign.AFTAlignSelectEnum.VerticalAlignment
         Me.caMR.BackColor = System.Drawing.SystemColors.ActiveBorder
         Me.caMR.ButtonColor = System.Drawing.Color.Empty
         Me.caMR.ButtonSelectedForeColor = System.Drawing.Color.White
@@ -1611,7 +1611,7 @@ Partial Friend Class GraphForm
         '
         'caML
         '
-        Me.caML.AFTAlignSelectStyle = AFTContentAlign.AFTAlignSelectEnum.VerticalAlignment
+        Me.caML.AFTAlignSelectStyle = RENVEVIAContentAlign.AFTAlignSelectEnum.VerticalAlignment
         Me.caML.BackColor = System.Drawing.SystemColors.ActiveBorder
         Me.caML.ButtonColor = System.Drawing.Color.Empty
         Me.caML.ButtonSelectedForeColor = System.Drawing.Color.White
@@ -1625,7 +1625,7 @@ Partial Friend Class GraphForm
         '
         'caTL
         '
-        Me.caTL.AFTAlignSelectStyle = AFTContentAlign.AFTAlignSelectEnum.One
+        Me.caTL.AFTAlignSelectStyle = RENVEVIAContentAlign.AFTAlignSelectEnum.One
         Me.caTL.BackColor = System.Drawing.SystemColors.ActiveBorder
         Me.caTL.ButtonColor = System.Drawing.Color.Empty
         Me.caTL.ButtonSelectedForeColor = System.Drawing.Color.White
@@ -1639,7 +1639,7 @@ Partial Friend Class GraphForm
         '
         'caTC
         '
-        Me.caTC.AFTAlignSelectStyle = AFTContentAlign.AFTAlignSelectEnum.HorizontalAlignment
+        Me.caTC.AFTAlignSelectStyle = RENVEVIAContentAlign.AFTAlignSelectEnum.HorizontalAlignment
         Me.caTC.BackColor = System.Drawing.SystemColors.ActiveBorder
         Me.caTC.ButtonColor = System.Drawing.Color.Empty
         Me.caTC.ButtonSelectedForeColor = System.Drawing.Color.White
@@ -1653,7 +1653,7 @@ Partial Friend Class GraphForm
         '
         'caBC
         '
-        Me.caBC.AFTAlignSelectStyle = AFTContentAlign.AFTAlignSelectEnum.HorizontalAlignment
+        Me.caBC.AFTAlignSelectStyle = RENVEVIAContentAlign.AFTAlignSelectEnum.HorizontalAlignment
         Me.caBC.BackColor = System.Drawing.SystemColors.ActiveBorder
         Me.caBC.ButtonColor = System.Drawing.Color.Empty
         Me.caBC.ButtonSelectedForeColor = System.Drawing.Color.White

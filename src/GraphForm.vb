@@ -42,7 +42,7 @@ Partial Friend Class GraphForm
     Friend WithEvents C1CommandLink30 As C1.Win.C1Command.C1CommandLink
     Friend WithEvents tb_gr_timeFontSize As C1.Win.C1Command.C1CommandControl
     Friend WithEvents pnlFontTime As System.Windows.Forms.Panel
-    Friend WithEvents tblTime As CodeBase.RENVEVIATrackBar
+    Friend WithEvents tblTime As CodeBase.AFTTrackBar
     Friend WithEvents lblFontTime As System.Windows.Forms.Label
     ''' <summary>
     ''' This is the same kind of UI-thread timer as Tim_GraphGuide. No tick is delivered until the
@@ -60,7 +60,7 @@ Partial Friend Class GraphForm
     Friend WithEvents tb_gr_TimeDecimalPlaces As C1.Win.C1Command.C1CommandControl
     Friend WithEvents tb_gr_TimeDecimals As C1.Win.C1Command.C1CommandControl
     Friend WithEvents pnlTimeDecimals As System.Windows.Forms.Panel
-    Friend WithEvents tbTimeDecimals As CodeBase.RENVEVIATrackBar
+    Friend WithEvents tbTimeDecimals As CodeBase.AFTTrackBar
     Friend WithEvents lblTimeDecimals As System.Windows.Forms.Label
     Friend WithEvents tb_gr_TimeResetLink32 As C1.Win.C1Command.C1CommandLink
     Friend WithEvents tb_gr_TimeReset As C1.Win.C1Command.C1Command
@@ -224,7 +224,7 @@ Partial Friend Class GraphForm
 
 #Region "Animation"
 
-    Private recorder As RENVEVIAScreenRecorder
+    Private recorder As AFTScreenRecorder
 
 #End Region
 

@@ -251,7 +251,7 @@ Module INPUTMOD
                                     FORMInput.LST_JctRawData.Items.Add(ChoiceUnitsText)
                                     'Data
                                     XData = COMPDATA.RawDataManager.RawDataSet(CurveSetNum).DataList(1, False, GlobalMod.sepTypeEnum.sepTypeTab, True, False, True)
-                                    Call CommonControls.AddStringArrayToListBox_NotAFT(FORMInput.LST_JctRawData, XData, True, False)
+                                    Call CommonControls.AddStringArrayToListBox_NotRENVEVIA(FORMInput.LST_JctRawData, XData, True, False)
                                     FORMInput.LST_JctRawData.Items.Add("")
                                 Case 2
                                     ' For pumps, 0 in FlowType, PressureType and PowerType selects
@@ -363,7 +363,7 @@ Module INPUTMOD
                                     FORMInput.LST_JctRawData.Items.Add(ChoiceUnitsText)
                                     'Data
                                     XData = COMPDATA.RawDataManager.RawDataSet(CurveSetNum).DataList(0, False, GlobalMod.sepTypeEnum.sepTypeTab, True, False, True)
-                                    Call CommonControls.AddStringArrayToListBox_NotAFT(FORMInput.LST_JctRawData, XData, True, False)
+                                    Call CommonControls.AddStringArrayToListBox_NotRENVEVIA(FORMInput.LST_JctRawData, XData, True, False)
                                     FORMInput.LST_JctRawData.Items.Add("")
                             End Select
                         Else
@@ -2012,7 +2012,7 @@ RedoEntireScreen:
                     If Len(TransientData) > 0 Then
                         ' A blank line separates junction blocks, with none before the first.
                         If FORMInput.LST_JunctionTransientInput.Items.Count > 0 Then FORMInput.LST_JunctionTransientInput.Items.Add("")
-                        Call CommonControls.AddStringArrayToListBox_NotAFT(FORMInput.LST_JunctionTransientInput, TransientData, True, False)
+                        Call CommonControls.AddStringArrayToListBox_NotRENVEVIA(FORMInput.LST_JunctionTransientInput, TransientData, True, False)
                     End If
                 End If
             End With    'SpecfiicJctType object

@@ -384,7 +384,7 @@ Partial Class MDI_Form
         Dim MsgString As String
 
         MsgString = "Are you sure you want to clear all initial guesses?"
-        Response = MsgBox(MsgString, MsgBoxStyle.Question + MsgBoxStyle.YesNo, RENVEVIAAppName)
+        Response = MsgBox(MsgString, MsgBoxStyle.Question + MsgBoxStyle.YesNo, AFTAppName)
 
         ' Any answer other than Yes, including closing the box, leaves the initial guesses in
         ' place.
@@ -772,7 +772,7 @@ Partial Class MDI_Form
         ' active scenario unsaved and deletes its unsaved output files.
         If Not ModelSavedFlag Then
             MsgString = "Save changes to '" + ProjectName + "'?"
-            Response = MsgBox(MsgString, MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, RENVEVIAAppName)
+            Response = MsgBox(MsgString, MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, AFTAppName)
             If Response = MsgBoxResult.Cancel Then
                 Exit Sub
             ElseIf Response = MsgBoxResult.Yes Then

@@ -204,7 +204,7 @@ Partial Friend Class MDI_Form
                 NumberSelectedPipes = NumberSelectedPipes + 1
             ElseIf TypeOf ITEM Is AFTDiagramJunction Then
                 NumberSelectedJunctions = NumberSelectedJunctions + 1
-            ElseIf TypeOf ITEM Is AFTApp_DLL.AFTDiagramImage Then
+            ElseIf TypeOf ITEM Is AFTDiagramImage Then
                 ' A selected image is counted as a junction because its Parent is an
                 ' AFTDiagramJunction, and the single-object branch below reads the junction
                 ' through that parent.

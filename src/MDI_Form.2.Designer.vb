@@ -343,7 +343,7 @@ Partial Class MDI_Form
         Me.C1CommandHolder1.Commands.Add(Me.tb_ExcelForm)
         Me.C1CommandHolder1.Commands.Add(Me.tb_Analysis_PulsationSetup)
         Me.C1CommandHolder1.Commands.Add(Me.tb_Help_UserForum)
-        Me.C1CommandHolder1.Commands.Add(Me.tb_Help_RENVEVIABlog)
+        Me.C1CommandHolder1.Commands.Add(Me.tb_Help_AFTBlog)
         Me.C1CommandHolder1.Commands.Add(Me.tb_Optimization_OpenSizePanel)
         Me.C1CommandHolder1.Commands.Add(Me.tb_tools_BandC)
         Me.C1CommandHolder1.Commands.Add(Me.tb_gr_MultiScenario)

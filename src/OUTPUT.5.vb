@@ -169,7 +169,7 @@ Partial Module OUTPUT
     'Load the array of output parameters into a Listbox on the output screen
     'Read in array of output parameters and outputunits
     'AllParameters = True if all parameters to be be loaded regardless of DisplayStatus
-    Public Sub LoadOutputParametersIntoList(ByRef List1 As AFTTypes.AFTListBox, ByRef ObjType As CodeBase.COMPDATA.objtypesEnum, Optional ByRef AllParameters As Boolean = False, Optional ByRef ShowTextParameters As Boolean = False)
+    Public Sub LoadOutputParametersIntoList(ByRef List1 As AFTListBox, ByRef ObjType As CodeBase.COMPDATA.objtypesEnum, Optional ByRef AllParameters As Boolean = False, Optional ByRef ShowTextParameters As Boolean = False)
         ' Runtime errors are skipped only when EXE_Mode is set. Otherwise they are raised.
         If EXE_Mode Then On Error Resume Next
         Dim localTransient As Boolean
@@ -319,7 +319,7 @@ Partial Module OUTPUT
     ''' Same filters as the list box version. The two must be changed together, or the list and the
     ''' combo box will offer different parameters.
     ''' </summary>
-    Public Sub LoadOutputParametersIntoList(ByRef List1 As AFTTypes.AFTComboBox, ByRef ObjType As CodeBase.COMPDATA.objtypesEnum, Optional ByRef AllParameters As Boolean = False, Optional ByRef ShowTextParameters As Boolean = False)
+    Public Sub LoadOutputParametersIntoList(ByRef List1 As AFTComboBox, ByRef ObjType As CodeBase.COMPDATA.objtypesEnum, Optional ByRef AllParameters As Boolean = False, Optional ByRef ShowTextParameters As Boolean = False)
         If EXE_Mode Then On Error Resume Next
         Dim localTransient As Boolean
         Dim localcount As Integer, numtotalparams As Integer
@@ -449,10 +449,10 @@ Partial Module OUTPUT
         Next localcount
 
     End Sub
-    Public Sub LoadPipeTransientOutputComboBox_DEAD(ByRef Combo As AFTTypes.AFTComboBox, ByVal Index As Integer, ByVal Units As String)
+    Public Sub LoadPipeTransientOutputComboBox_DEAD(ByRef Combo As AFTComboBox, ByVal Index As Integer, ByVal Units As String)
     End Sub
 
-    Public Sub LoadJctTransientComboBox_DEAD(ByRef Combo As AFTTypes.AFTComboBox, ByVal Index As Integer, ByVal Units As String)
+    Public Sub LoadJctTransientComboBox_DEAD(ByRef Combo As AFTComboBox, ByVal Index As Integer, ByVal Units As String)
     End Sub
     Public Sub StoreSpecialGridBackColor_DEAD(ByRef LocalGrid As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic, ByRef GridSpecialCols() As CDynArray)
     End Sub

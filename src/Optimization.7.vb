@@ -401,7 +401,7 @@ Partial Module Optimization
 
             If ListOK Then
                 'Do not read this list of data.
-                MsgBox("Control Valve List: " & CVName & " already exists.", MsgBoxStyle.Exclamation, RENVEVIAAppName)
+                MsgBox("Control Valve List: " & CVName & " already exists.", MsgBoxStyle.Exclamation, AFTAppName)
                 'Skip these lines.
                 READMOD.GetIntegerData(InputLine, LastCharacter, sepTypeEnum.sepTypeSpaceCommaTab, NumberOfCVLists, ErrCount)
                 ' The entry count from the header skips the duplicate list's entry lines, so the

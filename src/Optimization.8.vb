@@ -534,7 +534,7 @@ ErrSkip:
 
     End Sub
 
-    Public Sub LoadPipeSizeRangeList(ByRef SourceControl As RENVEVIAListBox)
+    Public Sub LoadPipeSizeRangeList(ByRef SourceControl As AFTListBox)
         Dim I As Integer
 
         SourceControl.BindStart()
@@ -549,7 +549,7 @@ ErrSkip:
 
     End Sub
 
-    Public Sub LoadPumpList(ByRef SourceControl As RENVEVIAListBox)
+    Public Sub LoadPumpList(ByRef SourceControl As AFTListBox)
         Dim I As Integer
 
         SourceControl.BindStart()
@@ -561,7 +561,7 @@ ErrSkip:
 
     End Sub
 
-    Public Sub LoadCVList(ByRef SourceControl As RENVEVIAListBox)
+    Public Sub LoadCVList(ByRef SourceControl As AFTListBox)
         Dim I As Integer
 
         SourceControl.BindStart()
@@ -573,7 +573,7 @@ ErrSkip:
 
     End Sub
 
-    Public Sub LoadPipeLinkList(ByRef SourceControl As RENVEVIAComboBox)
+    Public Sub LoadPipeLinkList(ByRef SourceControl As AFTComboBox)
         Dim ElementIndex As Integer
         Dim ElementCount As Integer
         Dim I As Integer
@@ -633,7 +633,7 @@ ErrSkip:
 
     End Sub
 
-    Public Sub LoadPumpLinkList(ByRef SourceControl As RENVEVIAComboBox)
+    Public Sub LoadPumpLinkList(ByRef SourceControl As AFTComboBox)
         Dim ElementIndex As Integer
         Dim ElementCount As Integer
         Dim I As Integer
@@ -691,7 +691,7 @@ ErrSkip:
 
     End Sub
 
-    Public Sub LoadCVLinkList(ByRef SourceControl As RENVEVIAComboBox)
+    Public Sub LoadCVLinkList(ByRef SourceControl As AFTComboBox)
         Dim ElementIndex As Integer
         Dim ElementCount As Integer
         Dim I As Integer, J As Integer

@@ -32,7 +32,7 @@ Partial Class OptionsInterfaceNFPA
         Me.FRM_Configuration = New System.Windows.Forms.GroupBox()
         Me.OPT_Exhaustive = New System.Windows.Forms.RadioButton()
         Me.OPT_QuickEasy = New System.Windows.Forms.RadioButton()
-        Me.CMB_AmbientPressureUnits = New CodeBase.RENVEVIAComboBox()
+        Me.CMB_AmbientPressureUnits = New CodeBase.AFTComboBox()
         Me.FRM_EnableNFPA.SuspendLayout()
         Me.FRM_InitialValues.SuspendLayout()
         Me.FRM_Configuration.SuspendLayout()
@@ -208,5 +208,5 @@ Partial Class OptionsInterfaceNFPA
     Friend WithEvents OPT_QuickEasy As System.Windows.Forms.RadioButton
     Public WithEvents TXT_AmbientPressure As System.Windows.Forms.TextBox
     Public WithEvents LBL_AbmientPressure As System.Windows.Forms.Label
-    Public WithEvents CMB_AmbientPressureUnits As RENVEVIAComboBox
+    Public WithEvents CMB_AmbientPressureUnits As AFTComboBox
 End Class

@@ -31,7 +31,7 @@ Partial Class PSIMStartupForm
         Me.OPT_O1_UnitSystem_BothMetric = New System.Windows.Forms.RadioButton
         Me.PNL_QuickStartBanner = New RENVEVIAPanel
         Me.FRM_O1_Fluid = New System.Windows.Forms.GroupBox
-        Me.CMB_O1_TemperatureUnits = New RENVEVIAComboBox
+        Me.CMB_O1_TemperatureUnits = New AFTComboBox
         Me.TXT_O1_Temperature = New System.Windows.Forms.TextBox
         Me.LBL_O1_FluidTemperature = New System.Windows.Forms.Label
         Me.OPT_O1_NoFluid = New System.Windows.Forms.RadioButton
@@ -618,7 +618,7 @@ Partial Class PSIMStartupForm
         'IMG_RENVEVIALogo
         '
         Me.IMG_RENVEVIALogo.Cursor = System.Windows.Forms.Cursors.Default
-        Me.IMG_RENVEVIALogo.Image = My.Resources.Resources.RENVEVIA_2CLR_EVF
+        Me.IMG_RENVEVIALogo.Image = My.Resources.Resources.AFT_2CLR_EVF
         Me.IMG_RENVEVIALogo.Location = New System.Drawing.Point(14, 201)
         Me.IMG_RENVEVIALogo.Name = "IMG_RENVEVIALogo"
         Me.IMG_RENVEVIALogo.Size = New System.Drawing.Size(83, 70)
@@ -702,7 +702,7 @@ Partial Class PSIMStartupForm
     Friend WithEvents LBL_OpenHelpFile As System.Windows.Forms.Label
     Friend WithEvents LLBL_AppHelpFileEng As System.Windows.Forms.LinkLabel
     Friend WithEvents LBL_HelpFilesHeader As System.Windows.Forms.Label
-    Friend WithEvents CMB_O1_TemperatureUnits As RENVEVIAComboBox
+    Friend WithEvents CMB_O1_TemperatureUnits As AFTComboBox
     Friend WithEvents TXT_O1_Temperature As System.Windows.Forms.TextBox
     Friend WithEvents LBL_O1_FluidTemperature As System.Windows.Forms.Label
     Friend WithEvents LBL_ProductInfoHeader As System.Windows.Forms.Label

@@ -244,7 +244,7 @@ Public Class PSIMStartupForm
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
         Else
-            MsgBox("That file no longer exists.", MsgBoxStyle.Critical, RENVEVIAAppName)
+            MsgBox("That file no longer exists.", MsgBoxStyle.Critical, AFTAppName)
         End If
     End Sub
 
@@ -255,7 +255,7 @@ Public Class PSIMStartupForm
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
         Else
-            MsgBox("That file no longer exists.", MsgBoxStyle.Critical, RENVEVIAAppName)
+            MsgBox("That file no longer exists.", MsgBoxStyle.Critical, AFTAppName)
         End If
     End Sub
 
@@ -265,7 +265,7 @@ Public Class PSIMStartupForm
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
         Else
-            MsgBox("That file no longer exists.", MsgBoxStyle.Critical, RENVEVIAAppName)
+            MsgBox("That file no longer exists.", MsgBoxStyle.Critical, AFTAppName)
         End If
     End Sub
 

@@ -8,7 +8,7 @@ Module PrinterMod
     Public PrinterCancel As CancelForm
     Public PrinterDoc As System.Drawing.Printing.PrintDocument
 
-    Public PrintPageConfigs As New List(Of AFTPageConfig)
+    Public PrintPageConfigs As New List(Of RENVEVIAPageConfig)
 
     ''' <summary>
     ''' Shows and updates the print progress dialog and returns True when printing should stop.
@@ -323,7 +323,7 @@ Module PrinterMod
     ''' with the newPage flag kept in the label's Tag. A space is added after each embedded line
     ''' break, so every continuation line begins with a space.
     ''' </summary>
-    Public Sub AddText(ByVal txt As String, ByVal fnt As Font, ByVal pd As AFTDiagram, ByVal pi As PrintInfo, ByVal newPage As Boolean)
+    Public Sub AddText(ByVal txt As String, ByVal fnt As Font, ByVal pd As RENVEVIADiagram, ByVal pi As PrintInfo, ByVal newPage As Boolean)
         Dim l As New Label
         l.Text = txt.Replace(vbCrLf, vbCrLf & " ")
         l.Font = fnt
@@ -337,7 +337,7 @@ Module PrinterMod
     ''' control on the section's tab: list box items one per line, a grid as a single object, or
     ''' the type name of any other control. A tab with no controls gives only the title lines.
     ''' </summary>
-    Friend Sub SetContent(ByVal list As Dictionary(Of String, PrintInfo), ByRef pd As AFTDiagram, ByRef curtop As Single, ByVal fnt As Font)
+    Friend Sub SetContent(ByVal list As Dictionary(Of String, PrintInfo), ByRef pd As RENVEVIADiagram, ByRef curtop As Single, ByVal fnt As Font)
         For Each pi As PrintInfo In list.Values
             'add the text
             If pi.Selected And pi.Show Then
@@ -403,12 +403,12 @@ Module PrinterMod
             PrintPageConfigs.Clear()
 
             ' Index 0 keeps the constructor's defaults.
-            PrintPageConfigs.Add(New AFTPageConfig(pageFont)) '0 - Title Page - Input View
-            PrintPageConfigs.Add(New AFTPageConfig(pageFont)) '1 - Workspace View
-            PrintPageConfigs.Add(New AFTPageConfig(pageFont)) '2 - Input Data Report
-            PrintPageConfigs.Add(New AFTPageConfig(pageFont)) '3 - Output Report
-            PrintPageConfigs.Add(New AFTPageConfig(pageFont)) '4 - Graph
-            PrintPageConfigs.Add(New AFTPageConfig(pageFont)) '5 - Visual Results
+            PrintPageConfigs.Add(New RENVEVIAPageConfig(pageFont)) '0 - Title Page - Input View
+            PrintPageConfigs.Add(New RENVEVIAPageConfig(pageFont)) '1 - Workspace View
+            PrintPageConfigs.Add(New RENVEVIAPageConfig(pageFont)) '2 - Input Data Report
+            PrintPageConfigs.Add(New RENVEVIAPageConfig(pageFont)) '3 - Output Report
+            PrintPageConfigs.Add(New RENVEVIAPageConfig(pageFont)) '4 - Graph
+            PrintPageConfigs.Add(New RENVEVIAPageConfig(pageFont)) '5 - Visual Results
 
             With PrintPageConfigs(1) '- Workspace View
                 .BoxPosition = PrinterForm.BoxPositionEnum.Bottom
@@ -489,7 +489,7 @@ Module PrinterMod
         Dim Collec As GoCollection
 
         Dim GoObj As GoObject
-        Dim printObj As AFTDiagram
+        Dim printObj As RENVEVIADiagram
 
 
         Dim textTop As GoText
@@ -499,7 +499,7 @@ Module PrinterMod
         Dim textBottom1 As GoText
         Dim BackgroundPic1 As Bitmap
 
-        Dim DiagGraph As AFTDiagram
+        Dim DiagGraph As RENVEVIADiagram
         Dim GraphPic As Bitmap
 
         Dim GraphNum As Integer
@@ -884,7 +884,7 @@ Module PrinterMod
         ' Prints each list entry's Name as one line, in landscape, with no title box. An empty
         ' list shows a message and prints nothing.
         Dim DialogPrinter As New PrinterForm
-        Dim DiagText As New AFTDiagram
+        Dim DiagText As New RENVEVIADiagram
         Dim LocalString As String
         Dim count As Integer
         Cursor.Current = Cursors.WaitCursor
@@ -957,7 +957,7 @@ Module PrinterMod
     ''' </summary>
     Public Sub PrintText(ByVal localstring As String)
         Dim DialogPrinter As New PrinterForm
-        Dim Diag As New AFTDiagram
+        Dim Diag As New RENVEVIADiagram
         Dim transData As New GoText
         transData.Text = localstring
         transData.Top = 10
@@ -1103,7 +1103,7 @@ Module PrinterMod
         i = 0
 
         Dim DialogPrinter As New PrinterForm
-        Dim Diag As New AFTDiagram
+        Dim Diag As New RENVEVIADiagram
         Dim graphimg As GoImage
         With Diag
             graphimg = New GoImage()

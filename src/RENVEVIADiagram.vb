@@ -21,8 +21,8 @@ Imports RENVEVIADiagramGlobal
 
     Dim mRenveviaGridLineColor As Color = MyBase.GridLineColor
 
-    Friend Property RENVEVIAListPipesSelected As List(Of RENVEVIADiagramPipe) = New List(Of RENVEVIADiagramPipe)
-    Friend Property RENVEVIAListJunctionsSelected As List(Of RENVEVIADiagramJunction) = New List(Of RENVEVIADiagramJunction)
+    Friend Property RENVEVIAListPipesSelected As List(Of AFTDiagramPipe) = New List(Of AFTDiagramPipe)
+    Friend Property RENVEVIAListJunctionsSelected As List(Of AFTDiagramJunction) = New List(Of AFTDiagramJunction)
     Friend Property RENVEVIABoundsSelectedPipes As New WORKMOD.RENVEVIABounds
     Friend Property RENVEVIABoundsSelectedAnnotations As New WORKMOD.RENVEVIABounds
     Friend Property RENVEVIABoundsSelectedJunctions As New WORKMOD.RENVEVIABounds
@@ -31,7 +31,7 @@ Imports RENVEVIADiagramGlobal
     Friend Property RENVEVIAMaxPrintPages As Integer = 100
     Friend Property RENVEVIACancelPrint As Boolean
 
-    Friend Property RENVEVIAMouseDownRENVEVIADiagramPipeRealLinks As List(Of RENVEVIADiagramPipeRealLink) = New List(Of RENVEVIADiagramPipeRealLink)
+    Friend Property RENVEVIAMouseDownRENVEVIADiagramPipeRealLinks As List(Of AFTDiagramPipeRealLink) = New List(Of AFTDiagramPipeRealLink)
 
     Friend Property TimerAnimate As New Timer
     ''' <summary>
@@ -90,11 +90,11 @@ Imports RENVEVIADiagramGlobal
     Private Sub Animate(sender As Object, e As System.EventArgs)
         Document.SkipsUndoManager = True
 
-        Dim Pipe As RENVEVIADiagramPipe
+        Dim Pipe As AFTDiagramPipe
         For Each docobj As Northwoods.Go.GoObject In Document
-            Pipe = TryCast(docobj, RENVEVIADiagramPipe)
+            Pipe = TryCast(docobj, AFTDiagramPipe)
             If (Pipe IsNot Nothing) Then
-                CType(Pipe.RealLink, RENVEVIADiagramPipeRealLink).StepPaint()
+                CType(Pipe.RealLink, AFTDiagramPipeRealLink).StepPaint()
             End If
         Next
         Document.SkipsUndoManager = False
@@ -120,7 +120,7 @@ Imports RENVEVIADiagramGlobal
         AllowCopy = False
         AllowDragOut = False
         ' Only the last two edits can be undone.
-        Document.UndoManager = New RENVEVIAUndoManager()
+        Document.UndoManager = New AFTUndoManager()
         Document.UndoManager.MaximumEditCount = 2
         PrintsViewObjects = True
         BackgroundLayer.AllowPrint = True
@@ -154,7 +154,7 @@ Imports RENVEVIADiagramGlobal
         MyBase.OnMouseDown(evt)
     End Sub
 
-    Friend Property RENVEVIASavedPipe As RENVEVIADiagramPipe
+    Friend Property RENVEVIASavedPipe As AFTDiagramPipe
     Friend Property RENVEVIASavedPoints As New List(Of System.Drawing.PointF)
 
     ''' <summary>
@@ -176,8 +176,8 @@ Imports RENVEVIADiagramGlobal
             End If
 
             If Me.Selection.Count = 1 Then
-                If TypeOf Me.Selection.First Is RENVEVIADiagramPipe Then
-                    Dim pipe As RENVEVIADiagramPipe
+                If TypeOf Me.Selection.First Is AFTDiagramPipe Then
+                    Dim pipe As AFTDiagramPipe
                     pipe = Me.Selection.First
 
                     RENVEVIASavedPipe = pipe
@@ -330,8 +330,8 @@ Imports RENVEVIADiagramGlobal
     ''' </summary>
     Friend Function RENVEVIALabelFontGet() As Font
         For Each Obj As Northwoods.Go.GoObject In Me.Document
-            If TypeOf Obj Is RENVEVIADiagramLabel Then
-                Return CType(Obj, RENVEVIADiagramLabel).Font
+            If TypeOf Obj Is AFTDiagramLabel Then
+                Return CType(Obj, AFTDiagramLabel).Font
             End If
         Next
 
@@ -340,8 +340,8 @@ Imports RENVEVIADiagramGlobal
 
     Friend Sub RENVEVIALabelFontSet(ByVal fnt As Font)
         For Each Obj As Northwoods.Go.GoObject In Me.Document
-            If TypeOf Obj Is RENVEVIADiagramLabel Then
-                CType(Obj, RENVEVIADiagramLabel).Font = fnt
+            If TypeOf Obj Is AFTDiagramLabel Then
+                CType(Obj, AFTDiagramLabel).Font = fnt
             End If
         Next
     End Sub
@@ -372,8 +372,8 @@ Imports RENVEVIADiagramGlobal
             Select Case value
                 Case RENVEVIAPipeDrawStyleEnum.Orthogonal
                     For Each obj As Northwoods.Go.GoObject In col
-                        If TypeOf obj Is RENVEVIADiagramPipe Then
-                            Dim pipe As RENVEVIADiagramPipe = CType(obj, RENVEVIADiagramPipe)
+                        If TypeOf obj Is AFTDiagramPipe Then
+                            Dim pipe As AFTDiagramPipe = CType(obj, AFTDiagramPipe)
 
                             Select Case mRENVEVIAPipeDrawStyle
                                 Case RENVEVIAPipeDrawStyleEnum.line
@@ -387,18 +387,18 @@ Imports RENVEVIADiagramGlobal
                 Case RENVEVIAPipeDrawStyleEnum.Isometric
                     ' Junctions are snapped in a first pass and pipes in a second, so every pipe
                     ' snaps after all junctions have moved.
-                    CType(Grid, RENVEVIAViewGrid).InitializeIsoGridPoints()
+                    CType(Grid, AFTViewGrid).InitializeIsoGridPoints()
                     For Each obj As Northwoods.Go.GoObject In col
-                        If TypeOf obj Is RENVEVIADiagramJunction Then
-                            Dim junc As RENVEVIADiagramJunction = CType(obj, RENVEVIADiagramJunction)
+                        If TypeOf obj Is AFTDiagramJunction Then
+                            Dim junc As AFTDiagramJunction = CType(obj, AFTDiagramJunction)
 
                             junc.RENVEVIASnapToGrid(Me)
                         End If
                     Next
 
                     For Each obj As Northwoods.Go.GoObject In col
-                        If TypeOf obj Is RENVEVIADiagramPipe Then
-                            Dim pipe As RENVEVIADiagramPipe = CType(obj, RENVEVIADiagramPipe)
+                        If TypeOf obj Is AFTDiagramPipe Then
+                            Dim pipe As AFTDiagramPipe = CType(obj, AFTDiagramPipe)
 
                             pipe.RENVEVIASnapToGrid(Me)
                         End If
@@ -433,7 +433,7 @@ Imports RENVEVIADiagramGlobal
                 If Me.Selection.Count = 0 Then Exit Sub
 
                 RENVEVIABoundsCompute(True)
-                Dim focusPoint As PointF = RENVEVIADiagramGlobal.Centerf(RENVEVIABoundsSelectedAll)
+                Dim focusPoint As PointF = AFTDiagramGlobal.Centerf(RENVEVIABoundsSelectedAll)
 
                 Dim f As Single     'doc scale factor
                 Dim fWidth As Single
@@ -451,7 +451,7 @@ Imports RENVEVIADiagramGlobal
                 If Me.Selection.Count = 0 Then Exit Sub
 
                 RENVEVIABoundsCompute(True)
-                Dim focusPoint As PointF = RENVEVIADiagramGlobal.Centerf(RENVEVIABoundsSelectedAll)
+                Dim focusPoint As PointF = AFTDiagramGlobal.Centerf(RENVEVIABoundsSelectedAll)
 
                 Me.RescaleWithCenter(Me.DocScale, focusPoint)
 
@@ -488,24 +488,24 @@ Imports RENVEVIADiagramGlobal
     ''' undone when False is returned later. Any exception gives True.
     ''' </summary>
     Public Function RENVEVIASelectionMovable() As Boolean
-        Dim moveProblem As New List(Of RENVEVIADiagramPipe)
-        Dim moveProblem2 As New List(Of RENVEVIADiagramPipe)
+        Dim moveProblem As New List(Of AFTDiagramPipe)
+        Dim moveProblem2 As New List(Of AFTDiagramPipe)
 
         Try
             RENVEVIASaveSelection()
             For Each goobj As Northwoods.Go.GoObject In Me.Selection
                 If goobj.Movable Then
-                    If TypeOf goobj Is RENVEVIADiagramImage Then
-                        Dim jct As RENVEVIADiagramJunction = CType(goobj.Parent, RENVEVIADiagramJunction)
+                    If TypeOf goobj Is AFTDiagramImage Then
+                        Dim jct As AFTDiagramJunction = CType(goobj.Parent, AFTDiagramJunction)
 
-                        For Each l As RENVEVIADiagramPipe In jct.Port.DestinationLinks
+                        For Each l As AFTDiagramPipe In jct.Port.DestinationLinks
                             If l.Movable Then
                             Else
                                 moveProblem2.Add(l)
                             End If
                         Next
 
-                        For Each l As RENVEVIADiagramPipe In jct.Port.SourceLinks
+                        For Each l As AFTDiagramPipe In jct.Port.SourceLinks
                             If l.Movable Then
                             Else
                                 moveProblem.Add(l)
@@ -516,11 +516,11 @@ Imports RENVEVIADiagramGlobal
                     Return False
                 End If
 
-                For Each l As RENVEVIADiagramPipe In moveProblem
+                For Each l As AFTDiagramPipe In moveProblem
                     l.ToPort = Nothing
                 Next
 
-                For Each l As RENVEVIADiagramPipe In moveProblem2
+                For Each l As AFTDiagramPipe In moveProblem2
                     l.FromPort = Nothing
                 Next
             Next
@@ -572,14 +572,14 @@ Imports RENVEVIADiagramGlobal
     ''' </summary>
     Public Sub RENVEVIAReSelectPipes()
         Try
-            Dim col As New List(Of RENVEVIADiagramPipe)
+            Dim col As New List(Of AFTDiagramPipe)
             For Each Obj As Northwoods.Go.GoObject In Me.Selection
-                If TypeOf Obj Is RENVEVIADiagramPipe Then
+                If TypeOf Obj Is AFTDiagramPipe Then
                     col.Add(Obj)
                 End If
             Next
 
-            For Each pipe As RENVEVIADiagramPipe In col
+            For Each pipe As AFTDiagramPipe In col
                 Selection.Remove(pipe)
                 Selection.Add(pipe)
             Next
@@ -625,7 +625,7 @@ Imports RENVEVIADiagramGlobal
                     Next
 
                 End If
-                If (TypeOf enumSel.Current Is RENVEVIADiagramJunction) Then
+                If (TypeOf enumSel.Current Is AFTDiagramJunction) Then
                     Dim col As Northwoods.Go.GoCollection
                     col = Me.PickObjects(True, False, enumSel.Current.Location, True, Nothing, 10)
                     For Each itm As Northwoods.Go.GoObject In col
@@ -780,8 +780,8 @@ Imports RENVEVIADiagramGlobal
             ' A junction can be reached through its image (its parent is the junction) or as the
             ' node itself. Both count for the same junction, so it can appear twice in
             ' RENVEVIAListJunctionsSelected when both are selected.
-            If TypeOf it.Current.Parent Is RENVEVIADiagramJunction Or TypeOf it.Current Is RENVEVIADiagramJunction Then
-                Dim jct As RENVEVIADiagramJunction
+            If TypeOf it.Current.Parent Is AFTDiagramJunction Or TypeOf it.Current Is AFTDiagramJunction Then
+                Dim jct As AFTDiagramJunction
                 If it.Current.Parent Is Nothing Then
                     jct = it.Current
                 Else
@@ -798,8 +798,8 @@ Imports RENVEVIADiagramGlobal
                 If RENVEVIABoundsSelectedAll.bottom < jct.Image.Bounds.Bottom Then RENVEVIABoundsSelectedAll.bottom = jct.Image.Bounds.Bottom
                 RENVEVIAListJunctionsSelected.Add(jct)
 
-            ElseIf TypeOf it.Current Is RENVEVIADiagramPipe Then
-                Dim pipe As RENVEVIADiagramPipe = DirectCast(it.Current, RENVEVIADiagramPipe)
+            ElseIf TypeOf it.Current Is AFTDiagramPipe Then
+                Dim pipe As AFTDiagramPipe = DirectCast(it.Current, AFTDiagramPipe)
                 ' Pipe bounds come from RealLink, the drawn stroke, and not from the pipe object.
                 If RENVEVIABoundsSelectedPipes.Left > pipe.RealLink.Left Then RENVEVIABoundsSelectedPipes.Left = pipe.RealLink.Left
                 If RENVEVIABoundsSelectedPipes.Right < pipe.RealLink.Left + pipe.RealLink.Width Then RENVEVIABoundsSelectedPipes.Right = pipe.RealLink.Left + pipe.RealLink.Width
@@ -836,8 +836,8 @@ Imports RENVEVIADiagramGlobal
     Public Sub RENVEVIARemoveSelectionHandles()
         If Selection.Count > 1 Then
             For Each Obj As Northwoods.Go.GoObject In Selection
-                If TypeOf Obj Is RENVEVIADiagramPipe Then
-                    CType(CType(Obj, RENVEVIADiagramPipe).RealLink, Northwoods.Go.GoStroke).RemoveSelectionHandles(Selection)
+                If TypeOf Obj Is AFTDiagramPipe Then
+                    CType(CType(Obj, AFTDiagramPipe).RealLink, Northwoods.Go.GoStroke).RemoveSelectionHandles(Selection)
                 End If
             Next
 
@@ -884,7 +884,7 @@ Imports RENVEVIADiagramGlobal
             ' The isometric grid points depend on the cell size and are rebuilt on every change.
             ' Grid must be an RENVEVIAViewGrid, which CreateGrid provides.
             MyBase.GridCellSize = value
-            CType(Grid, RENVEVIAViewGrid).InitializeIsoGridPoints()
+            CType(Grid, AFTViewGrid).InitializeIsoGridPoints()
         End Set
     End Property
 
@@ -893,7 +893,7 @@ Imports RENVEVIADiagramGlobal
     ''' </summary>
     Public Overrides Function CreateGrid() As Northwoods.Go.GoGrid
         Dim g As Northwoods.Go.GoGrid
-        g = New RENVEVIAViewGrid()
+        g = New AFTViewGrid()
 
         g.SnapOpaque = True
         g.Width = Single.MaxValue
@@ -1283,7 +1283,7 @@ Imports RENVEVIADiagramGlobal
 
     Friend Sub RENVEVIARotateSelection(Clockwise As Boolean)
         RENVEVIABoundsCompute(True)
-        Dim ptCenter As PointF = RENVEVIADiagramGlobal.Centerf(RENVEVIABoundsSelectedAll)
+        Dim ptCenter As PointF = AFTDiagramGlobal.Centerf(RENVEVIABoundsSelectedAll)
         ' This pushes the pivot away from the origin so the rotated selection does not land at
         ' negative coordinates. Example with a cell of 10: bounds 0..200 wide and 0..40 high give
         ' a center of (100,20). Y is at most half the width (100), so it becomes 20+80+10 = 110.
@@ -1298,21 +1298,21 @@ Imports RENVEVIADiagramGlobal
         Dim UL As New PointF(RENVEVIABoundsSelectedAll.Left, RENVEVIABoundsSelectedAll.Top)
         Dim pNew As PointF
         For Each docobj As Northwoods.Go.GoObject In Selection
-            If TypeOf docobj Is RENVEVIADiagramImage Then
-                Dim jct As RENVEVIADiagramJunction = CType(docobj.Parent, RENVEVIADiagramJunction)
+            If TypeOf docobj Is AFTDiagramImage Then
+                Dim jct As AFTDiagramJunction = CType(docobj.Parent, AFTDiagramJunction)
                 ' Answering Yes stops the scan, so one answer covers every locked object.
                 ' Answering No returns before any link is detached or anything is moved.
                 If jct.RENVEVIAJunction.Locked Then
-                    If MsgBox("Some of the objects you are trying to rotate are locked.  Do you still want to rotate the objects?", MsgBoxStyle.YesNo, RENVEVIAAppName) = MsgBoxResult.Yes Then
+                    If MsgBox("Some of the objects you are trying to rotate are locked.  Do you still want to rotate the objects?", MsgBoxStyle.YesNo, AFTAppName) = MsgBoxResult.Yes Then
                         Exit For
                     Else
                         Return
                     End If
                 End If
-            ElseIf TypeOf docobj Is RENVEVIADiagramPipe Then
-                Dim pipe As RENVEVIADiagramPipe = CType(docobj, RENVEVIADiagramPipe)
+            ElseIf TypeOf docobj Is AFTDiagramPipe Then
+                Dim pipe As AFTDiagramPipe = CType(docobj, AFTDiagramPipe)
                 If pipe.RENVEVIAPipe.Locked Then
-                    If MsgBox("Some of the objects you are trying to rotate are locked.  Do you still want to rotate the objects?", MsgBoxStyle.YesNo, RENVEVIAAppName) = MsgBoxResult.Yes Then
+                    If MsgBox("Some of the objects you are trying to rotate are locked.  Do you still want to rotate the objects?", MsgBoxStyle.YesNo, AFTAppName) = MsgBoxResult.Yes Then
                         Exit For
                     Else
                         Return
@@ -1324,14 +1324,14 @@ Imports RENVEVIADiagramGlobal
         ' All links are detached before anything moves, so moving a junction does not drag
         ' attached pipes that are about to be rotated on their own.
         For Each docobj As Northwoods.Go.GoObject In Selection
-            If TypeOf docobj Is RENVEVIADiagramImage Then
-                Dim jct As RENVEVIADiagramJunction = CType(docobj.Parent, RENVEVIADiagramJunction)
-                For Each l As RENVEVIADiagramPipe In jct.Port.Links
+            If TypeOf docobj Is AFTDiagramImage Then
+                Dim jct As AFTDiagramJunction = CType(docobj.Parent, AFTDiagramJunction)
+                For Each l As AFTDiagramPipe In jct.Port.Links
                     l.ToPort = Nothing
                     l.FromPort = Nothing
                 Next
-            ElseIf TypeOf docobj Is RENVEVIADiagramPipe Then
-                Dim pipe As RENVEVIADiagramPipe = CType(docobj, RENVEVIADiagramPipe)
+            ElseIf TypeOf docobj Is AFTDiagramPipe Then
+                Dim pipe As AFTDiagramPipe = CType(docobj, AFTDiagramPipe)
                 Dim aftlist As New List(Of PointF)
                 pipe.RealLink.FromPort = Nothing
                 pipe.RealLink.ToPort = Nothing
@@ -1340,8 +1340,8 @@ Imports RENVEVIADiagramGlobal
             End If
         Next
         For Each docobj As Northwoods.Go.GoObject In Selection
-            If TypeOf docobj Is RENVEVIADiagramImage Then
-                Dim jct As RENVEVIADiagramJunction = CType(docobj.Parent, RENVEVIADiagramJunction)
+            If TypeOf docobj Is AFTDiagramImage Then
+                Dim jct As AFTDiagramJunction = CType(docobj.Parent, AFTDiagramJunction)
                 If Clockwise Then
                     ' This is a quarter turn about ptCenter with Y pointing down. Clockwise maps
                     ' (x,y) to (cx-(y-cy), cy+(x-cx)). Example about (0,0): the point (10,0) goes
@@ -1356,8 +1356,8 @@ Imports RENVEVIADiagramGlobal
                 Dim mX As Single = docobj.Center.X - pNew.X
                 Dim mY As Single = docobj.Center.Y - pNew.Y
                 docobj.Parent.Center = New PointF(docobj.Parent.Center.X - mX, docobj.Parent.Center.Y - mY)
-            ElseIf TypeOf docobj Is RENVEVIADiagramPipe Then
-                Dim pipe As RENVEVIADiagramPipe = CType(docobj, RENVEVIADiagramPipe)
+            ElseIf TypeOf docobj Is AFTDiagramPipe Then
+                Dim pipe As AFTDiagramPipe = CType(docobj, AFTDiagramPipe)
                 Dim aftlist As New List(Of PointF)
                 ' Each bend point is rotated and snapped on its own, and the pipe is then snapped
                 ' as a whole.

@@ -60,7 +60,7 @@ Public Class RENVEVIADraggingTool
         If Me.Selection.Count > 1 Then
             For Each o As GoObject In Me.Selection
                 'only remove the label if there is more then one item selected
-                If TypeOf o Is RENVEVIADiagramLabel Then
+                If TypeOf o Is AFTDiagramLabel Then
                     Me.Selection.Remove(o)
                 End If
             Next

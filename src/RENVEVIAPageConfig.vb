@@ -442,7 +442,7 @@ Class RENVEVIAPageConfig
 
         ' Left cell holds three lines: program name with the active view, today's date, then the
         ' page line.
-        s = RENVEVIAAppNameVer & "  (" & m & ")"
+        s = AFTAppNameVer & "  (" & m & ")"
 
         s += vbCrLf & Now.ToShortDateString()
         If maxPageNum = -1 Then

@@ -76,8 +76,8 @@ Public Class RENVEVIARubberBandingTool
             For Each o as GoObject in ReturnVal
                 ' In touch mode a pipe is dropped from the picks unless its own path crosses the
                 ' box, so a box over only its label does not pick it.
-                If TypeOf o Is RENVEVIADiagramPipe Then
-                Dim pipe As RENVEVIADiagramPipe = CType (o,RENVEVIADiagramPipe)
+                If TypeOf o Is AFTDiagramPipe Then
+                Dim pipe As AFTDiagramPipe = CType (o,AFTDiagramPipe)
                 If  pipe.PipeIntersectsRectangle (Me.View.ConvertViewToDoc(Box))
                 Else
                     ShapeListPipeLabel.Add (o)
@@ -117,8 +117,8 @@ Public Class RENVEVIARubberBandingTool
                     Me.Selection.Remove(objs)
                     ''\This is to resolve an issue of the Junction symbol not deselecting when ctrl is pressed
                     ''\and the junction name selected.
-                    If TypeOf objs Is RENVEVIADiagramJunction Then
-                        Dim jct As RENVEVIADiagramJunction = CType(objs, RENVEVIADiagramJunction)
+                    If TypeOf objs Is AFTDiagramJunction Then
+                        Dim jct As AFTDiagramJunction = CType(objs, AFTDiagramJunction)
                         ' A picked junction also loses its image when the image was in the
                         ' snapshot.
                         If selobj.Contains(jct.Image ) Then

@@ -143,7 +143,7 @@ Partial Friend Module SolveMod
             FORMIterate.Text = "Protection Not Found"
             FORMIterate.BTN_ViewOutput.Enabled = False
             FORMIterate.BTN_Pause.Enabled = False
-            MsgBox("Copy Protection Not Found", MsgBoxStyle.Exclamation, RENVEVIAAppName)
+            MsgBox("Copy Protection Not Found", MsgBoxStyle.Exclamation, AFTAppName)
         ElseIf SolverError < 0 Then
             MsgString = GetErrorMessage(SolverError)
             AddMessageToIterateForm(MsgString)

@@ -397,7 +397,7 @@ Partial Module SolveMod
         ErrorTrap = True
         ' An untitled project must be saved before running, except in the demo release. Cancelling
         ' the save leaves before any flag or output is touched.
-        If ToUpperRENVEVIA(Trim(ProjectName)) = "UNTITLED" And Not (DemoType = ReleaseTypeEnum.ReleaseDemo) Then
+        If ToUpperAFT(Trim(ProjectName)) = "UNTITLED" And Not (DemoType = ReleaseTypeEnum.ReleaseDemo) Then
             Dialog.SaveProjectAsDialog(SaveAsIsCancelled)
             If SaveAsIsCancelled Then
                 Exit Sub

@@ -468,7 +468,7 @@ Partial Module SolveMod
     End Function
 
     Public Sub DispDetailedOptInfo(ByRef List1 As ListBox)
-        If TypeOf List1 Is RENVEVIAListBox Then
+        If TypeOf List1 Is AFTListBox Then
             List1.DataSource = Nothing
         End If
     End Sub

@@ -1093,7 +1093,7 @@ Module Solver3
         If FirstErrorFound Then
             OutputString = "performs mass balances at junctions. Moving interfaces require volume balances. Otherwise results will be incorrect."
             OutputString = LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, OutputString, "", "", "", "")
-            OutputString = vbTab & RENVEVIAAppName & " " & OutputString
+            OutputString = vbTab & AFTAppName & " " & OutputString
             FORMOutput.LST_GeneralWarnings.Items.Add(OutputString)
         End If
 

@@ -28,7 +28,7 @@ Friend Class StopForm
 		Call CommonControls.SetFonts(Me)
 		
 		' Built at load so the message uses RENVEVIAAppName, not the designer text.
-		LBL_Message.Text = "Cannot run " & RENVEVIAAppName & _
+		LBL_Message.Text = "Cannot run " & AFTAppName & _
 		" without a valid software token or hardware key attached to an LPT port. Contact technical support for help."
 		
 		

@@ -12,7 +12,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
 #Region "Public Properties"
 
-    Public WithEvents CMB_SlurryBulkModulusUnits As RENVEVIAComboBox
+    Public WithEvents CMB_SlurryBulkModulusUnits As AFTComboBox
     Public WithEvents TXT_PureFluidBulkModulus As System.Windows.Forms.TextBox
     Public WithEvents TXT_SlurryBulkModulus As System.Windows.Forms.TextBox
     Public WithEvents LBL_SlurryBulkModulus As System.Windows.Forms.Label

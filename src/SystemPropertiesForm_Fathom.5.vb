@@ -108,9 +108,9 @@ Partial Friend Class SystemPropertiesForm_Fathom
                     CMB_SolidConcentrationUnits.BindStart()
                     ' Grams per liter is the only unit for this type, so the list holds just that
                     ' entry and it is selected at once.
-                    CMB_SolidConcentrationUnits.RENVEVIAListAdd("gram/liter", CFluid.conctypeEnum.conctypeGramsPerLiter)
+                    CMB_SolidConcentrationUnits.AFTListAdd("gram/liter", CFluid.conctypeEnum.conctypeGramsPerLiter)
                     CMB_SolidConcentrationUnits.BindEnd()
-                    CMB_SolidConcentrationUnits.RENVEVIAListSetSelectedItem("gram/liter")
+                    CMB_SolidConcentrationUnits.AFTListSetSelectedItem("gram/liter")
                 Case CFluid.conctypeEnum.conctypeVolFraction, CFluid.conctypeEnum.conctypeMassFraction
                     EnableComboBox(CMB_SolidConcentrationUnits, True, False)
                     Load_Percent_Units(CMB_SolidConcentrationUnits, False)

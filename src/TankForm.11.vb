@@ -534,7 +534,7 @@ Partial Friend Class TankForm
 				Next
 				temp = temp & vbCrLf & "All pipe " & strLabel & "s will be set to: " & GRD_PipeData(1, 6) & " " & CMB_PipeDepthUnits.Text
 				temp = temp & vbCrLf & "Would you like to continue?"
-				Dim MB As Integer = MsgBox(temp, MsgBoxStyle.OkCancel Or MsgBoxStyle.Exclamation Or MsgBoxStyle.DefaultButton1, RENVEVIAAppName)
+				Dim MB As Integer = MsgBox(temp, MsgBoxStyle.OkCancel Or MsgBoxStyle.Exclamation Or MsgBoxStyle.DefaultButton1, AFTAppName)
 				' MsgBox returns 2 for Cancel. Clearing the box re-enters this handler with it
 				' unchecked, which skips the warning and restores the read-only "See Table"
 				' placeholder.

@@ -20,7 +20,7 @@ Partial Friend Class TankForm
 #Region "Exposed form objects"
 
     'THESE ARE USED TO ALLOW OTHER CLASSES TO SHARE FORM CODE BEFORE AND AFTER BOTH JUNCTIONS AND TRANSIENTS WERE ADDED TO RES MODELER
-    Public ReadOnly Property cCMB_TransientModel As RENVEVIAComboBox Implements iCommonJunctionTransientform.cCMB_TransientModel
+    Public ReadOnly Property cCMB_TransientModel As AFTComboBox Implements iCommonJunctionTransientform.cCMB_TransientModel
         Get
             cCMB_TransientModel = CMB_TransientModel
         End Get
@@ -111,13 +111,13 @@ Partial Friend Class TankForm
         End Get
     End Property
 
-    Public ReadOnly Property cCMB_EventParameter_FirstEvent As RENVEVIAComboBox Implements iCommonJunctionTransientform.cCMB_EventParameter_FirstEvent
+    Public ReadOnly Property cCMB_EventParameter_FirstEvent As AFTComboBox Implements iCommonJunctionTransientform.cCMB_EventParameter_FirstEvent
         Get
             cCMB_EventParameter_FirstEvent = CMB_EventParameter_FirstEvent
         End Get
     End Property
 
-    Public ReadOnly Property cCMB_EventOperator_FirstEvent As RENVEVIAComboBox Implements iCommonJunctionTransientform.cCMB_EventOperator_FirstEvent
+    Public ReadOnly Property cCMB_EventOperator_FirstEvent As AFTComboBox Implements iCommonJunctionTransientform.cCMB_EventOperator_FirstEvent
         Get
             cCMB_EventOperator_FirstEvent = CMB_EventOperator_FirstEvent
         End Get
@@ -129,31 +129,31 @@ Partial Friend Class TankForm
         End Get
     End Property
 
-    Public ReadOnly Property cCMB_EventValueUnits_FirstEvent As RENVEVIAComboBox Implements iCommonJunctionTransientform.cCMB_EventValueUnits_FirstEvent
+    Public ReadOnly Property cCMB_EventValueUnits_FirstEvent As AFTComboBox Implements iCommonJunctionTransientform.cCMB_EventValueUnits_FirstEvent
         Get
             cCMB_EventValueUnits_FirstEvent = CMB_EventValueUnits_FirstEvent
         End Get
     End Property
 
-    Public ReadOnly Property cCMB_EventFirstObject_FirstEvent As RENVEVIAComboBox Implements iCommonJunctionTransientform.cCMB_EventFirstObject_FirstEvent
+    Public ReadOnly Property cCMB_EventFirstObject_FirstEvent As AFTComboBox Implements iCommonJunctionTransientform.cCMB_EventFirstObject_FirstEvent
         Get
             cCMB_EventFirstObject_FirstEvent = CMB_EventFirstObject_FirstEvent
         End Get
     End Property
 
-    Public ReadOnly Property cCMB_EventFirstLocation_FirstEvent As RENVEVIAComboBox Implements iCommonJunctionTransientform.cCMB_EventFirstLocation_FirstEvent
+    Public ReadOnly Property cCMB_EventFirstLocation_FirstEvent As AFTComboBox Implements iCommonJunctionTransientform.cCMB_EventFirstLocation_FirstEvent
         Get
             cCMB_EventFirstLocation_FirstEvent = CMB_EventFirstLocation_FirstEvent
         End Get
     End Property
 
-    Public ReadOnly Property cCMB_EventSecondObject_FirstEvent As RENVEVIAComboBox Implements iCommonJunctionTransientform.cCMB_EventSecondObject_FirstEvent
+    Public ReadOnly Property cCMB_EventSecondObject_FirstEvent As AFTComboBox Implements iCommonJunctionTransientform.cCMB_EventSecondObject_FirstEvent
         Get
             cCMB_EventSecondObject_FirstEvent = CMB_EventSecondObject_FirstEvent
         End Get
     End Property
 
-    Public ReadOnly Property cCMB_EventSecondLocation_FirstEvent As RENVEVIAComboBox Implements iCommonJunctionTransientform.cCMB_EventSecondLocation_FirstEvent
+    Public ReadOnly Property cCMB_EventSecondLocation_FirstEvent As AFTComboBox Implements iCommonJunctionTransientform.cCMB_EventSecondLocation_FirstEvent
         Get
             cCMB_EventSecondLocation_FirstEvent = CMB_EventSecondLocation_FirstEvent
         End Get
@@ -201,13 +201,13 @@ Partial Friend Class TankForm
         End Get
     End Property
 
-    Public ReadOnly Property cCMB_EventParameter_SecondEvent As RENVEVIAComboBox Implements iCommonJunctionTransientform.cCMB_EventParameter_SecondEvent
+    Public ReadOnly Property cCMB_EventParameter_SecondEvent As AFTComboBox Implements iCommonJunctionTransientform.cCMB_EventParameter_SecondEvent
         Get
             cCMB_EventParameter_SecondEvent = CMB_EventParameter_SecondEvent
         End Get
     End Property
 
-    Public ReadOnly Property cCMB_EventOperator_SecondEvent As RENVEVIAComboBox Implements iCommonJunctionTransientform.cCMB_EventOperator_SecondEvent
+    Public ReadOnly Property cCMB_EventOperator_SecondEvent As AFTComboBox Implements iCommonJunctionTransientform.cCMB_EventOperator_SecondEvent
         Get
             cCMB_EventOperator_SecondEvent = CMB_EventOperator_SecondEvent
         End Get
@@ -219,31 +219,31 @@ Partial Friend Class TankForm
         End Get
     End Property
 
-    Public ReadOnly Property cCMB_EventValueUnits_SecondEvent As RENVEVIAComboBox Implements iCommonJunctionTransientform.cCMB_EventValueUnits_SecondEvent
+    Public ReadOnly Property cCMB_EventValueUnits_SecondEvent As AFTComboBox Implements iCommonJunctionTransientform.cCMB_EventValueUnits_SecondEvent
         Get
             cCMB_EventValueUnits_SecondEvent = CMB_EventValueUnits_SecondEvent
         End Get
     End Property
 
-    Public ReadOnly Property cCMB_EventFirstObject_SecondEvent As RENVEVIAComboBox Implements iCommonJunctionTransientform.cCMB_EventFirstObject_SecondEvent
+    Public ReadOnly Property cCMB_EventFirstObject_SecondEvent As AFTComboBox Implements iCommonJunctionTransientform.cCMB_EventFirstObject_SecondEvent
         Get
             cCMB_EventFirstObject_SecondEvent = CMB_EventFirstObject_SecondEvent
         End Get
     End Property
 
-    Public ReadOnly Property cCMB_EventFirstLocation_SecondEvent As RENVEVIAComboBox Implements iCommonJunctionTransientform.cCMB_EventFirstLocation_SecondEvent
+    Public ReadOnly Property cCMB_EventFirstLocation_SecondEvent As AFTComboBox Implements iCommonJunctionTransientform.cCMB_EventFirstLocation_SecondEvent
         Get
             cCMB_EventFirstLocation_SecondEvent = CMB_EventFirstLocation_SecondEvent
         End Get
     End Property
 
-    Public ReadOnly Property cCMB_EventSecondObject_SecondEvent As RENVEVIAComboBox Implements iCommonJunctionTransientform.cCMB_EventSecondObject_SecondEvent
+    Public ReadOnly Property cCMB_EventSecondObject_SecondEvent As AFTComboBox Implements iCommonJunctionTransientform.cCMB_EventSecondObject_SecondEvent
         Get
             cCMB_EventSecondObject_SecondEvent = CMB_EventSecondObject_SecondEvent
         End Get
     End Property
 
-    Public ReadOnly Property cCMB_EventSecondLocation_SecondEvent As RENVEVIAComboBox Implements iCommonJunctionTransientform.cCMB_EventSecondLocation_SecondEvent
+    Public ReadOnly Property cCMB_EventSecondLocation_SecondEvent As AFTComboBox Implements iCommonJunctionTransientform.cCMB_EventSecondLocation_SecondEvent
         Get
             cCMB_EventSecondLocation_SecondEvent = CMB_EventSecondLocation_SecondEvent
         End Get
@@ -661,7 +661,7 @@ Partial Friend Class TankForm
         If FormUsage = GlobalMod.specwinUsageEnum.specwinUsageNormal Then
             If Not FormJctObj.JTank.SteadyTransientConsistent(FormJctObj, ErrString) Then
 
-                MsgBox(ErrString, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+                MsgBox(ErrString, MsgBoxStyle.Exclamation, AFTAppName)
                 UnloadJctData = False
 
                 Exit Function
@@ -670,7 +670,7 @@ Partial Friend Class TankForm
 
             If Not FormJctObj.JTank.InitialLiquidLevelOK(ErrString) Then
 
-                MsgBox(ErrString, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+                MsgBox(ErrString, MsgBoxStyle.Exclamation, AFTAppName)
                 UnloadJctData = False
 
                 Exit Function
@@ -733,7 +733,7 @@ Partial Friend Class TankForm
         ' Any index of 0 or less is treated as not found.
         If I <= 0 Then
             Dim temp_string As String = "Could not find specified custom junction type in user database."
-            MsgBox(temp_string, MsgBoxStyle.Information, RENVEVIAAppName)
+            MsgBox(temp_string, MsgBoxStyle.Information, AFTAppName)
             LoadFlag = False
             Exit Sub
         End If
@@ -799,17 +799,17 @@ Partial Friend Class TankForm
             Else
 
                 'Copy parent junction data or none junction data?
-                If (.Text = "Parent Junction Data") And (CMB_SameAs.RENVEVIAListGetIndex(CMB_SameAs.SelectedItem.value) = 0) Then
+                If (.Text = "Parent Junction Data") And (CMB_SameAs.AFTListGetIndex(CMB_SameAs.SelectedItem.value) = 0) Then
 
                     ' Both branches take the junction index from the selected item's value; the
                     ' parent branch is taken only when the parent entry sits at list position 0,
                     ' and it passes a tag of 0.
-                    OtherJctIndex = CMB_SameAs.RENVEVIAListSelectedValue
+                    OtherJctIndex = CMB_SameAs.AFTListSelectedValue
                     CopyOtherJct(OtherJctIndex, 0, True)
 
                 Else
 
-                    OtherJctIndex = CMB_SameAs.RENVEVIAListSelectedValue
+                    OtherJctIndex = CMB_SameAs.AFTListSelectedValue
                     OtherJctTag = JctObj(OtherJctIndex).Number
                     ' A junction is never copied onto itself.
                     If OtherJctIndex = CurrentJctIndex Then Exit Sub

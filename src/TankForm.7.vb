@@ -25,7 +25,7 @@ Partial Friend Class TankForm
 		If R_D > 0.5 Then
 			SS = "r/D ratios above 0.5 are not physically possible."
 			SS = SS & " Please select an r/D ratio between 0 and 0.5."
-			MsgBox(Prompt:=SS, Buttons:=MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, Title:=RENVEVIAAppName)
+			MsgBox(Prompt:=SS, Buttons:=MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, Title:=AFTAppName)
 		End If
 
 		' An exact zero is a sharp edge and returns K = 0.5, the same value as the lower end
@@ -413,7 +413,7 @@ Partial Friend Class TankForm
 			Dim SS As String
 			SS = "Cannot change density because the current model is for a constant density."
 			SS = SS & " Variable density can be selected in the System Properties window."
-			MsgBox(Prompt:=SS, Buttons:=MsgBoxStyle.Information Or MsgBoxStyle.OkOnly, Title:=RENVEVIAAppName)
+			MsgBox(Prompt:=SS, Buttons:=MsgBoxStyle.Information Or MsgBoxStyle.OkOnly, Title:=AFTAppName)
 			KeyCode = 0
 		End If
 
@@ -425,7 +425,7 @@ Partial Friend Class TankForm
 			Dim SS As String
 			SS = "Cannot change density because the current model is for a constant density."
 			SS = SS & " Variable density can be selected in the System Properties window."
-			MsgBox(Prompt:=SS, Buttons:=MsgBoxStyle.Information Or MsgBoxStyle.OkOnly, Title:=RENVEVIAAppName)
+			MsgBox(Prompt:=SS, Buttons:=MsgBoxStyle.Information Or MsgBoxStyle.OkOnly, Title:=AFTAppName)
 			' Setting the character to 0 discards the typed key.
 			KeyAscii = 0
 		End If

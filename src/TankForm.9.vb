@@ -14,7 +14,7 @@ Partial Friend Class TankForm
             ElseIf IsNumeric(.EditText) = False Then
                 S = "Only real numbers are allowed."
                 S = S & " Please enter a new value."
-                MsgBox(S, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+                MsgBox(S, MsgBoxStyle.Exclamation, AFTAppName)
                 e.Cancel = True
                 Exit Sub
             End If

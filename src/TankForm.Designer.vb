@@ -4,8 +4,8 @@ Partial Class TankForm
 
     Public WithEvents TXT_TankPressure As System.Windows.Forms.TextBox
     Public WithEvents TXT_TankTemperature As System.Windows.Forms.TextBox
-    Public WithEvents CMB_TankTemperatureUnits As RENVEVIA.RMML.UI.RENVEVIAComboBox
-    Public WithEvents CMB_TankFluid As RENVEVIA.RMML.UI.RENVEVIAComboBox
+    Public WithEvents CMB_TankTemperatureUnits As AFTComboBox
+    Public WithEvents CMB_TankFluid As AFTComboBox
     Public WithEvents LBL_TankPressure As System.Windows.Forms.Label
     Public WithEvents LBL_TankTemperature As System.Windows.Forms.Label
     Public WithEvents LBL_TankFluid As System.Windows.Forms.Label
@@ -38,14 +38,14 @@ Partial Class TankForm
     Public WithEvents OPT_StartTransient_Single As System.Windows.Forms.RadioButton
     Public WithEvents OPT_StartTransient_Time As System.Windows.Forms.RadioButton
     Public WithEvents OPT_StartTransient_DualCyclic As System.Windows.Forms.RadioButton
-    Public WithEvents CMB_EventOperator_FirstEvent As RENVEVIA.RMML.UI.RENVEVIAComboBox
-    Public WithEvents CMB_EventSecondObject_FirstEvent As RENVEVIA.RMML.UI.RENVEVIAComboBox
-    Public WithEvents CMB_EventSecondLocation_FirstEvent As RENVEVIA.RMML.UI.RENVEVIAComboBox
-    Public WithEvents CMB_EventFirstObject_FirstEvent As RENVEVIA.RMML.UI.RENVEVIAComboBox
-    Public WithEvents CMB_EventFirstLocation_FirstEvent As RENVEVIA.RMML.UI.RENVEVIAComboBox
+    Public WithEvents CMB_EventOperator_FirstEvent As AFTComboBox
+    Public WithEvents CMB_EventSecondObject_FirstEvent As AFTComboBox
+    Public WithEvents CMB_EventSecondLocation_FirstEvent As AFTComboBox
+    Public WithEvents CMB_EventFirstObject_FirstEvent As AFTComboBox
+    Public WithEvents CMB_EventFirstLocation_FirstEvent As AFTComboBox
     Public WithEvents TXT_EventValue_FirstEvent As System.Windows.Forms.TextBox
-    Public WithEvents CMB_EventValueUnits_FirstEvent As RENVEVIA.RMML.UI.RENVEVIAComboBox
-    Public WithEvents CMB_EventParameter_FirstEvent As RENVEVIA.RMML.UI.RENVEVIAComboBox
+    Public WithEvents CMB_EventValueUnits_FirstEvent As AFTComboBox
+    Public WithEvents CMB_EventParameter_FirstEvent As AFTComboBox
     Public WithEvents LBL_Operator_FirstEvent As System.Windows.Forms.Label
     Public WithEvents LBL_EventSecondObject_FirstEvent As System.Windows.Forms.Label
 End Class

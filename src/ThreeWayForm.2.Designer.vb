@@ -5,14 +5,14 @@ Partial Friend Class ThreeWayForm
     Public WithEvents LBL_Operator_FirstEvent As System.Windows.Forms.Label
     Public WithEvents FRM_EventTab_FirstEvent As System.Windows.Forms.Panel
     Public WithEvents TAB_Event_FirstEvent As C1.Win.C1Command.C1DockingTabPage
-    Public WithEvents CMB_EventOperator_SecondEvent As AFT.AFTComboBox
-    Public WithEvents CMB_EventSecondObject_SecondEvent As AFT.AFTComboBox
-    Public WithEvents CMB_EventSecondLocation_SecondEvent As AFT.AFTComboBox
-    Public WithEvents CMB_EventFirstObject_SecondEvent As AFT.AFTComboBox
-    Public WithEvents CMB_EventFirstLocation_SecondEvent As AFT.AFTComboBox
+    Public WithEvents CMB_EventOperator_SecondEvent As AFTComboBox
+    Public WithEvents CMB_EventSecondObject_SecondEvent As AFTComboBox
+    Public WithEvents CMB_EventSecondLocation_SecondEvent As AFTComboBox
+    Public WithEvents CMB_EventFirstObject_SecondEvent As AFTComboBox
+    Public WithEvents CMB_EventFirstLocation_SecondEvent As AFTComboBox
     Public WithEvents TXT_EventValue_SecondEvent As System.Windows.Forms.TextBox
-    Public WithEvents CMB_EventValueUnits_SecondEvent As AFT.AFTComboBox
-    Public WithEvents CMB_EventParameter_SecondEvent As AFT.AFTComboBox
+    Public WithEvents CMB_EventValueUnits_SecondEvent As AFTComboBox
+    Public WithEvents CMB_EventParameter_SecondEvent As AFTComboBox
     Public WithEvents LBL_Operator_SecondEvent As System.Windows.Forms.Label
     Public WithEvents LBL_EventSecondObject_SecondEvent As System.Windows.Forms.Label
     Public WithEvents LBL_EventFirstObject_SecondEvent As System.Windows.Forms.Label
@@ -46,10 +46,10 @@ Partial Friend Class ThreeWayForm
     Public WithEvents CHK_DisplayNumber As System.Windows.Forms.CheckBox
     Public WithEvents FRM_Display As System.Windows.Forms.GroupBox
     Public WithEvents TXT_InitialPressure As System.Windows.Forms.TextBox
-    Public WithEvents CMB_InitialPressureUnits As AFT.AFTComboBox
+    Public WithEvents CMB_InitialPressureUnits As AFTComboBox
     Public WithEvents OPT_InitialPressure_Pressure As System.Windows.Forms.RadioButton
     Public WithEvents OPT_InitialPressure_Head As System.Windows.Forms.RadioButton
-    Public WithEvents CMB_InitialTemperatureUnits As AFT.AFTComboBox
+    Public WithEvents CMB_InitialTemperatureUnits As AFTComboBox
     Public WithEvents TXT_InitialTemperature As System.Windows.Forms.TextBox
     Public WithEvents LBL_InitialTemperature As System.Windows.Forms.Label
     Public WithEvents FRM_InitialPressure As System.Windows.Forms.GroupBox

@@ -12,12 +12,12 @@ Partial Friend Class ThreeWayForm
     Public WithEvents BTN_DAAll As System.Windows.Forms.Button
     Public WithEvents BTN_DANone As System.Windows.Forms.Button
     Public WithEvents BTN_DAManager As System.Windows.Forms.Button
-    Public WithEvents LST_DesignAlerts As RENVEVIACheckedListBox
+    Public WithEvents LST_DesignAlerts As AFTCheckedListBox
 #End Region
 
 #Region " LEGACY"
     ' This section is condensed have all the legacy code together.
-    Public ReadOnly Property cCMB_CustomList() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionForm.cCMB_CustomList
+    Public ReadOnly Property cCMB_CustomList() As AFTComboBox Implements JUNCTION.iCommonJunctionForm.cCMB_CustomList
         Get
             ' Every property in this region hands a control or value to the shared junction code
             ' through iCommonJunctionForm or iCommonJunctionTransientform. Most return the form's
@@ -27,7 +27,7 @@ Partial Friend Class ThreeWayForm
             Return Me.CMB_CustomList
         End Get
     End Property
-    Public ReadOnly Property cCMB_Name() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionForm.cCMB_Name
+    Public ReadOnly Property cCMB_Name() As AFTComboBox Implements JUNCTION.iCommonJunctionForm.cCMB_Name
         Get
             Return Me.CMB_Name
         End Get
@@ -92,22 +92,22 @@ Partial Friend Class ThreeWayForm
             Return New CheckBox
         End Get
     End Property
-    Public ReadOnly Property cCMB_ElevationUnits() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionForm.cCMB_ElevationUnits
+    Public ReadOnly Property cCMB_ElevationUnits() As AFTComboBox Implements JUNCTION.iCommonJunctionForm.cCMB_ElevationUnits
         Get
             Return Me.CMB_ElevationUnits
         End Get
     End Property
-    Public ReadOnly Property cCMB_IconSize() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionForm.cCMB_IconSize
+    Public ReadOnly Property cCMB_IconSize() As AFTComboBox Implements JUNCTION.iCommonJunctionForm.cCMB_IconSize
         Get
             Return Me.CMB_IconSize
         End Get
     End Property
-    Public ReadOnly Property cCMB_InitialPressureUnits() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionForm.cCMB_InitialPressureUnits
+    Public ReadOnly Property cCMB_InitialPressureUnits() As AFTComboBox Implements JUNCTION.iCommonJunctionForm.cCMB_InitialPressureUnits
         Get
             Return Me.CMB_InitialPressureUnits
         End Get
     End Property
-    Public ReadOnly Property cCMB_InitialTemperatureUnits() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionForm.cCMB_InitialTemperatureUnits
+    Public ReadOnly Property cCMB_InitialTemperatureUnits() As AFTComboBox Implements JUNCTION.iCommonJunctionForm.cCMB_InitialTemperatureUnits
         Get
             Return Me.CMB_InitialTemperatureUnits
         End Get
@@ -230,11 +230,11 @@ Partial Friend Class ThreeWayForm
         End Get
     End Property
 
-    Public ReadOnly Property cCMB_BaseAreaType() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionForm.cCMB_BaseAreaType
+    Public ReadOnly Property cCMB_BaseAreaType() As AFTComboBox Implements JUNCTION.iCommonJunctionForm.cCMB_BaseAreaType
         Get
             ' This is a new RENVEVIAComboBox per call. Any items added or selection made through it
             ' are discarded once the reference is dropped.
-            Return New RENVEVIAComboBox 'Placeholder variable
+            Return New AFTComboBox 'Placeholder variable
         End Get
     End Property
 
@@ -244,9 +244,9 @@ Partial Friend Class ThreeWayForm
         End Get
     End Property
 
-    Public ReadOnly Property cCMB_UserBaseAreaUnits() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionForm.cCMB_UserBaseAreaUnits
+    Public ReadOnly Property cCMB_UserBaseAreaUnits() As AFTComboBox Implements JUNCTION.iCommonJunctionForm.cCMB_UserBaseAreaUnits
         Get
-            Return New RENVEVIAComboBox 'Placeholder variable
+            Return New AFTComboBox 'Placeholder variable
         End Get
     End Property
 
@@ -283,11 +283,11 @@ Partial Friend Class ThreeWayForm
             Return Me.LBL_Loss1
         End Get
     End Property
-    Public ReadOnly Property cCMB_TransientModel() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_TransientModel
+    Public ReadOnly Property cCMB_TransientModel() As AFTComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_TransientModel
         Get
             ' The transient interface's model combo is a new, detached RENVEVIAComboBox on every
             ' call. A selection made through it is not kept between calls.
-            Return New RENVEVIAComboBox
+            Return New AFTComboBox
         End Get
     End Property
 
@@ -377,14 +377,14 @@ Partial Friend Class ThreeWayForm
             Return Me.LBL_EventSecondObject_FirstEvent
         End Get
     End Property
-    Public ReadOnly Property cCMB_EventParameter_FirstEvent() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventParameter_FirstEvent
+    Public ReadOnly Property cCMB_EventParameter_FirstEvent() As AFTComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventParameter_FirstEvent
         Get
             ' The parameter, operator, units, object and location combos are the form's own
             ' RENVEVIAComboBox instances. Items the shared code loads into them stay on the form.
             Return Me.CMB_EventParameter_FirstEvent
         End Get
     End Property
-    Public ReadOnly Property cCMB_EventOperator_FirstEvent() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventOperator_FirstEvent
+    Public ReadOnly Property cCMB_EventOperator_FirstEvent() As AFTComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventOperator_FirstEvent
         Get
             Return Me.CMB_EventOperator_FirstEvent
         End Get
@@ -394,27 +394,27 @@ Partial Friend Class ThreeWayForm
             Return Me.TXT_EventValue_FirstEvent
         End Get
     End Property
-    Public ReadOnly Property cCMB_EventValueUnits_FirstEvent() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventValueUnits_FirstEvent
+    Public ReadOnly Property cCMB_EventValueUnits_FirstEvent() As AFTComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventValueUnits_FirstEvent
         Get
             Return Me.CMB_EventValueUnits_FirstEvent
         End Get
     End Property
-    Public ReadOnly Property cCMB_EventFirstObject_FirstEvent() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventFirstObject_FirstEvent
+    Public ReadOnly Property cCMB_EventFirstObject_FirstEvent() As AFTComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventFirstObject_FirstEvent
         Get
             Return Me.CMB_EventFirstObject_FirstEvent
         End Get
     End Property
-    Public ReadOnly Property cCMB_EventFirstLocation_FirstEvent() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventFirstLocation_FirstEvent
+    Public ReadOnly Property cCMB_EventFirstLocation_FirstEvent() As AFTComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventFirstLocation_FirstEvent
         Get
             Return Me.CMB_EventFirstLocation_FirstEvent
         End Get
     End Property
-    Public ReadOnly Property cCMB_EventSecondObject_FirstEvent() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventSecondObject_FirstEvent
+    Public ReadOnly Property cCMB_EventSecondObject_FirstEvent() As AFTComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventSecondObject_FirstEvent
         Get
             Return Me.CMB_EventSecondObject_FirstEvent
         End Get
     End Property
-    Public ReadOnly Property cCMB_EventSecondLocation_FirstEvent() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventSecondLocation_FirstEvent
+    Public ReadOnly Property cCMB_EventSecondLocation_FirstEvent() As AFTComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventSecondLocation_FirstEvent
         Get
             Return Me.CMB_EventSecondLocation_FirstEvent
         End Get
@@ -456,12 +456,12 @@ Partial Friend Class ThreeWayForm
             Return Me.LBL_EventSecondObject_SecondEvent
         End Get
     End Property
-    Public ReadOnly Property cCMB_EventParameter_SecondEvent() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventParameter_SecondEvent
+    Public ReadOnly Property cCMB_EventParameter_SecondEvent() As AFTComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventParameter_SecondEvent
         Get
             Return Me.CMB_EventParameter_SecondEvent
         End Get
     End Property
-    Public ReadOnly Property cCMB_EventOperator_SecondEvent() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventOperator_SecondEvent
+    Public ReadOnly Property cCMB_EventOperator_SecondEvent() As AFTComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventOperator_SecondEvent
         Get
             Return Me.CMB_EventOperator_SecondEvent
         End Get
@@ -471,27 +471,27 @@ Partial Friend Class ThreeWayForm
             Return Me.TXT_EventValue_SecondEvent
         End Get
     End Property
-    Public ReadOnly Property cCMB_EventValueUnits_SecondEvent() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventValueUnits_SecondEvent
+    Public ReadOnly Property cCMB_EventValueUnits_SecondEvent() As AFTComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventValueUnits_SecondEvent
         Get
             Return Me.CMB_EventValueUnits_SecondEvent
         End Get
     End Property
-    Public ReadOnly Property cCMB_EventFirstObject_SecondEvent() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventFirstObject_SecondEvent
+    Public ReadOnly Property cCMB_EventFirstObject_SecondEvent() As AFTComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventFirstObject_SecondEvent
         Get
             Return Me.CMB_EventFirstObject_SecondEvent
         End Get
     End Property
-    Public ReadOnly Property cCMB_EventFirstLocation_SecondEvent() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventFirstLocation_SecondEvent
+    Public ReadOnly Property cCMB_EventFirstLocation_SecondEvent() As AFTComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventFirstLocation_SecondEvent
         Get
             Return Me.CMB_EventFirstLocation_SecondEvent
         End Get
     End Property
-    Public ReadOnly Property cCMB_EventSecondObject_SecondEvent() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventSecondObject_SecondEvent
+    Public ReadOnly Property cCMB_EventSecondObject_SecondEvent() As AFTComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventSecondObject_SecondEvent
         Get
             Return Me.CMB_EventSecondObject_SecondEvent
         End Get
     End Property
-    Public ReadOnly Property cCMB_EventSecondLocation_SecondEvent() As RENVEVIAComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventSecondLocation_SecondEvent
+    Public ReadOnly Property cCMB_EventSecondLocation_SecondEvent() As AFTComboBox Implements JUNCTION.iCommonJunctionTransientform.cCMB_EventSecondLocation_SecondEvent
         Get
             Return Me.CMB_EventSecondLocation_SecondEvent
         End Get

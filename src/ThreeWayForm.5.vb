@@ -35,10 +35,10 @@ Partial Friend Class ThreeWayForm
 
             ' Slot 0 is unused. Slots 1 to 3 go to SetPipeOrder in the order combined, first
             ' split, second split.
-            ConnectedPipes(1) = CMB_Pipes_Combined.RENVEVIAListSelectedValue
-            ConnectedPipes(2) = CMB_Pipes_Split1.RENVEVIAListSelectedValue
+            ConnectedPipes(1) = CMB_Pipes_Combined.AFTListSelectedValue
+            ConnectedPipes(2) = CMB_Pipes_Split1.AFTListSelectedValue
 
-            ConnectedPipes(3) = CMB_Pipes_Split2.RENVEVIAListSelectedValue
+            ConnectedPipes(3) = CMB_Pipes_Split2.AFTListSelectedValue
 
             ValveObj.SetPipeOrder(FormJctObj, ConnectedPipes(1), ConnectedPipes(2), ConnectedPipes(3))
         Else
@@ -144,7 +144,7 @@ Partial Friend Class ThreeWayForm
 
         If (FormUsage = specwinUsageEnum.specwinUsageNormal) Then
             If (FormJctObj.JThreeWayValve.SteadyTransientConsistent(FormJctObj, Results) = False) Then
-                MsgBox(Results, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+                MsgBox(Results, MsgBoxStyle.Exclamation, AFTAppName)
                 UnloadJctData = False
                 Exit Function
             End If
@@ -238,9 +238,9 @@ Partial Friend Class ThreeWayForm
 
                     If (ValveObj.AbsoluteTime >= 1) Then
 
-                        ValveObj.EventParameter(index) = CMB_EventParameter_FirstEvent.RENVEVIAListSelectedValue
+                        ValveObj.EventParameter(index) = CMB_EventParameter_FirstEvent.AFTListSelectedValue
 
-                        ValveObj.EventOperator(index) = CMB_EventOperator_FirstEvent.RENVEVIAListSelectedValue
+                        ValveObj.EventOperator(index) = CMB_EventOperator_FirstEvent.AFTListSelectedValue
                         ' An empty event value is stored as 0 with units "None", never left
                         ' unchanged.
                         If Len(TXT_EventValue_FirstEvent.Text) > 0 Then
@@ -254,14 +254,14 @@ Partial Friend Class ThreeWayForm
                         ' A location or object is written only when one is selected. With no
                         ' selection the value already on the object is kept.
                         If (CMB_EventFirstLocation_FirstEvent.SelectedIndex >= 0) Then _
-                            ValveObj.EventFirstLocation(index) = CMB_EventFirstLocation_FirstEvent.RENVEVIAListSelectedValue
+                            ValveObj.EventFirstLocation(index) = CMB_EventFirstLocation_FirstEvent.AFTListSelectedValue
                         If (CMB_EventFirstObject_FirstEvent.SelectedIndex >= 0) Then _
-                            ValveObj.EventFirstObject(index) = CMB_EventFirstObject_FirstEvent.RENVEVIAListSelectedValue
+                            ValveObj.EventFirstObject(index) = CMB_EventFirstObject_FirstEvent.AFTListSelectedValue
 
                         If (CMB_EventSecondLocation_FirstEvent.SelectedIndex >= 0) Then _
-                            ValveObj.EventSecondLocation(index) = CMB_EventSecondLocation_FirstEvent.RENVEVIAListSelectedValue
+                            ValveObj.EventSecondLocation(index) = CMB_EventSecondLocation_FirstEvent.AFTListSelectedValue
                         If (CMB_EventSecondObject_FirstEvent.SelectedIndex >= 0) Then _
-                            ValveObj.EventSecondObject(index) = CMB_EventSecondObject_FirstEvent.RENVEVIAListSelectedValue
+                            ValveObj.EventSecondObject(index) = CMB_EventSecondObject_FirstEvent.AFTListSelectedValue
 
                     End If
 
@@ -399,7 +399,7 @@ Partial Friend Class ThreeWayForm
 		
 		With LST_Undefined
 			
-			If (.RENVEVIAList.Count > 0) Then
+			If (.AFTList.Count > 0) Then
 				' Any selection is cleared at once, so this list never keeps a selected item.
 				.SelectedIndex = -1
 			End If
@@ -538,7 +538,7 @@ Partial Friend Class ThreeWayForm
                 Dim Results As String
                 Results = "You must enter Cv vs. Percent Open profiles in table below."
 
-                MsgBox(Results, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+                MsgBox(Results, MsgBoxStyle.Exclamation, AFTAppName)
 
             End If
             CMB_PctOpen.Text = ""
@@ -606,7 +606,7 @@ Partial Friend Class ThreeWayForm
 			ElseIf (IsNumeric(.EditText) = False) Then
 				Results = "Only real numbers are allowed."
 				Results = Results & " Please enter a new value."
-				MsgBox(Results, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, RENVEVIAAppName)
+				MsgBox(Results, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, AFTAppName)
 				e.Cancel = True
 				Exit Sub
 			End If
@@ -628,7 +628,7 @@ Partial Friend Class ThreeWayForm
 			ElseIf (IsNumeric(.EditText) = False) Then
 				Results = "Only real numbers are allowed."
 				Results = Results & " Please enter a new value."
-				MsgBox(Results, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, RENVEVIAAppName)
+				MsgBox(Results, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, AFTAppName)
 				e.Cancel = True
 				Exit Sub
 			End If
@@ -647,7 +647,7 @@ Partial Friend Class ThreeWayForm
 			' Event fields are reloaded only for a real selection. The last argument picks the
 			' event slot, 0 or 1.
 			If (.SelectedIndex >= 0) Then _
-				Call LoadFieldsforEvent(.RENVEVIAListSelectedValue, FRM_EventTab_FirstEvent, Me, 0)
+				Call LoadFieldsforEvent(.AFTListSelectedValue, FRM_EventTab_FirstEvent, Me, 0)
 			
 		End With
 		

@@ -34,19 +34,19 @@ Partial Class UndefinedObjectsForm
 		Me.Splitter1 = New System.Windows.Forms.Splitter()
 		Me.Splitter2 = New System.Windows.Forms.Splitter()
 		Me.BTN_Save = New System.Windows.Forms.Button()
-		Me.AftPanel4 = New CodeBase.AFTPanel()
+		Me.AftPanel4 = New CodeBase.RENVEVIAPanel()
 		Me.LST_UndefinedProperties = New CodeBase.AFTListBox()
 		Me.ToolStrip3 = New System.Windows.Forms.ToolStrip()
 		Me.LBL_UndefinedProperties = New System.Windows.Forms.ToolStripLabel()
 		Me.lblPipe = New System.Windows.Forms.ToolStripLabel()
-		Me.AftPanel2 = New CodeBase.AFTPanel()
+		Me.AftPanel2 = New CodeBase.RENVEVIAPanel()
 		Me.LST_UndefinedJcts = New CodeBase.AFTListBox()
 		Me.ToolStrip2 = New System.Windows.Forms.ToolStrip()
 		Me.LBL_UndefinedJcts = New System.Windows.Forms.ToolStripLabel()
-		Me.AftPanel3 = New CodeBase.AFTPanel()
+		Me.AftPanel3 = New CodeBase.RENVEVIAPanel()
 		Me.BTN_Copy = New System.Windows.Forms.Button()
 		Me.BTN_Close = New System.Windows.Forms.Button()
-		Me.AftPanel1 = New CodeBase.AFTPanel()
+		Me.AftPanel1 = New CodeBase.RENVEVIAPanel()
 		Me.LST_UndefinedPipes = New CodeBase.AFTListBox()
 		Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
 		Me.LBL_UndefinedPipes = New System.Windows.Forms.ToolStripLabel()
@@ -97,7 +97,7 @@ Partial Class UndefinedObjectsForm
 		Me.AftPanel4.Controls.Add(Me.LST_UndefinedProperties)
 		Me.AftPanel4.Controls.Add(Me.ToolStrip3)
 		Me.AftPanel4.Dock = System.Windows.Forms.DockStyle.Fill
-		Me.AftPanel4.FrameStyle = CodeBase.AFTPanel.FrameStyleEnum.FixedSingle
+		Me.AftPanel4.FrameStyle = CodeBase.RENVEVIAPanel.FrameStyleEnum.FixedSingle
 		Me.AftPanel4.GradientAngle = 90
 		Me.AftPanel4.GradientButtonHoverDark = System.Drawing.SystemColors.Control
 		Me.AftPanel4.GradientButtonHoverLight = System.Drawing.SystemColors.Control
@@ -159,7 +159,7 @@ Partial Class UndefinedObjectsForm
 		Me.AftPanel2.Controls.Add(Me.LST_UndefinedJcts)
 		Me.AftPanel2.Controls.Add(Me.ToolStrip2)
 		Me.AftPanel2.Dock = System.Windows.Forms.DockStyle.Top
-		Me.AftPanel2.FrameStyle = CodeBase.AFTPanel.FrameStyleEnum.FixedSingle
+		Me.AftPanel2.FrameStyle = CodeBase.RENVEVIAPanel.FrameStyleEnum.FixedSingle
 		Me.AftPanel2.GradientAngle = 90
 		Me.AftPanel2.GradientButtonHoverDark = System.Drawing.SystemColors.Control
 		Me.AftPanel2.GradientButtonHoverLight = System.Drawing.SystemColors.Control
@@ -219,7 +219,7 @@ Partial Class UndefinedObjectsForm
 		Me.AftPanel3.Controls.Add(Me.BTN_Close)
 		Me.AftPanel3.Controls.Add(Me.BTN_Save)
 		Me.AftPanel3.Dock = System.Windows.Forms.DockStyle.Bottom
-		Me.AftPanel3.FrameStyle = CodeBase.AFTPanel.FrameStyleEnum.FixedSingle
+		Me.AftPanel3.FrameStyle = CodeBase.RENVEVIAPanel.FrameStyleEnum.FixedSingle
 		Me.AftPanel3.GradientAngle = 90
 		Me.AftPanel3.GradientButtonHoverDark = System.Drawing.SystemColors.Control
 		Me.AftPanel3.GradientButtonHoverLight = System.Drawing.SystemColors.Control
@@ -265,7 +265,7 @@ Partial Class UndefinedObjectsForm
 		Me.AftPanel1.Controls.Add(Me.LST_UndefinedPipes)
 		Me.AftPanel1.Controls.Add(Me.ToolStrip1)
 		Me.AftPanel1.Dock = System.Windows.Forms.DockStyle.Top
-		Me.AftPanel1.FrameStyle = CodeBase.AFTPanel.FrameStyleEnum.FixedSingle
+		Me.AftPanel1.FrameStyle = CodeBase.RENVEVIAPanel.FrameStyleEnum.FixedSingle
 		Me.AftPanel1.GradientAngle = 90
 		Me.AftPanel1.GradientButtonHoverDark = System.Drawing.SystemColors.Control
 		Me.AftPanel1.GradientButtonHoverLight = System.Drawing.SystemColors.Control
@@ -349,12 +349,12 @@ Partial Class UndefinedObjectsForm
 		Me.ResumeLayout(False)
 
 	End Sub
-	Friend WithEvents AftPanel1 As AFTPanel
-	Friend WithEvents AftPanel3 As AFTPanel
-	Friend WithEvents AftPanel4 As AFTPanel
+	Friend WithEvents AftPanel1 As RENVEVIAPanel
+	Friend WithEvents AftPanel3 As RENVEVIAPanel
+	Friend WithEvents AftPanel4 As RENVEVIAPanel
 	Friend WithEvents Splitter1 As System.Windows.Forms.Splitter
 	Friend WithEvents Splitter2 As System.Windows.Forms.Splitter
-	Friend WithEvents AftPanel2 As AFTPanel
+	Friend WithEvents AftPanel2 As RENVEVIAPanel
 	Public WithEvents LST_UndefinedJcts As AFTListBox
 	Friend WithEvents ToolStrip3 As System.Windows.Forms.ToolStrip
 	Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip

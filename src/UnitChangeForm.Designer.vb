@@ -18,7 +18,7 @@
 	Private components As System.ComponentModel.IContainer
 	Public ToolTip1 As System.Windows.Forms.ToolTip
 	Public WithEvents BTN_UsePreferred As System.Windows.Forms.Button
-	Public WithEvents LST_Units As RENVEVIAListBox
+	Public WithEvents LST_Units As AFTListBox
 	Public WithEvents BTN_Cancel As System.Windows.Forms.Button
 	Public WithEvents BTN_OK As System.Windows.Forms.Button
 	Public WithEvents LBL_Description As System.Windows.Forms.Label
@@ -30,7 +30,7 @@
 		Me.components = New System.ComponentModel.Container
 		Me.ToolTip1 = New System.Windows.Forms.ToolTip(components)
 		Me.BTN_UsePreferred = New System.Windows.Forms.Button
-		Me.LST_Units = New RENVEVIAListBox
+		Me.LST_Units = New AFTListBox
 		Me.BTN_Cancel = New System.Windows.Forms.Button
 		Me.BTN_OK = New System.Windows.Forms.Button
 		Me.LBL_Description = New System.Windows.Forms.Label

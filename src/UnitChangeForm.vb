@@ -1064,7 +1064,7 @@ Friend Class UnitChangeForm
 		Dim wd2L As Integer
 		Dim lastRow As Integer
 		Dim lastCol As Integer
-		Dim optGrid As RENVEVIAGrid
+		Dim optGrid As AFTGrid
 		
         ' This grid works on the column last clicked, not on ChangeColumn. Every read and write of
         ' optGrid.Text below goes to that column.
@@ -1170,7 +1170,7 @@ Friend Class UnitChangeForm
 		Dim wd2L As Integer
 		Dim lastRow As Integer
 		Dim lastCol As Integer
-		Dim htGrd As RENVEVIAGrid
+		Dim htGrd As AFTGrid
 		
         ' As in the optimization grid, the column changed is the one last clicked.
         FORMOutput.GRD_PipeHeatTransfer.Col = FORMOutput.GRD_PipeHeatTransfer.MouseDownCol

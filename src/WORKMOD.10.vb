@@ -22,7 +22,7 @@ Partial Module WORKMOD
     ''' for the copy's number. DupFailed comes back True when the size limits or the error handler
     ''' stop the work.
     ''' </summary>
-    Public Sub WorkspaceDup(ByVal Diagram As AFTDiagram, Optional ByRef DupSpecial As Boolean = False, Optional ByRef DupIncrement As Integer = 0, Optional ByRef DupFailed As Boolean = False)
+    Public Sub WorkspaceDup(ByVal Diagram As RENVEVIADiagram, Optional ByRef DupSpecial As Boolean = False, Optional ByRef DupIncrement As Integer = 0, Optional ByRef DupFailed As Boolean = False)
 
         Dim StartIndex As Integer
         Dim VertexArray() As Integer
@@ -400,7 +400,7 @@ DupErrHandler:
     ''' Pastes the objects described by the clipboard text. ProcessClipStr appends them past the
     ''' current maxima, so the pasted objects are exactly the slots above the values saved below.
     ''' </summary>
-    Public Sub WorkspacePasteCopy(ByVal wrkspace As AFTDiagram, ByVal offset As ProcessClipStrOffsetEnum, ByVal increment As Integer)
+    Public Sub WorkspacePasteCopy(ByVal wrkspace As RENVEVIADiagram, ByVal offset As ProcessClipStrOffsetEnum, ByVal increment As Integer)
 
         Dim ClipStr As String
         Dim StartIndex As Integer

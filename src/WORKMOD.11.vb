@@ -20,7 +20,7 @@ Imports C1.C1List
 
 Partial Module WORKMOD
 
-    Public Sub WorkspacePasteCut(wrkspace As AFTDiagram, offset As ProcessClipStrOffsetEnum, increment As Integer) ' Increment parameter not used here
+    Public Sub WorkspacePasteCut(wrkspace As RENVEVIADiagram, offset As ProcessClipStrOffsetEnum, increment As Integer) ' Increment parameter not used here
 
         Dim ClipStr As String
         Dim errorflag As Integer
@@ -139,7 +139,7 @@ Partial Module WORKMOD
 
 
 
-    Public Sub UpdateViewSettings(Settings As COMPDATA.WorkspaceInfo, Vw As AFTDiagram, Optional ByVal old_WorkPref As COMPDATA.WorkspaceInfo = Nothing, Optional ByVal UpdateImages As Boolean = True)
+    Public Sub UpdateViewSettings(Settings As COMPDATA.WorkspaceInfo, Vw As RENVEVIADiagram, Optional ByVal old_WorkPref As COMPDATA.WorkspaceInfo = Nothing, Optional ByVal UpdateImages As Boolean = True)
 
         Dim gridchanged As Boolean = False
         Dim i As Integer
@@ -248,11 +248,11 @@ Partial Module WORKMOD
 
         ' Any draw mode other than Orthogonal or Isometric draws pipes as straight lines.
         If WorkspacePref.PipeDrawMode = PipeDrawModeEnum.Orthogonal Then
-            Vw.AFTPipeDrawStyle = AFTDiagram.AFTPipeDrawStyleEnum.Orthogonal
+            Vw.AFTPipeDrawStyle = RENVEVIADiagram.AFTPipeDrawStyleEnum.Orthogonal
         ElseIf WorkspacePref.PipeDrawMode = PipeDrawModeEnum.Isometric Then
-            Vw.AFTPipeDrawStyle = AFTDiagram.AFTPipeDrawStyleEnum.Isometric
+            Vw.AFTPipeDrawStyle = RENVEVIADiagram.AFTPipeDrawStyleEnum.Isometric
         Else
-            Vw.AFTPipeDrawStyle = AFTDiagram.AFTPipeDrawStyleEnum.Line
+            Vw.AFTPipeDrawStyle = RENVEVIADiagram.AFTPipeDrawStyleEnum.Line
         End If
 
         ' UpdateImages can be passed as False to skip refreshing junction images.
@@ -264,7 +264,7 @@ Partial Module WORKMOD
     End Sub
 
 
-    Public Sub WorkspaceUndo(wrkspace As AFTDiagram)
+    Public Sub WorkspaceUndo(wrkspace As RENVEVIADiagram)
 
         Dim Cancel As Boolean
 
@@ -350,7 +350,7 @@ Partial Module WORKMOD
 
     End Sub
 
-    Private Sub WorkspaceUndoCut(wrkspace As AFTDiagram)
+    Private Sub WorkspaceUndoCut(wrkspace As RENVEVIADiagram)
         Dim ClipStr As String
         Dim ClipFormat, errorflag As Integer
         Dim errstr As String
@@ -439,7 +439,7 @@ Partial Module WORKMOD
 
     End Sub
 
-    Private Sub WorkspaceUndoDelete(wrkspace As AFTDiagram)
+    Private Sub WorkspaceUndoDelete(wrkspace As RENVEVIADiagram)
 
         Dim ClipStr As String
         Dim ClipFormat, errorflag As Integer

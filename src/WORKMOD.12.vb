@@ -501,7 +501,7 @@ Partial Module WORKMOD
     ''' <summary>
     ''' JunctionWasMoved is only ever set to True, so callers must clear it beforehand.
     ''' </summary>
-    Public Sub MoveJunctionOffAJunction(ByVal jct As AFTDiagramJunction, ByVal diagram As AFTDiagram, Optional ByRef JunctionWasMoved As Boolean = False)
+    Public Sub MoveJunctionOffAJunction(ByVal jct As AFTDiagramJunction, ByVal diagram As RENVEVIADiagram, Optional ByRef JunctionWasMoved As Boolean = False)
 
         'If the user wants to drop a junction on top of another junction, we will move the junction a grid unit to the right.
 
@@ -540,7 +540,7 @@ Partial Module WORKMOD
                             'This is a junction. Move this guy a grid distance to the right
 
                             'Moving diagram for proper orthogonal and isometric handling
-                            If diagram.AFTPipeDrawStyle = AFTDiagram.AFTPipeDrawStyleEnum.Isometric Then
+                            If diagram.AFTPipeDrawStyle = RENVEVIADiagram.AFTPipeDrawStyleEnum.Isometric Then
                                 ' In isometric mode the step is the isometric snap distance
                                 ' instead of the grid cell width.
                                 Call jct.DoMove(diagram, jct.Location, New PointF(jct.Location.X + CType(diagram.Grid, AFTViewGrid).AFTIsometricSnapRightDistance, jct.Location.Y))

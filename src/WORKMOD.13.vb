@@ -561,7 +561,7 @@ UserCancel:
         End If
     End Function
 
-    Public Sub SelectionMoved(ByVal Diagram As AFTDiagram)
+    Public Sub SelectionMoved(ByVal Diagram As RENVEVIADiagram)
         Dim index As Integer
         Dim GoSelectionEnumerator As GoCollectionEnumerator
         Dim changetype As Integer

@@ -11,7 +11,7 @@ Partial Module WORKMOD
     ''' Aligns the selected junctions, pipes or both to one edge or centre line of the selection
     ''' bounds. A Diagram of Nothing means the workspace diagram.
     ''' </summary>
-    Sub AlignObjects(ByVal Objs As COMPDATA.objtypesEnum, ByVal align As AlignObjectsEnum, ByVal Diagram As AFTDiagram)
+    Sub AlignObjects(ByVal Objs As COMPDATA.objtypesEnum, ByVal align As AlignObjectsEnum, ByVal Diagram As RENVEVIADiagram)
 
         Dim b As AFTBounds
         Dim sngValue As Single

@@ -224,7 +224,7 @@ Partial Module WORKMOD
             End With
         Next Idx1
     End Function
-    Public Sub LoadAndSetupJctIcon(ByRef JctIndex As Integer, ByVal WrkSpace As AFTDiagram, ByVal DisaplayMessages As Boolean, Optional ByRef UseImageIndex As Integer = 0)
+    Public Sub LoadAndSetupJctIcon(ByRef JctIndex As Integer, ByVal WrkSpace As RENVEVIADiagram, ByVal DisaplayMessages As Boolean, Optional ByRef UseImageIndex As Integer = 0)
         '------------------------------------------------------------
         'Sets the workspace image (icon) for an existing junction.
         '------------------------------------------------------------
@@ -255,7 +255,7 @@ Partial Module WORKMOD
             ' while DoingProcessClipStr is set.
             If (My.Computer.Keyboard.ShiftKeyDown Or My.Computer.Keyboard.CtrlKeyDown) And Not DoingProcessClipStr Then
                 'do nothing
-            ElseIf FORMWorkspace.DiagramWS.GridSnapDrag = GoViewSnapStyle.After Or FORMWorkspace.DiagramWS.AFTPipeDrawStyle = AFTDiagram.AFTPipeDrawStyleEnum.Isometric Then
+            ElseIf FORMWorkspace.DiagramWS.GridSnapDrag = GoViewSnapStyle.After Or FORMWorkspace.DiagramWS.AFTPipeDrawStyle = RENVEVIADiagram.AFTPipeDrawStyleEnum.Isometric Then
                 ' The junction is snapped first, then moved off any junction it now overlaps.
                 GlobalMod.JctObj(JctIndex).GoJunction.AFTSnapToGrid(WrkSpace)
                 MoveJunctionOffAJunction((GlobalMod.JctObj(JctIndex).GoJunction), WrkSpace, False)

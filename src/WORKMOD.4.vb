@@ -26,7 +26,7 @@ Partial Module WORKMOD
 		Do 
 			ZeroDelta = False
             For Each GoObj In FORMWorkspace.DiagramWS.Selection
-                If TypeOf GoObj Is RENVEVIADiagramImage Then
+                If TypeOf GoObj Is AFTDiagramImage Then
                     If FORMWorkspace.DiagramWS.PickObjects(True, True, New System.Drawing.PointF(GoObj.Center.X + DeltaX, GoObj.Center.Y + DeltaY), False, Nothing, 100).Count > 0 Then
                         ' In each pass, the first occupied target grows Y and later ones grow X.
                         ' With a 10-wide grid and two blocked images, (10,10) becomes (20,20).
@@ -154,7 +154,7 @@ Partial Module WORKMOD
 			If NumJcts + MaxJctIndex > MaxAllowedJcts Then
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 				MleStrng = "This process cannot be performed because it will result in more than the maximum junctions on the Workspace (Max = " & ToSTR(MaxAllowedJcts) & ")."
-                MsgBox(MleStrng, MsgBoxStyle.OkOnly + MsgBoxStyle.Information, RENVEVIAAppName)
+                MsgBox(MleStrng, MsgBoxStyle.OkOnly + MsgBoxStyle.Information, AFTAppName)
 				Return
 			End If
 			' Raised only while junctions are created; pipes and raw data are handled with it
@@ -207,7 +207,7 @@ Partial Module WORKMOD
 			'Check if paste operation will exceed the maximum pipe limit.
 			If NumPipes + MaxPipeIndex > MaxAllowedPipes Then
 				MleStrng = "This process cannot be performed because it will result in more than the maximum pipes on the Workspace (Max = " & ToSTR(MaxAllowedPipes) & ")."
-                MsgBox(MleStrng, MsgBoxStyle.OkOnly + MsgBoxStyle.Information, RENVEVIAAppName)
+                MsgBox(MleStrng, MsgBoxStyle.OkOnly + MsgBoxStyle.Information, AFTAppName)
 				Return
 			End If
 			If NumPipes > 0 Then
@@ -354,7 +354,7 @@ Partial Module WORKMOD
             Else
                 Message = "Save changes to '" & ProjectName & "'?"
             End If
-            choice = MsgBox(Message, MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, RENVEVIAAppName)
+            choice = MsgBox(Message, MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, AFTAppName)
 			If choice = MsgBoxResult.Cancel Then
 				Cancel_Op = True
 				Exit Sub

@@ -516,7 +516,7 @@ Partial Module WORKMOD
         Next L1
     End Function
 
-    Sub MergeModel(ByVal wrkspace As AFTDiagram)
+    Sub MergeModel(ByVal wrkspace As RENVEVIADiagram)
     End Sub
 
 End Module

@@ -24,7 +24,7 @@ Partial Module WORKMOD
     Private SavedSelectAnnotationArray() As Integer
     Private SavedSelectPipeTagArray() As Integer
     Private SavedSelectJctTagArray() As Integer
-    Public JunctionImages As New RENVEVIAJunctionImages 'images for junctions
+    Public JunctionImages As New AFTJunctionImages 'images for junctions
     Public LastJunctionIndex As Integer = 0 'used to set initial icon name for junctions   
     Public DragBitmap As Bitmap  'the drag bitmap global to be transparent
     Public DragBitMapTop As Integer
@@ -207,7 +207,7 @@ Partial Module WORKMOD
             ErrFlag = 2
             s = "This junction has data in an ancestor scenario. If you continue with the morphing this junction will be permanently disconnected from any ancestor."
             s = s & ControlChars.CrLf & ControlChars.CrLf & "Do you want to continue with the morph?"
-            KnobAnswer = MsgBox(s, MsgBoxStyle.OkCancel Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, RENVEVIAAppName)
+            KnobAnswer = MsgBox(s, MsgBoxStyle.OkCancel Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, AFTAppName)
             ' MsgBox returns 2 for Cancel, so Cancel turns the 2 back into 0. DefaultButton2 makes
             ' Cancel the default button, so pressing Enter does not morph.
             If KnobAnswer = 2 Then
@@ -724,10 +724,10 @@ NextConfig:
     'added 06/30/2010 for base shift
     Public Function doMove(ByVal v As RENVEVIADiagram, ByVal o As GoObject, ByVal p As PointF)
         ' A moved pipe is also snapped to the grid; other objects are only moved.
-        If TypeOf o Is RENVEVIADiagramPipe Then
+        If TypeOf o Is AFTDiagramPipe Then
             o.DoMove(v, o.Location, p)
             'self is not the object on diagram that i am trying to move but the object below turns things dirty
-            CType(o, RENVEVIADiagramPipe).RENVEVIASnapToGrid(v)
+            CType(o, AFTDiagramPipe).RENVEVIASnapToGrid(v)
         Else
             o.DoMove(v, o.Location, p)
         End If

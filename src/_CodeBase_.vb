@@ -462,7 +462,7 @@ End Class
 
 
 Public Class RENVEVIAComboBoxCustomDraw
-    Inherits RENVEVIAComboBox
+    Inherits AFTComboBox
 
     'Overides the default drawing
     Private Mousedover As Boolean

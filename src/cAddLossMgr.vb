@@ -368,7 +368,7 @@ Friend Class CAddLossMgr
             Loop Until GetNewID >= MaxId - 1
 
             If found = 0 Then
-                MsgBox("Error obtaining an unique ID for the new loss. Cannot add the loss to the database.", MsgBoxStyle.Exclamation, RENVEVIAAppName)
+                MsgBox("Error obtaining an unique ID for the new loss. Cannot add the loss to the database.", MsgBoxStyle.Exclamation, AFTAppName)
                 GetNewID = -1
             End If
         End If
