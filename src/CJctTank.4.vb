@@ -347,70 +347,70 @@ Partial Friend Class CJctTank
 
         With LocalList
             InsertLineNum = InsertLineNum + 1
-            .RENVEVIAListInsert(InsertLineNum, "Reservoir Model", 114)
+            .AFTListInsert(InsertLineNum, "Reservoir Model", 114)
             InsertLineNum = InsertLineNum + 1
-            .RENVEVIAListInsert(InsertLineNum, "Known Parameters Initially", 116)
+            .AFTListInsert(InsertLineNum, "Known Parameters Initially", 116)
             InsertLineNum = InsertLineNum + 1
-            .RENVEVIAListInsert(InsertLineNum, "Liquid Elevation", 115)
+            .AFTListInsert(InsertLineNum, "Liquid Elevation", 115)
             InsertLineNum = InsertLineNum + 1
-            .RENVEVIAListInsert(InsertLineNum, "Surface Pressure", 103)
+            .AFTListInsert(InsertLineNum, "Surface Pressure", 103)
             InsertLineNum = InsertLineNum + 1
-            .RENVEVIAListInsert(InsertLineNum, "Density", 104)
+            .AFTListInsert(InsertLineNum, "Density", 104)
             ' Temperature, and later Balance Energy, are listed only below complexity level 100.
             ' Every item after them then lands one line earlier.
             If ComplexityLevel < 100 Then
                 InsertLineNum = InsertLineNum + 1
-                .RENVEVIAListInsert(InsertLineNum, "Temperature", 105)
+                .AFTListInsert(InsertLineNum, "Temperature", 105)
             End If
             InsertLineNum = InsertLineNum + 1
-            .RENVEVIAListInsert(InsertLineNum, "Tank Bottom Elevation", 117)
+            .AFTListInsert(InsertLineNum, "Tank Bottom Elevation", 117)
             InsertLineNum = InsertLineNum + 1
-            .RENVEVIAListInsert(InsertLineNum, "Tank Height", 118)
+            .AFTListInsert(InsertLineNum, "Tank Height", 118)
             InsertLineNum = InsertLineNum + 1
-            .RENVEVIAListInsert(InsertLineNum, "Tank Area", 119)
+            .AFTListInsert(InsertLineNum, "Tank Area", 119)
             InsertLineNum = InsertLineNum + 1
-            .RENVEVIAListInsert(InsertLineNum, "Tank Polytropic Constant", 120)
+            .AFTListInsert(InsertLineNum, "Tank Polytropic Constant", 120)
             InsertLineNum = InsertLineNum + 1
-            .RENVEVIAListInsert(InsertLineNum, "Maximum Pressure", 130)
+            .AFTListInsert(InsertLineNum, "Maximum Pressure", 130)
             InsertLineNum = InsertLineNum + 1
-            .RENVEVIAListInsert(InsertLineNum, "Minimum Pressure", 131)
+            .AFTListInsert(InsertLineNum, "Minimum Pressure", 131)
             If ComplexityLevel < 100 Then
                 InsertLineNum = InsertLineNum + 1
-                .RENVEVIAListInsert(InsertLineNum, "Balance Energy", 106)
+                .AFTListInsert(InsertLineNum, "Balance Energy", 106)
             End If
             InsertLineNum = InsertLineNum + 1
-            .RENVEVIAListInsert(InsertLineNum, "Pipe K Factors", 108)
+            .AFTListInsert(InsertLineNum, "Pipe K Factors", 108)
             InsertLineNum = InsertLineNum + 1
-            .RENVEVIAListInsert(InsertLineNum, "Pipe Depth", 109)
+            .AFTListInsert(InsertLineNum, "Pipe Depth", 109)
             InsertLineNum = InsertLineNum + 1
-            .RENVEVIAListInsert(InsertLineNum, "Pipe Depth As Elevation", 111)
+            .AFTListInsert(InsertLineNum, "Pipe Depth As Elevation", 111)
             ' The transient items are listed only when transient features are shown, the same
             ' condition that makes these codes produce fields in the grid row.
             If ShowTransientFeatures() Then
                 InsertLineNum = InsertLineNum + 1
-                .RENVEVIAListInsert(InsertLineNum, "Transient Model", 121)
+                .AFTListInsert(InsertLineNum, "Transient Model", 121)
                 InsertLineNum = InsertLineNum + 1
-                .RENVEVIAListInsert(InsertLineNum, "First Transient Data Exists", 122)
+                .AFTListInsert(InsertLineNum, "First Transient Data Exists", 122)
                 InsertLineNum = InsertLineNum + 1
-                .RENVEVIAListInsert(InsertLineNum, "Second Transient Data Exists", 123)
+                .AFTListInsert(InsertLineNum, "Second Transient Data Exists", 123)
                 InsertLineNum = InsertLineNum + 1
-                .RENVEVIAListInsert(InsertLineNum, "Absolute Transient Data", 124)
+                .AFTListInsert(InsertLineNum, "Absolute Transient Data", 124)
                 InsertLineNum = InsertLineNum + 1
-                .RENVEVIAListInsert(InsertLineNum, "Transient Special Condition", 125)
+                .AFTListInsert(InsertLineNum, "Transient Special Condition", 125)
                 InsertLineNum = InsertLineNum + 1
-                .RENVEVIAListInsert(InsertLineNum, "Repeat Transient", 126)
+                .AFTListInsert(InsertLineNum, "Repeat Transient", 126)
                 InsertLineNum = InsertLineNum + 1
-                .RENVEVIAListInsert(InsertLineNum, "Transient Start", 127)
+                .AFTListInsert(InsertLineNum, "Transient Start", 127)
                 InsertLineNum = InsertLineNum + 1
-                .RENVEVIAListInsert(InsertLineNum, "First Event", 128)
+                .AFTListInsert(InsertLineNum, "First Event", 128)
                 InsertLineNum = InsertLineNum + 1
-                .RENVEVIAListInsert(InsertLineNum, "Second Event", 129)
+                .AFTListInsert(InsertLineNum, "Second Event", 129)
             End If
             If IsAutomatedSizingUsedAny() Then
                 InsertLineNum = InsertLineNum + 1
-                .RENVEVIAListInsert(InsertLineNum, "Sizing Level", 112)
+                .AFTListInsert(InsertLineNum, "Sizing Level", 112)
                 InsertLineNum = InsertLineNum + 1
-                .RENVEVIAListInsert(InsertLineNum, "Cost Database", 113)
+                .AFTListInsert(InsertLineNum, "Cost Database", 113)
             End If
             .BindEnd()
         End With
@@ -418,8 +418,8 @@ Partial Friend Class CJctTank
         ' Check marks are set after BindEnd and cover every bound item, so a list item is ticked
         ' exactly when its code is in the selected list.
         With LocalList
-            For Index = 0 To .RENVEVIAList.Count - 1
-                If MDParamIndex(.RENVEVIAList(Index).Value) > 0 Then
+            For Index = 0 To .AFTList.Count - 1
+                If MDParamIndex(.AFTList(Index).Value) > 0 Then
                     .SetItemChecked(Index, True)
                 End If
             Next Index

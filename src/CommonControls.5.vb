@@ -366,7 +366,7 @@ err1:   Cursor.Current = Cursors.Default
             If Len(NewText) > 0 Then
                 idx = Find_ListBox_ListIndex(List1, NewText)
             Else
-                idx = List1.RENVEVIAListGetIndex(ItemData1)
+                idx = List1.AFTListGetIndex(ItemData1)
             End If
             If idx >= 0 Then .SetSelected(idx, SelectState)
         End With
@@ -446,7 +446,7 @@ err1:   Cursor.Current = Cursors.Default
             ' The range includes both ends. For example, 1 to 5 step 2 with LeadingText "Zone"
             ' adds "Zone 1", "Zone 3", "Zone 5".
             For i As Integer = StartNumber To EndNumber Step Increment
-                .RENVEVIAListAdd(s & ToSTR(i))
+                .AFTListAdd(s & ToSTR(i))
             Next
             .BindEnd()
             ' The first item becomes selected, including items already present when ClearList is
@@ -463,7 +463,7 @@ err1:   Cursor.Current = Cursors.Default
             For i As Integer = StartNumber To EndNumber Step Increment
                 ' Each number is also stored as the item value, so it can be read back without
                 ' parsing the text.
-                .RENVEVIAListAdd(s & ToSTR(i), i)
+                .AFTListAdd(s & ToSTR(i), i)
             Next
             .BindEnd()
             If .Items.Count > 0 Then .SelectedIndex = 0
@@ -495,7 +495,7 @@ err1:   Cursor.Current = Cursors.Default
         While pos <> 0
             lineText = Left(str, pos - 1)
             If AllowBlankLines Or Len(Trim(lineText)) > 0 Then
-                List1.RENVEVIAListAdd(lineText)
+                List1.AFTListAdd(lineText)
             End If
             str = RightX(str, pos + 1)
             pos = InStr(str, vbNewLine)
@@ -503,7 +503,7 @@ err1:   Cursor.Current = Cursors.Default
         ' The text after the last newline is always handled, so input ending in a newline adds a
         ' final empty item when blank lines are allowed.
         If AllowBlankLines Or Len(Trim(str)) > 0 Then
-            List1.RENVEVIAListAdd(str)
+            List1.AFTListAdd(str)
         End If
     End Sub
 #End Region '"Common_Controls Functions"

@@ -28,8 +28,8 @@ Module Dialog
         Dim TopMargin As Single = 10 ' mm default first time page 1
         FORMOutput.SetupPrintFormatting()
 
-        LocalDiagram.AFTCustomPagePrinting = True
-        LocalDiagram.AFTCustomPrintSectionNewPage = LocalPrintFormat.PrintSectionNewPage
+        LocalDiagram.RENVEVIACustomPagePrinting = True
+        LocalDiagram.RENVEVIACustomPrintSectionNewPage = LocalPrintFormat.PrintSectionNewPage
 
         ' The model data sections come first and use the output window's font.
         If LocalPrintFormat.PrintModelDataExtra = True Then
@@ -45,11 +45,11 @@ Module Dialog
 
         LocalDiagram.Document.Add(New Northwoods.Go.GoText)
 
-        LocalDiagram.AFTPageConfiguration = PrintPageConfigs(3).Clone
-        LocalDiagram.AFTPageConfiguration.Filename = FileName
-        LocalDiagram.AFTPageConfiguration.ExportAs = ExportEnum.pdf
+        LocalDiagram.RENVEVIAPageConfiguration = PrintPageConfigs(3).Clone
+        LocalDiagram.RENVEVIAPageConfiguration.Filename = FileName
+        LocalDiagram.RENVEVIAPageConfiguration.ExportAs = ExportEnum.pdf
         LocalDiagram.Print()
-        PrintPageConfigs(3) = LocalDiagram.AFTPageConfiguration.Clone
+        PrintPageConfigs(3) = LocalDiagram.RENVEVIAPageConfiguration.Clone
     End Sub
 
     ''' <summary>

@@ -14,16 +14,16 @@ Partial Friend Class GraphDataForm
         'contents of the newlist sorted dictionary
         Dim i As Integer
         Dim tmp1 As Integer
-        Dim index As Integer = lst.RENVEVIAListSelectedValue
+        Dim index As Integer = lst.AFTListSelectedValue
         Dim DeleteList As New List(Of Integer)
         Dim AddList As New List(Of Integer)
 
         For Each tmp1 In newlist.Keys
-            i = lst.RENVEVIAListGetIndex(tmp1)
+            i = lst.AFTListGetIndex(tmp1)
             If i > -1 Then
-                lst.RENVEVIAListChangeNameText(i, newlist.Item(tmp1))
+                lst.AFTListChangeNameText(i, newlist.Item(tmp1))
             Else
-                lst.RENVEVIAListAdd(newlist.Item(tmp1), tmp1)
+                lst.AFTListAdd(newlist.Item(tmp1), tmp1)
             End If
         Next tmp1
 
@@ -38,13 +38,13 @@ Partial Friend Class GraphDataForm
 
         ' Now delete the items marked for deletion
         For Each i In DeleteList
-            lst.RENVEVIADeleteItem(i)
+            lst.AFTDeleteItem(i)
         Next i
 
         lst.BindEnd()
         ' The selection is restored by value, not by index, so it survives adds and deletes. A
         ' value that was removed cannot be reselected.
-        lst.RENVEVIAListSetSelectedItem(index)
+        lst.AFTListSetSelectedItem(index)
         Exit Sub
     End Sub
 
@@ -71,11 +71,11 @@ Partial Friend Class GraphDataForm
         Dim AddList As New List(Of Integer)
 
         For Each tmp1 In newlist.Keys
-            i = lst.RENVEVIAListGetIndex(tmp1)
+            i = lst.AFTListGetIndex(tmp1)
             If i > -1 Then
-                lst.RENVEVIAListChangeNameText(i, newlist.Item(tmp1))
+                lst.AFTListChangeNameText(i, newlist.Item(tmp1))
             Else
-                lst.RENVEVIAListAdd(newlist.Item(tmp1), tmp1)
+                lst.AFTListAdd(newlist.Item(tmp1), tmp1)
             End If
         Next tmp1
 
@@ -88,7 +88,7 @@ Partial Friend Class GraphDataForm
 
         ' Now delete the items marked for deletion
         For Each i In DeleteList
-            lst.RENVEVIADeleteItem(i)
+            lst.AFTDeleteItem(i)
         Next i
 
         lst.BindEnd()
@@ -100,7 +100,7 @@ Partial Friend Class GraphDataForm
         Next n
 
         For Each tmp1 In gList
-            i = lst.RENVEVIAListGetIndex(tmp1)
+            i = lst.AFTListGetIndex(tmp1)
             If i > -1 Then
                 lst.SetItemChecked(i, True)
             End If
@@ -115,13 +115,13 @@ Partial Friend Class GraphDataForm
         With chklst_PvSControlValves
             .BindStart()
             For i = 1 To NumCVsThatControl
-                .RENVEVIAListAdd(CVData(i).ListString, CInt(CVData(i).Number))
+                .AFTListAdd(CVData(i).ListString, CInt(CVData(i).Number))
             Next i
 
             .BindEnd()
 
             For i = 1 To NumCVsThatControl
-                .SetItemChecked(.RENVEVIAListGetIndex(CVData(i).ListString), True)
+                .SetItemChecked(.AFTListGetIndex(CVData(i).ListString), True)
             Next i
 
             .SelectedItems.Clear()
@@ -327,8 +327,8 @@ Partial Friend Class GraphDataForm
 
         ' Plot and draw the pump curve
 
-        If chklst_PvSControlValves.RENVEVIAList.Count > 0 Then
-            ReDim CVData(chklst_PvSControlValves.RENVEVIAList.Count)
+        If chklst_PvSControlValves.AFTList.Count > 0 Then
+            ReDim CVData(chklst_PvSControlValves.AFTList.Count)
         End If
 
         Dim NumCVs As Integer
@@ -357,9 +357,9 @@ Partial Friend Class GraphDataForm
         PumpConfig = New CPumpConfiguration()
         PumpConfig = TheJunction.JPump.PumpConfig(TheJunction.JPump.CurrentConfig)
 
-        For i = 1 To chklst_PvSControlValves.RENVEVIAList.Count
+        For i = 1 To chklst_PvSControlValves.AFTList.Count
             With chklst_PvSControlValves
-                CVIdx = JctIndexFromTag(CInt(.RENVEVIAList.Item(i - 1).Value))
+                CVIdx = JctIndexFromTag(CInt(.AFTList.Item(i - 1).Value))
                 CVData(i) = New CJctCommon
                 CVData(i).InitializeJctType(9)
                 CVData(i).ThisIsATempObj = True
@@ -546,10 +546,10 @@ Partial Friend Class GraphDataForm
         'of course at current time, downstream of pump/
         'control valve fully open.
 
-        For CVIdx = 0 To chklst_PvSControlValves.RENVEVIAList.Count - 1
+        For CVIdx = 0 To chklst_PvSControlValves.AFTList.Count - 1
             With chklst_PvSControlValves
 
-                Idx = JctIndexFromTag(CInt(.RENVEVIAList.Item(CVIdx).Value))
+                Idx = JctIndexFromTag(CInt(.AFTList.Item(CVIdx).Value))
                 If .GetItemChecked(CVIdx) Then
                     With JctObj(Idx)
                         .JControlValve.ClosedType = 0
@@ -660,9 +660,9 @@ Partial Friend Class GraphDataForm
         TheJunction = Nothing
         PumpConfig = Nothing
 
-        For CVIdx = 0 To chklst_PvSControlValves.RENVEVIAList.Count - 1
+        For CVIdx = 0 To chklst_PvSControlValves.AFTList.Count - 1
             With chklst_PvSControlValves
-                Idx = JctIndexFromTag(CInt(.RENVEVIAList.Item(CVIdx).Value))
+                Idx = JctIndexFromTag(CInt(.AFTList.Item(CVIdx).Value))
                 With GlobalMod.JctObj(Idx)
                     ' Slot CVIdx + 1 pairs with list item CVIdx, matching how the backups were
                     ' filled.
@@ -724,9 +724,9 @@ Quitloop:
         TheJunction = Nothing
         PumpConfig = Nothing
 
-        For CVIdx = 0 To chklst_PvSControlValves.RENVEVIAList.Count - 1
+        For CVIdx = 0 To chklst_PvSControlValves.AFTList.Count - 1
             With chklst_PvSControlValves
-                Idx = JctIndexFromTag(CInt(.RENVEVIAList.Item(CVIdx).Value))
+                Idx = JctIndexFromTag(CInt(.AFTList.Item(CVIdx).Value))
                 With GlobalMod.JctObj(Idx)
                     .CopyMeFrom(CVData(CVIdx + 1), 5)
                     CVData(CVIdx + 1) = Nothing

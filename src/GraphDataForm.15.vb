@@ -110,8 +110,8 @@ Partial Friend Class GraphDataForm
 
         ' CPValve is allocated only when valves are listed, and the loop below runs from 1, so an
         ' empty list never touches it.
-        If chklst_PvSControlValves.RENVEVIAList.Count > 0 Then
-            ReDim CPValve(chklst_PvSControlValves.RENVEVIAList.Count)
+        If chklst_PvSControlValves.AFTList.Count > 0 Then
+            ReDim CPValve(chklst_PvSControlValves.AFTList.Count)
         End If
 
         If cmb_PvSCurveType.SelectedIndex = 1 Then
@@ -185,10 +185,10 @@ Partial Friend Class GraphDataForm
         Next I
 
         'create all dummy control valves
-        For I = 1 To chklst_PvSControlValves.RENVEVIAList.Count
+        For I = 1 To chklst_PvSControlValves.AFTList.Count
 
             With chklst_PvSControlValves
-                IDNum = JctIndexFromTag(chklst_PvSControlValves.RENVEVIAList.Item(I - 1).Value)
+                IDNum = JctIndexFromTag(chklst_PvSControlValves.AFTList.Item(I - 1).Value)
                 CPValve(I) = New CJctCommon
                 CPValve(I).InitializeJctType(EnumJctCommonType.jctCommon_jtValve)
                 CPValve(I).ThisIsATempObj = True

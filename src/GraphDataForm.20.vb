@@ -743,11 +743,11 @@ Partial Friend Class GraphDataForm
                                 If cmb_XTSTypes.Items(cmb_XTSTypes.SelectedIndex).Value = COMPDATA.objtypesEnum.objtypePipeTransient Then
                                     ObjTypeVal = PipeIndexFromTag(XTSObjectNum)
                                     TempString = PipeObj(ObjTypeVal).NumberAndName(False, 1, True)
-                                    NumSetTitles(ItemCount) = LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, cmb.RENVEVIAListSelectedNameText) & " - " & LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, "Pipe") & " " & TempString
+                                    NumSetTitles(ItemCount) = LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, cmb.AFTListSelectedNameText) & " - " & LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, "Pipe") & " " & TempString
                                 Else
                                     ObjTypeVal = JctIndexFromTag(XTSObjectNum)
                                     TempString = JctObj(ObjTypeVal).NumberAndName(False, 1, True)
-                                    NumSetTitles(ItemCount) = LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, cmb.RENVEVIAListSelectedNameText) & " - " & LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, "Junction") & " " & TempString
+                                    NumSetTitles(ItemCount) = LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, cmb.AFTListSelectedNameText) & " - " & LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, "Junction") & " " & TempString
                                 End If
                             End If
                         Next i_lst

@@ -410,18 +410,18 @@ Err_Handler1:
         ' BindStart and BindEnd bracket the rebuild of the list.
         cmb_XTSTypes.BindStart()
         With cmb_XTSTypes
-            .RENVEVIAList.Clear()
-            .RENVEVIAListAdd("Pipes", 31)
-            .RENVEVIAListAdd("Junctions (General)", 32)
-            If COMPDATA.NumberOfComponentTypes(17) > 0 Then .RENVEVIAListAdd("Pumps", 33)
+            .AFTList.Clear()
+            .AFTListAdd("Pipes", 31)
+            .AFTListAdd("Junctions (General)", 32)
+            If COMPDATA.NumberOfComponentTypes(17) > 0 Then .AFTListAdd("Pumps", 33)
 
-            If COMPDATA.NumberOfComponentTypes(8) + COMPDATA.NumberOfComponentTypes(10) + COMPDATA.NumberOfComponentTypes(21) + COMPDATA.NumberOfComponentTypes(9) + COMPDATA.NumberOfComponentTypes(27) > 0 Then .RENVEVIAListAdd("Valves", 35)
+            If COMPDATA.NumberOfComponentTypes(8) + COMPDATA.NumberOfComponentTypes(10) + COMPDATA.NumberOfComponentTypes(21) + COMPDATA.NumberOfComponentTypes(9) + COMPDATA.NumberOfComponentTypes(27) > 0 Then .AFTListAdd("Valves", 35)
 
-            If COMPDATA.NumberOfComponentTypes(15) > 0 Then .RENVEVIAListAdd("Heat Exchangers", 34)
+            If COMPDATA.NumberOfComponentTypes(15) > 0 Then .AFTListAdd("Heat Exchangers", 34)
 
-            If COMPDATA.NumberOfComponentTypes(2) > 0 Then .RENVEVIAListAdd("Reservoir", 36)
+            If COMPDATA.NumberOfComponentTypes(2) > 0 Then .AFTListAdd("Reservoir", 36)
             ' Pipes (31) is always in the list, so this default selection always finds an item.
-            .SelectedIndex = cmb_XTSTypes.RENVEVIAListGetIndex(31)
+            .SelectedIndex = cmb_XTSTypes.AFTListGetIndex(31)
         End With
         cmb_XTSTypes.BindEnd()
 

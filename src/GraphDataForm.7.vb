@@ -176,7 +176,7 @@ Partial Friend Class GraphDataForm
 
         ' if list is empty then clear units combo and exit sub
         If cmbParam.Items.Count = 0 Then
-            cmd_Units.RENVEVIAList.Clear()
+            cmd_Units.AFTList.Clear()
             Exit Sub
         End If
         change_occurred = False
@@ -191,7 +191,7 @@ Partial Friend Class GraphDataForm
             ' A value of -1 marks the "no parameter" entry, so the units list is emptied.
             If param = -1 Then
                 cmd_Units.SelectedIndex = -1
-                cmd_Units.RENVEVIAList.Clear()
+                cmd_Units.AFTList.Clear()
                 Exit Sub
             End If
 
@@ -200,7 +200,7 @@ Partial Friend Class GraphDataForm
             param_unittype = PipeOutputParams(GRAPHICS.PipeProfileParameters(param).InletPipeOutputType).UnitType
             If param_unittype < 0 Then
                 cmd_Units.SelectedIndex = -1
-                cmd_Units.RENVEVIAList.Clear()
+                cmd_Units.AFTList.Clear()
                 new_ptypeUnits = "None"
             Else
                 new_ptypeUnits = ParameterData.PreferredUnits(param_unittype)
@@ -365,7 +365,7 @@ LoadDone:
         ' Simply clear the RENVEVIAList of the Transient Pipe Units combo and then exit
         ' if the combo box of the Transient Pipe Parameters is currently empty
         If cmb1.Items.Count = 0 Then
-            cmb_TransientPipeYUnits.RENVEVIAList.Clear()
+            cmb_TransientPipeYUnits.AFTList.Clear()
 
             cmb_TransientPipeYUnitsY2.AFTList.Clear()
 
@@ -379,13 +379,13 @@ LoadDone:
                 param = CInt(cmb1.SelectedItem.Value)
                 ' A value of -1 marks the "no parameter" entry.
                 If param = -1 Then
-                    cmb2.RENVEVIAList.Clear()
+                    cmb2.AFTList.Clear()
                 Else
                     Dim OutputParam_UnitType As Integer = PipeTransOutputParams(param).UnitType
                     new_ptypeUnits = PipeTransOutputParams(param).HeaderNoUnits
 
                     If OutputParam_UnitType = -1 Then
-                        cmb2.RENVEVIAList.Clear()
+                        cmb2.AFTList.Clear()
                     End If
                     LoadPipeTransientGraphComboBox(cmb2, param, new_ptypeUnits)
 
@@ -520,7 +520,7 @@ LoadDone:
                 End If
             Next
         Else
-            selection_index = lst_PvSSinglePumps.RENVEVIAListSelectedValue
+            selection_index = lst_PvSSinglePumps.AFTListSelectedValue
             ' A tag below 1 means no pump is selected.
             If selection_index >= 1 Then
                 Dim jctIndex As Integer = JctIndexFromTag(selection_index)
@@ -541,7 +541,7 @@ LoadDone:
                     End If
                 Next
             Else
-                selection_index = lst_PvSSinglePumps.RENVEVIAListSelectedValue
+                selection_index = lst_PvSSinglePumps.AFTListSelectedValue
                 If selection_index < 1 Then Exit Sub
                 EfficiencyCurveExists()
                 If JctObj(JctIndexFromTag(selection_index)).JPump.PORLower > -1 And _
@@ -596,7 +596,7 @@ LoadDone:
 
         With obj1
             If .SelectedIndex < 0 Then Exit Sub
-            If .RENVEVIAListSelectedValue = -1 Then
+            If .AFTListSelectedValue = -1 Then
                 obj2.BindStart()
                 obj2.BindEnd()
                 Exit Sub

@@ -581,7 +581,7 @@ Partial Friend Class GraphDataForm
         Next
 
         SelectedPump = lst_PvSSinglePumps.SelectedIndex
-        If lst_PvSSinglePumps.RENVEVIAList.Count = 0 Then
+        If lst_PvSSinglePumps.AFTList.Count = 0 Then
             lst_PvSSinglePumps.BindStart()
             lst_PvSSinglePumps.BindEnd()
         End If
@@ -589,7 +589,7 @@ Partial Friend Class GraphDataForm
         btn_PvSSelectAllPumps.Enabled = False
         btn_PvSSelectNonePumps.Enabled = False
 
-        If chklst_PvSMultiplePumps.RENVEVIAList.Count = 0 Then
+        If chklst_PvSMultiplePumps.AFTList.Count = 0 Then
             chklst_PvSMultiplePumps.BindStart()
             chklst_PvSMultiplePumps.BindEnd()
         End If

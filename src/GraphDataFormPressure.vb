@@ -90,7 +90,7 @@ Partial Friend Class GraphDataForm
             TExplain = ""
         End If
 
-        If chklst_PvSControlValves.RENVEVIAList.Count > 0 Then ReDim TJct(chklst_PvSControlValves.RENVEVIAList.Count)
+        If chklst_PvSControlValves.AFTList.Count > 0 Then ReDim TJct(chklst_PvSControlValves.AFTList.Count)
 
         ' Index 1 selects parallel. Any other index selects series.
         If Me.cmb_PvSCurveType.SelectedIndex = 1 Then
@@ -230,10 +230,10 @@ Partial Friend Class GraphDataForm
         End With
         ' Every listed control valve is snapshotted, checked or not, because ClosedType is changed
         ' on all of them below. TJct is 1-based, so valve list entry k goes to TJct(k + 1).
-        For i = 1 To chklst_PvSControlValves.RENVEVIAList.Count
+        For i = 1 To chklst_PvSControlValves.AFTList.Count
             With chklst_PvSControlValves
 
-                x = WORKMOD.JctIndexFromTag(chklst_PvSControlValves.RENVEVIAList(i - 1).Value)
+                x = WORKMOD.JctIndexFromTag(chklst_PvSControlValves.AFTList(i - 1).Value)
                 TJct(i) = New CJctCommon
                 TJct(i).InitializeJctType(PressureJunctionType.CtrlValve)
                 TJct(i).ThisIsATempObj = True
@@ -576,9 +576,9 @@ Partial Friend Class GraphDataForm
         ' The checklist is 0-based and TJct is 1-based, hence i - 1. Checked valves get ClosedType
         ' 0 and SpecialCondition 2. Unchecked valves get ClosedType 2. The explanation text states
         ' each result.
-        For i = 1 To chklst_PvSControlValves.RENVEVIAList.Count
+        For i = 1 To chklst_PvSControlValves.AFTList.Count
             With chklst_PvSControlValves
-                x = WORKMOD.JctIndexFromTag(chklst_PvSControlValves.RENVEVIAList(i - 1).Value)
+                x = WORKMOD.JctIndexFromTag(chklst_PvSControlValves.AFTList(i - 1).Value)
                 If .GetItemChecked(i - 1) Then
                     With JctObj(x)
                         .JControlValve.ClosedType = 0
@@ -736,8 +736,8 @@ Partial Friend Class GraphDataForm
         Next i
 
         With chklst_PvSControlValves
-            For i = 0 To .RENVEVIAList.Count - 1
-                x = WORKMOD.JctIndexFromTag(chklst_PvSControlValves.RENVEVIAList(i).Value)
+            For i = 0 To .AFTList.Count - 1
+                x = WORKMOD.JctIndexFromTag(chklst_PvSControlValves.AFTList(i).Value)
                 JctObj(x).CopyMeFrom(TJct(i + 1), 5)
                 TJct(i + 1) = Nothing
             Next i
@@ -1017,8 +1017,8 @@ GetTheHellOutOfHere:
         Next i
 
         With chklst_PvSControlValves
-            For i = 0 To .RENVEVIAList.Count - 1
-                x = WORKMOD.JctIndexFromTag(chklst_PvSControlValves.RENVEVIAList(i).Value)
+            For i = 0 To .AFTList.Count - 1
+                x = WORKMOD.JctIndexFromTag(chklst_PvSControlValves.AFTList(i).Value)
                 JctObj(x).CopyMeFrom(TJct(i + 1), 5)
                 TJct(i + 1) = Nothing
             Next i

@@ -1541,7 +1541,7 @@ Partial Friend Class GraphForm
         '
         'caBR
         '
-        Me.caBR.AFTAlignSelectStyle = RENVEVIAContentAlign.AFTAlignSelectEnum.One
+        Me.caBR.RENVEVIAAlignSelectStyle = RENVEVIAContentAlign.RENVEVIAAlignSelectEnum.One
         Me.caBR.BackColor = System.Drawing.SystemColors.ActiveBorder
         Me.caBR.ButtonColor = System.Drawing.Color.Empty
         Me.caBR.ButtonSelectedForeColor = System.Drawing.Color.White
@@ -1555,7 +1555,7 @@ Partial Friend Class GraphForm
         '
         'caMC
         '
-        Me.caMC.AFTAlignSelectStyle = RENVEVIAContentAlign.AFTAlignSelectEnum.ContentAlignment
+        Me.caMC.RENVEVIAAlignSelectStyle = RENVEVIAContentAlign.RENVEVIAAlignSelectEnum.ContentAlignment
         Me.caMC.BackColor = System.Drawing.SystemColors.ActiveBorder
         Me.caMC.ButtonColor = System.Drawing.SystemColors.Control
         Me.caMC.ButtonSelectedForeColor = System.Drawing.Color.White
@@ -1569,7 +1569,7 @@ Partial Friend Class GraphForm
         '
         'caBL
         '
-        Me.caBL.AFTAlignSelectStyle = RENVEVIAContentAlign.AFTAlignSelectEnum.One
+        Me.caBL.RENVEVIAAlignSelectStyle = RENVEVIAContentAlign.RENVEVIAAlignSelectEnum.One
         Me.caBL.BackColor = System.Drawing.SystemColors.ActiveBorder
         Me.caBL.ButtonColor = System.Drawing.Color.Empty
         Me.caBL.ButtonSelectedForeColor = System.Drawing.Color.White
@@ -1583,7 +1583,7 @@ Partial Friend Class GraphForm
         '
         'caTR
         '
-        Me.caTR.AFTAlignSelectStyle = RENVEVIAContentAlign.AFTAlignSelectEnum.One
+        Me.caTR.RENVEVIAAlignSelectStyle = RENVEVIAContentAlign.RENVEVIAAlignSelectEnum.One
         Me.caTR.BackColor = System.Drawing.SystemColors.ActiveBorder
         Me.caTR.ButtonColor = System.Drawing.Color.Empty
         Me.caTR.ButtonSelectedForeColor = System.Drawing.Color.White
@@ -1597,7 +1597,7 @@ Partial Friend Class GraphForm
         '
         'caMR
         '
-        Me.caMR.AFTAlignSelectStyle = RENVEVIAContentAlign.AFTAlignSelectEnum.VerticalAlignment
+        Me.caMR.RENVEVIAAlignSelectStyle = RENVEVIAContentAlign.RENVEVIAAlignSelectEnum.VerticalAlignment
         Me.caMR.BackColor = System.Drawing.SystemColors.ActiveBorder
         Me.caMR.ButtonColor = System.Drawing.Color.Empty
         Me.caMR.ButtonSelectedForeColor = System.Drawing.Color.White
@@ -1611,7 +1611,7 @@ Partial Friend Class GraphForm
         '
         'caML
         '
-        Me.caML.AFTAlignSelectStyle = RENVEVIAContentAlign.AFTAlignSelectEnum.VerticalAlignment
+        Me.caML.RENVEVIAAlignSelectStyle = RENVEVIAContentAlign.RENVEVIAAlignSelectEnum.VerticalAlignment
         Me.caML.BackColor = System.Drawing.SystemColors.ActiveBorder
         Me.caML.ButtonColor = System.Drawing.Color.Empty
         Me.caML.ButtonSelectedForeColor = System.Drawing.Color.White
@@ -1625,7 +1625,7 @@ Partial Friend Class GraphForm
         '
         'caTL
         '
-        Me.caTL.AFTAlignSelectStyle = RENVEVIAContentAlign.AFTAlignSelectEnum.One
+        Me.caTL.RENVEVIAAlignSelectStyle = RENVEVIAContentAlign.RENVEVIAAlignSelectEnum.One
         Me.caTL.BackColor = System.Drawing.SystemColors.ActiveBorder
         Me.caTL.ButtonColor = System.Drawing.Color.Empty
         Me.caTL.ButtonSelectedForeColor = System.Drawing.Color.White
@@ -1639,7 +1639,7 @@ Partial Friend Class GraphForm
         '
         'caTC
         '
-        Me.caTC.AFTAlignSelectStyle = RENVEVIAContentAlign.AFTAlignSelectEnum.HorizontalAlignment
+        Me.caTC.RENVEVIAAlignSelectStyle = RENVEVIAContentAlign.RENVEVIAAlignSelectEnum.HorizontalAlignment
         Me.caTC.BackColor = System.Drawing.SystemColors.ActiveBorder
         Me.caTC.ButtonColor = System.Drawing.Color.Empty
         Me.caTC.ButtonSelectedForeColor = System.Drawing.Color.White
@@ -1653,7 +1653,7 @@ Partial Friend Class GraphForm
         '
         'caBC
         '
-        Me.caBC.AFTAlignSelectStyle = RENVEVIAContentAlign.AFTAlignSelectEnum.HorizontalAlignment
+        Me.caBC.RENVEVIAAlignSelectStyle = RENVEVIAContentAlign.RENVEVIAAlignSelectEnum.HorizontalAlignment
         Me.caBC.BackColor = System.Drawing.SystemColors.ActiveBorder
         Me.caBC.ButtonColor = System.Drawing.Color.Empty
         Me.caBC.ButtonSelectedForeColor = System.Drawing.Color.White

@@ -541,7 +541,7 @@ ErrSkip:
         For I = 1 To NumberOfProjectPipeSizeRanges
             ' The item value is the 1-based position in PipeSizeRange, so reordering the array
             ' changes what a stored selection points to.
-            SourceControl.RENVEVIAListAdd(PipeSizeRange(I).Name, I)
+            SourceControl.AFTListAdd(PipeSizeRange(I).Name, I)
         Next I
         SourceControl.BindEnd()
         ' Setting -1 leaves nothing selected after the reload.
@@ -554,7 +554,7 @@ ErrSkip:
 
         SourceControl.BindStart()
         For I = 1 To NumberOfProjectPumpLists
-            SourceControl.RENVEVIAListAdd(PumpLists(I).ListName, I)
+            SourceControl.AFTListAdd(PumpLists(I).ListName, I)
         Next I
         SourceControl.BindEnd()
         SourceControl.SelectedIndex = -1
@@ -566,7 +566,7 @@ ErrSkip:
 
         SourceControl.BindStart()
         For I = 1 To NumberOfProjectCVLists
-            SourceControl.RENVEVIAListAdd(CVLists(I).ListName, I)
+            SourceControl.AFTListAdd(CVLists(I).ListName, I)
         Next I
         SourceControl.BindEnd()
         SourceControl.SelectedIndex = -1
@@ -622,7 +622,7 @@ ErrSkip:
             ' before its display text is read. The number itself is stored as the item value.
             ElementIndex = PipeIndexFromTag(TempIDList(I))
 
-            SourceControl.RENVEVIAListAdd(PipeObj(ElementIndex).NumberAndName(False, 3, False), TempIDList(I))
+            SourceControl.AFTListAdd(PipeObj(ElementIndex).NumberAndName(False, 3, False), TempIDList(I))
 
         Next I
 
@@ -680,7 +680,7 @@ ErrSkip:
 
             ElementIndex = JctIndexFromTag(TempIDList(I))
 
-            SourceControl.RENVEVIAListAdd(JctObj(ElementIndex).NumberAndName(False, 1, False), TempIDList(I))
+            SourceControl.AFTListAdd(JctObj(ElementIndex).NumberAndName(False, 1, False), TempIDList(I))
 
         Next I
 
@@ -736,7 +736,7 @@ ErrSkip:
 
             ElementIndex = JctIndexFromTag(TempIDList(I))
 
-            SourceControl.RENVEVIAListAdd(JctObj(ElementIndex).NumberAndName(False, 1, False), TempIDList(I))
+            SourceControl.AFTListAdd(JctObj(ElementIndex).NumberAndName(False, 1, False), TempIDList(I))
 
         Next I
 

@@ -286,13 +286,13 @@ Public Class PSIMStartupForm
 
         ' Read before FillTempUnits replaces the list, so the conversion starts from the unit the
         ' text box was entered in.
-        OldUnits = CMB_O1_TemperatureUnits.RENVEVIAListSelectedNameText
+        OldUnits = CMB_O1_TemperatureUnits.AFTListSelectedNameText
 
         Call FillTempUnits()
 
         ' This is the default unit of the newly checked system. If this event fires again for the
         ' other button of the pair, OldUnits already equals it and nothing is converted.
-        NewUnits = CMB_O1_TemperatureUnits.RENVEVIAListSelectedNameText
+        NewUnits = CMB_O1_TemperatureUnits.AFTListSelectedNameText
 
         Call ConvertTemperaturesInTextBox()
 
@@ -312,24 +312,24 @@ Public Class PSIMStartupForm
             For iU = 1 To UF.NumUnits
                 ' Each item carries its 1-based position in the unit family, which is what
                 ' RENVEVIAListGetIndex looks up.
-                CMB_O1_TemperatureUnits.RENVEVIAListAdd(UF.UnitType(iU).Name, iU)
+                CMB_O1_TemperatureUnits.AFTListAdd(UF.UnitType(iU).Name, iU)
             Next iU
         End If
 
         CMB_O1_TemperatureUnits.BindEnd()
 
         If Me.OPT_O1_UnitSystem_BothUS.Checked Then
-            Index = CMB_O1_TemperatureUnits.RENVEVIAListGetIndex(UF.iUnitDefault(UnitSystemEnum.unitsystemEnglish))
+            Index = CMB_O1_TemperatureUnits.AFTListGetIndex(UF.iUnitDefault(UnitSystemEnum.unitsystemEnglish))
         Else
-            Index = CMB_O1_TemperatureUnits.RENVEVIAListGetIndex(UF.iUnitDefault(UnitSystemEnum.unitsystemSI))
+            Index = CMB_O1_TemperatureUnits.AFTListGetIndex(UF.iUnitDefault(UnitSystemEnum.unitsystemSI))
         End If
 
         ' Falls back to the first unit when the system default is not in the list.
         If Index >= 0 Then
-            CMB_O1_TemperatureUnits.SelectedItem = CMB_O1_TemperatureUnits.RENVEVIAList(Index)
+            CMB_O1_TemperatureUnits.SelectedItem = CMB_O1_TemperatureUnits.AFTList(Index)
         Else
-            If CMB_O1_TemperatureUnits.RENVEVIAList.Count > 0 Then
-                CMB_O1_TemperatureUnits.SelectedItem = CMB_O1_TemperatureUnits.RENVEVIAList(0)
+            If CMB_O1_TemperatureUnits.AFTList.Count > 0 Then
+                CMB_O1_TemperatureUnits.SelectedItem = CMB_O1_TemperatureUnits.AFTList(0)
             End If
         End If
 
@@ -379,14 +379,14 @@ Public Class PSIMStartupForm
 
         ' With no previous unit there is nothing to convert from, so the current selection is only
         ' recorded.
-        If OldUnits <> "" And CMB_O1_TemperatureUnits.RENVEVIAListSelectedNameText <> "" Then
-            NewUnits = CMB_O1_TemperatureUnits.RENVEVIAListSelectedNameText
+        If OldUnits <> "" And CMB_O1_TemperatureUnits.AFTListSelectedNameText <> "" Then
+            NewUnits = CMB_O1_TemperatureUnits.AFTListSelectedNameText
             ConvertTemperaturesInTextBox()
             ' Keeps OldUnits matching the unit the text box is now shown in, ready for the next
             ' change.
             OldUnits = NewUnits
         Else
-            OldUnits = CMB_O1_TemperatureUnits.RENVEVIAListSelectedNameText
+            OldUnits = CMB_O1_TemperatureUnits.AFTListSelectedNameText
         End If
 
     End Sub

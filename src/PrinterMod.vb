@@ -328,7 +328,7 @@ Module PrinterMod
         l.Text = txt.Replace(vbCrLf, vbCrLf & " ")
         l.Font = fnt
         l.Tag = newPage
-        pd.AFTCustomPrintObjects.Add(l)
+        pd.RENVEVIACustomPrintObjects.Add(l)
 
     End Sub
     ''' <summary>
@@ -356,7 +356,7 @@ Module PrinterMod
                             AddText(" ", fnt, pd, pi, False)
                         ElseIf TypeOf pi.TabPage.Controls(0) Is C1.Win.C1FlexGrid.Classic.C1FlexGridClassic Then
                             Dim g As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic = pi.TabPage.Controls(0)
-                            pd.AFTCustomPrintObjects.Add(g)
+                            pd.RENVEVIACustomPrintObjects.Add(g)
                             AddText(" ", fnt, pd, pi, False)
                         Else
                             AddText(TypeName(pi.TabPage.Controls(0)), fnt, pd, pi, False)
@@ -892,19 +892,19 @@ Module PrinterMod
         'setup printobj
         With DiagText
             .Margin = New Padding(10, 10, 10, 10)
-            .AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.None
-            .AFTPageConfiguration.LineColor = Color.White
-            .AFTPageConfiguration.BoxHeight = 0
-            .AFTCustomPagePrinting = True
-            .AFTCustomPrintSectionNewPage = True
+            .RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.None
+            .RENVEVIAPageConfiguration.LineColor = Color.White
+            .RENVEVIAPageConfiguration.BoxHeight = 0
+            .RENVEVIACustomPagePrinting = True
+            .RENVEVIACustomPrintSectionNewPage = True
 
             'assign diagram to print
-            .AFTPageConfiguration.marginLeft = 75
-            .AFTPageConfiguration.marginTop = 75
-            .AFTPageConfiguration.marginBottom = 75
-            .AFTPageConfiguration.marginRight = 75
-            .AFTPageConfiguration.Scaling = 100
-            .AFTPageConfiguration.Landscape = True
+            .RENVEVIAPageConfiguration.marginLeft = 75
+            .RENVEVIAPageConfiguration.marginTop = 75
+            .RENVEVIAPageConfiguration.marginBottom = 75
+            .RENVEVIAPageConfiguration.marginRight = 75
+            .RENVEVIAPageConfiguration.Scaling = 100
+            .RENVEVIAPageConfiguration.Landscape = True
         End With
 
         'set content of document with text
@@ -965,16 +965,16 @@ Module PrinterMod
         Diag.Document.Add(transData)
 
         Diag.Margin = New Padding(10, 10, 10, 10)
-        Diag.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.None
-        Diag.AFTPageConfiguration.LineColor = Color.White
-        Diag.AFTPageConfiguration.BoxHeight = 0
+        Diag.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.None
+        Diag.RENVEVIAPageConfiguration.LineColor = Color.White
+        Diag.RENVEVIAPageConfiguration.BoxHeight = 0
 
-        Diag.AFTPageConfiguration.marginLeft = 75
-        Diag.AFTPageConfiguration.marginTop = 75
-        Diag.AFTPageConfiguration.marginBottom = 75
-        Diag.AFTPageConfiguration.marginRight = 75
-        Diag.AFTPageConfiguration.Scaling = 100
-        Diag.AFTPageConfiguration.Landscape = False
+        Diag.RENVEVIAPageConfiguration.marginLeft = 75
+        Diag.RENVEVIAPageConfiguration.marginTop = 75
+        Diag.RENVEVIAPageConfiguration.marginBottom = 75
+        Diag.RENVEVIAPageConfiguration.marginRight = 75
+        Diag.RENVEVIAPageConfiguration.Scaling = 100
+        Diag.RENVEVIAPageConfiguration.Landscape = False
 
         'size to fit the page.
         Diag.RescaleToFit()
@@ -1113,15 +1113,15 @@ Module PrinterMod
             Diag.Document.Add(graphimg)
 
             Diag.Margin = New Padding(10, 10, 10, 10)
-            Diag.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Bottom
-            Diag.AFTPageConfiguration.BoxHeight = 100
-            Diag.AFTPageConfiguration.marginLeft = 75
-            Diag.AFTPageConfiguration.marginTop = 75
-            Diag.AFTPageConfiguration.marginBottom = 175
-            Diag.AFTPageConfiguration.marginRight = 75
-            Diag.AFTPageConfiguration.Scaling = 100
-            Diag.AFTPageConfiguration.Landscape = True
-            Diag.AFTPageConfiguration.ExportAs = exportAs
+            Diag.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Bottom
+            Diag.RENVEVIAPageConfiguration.BoxHeight = 100
+            Diag.RENVEVIAPageConfiguration.marginLeft = 75
+            Diag.RENVEVIAPageConfiguration.marginTop = 75
+            Diag.RENVEVIAPageConfiguration.marginBottom = 175
+            Diag.RENVEVIAPageConfiguration.marginRight = 75
+            Diag.RENVEVIAPageConfiguration.Scaling = 100
+            Diag.RENVEVIAPageConfiguration.Landscape = True
+            Diag.RENVEVIAPageConfiguration.ExportAs = exportAs
 
             'size to fit the page.
             Diag.RescaleToFit()

@@ -307,9 +307,9 @@ Partial Friend Class TankForm
         JumpToJctIndex = 0
         JumpToPipeIndex = 0
 
-        If Not AFTComboBoxesInitialized Then
+        If Not RENVEVIAComboBoxesInitialized Then
         End If
-        If Not AFTListBoxesInitialized Then
+        If Not RENVEVIAListBoxesInitialized Then
             Me.ForeColor = System.Drawing.SystemColors.WindowText
         End If
 

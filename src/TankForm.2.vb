@@ -22,8 +22,8 @@ Partial Friend Class TankForm
 	Public Sub New()
 		' Both flags are cleared before InitializeComponent runs, so any code that reads them
 		' while the controls are being built sees False.
-		AFTComboBoxesInitialized = False
-		AFTListBoxesInitialized = False
+		RENVEVIAComboBoxesInitialized = False
+		RENVEVIAListBoxesInitialized = False
 		InitializeComponent()
 		' Every combo box here gets BindStart followed by BindEnd, in that order. These calls need
 		' the controls to exist, so they stay after InitializeComponent.

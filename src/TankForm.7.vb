@@ -600,8 +600,8 @@ Partial Friend Class TankForm
 		'--------------------------------------------------------------
 		With CMB_TransientModel
 			If Not .SelectedItem Is Nothing Then
-				PreviousOption = .RENVEVIAListSelectedValue
-				If .RENVEVIAListSelectedValue >= 0 Then
+				PreviousOption = .AFTListSelectedValue
+				If .AFTListSelectedValue >= 0 Then
 					PreviousSelection = .SelectedItem.Name
 				End If
 			End If
@@ -622,17 +622,17 @@ Partial Friend Class TankForm
 					'Set the value of options to invalid (select none)
 					With CMB_TransientModel
 						If Not .SelectedItem Is Nothing Then
-							PreviousOption = .RENVEVIAListSelectedValue
+							PreviousOption = .AFTListSelectedValue
 						End If
 						.BindStart()
-						.RENVEVIAListAdd("None", 0)
-						.RENVEVIAListAdd("Liquid Surface Elevation", 1)
-						.RENVEVIAListAdd("Surface Pressure", 2)
+						.AFTListAdd("None", 0)
+						.AFTListAdd("Liquid Surface Elevation", 1)
+						.AFTListAdd("Surface Pressure", 2)
 						.BindEnd()
 						If PreviousOption >= 0 Then
-							.SelectedItem = .RENVEVIAList(.RENVEVIAListGetIndex(PreviousOption))
+							.SelectedItem = .AFTList(.AFTListGetIndex(PreviousOption))
 						Else
-							.SelectedItem = .RENVEVIAList(0)
+							.SelectedItem = .AFTList(0)
 						End If
 					End With
 				End If
@@ -642,22 +642,22 @@ Partial Friend Class TankForm
 
 				With CMB_TransientModel
 					.BindStart()
-					.RENVEVIAListAdd("None", 0)
+					.AFTListAdd("None", 0)
 					' A surface-pressure transient is offered only when the surface pressure
 					' is known initially.
-					If CHK_KnownInitial_SurfacePressure.CheckState = CheckState.Checked Then .RENVEVIAListAdd("Surface Pressure", 2)
+					If CHK_KnownInitial_SurfacePressure.CheckState = CheckState.Checked Then .AFTListAdd("Surface Pressure", 2)
 					.BindEnd()
-					.SelectedItem = .RENVEVIAList(0)
+					.SelectedItem = .AFTList(0)
 				End With
 
 			Case 2
 
 				With CMB_TransientModel
 					.BindStart()
-					.RENVEVIAListAdd("None", 0)
-					.RENVEVIAListAdd("Relief Pressure", 3)
+					.AFTListAdd("None", 0)
+					.AFTListAdd("Relief Pressure", 3)
 					.BindEnd()
-					.SelectedItem = .RENVEVIAList(0)
+					.SelectedItem = .AFTList(0)
 				End With
 
 		End Select

@@ -60,7 +60,7 @@ Partial Friend Class TankForm
             ' SelectedIndex is -1 when nothing is selected, and then no event fields are loaded.
             ' The last argument picks the event slot: 0 first, 1 second.
             If .SelectedIndex >= 0 Then
-                LoadFieldsforEvent(CType(CMB_EventParameter_FirstEvent.RENVEVIAListSelectedValue, eventEnum), FRM_EventTab_FirstEvent, Me, 0)
+                LoadFieldsforEvent(CType(CMB_EventParameter_FirstEvent.AFTListSelectedValue, eventEnum), FRM_EventTab_FirstEvent, Me, 0)
             End If
         End With
     End Sub
@@ -68,7 +68,7 @@ Partial Friend Class TankForm
     Private Sub CMB_EventParameter_SecondEvent_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CMB_EventParameter_SecondEvent.SelectedIndexChanged
         With CMB_EventParameter_SecondEvent
             If .SelectedIndex >= 0 Then
-                LoadFieldsforEvent(CType(CMB_EventParameter_SecondEvent.RENVEVIAListSelectedValue, eventEnum), FRM_EventTab_SecondEvent, Me, 1)
+                LoadFieldsforEvent(CType(CMB_EventParameter_SecondEvent.AFTListSelectedValue, eventEnum), FRM_EventTab_SecondEvent, Me, 1)
             End If
         End With
     End Sub

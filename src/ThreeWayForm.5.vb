@@ -272,8 +272,8 @@ Partial Friend Class ThreeWayForm
                     If ((index = TDATUM0 And ValveObj.AbsoluteTime >= 1) _
                         Or (index = TDATUM1 And ValveObj.AbsoluteTime >= 2)) Then
 
-                        ValveObj.EventParameter(index) = CMB_EventParameter_SecondEvent.RENVEVIAListSelectedValue
-                        ValveObj.EventOperator(index) = CMB_EventOperator_SecondEvent.RENVEVIAListSelectedValue
+                        ValveObj.EventParameter(index) = CMB_EventParameter_SecondEvent.AFTListSelectedValue
+                        ValveObj.EventOperator(index) = CMB_EventOperator_SecondEvent.AFTListSelectedValue
                         If Len(TXT_EventValue_SecondEvent.Text) > 0 Then
                             ValveObj.EventValue(index) = CommonNumbers.CSingle(TXT_EventValue_SecondEvent.Text, False, False)
                             ValveObj.EventValueUnits(index) = Trim(CMB_EventValueUnits_SecondEvent.Text)
@@ -283,14 +283,14 @@ Partial Friend Class ThreeWayForm
                         End If
 
                         If (CMB_EventFirstLocation_SecondEvent.SelectedIndex >= 0) Then _
-                            ValveObj.EventFirstLocation(index) = CMB_EventFirstLocation_SecondEvent.RENVEVIAListSelectedValue
+                            ValveObj.EventFirstLocation(index) = CMB_EventFirstLocation_SecondEvent.AFTListSelectedValue
                         If (CMB_EventFirstObject_SecondEvent.SelectedIndex >= 0) Then _
-                            ValveObj.EventFirstObject(index) = CMB_EventFirstObject_SecondEvent.RENVEVIAListSelectedValue
+                            ValveObj.EventFirstObject(index) = CMB_EventFirstObject_SecondEvent.AFTListSelectedValue
 
                         If (CMB_EventSecondLocation_SecondEvent.SelectedIndex >= 0) Then _
-                            ValveObj.EventSecondLocation(index) = CMB_EventSecondLocation_SecondEvent.RENVEVIAListSelectedValue
+                            ValveObj.EventSecondLocation(index) = CMB_EventSecondLocation_SecondEvent.AFTListSelectedValue
                         If (CMB_EventSecondObject_SecondEvent.SelectedIndex >= 0) Then _
-                            ValveObj.EventSecondObject(index) = CMB_EventSecondObject_SecondEvent.RENVEVIAListSelectedValue
+                            ValveObj.EventSecondObject(index) = CMB_EventSecondObject_SecondEvent.AFTListSelectedValue
                     End If
 
             End Select
@@ -659,7 +659,7 @@ Partial Friend Class ThreeWayForm
 		With CMB_EventParameter_SecondEvent
 			
 			If (.SelectedIndex >= 0) Then _
-				Call LoadFieldsforEvent(.RENVEVIAListSelectedValue, FRM_EventTab_SecondEvent, Me, 1)
+				Call LoadFieldsforEvent(.AFTListSelectedValue, FRM_EventTab_SecondEvent, Me, 1)
 			
 		End With
 		

@@ -99,15 +99,15 @@ Partial Module WORKMOD
         ' order.
         FORMWorkspace.UndoString = "NumberOfJunctions=" & ToSTR(NumberSelectedJunctions) & vbCrLf
         ' Bounds are recomputed first so the offset is measured from the current selection.
-        Diagram.AFTBoundsCompute(True)
-        DiagramBnds = Diagram.AFTBoundsAll
-        With Diagram.AFTBoundsSelectedAll
+        Diagram.RENVEVIABoundsCompute(True)
+        DiagramBnds = Diagram.RENVEVIABoundsAll
+        With Diagram.RENVEVIABoundsSelectedAll
 
             ' The offset is the distance from the selection's top-left corner to the free spot
             ' found below and to the right of it.
-            StartPt = Diagram.AFTGetAvailableRectangle(Diagram.AFTBoundsSelectedAll, New PointF(Diagram.AFTBoundsSelectedAll.Right, Diagram.AFTBoundsSelectedAll.bottom))
-            AwayX = StartPt.X - Diagram.AFTBoundsSelectedAll.Left
-            AwayY = StartPt.Y - Diagram.AFTBoundsSelectedAll.Top
+            StartPt = Diagram.RENVEVIAGetAvailableRectangle(Diagram.RENVEVIABoundsSelectedAll, New PointF(Diagram.RENVEVIABoundsSelectedAll.Right, Diagram.RENVEVIABoundsSelectedAll.bottom))
+            AwayX = StartPt.X - Diagram.RENVEVIABoundsSelectedAll.Left
+            AwayY = StartPt.Y - Diagram.RENVEVIABoundsSelectedAll.Top
 
             ' Rounds a partial cell up to the next whole multiple of the cell width. With a width
             ' of 10, an offset of 23 becomes (2 + 1) * 10 = 30. Exact multiples, including 0, are
@@ -309,8 +309,8 @@ Partial Module WORKMOD
         StartPt.Y = 0
         ' Centre for scrolling. With bounds right = 500, a selection 100 wide and 60 high, and an
         ' offset of (40, 20), the view centres on (500 + 32 + 50 + 40, 30 + 20) = (622, 50).
-        StartPt.X = DiagramBnds.Right + 32 + (Diagram.AFTBoundsSelectedAll.Right - Diagram.AFTBoundsSelectedAll.Left) / 2
-        StartPt.Y = (Diagram.AFTBoundsSelectedAll.bottom - Diagram.AFTBoundsSelectedAll.Top) / 2
+        StartPt.X = DiagramBnds.Right + 32 + (Diagram.RENVEVIABoundsSelectedAll.Right - Diagram.RENVEVIABoundsSelectedAll.Left) / 2
+        StartPt.Y = (Diagram.RENVEVIABoundsSelectedAll.bottom - Diagram.RENVEVIABoundsSelectedAll.Top) / 2
         ' SCROLL TO THE NEW OBJECTS
         Diagram.RescaleWithCenter(Diagram.DocScale, New PointF(StartPt.X + AwayX, StartPt.Y + AwayY))
 

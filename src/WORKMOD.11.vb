@@ -196,7 +196,7 @@ Partial Module WORKMOD
 
 
 
-        Vw.AFTGridLineColor = Settings.GridColor()
+        Vw.RENVEVIAGridLineColor = Settings.GridColor()
 
         Vw.Font = Settings.Font
 
@@ -248,11 +248,11 @@ Partial Module WORKMOD
 
         ' Any draw mode other than Orthogonal or Isometric draws pipes as straight lines.
         If WorkspacePref.PipeDrawMode = PipeDrawModeEnum.Orthogonal Then
-            Vw.AFTPipeDrawStyle = RENVEVIADiagram.AFTPipeDrawStyleEnum.Orthogonal
+            Vw.RENVEVIAPipeDrawStyle = RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Orthogonal
         ElseIf WorkspacePref.PipeDrawMode = PipeDrawModeEnum.Isometric Then
-            Vw.AFTPipeDrawStyle = RENVEVIADiagram.AFTPipeDrawStyleEnum.Isometric
+            Vw.RENVEVIAPipeDrawStyle = RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Isometric
         Else
-            Vw.AFTPipeDrawStyle = RENVEVIADiagram.AFTPipeDrawStyleEnum.Line
+            Vw.RENVEVIAPipeDrawStyle = RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Line
         End If
 
         ' UpdateImages can be passed as False to skip refreshing junction images.

@@ -540,7 +540,7 @@ Partial Module WORKMOD
                             'This is a junction. Move this guy a grid distance to the right
 
                             'Moving diagram for proper orthogonal and isometric handling
-                            If diagram.AFTPipeDrawStyle = RENVEVIADiagram.AFTPipeDrawStyleEnum.Isometric Then
+                            If diagram.RENVEVIAPipeDrawStyle = RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Isometric Then
                                 ' In isometric mode the step is the isometric snap distance
                                 ' instead of the grid cell width.
                                 Call jct.DoMove(diagram, jct.Location, New PointF(jct.Location.X + CType(diagram.Grid, AFTViewGrid).AFTIsometricSnapRightDistance, jct.Location.Y))

@@ -28,7 +28,7 @@ Partial Module WORKMOD
 
         ' Bounds are computed over the selection before any move. They are not recomputed while
         ' items move below.
-        Diagram.AFTBoundsCompute(True)
+        Diagram.RENVEVIABoundsCompute(True)
         ' With an empty selection nothing is moved.
         If Diagram.Selection.Count = 0 Then
         Else
@@ -36,15 +36,15 @@ Partial Module WORKMOD
             ' objtypeBoth, pipes and junctions align to the bounds of the whole selection.
             Select Case Objs
                 Case COMPDATA.objtypesEnum.objtypeBoth
-                    b = Diagram.AFTBoundsSelectedAll
+                    b = Diagram.RENVEVIABoundsSelectedAll
                 Case COMPDATA.objtypesEnum.objtypePipe
-                    b = Diagram.AFTBoundsSelectedPipes
+                    b = Diagram.RENVEVIABoundsSelectedPipes
                 Case COMPDATA.objtypesEnum.objtypeJct
-                    b = Diagram.AFTBoundsSelectedJunctions
+                    b = Diagram.RENVEVIABoundsSelectedJunctions
             End Select
             'align junctions
             If Objs = COMPDATA.objtypesEnum.objtypeBoth Or Objs = COMPDATA.objtypesEnum.objtypeJct Then
-                For Each ObjJct In Diagram.AFTListJunctionsSelected
+                For Each ObjJct In Diagram.RENVEVIAListJunctionsSelected
                     Select Case align
                         ' Each junction moves by the gap between its image edge and the selection
                         ' edge, applied to Location, so any offset between Location and Image is
@@ -108,7 +108,7 @@ Partial Module WORKMOD
             'align pipes
             If Objs = COMPDATA.objtypesEnum.objtypeBoth Or Objs = COMPDATA.objtypesEnum.objtypePipe Then
                 'use go selection's bounds here:
-                For Each ObjPipe In Diagram.AFTListPipesSelected
+                For Each ObjPipe In Diagram.RENVEVIAListPipesSelected
                     Select Case align
                         ' For pipes, the point passed to doMove is the new top-left of the link's
                         ' bounds, not a junction Location.
@@ -123,7 +123,7 @@ Partial Module WORKMOD
                         ' 180.
                         Case AlignObjectsEnum.Centers
                             'get midpoint of group and move Pipes accordingly
-                            sngValue = (Diagram.AFTBoundsSelectedPipes.Right - b.Left) / 2 + b.Left
+                            sngValue = (Diagram.RENVEVIABoundsSelectedPipes.Right - b.Left) / 2 + b.Left
                             'move this object
                             doMove(Diagram, ObjPipe, New PointF(sngValue - ObjPipe.RealLink.Width / 2, ObjPipe.RealLink.Top))
                         Case AlignObjectsEnum.Lefts
@@ -137,7 +137,7 @@ Partial Module WORKMOD
                         ' middle lands on the midpoint.
                         Case AlignObjectsEnum.Middles
                             'get midpoint of group and move Pipes accordingly
-                            sngValueY = (Diagram.AFTBoundsSelectedPipes.bottom - b.Top) / 2 + b.Top
+                            sngValueY = (Diagram.RENVEVIABoundsSelectedPipes.bottom - b.Top) / 2 + b.Top
                             'move this object
                             doMove(Diagram, ObjPipe, New PointF(ObjPipe.RealLink.Left, sngValueY - ObjPipe.RealLink.Height / 2))
 

@@ -255,7 +255,7 @@ Partial Module WORKMOD
             ' while DoingProcessClipStr is set.
             If (My.Computer.Keyboard.ShiftKeyDown Or My.Computer.Keyboard.CtrlKeyDown) And Not DoingProcessClipStr Then
                 'do nothing
-            ElseIf FORMWorkspace.DiagramWS.GridSnapDrag = GoViewSnapStyle.After Or FORMWorkspace.DiagramWS.AFTPipeDrawStyle = RENVEVIADiagram.AFTPipeDrawStyleEnum.Isometric Then
+            ElseIf FORMWorkspace.DiagramWS.GridSnapDrag = GoViewSnapStyle.After Or FORMWorkspace.DiagramWS.AFTPipeDrawStyle = RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Isometric Then
                 ' The junction is snapped first, then moved off any junction it now overlaps.
                 GlobalMod.JctObj(JctIndex).GoJunction.AFTSnapToGrid(WrkSpace)
                 MoveJunctionOffAJunction((GlobalMod.JctObj(JctIndex).GoJunction), WrkSpace, False)
