@@ -1,6 +1,6 @@
 Option Compare Text
 
-Imports RENVEVIADiagramGlobal
+Imports AFTDiagramGlobal
 
 ''' <summary>
 ''' This is a GoView drawing surface for pipe networks, covering sheet size, zoom, selection bounds,
@@ -23,10 +23,10 @@ Imports RENVEVIADiagramGlobal
 
     Friend Property RENVEVIAListPipesSelected As List(Of AFTDiagramPipe) = New List(Of AFTDiagramPipe)
     Friend Property RENVEVIAListJunctionsSelected As List(Of AFTDiagramJunction) = New List(Of AFTDiagramJunction)
-    Friend Property RENVEVIABoundsSelectedPipes As New WORKMOD.RENVEVIABounds
-    Friend Property RENVEVIABoundsSelectedAnnotations As New WORKMOD.RENVEVIABounds
-    Friend Property RENVEVIABoundsSelectedJunctions As New WORKMOD.RENVEVIABounds
-    Friend Property RENVEVIABoundsSelectedAll As New WORKMOD.RENVEVIABounds
+    Friend Property RENVEVIABoundsSelectedPipes As New WORKMOD.AFTBounds
+    Friend Property RENVEVIABoundsSelectedAnnotations As New WORKMOD.AFTBounds
+    Friend Property RENVEVIABoundsSelectedJunctions As New WORKMOD.AFTBounds
+    Friend Property RENVEVIABoundsSelectedAll As New WORKMOD.AFTBounds
 
     Friend Property RENVEVIAMaxPrintPages As Integer = 100
     Friend Property RENVEVIACancelPrint As Boolean
@@ -409,7 +409,7 @@ Imports RENVEVIADiagramGlobal
         End Set
     End Property
 
-    Friend Function RENVEVIAGetAvailableRectangle(b As WORKMOD.RENVEVIABounds, startpoint As PointF) As RectangleF
+    Friend Function RENVEVIAGetAvailableRectangle(b As WORKMOD.AFTBounds, startpoint As PointF) As RectangleF
         Return RENVEVIAGetAvailableRectangle(b.Right - b.Left, b.bottom - b.Top, startpoint)
     End Function
 

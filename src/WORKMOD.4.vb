@@ -89,7 +89,7 @@ Partial Module WORKMOD
 		MaxPipe = MaxPipeIndex
 		
 		PrePastePictureBounds = Diagram.RENVEVIABoundsAll
-		Dim tBounds As RENVEVIABounds
+		Dim tBounds As AFTBounds
 		tBounds = Diagram.RENVEVIABoundsSelectedAll
         Dim PastePoint As New System.Drawing.PointF(tBounds.Right, tBounds.bottom)
         Dim availBounds As System.Drawing.RectangleF

@@ -29,7 +29,7 @@ Partial Module WORKMOD
     Public DragBitmap As Bitmap  'the drag bitmap global to be transparent
     Public DragBitMapTop As Integer
     Public DragBitMapLeft As Integer
-    Public LastCopySelectionBounds As New RENVEVIABounds
+    Public LastCopySelectionBounds As New AFTBounds
     Public ClipStringBounds As New RENVEVIABounds
     Public DisableMouseWheel As Boolean = False
     Public IconFormXpand As Boolean
