@@ -624,7 +624,7 @@ Partial Friend Class GraphDataForm
         ValidateMe()
     End Sub
 
-    Private Sub LST_TransientJunctions_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub LST_TransientJunctions_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles LST_TransientJunctions.SelectedIndexChanged
         ' Enable delete button (checking done every time selection changes happens
         btn_TransientJunctionsRemoveJunction.Enabled = True
     End Sub

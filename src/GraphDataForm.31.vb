@@ -433,11 +433,11 @@ Partial Friend Class GraphDataForm
 
     '__________________________________________________________________________________
 #Region "Pressure Versus Solids"
-    Private Sub txt_PvSFlowEnd_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txt_PvSFlowEnd_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt_PvSFlowEnd.TextChanged
         ValidateMe()
     End Sub
 
-    Private Sub txt_PvSFlowStart_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txt_PvSFlowStart_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt_PvSFlowStart.TextChanged
         ValidateMe()
     End Sub
 

@@ -136,7 +136,7 @@ Partial Friend Class GraphForm
         GraphReset(GraphAreaEnum.TimeLabel)
     End Sub
 
-    Private Sub pnlTime_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub pnlTime_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles pnlTime.Resize
     End Sub
 
     Private Sub lblAnimation_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblAnimation.Resize

@@ -6,6 +6,45 @@ Partial Friend Class GraphForm
 
 #Region "GRAPH EVENT HANDLERS"
 
+    Private Sub GRA_Data_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles GRA_Data.MouseDown
+
+        ' Mouse handling is skipped during animation playback.
+        If AnimationMode = GlobalMod.AnimationModeEnum.AnimationModePlay Or docGraphTiler.ControllerGraphAnimationMode = GlobalMod.AnimationModeEnum.AnimationModePlay Then
+            Exit Sub
+        End If
+
+        MouseDownLoc = e.Location
+        startpoint = New PointF(e.X, e.Y)
+        If e.Button <> System.Windows.Forms.MouseButtons.Left Then Exit Sub
+
+        ' A press on the legend, the title or an axis title starts dragging it; MouseMove places it
+        ' and MouseUp ends the drag.
+        Dim hitInfo As ChartHitInfo = GRA_Data.CalcHitInfo(e.Location)
+        Select Case hitInfo.HitTest
+            Case ChartHitTest.Legend
+                StartLegendDrag = True
+            Case ChartHitTest.ChartTitle
+                StartTitleDrag = True
+            Case ChartHitTest.AxisTitle
+                If hitInfo.HitObject Is GraphAxisX.Title Then
+                    StartAxisXDrag = True
+                ElseIf hitInfo.HitObject Is GraphAxisY.Title Then
+                    StartAxisYDrag = True
+                ElseIf hitInfo.HitObject Is GraphAxisY2.Title Then
+                    StartAxisY2Drag = True
+                End If
+            Case Else
+                ' Peak picking starts a selection box on the same terms MouseUp ends it.
+                If GraphGraphset.GraphType = GraphDataForm.formusageEnum.formusagePFA And ScenarioMgr.ActiveScenario.ReadOnlyScenarioFlag = 0 Then
+                    If CalculateDiagramBounds().Contains(e.Location) Then
+                        AnnotationsRemove()
+                        firstSelectionCorner = e.Location
+                    End If
+                End If
+        End Select
+
+    End Sub
+
     Private Sub GRA_Data_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles GRA_Data.MouseMove
 
         ' Mouse handling is skipped during animation playback.

@@ -95,7 +95,7 @@ Partial Friend Class MDI_Form
 
     End Sub
 
-    Private Sub tb_SHOWOP_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tb_SHOWOP_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tb_SHOWOP.SelectedIndexChanged
         OUTPUT.ArrangeFormOutput()
     End Sub
 

@@ -418,7 +418,7 @@ Partial Friend Class TankForm
 		GRD_TransientData_SecondTransient.Editor.ContextMenuStrip = mEditGrid
 	End Sub
 
-	Private Sub GRD_TankVolume_BeforeMouseDown(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.BeforeMouseDownEventArgs)
+	Private Sub GRD_TankVolume_BeforeMouseDown(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.BeforeMouseDownEventArgs) Handles GRD_TankVolume.BeforeMouseDown
 		If e.Button = System.Windows.Forms.MouseButtons.Right Then
 			' The volume table has no time axis, so the add-time item is hidden on this shared
 			' menu.
@@ -427,7 +427,7 @@ Partial Friend Class TankForm
 			e.Cancel = True
 		End If
 	End Sub
-	Private Sub GRD_TankVolume_SetupEditor(ByVal sender As System.Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs)
+	Private Sub GRD_TankVolume_SetupEditor(ByVal sender As System.Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles GRD_TankVolume.SetupEditor
 		GRD_TankVolume.Editor.ContextMenuStrip = mEditGrid
 	End Sub
 	''' <summary>

@@ -527,7 +527,7 @@ Partial Friend Class TankForm
 
     End Sub
 
-    Private Sub BTN_Cancel_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub BTN_Cancel_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles BTN_Cancel.Click
         ' Cancelled and DialogResult are both set before closing, for callers that check either
         ' one.
         Cancelled = True
@@ -536,24 +536,24 @@ Partial Friend Class TankForm
         Me.Close()
     End Sub
 
-    Private Sub BTN_ClearText_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub BTN_ClearText_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles BTN_ClearText.Click
         TXT_Notes.Text = ""
         ' The extra parentheses pass a copy of the text, so CheckNotesOnTab cannot change the box
         ' even if its parameter is ByRef.
         Call CheckNotesOnTab(TAB_Notes, (TXT_Notes.Text))
     End Sub
 
-    Private Sub TXT_Notes_Leave(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub TXT_Notes_Leave(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles TXT_Notes.Leave
         Call CheckNotesOnTab(TAB_Notes, (TXT_Notes.Text))
     End Sub
 
-    Private Sub BTN_Help_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub BTN_Help_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles BTN_Help.Click
 
         Get_Help(541)
 
     End Sub
 
-    Private Sub BTN_Jump_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub BTN_Jump_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles BTN_Jump.Click
 
         Dim New_FindFrm As New FindFrm
 
@@ -605,6 +605,27 @@ Partial Friend Class TankForm
 
         End With
 
+    End Sub
+
+    Private Sub BTN_DepthDefault_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles BTN_DepthDefault.Click
+        ' The depth or elevation choice becomes the one new tanks start with, stored as
+        ' Transfer_Tank_Data stores UsePipeElevation.
+        If OPT_DepthType_Depth.Checked Then
+            COMPDATA.ParameterData.TankDefaultUseElevation = 0
+        Else
+            COMPDATA.ParameterData.TankDefaultUseElevation = -1
+        End If
+    End Sub
+
+    Private Sub GRD_TankVolume_SelChange(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles GRD_TankVolume.SelChange
+        If LoadFlag Then Exit Sub
+        If Popup = True Then Exit Sub
+        GridCellChange = True
+        'Make sure to highlight text in single cell even after clicking the grid
+        With GRD_TankVolume
+            If .Visible And .Enabled Then .Focus()
+        End With
+        GridCellChange = False
     End Sub
 
     Private Sub BTN_OK_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles BTN_OK.Click

@@ -234,7 +234,7 @@ Partial Friend Class TankForm
         LoadTransientGridHeaders()
     End Sub
 
-    Private Sub CMB_TankVolumeUnits_SelectedIndexChanged(eventSender As System.Object, eventArgs As System.EventArgs)
+    Private Sub CMB_TankVolumeUnits_SelectedIndexChanged(eventSender As System.Object, eventArgs As System.EventArgs) Handles CMB_TankVolumeUnits.SelectedIndexChanged
         LoadVolumeGridHeaders()
     End Sub
 
@@ -292,7 +292,7 @@ Partial Friend Class TankForm
         End If
     End Sub
 
-    Private Sub GRD_TankVolume_AfterEdit(eventSender As System.Object, eventArgs As C1.Win.C1FlexGrid.RowColEventArgs)
+    Private Sub GRD_TankVolume_AfterEdit(eventSender As System.Object, eventArgs As C1.Win.C1FlexGrid.RowColEventArgs) Handles GRD_TankVolume.AfterEdit
         RowOnFocus = 0
         ColOnFocus = 0
     End Sub
@@ -302,7 +302,7 @@ Partial Friend Class TankForm
     ''' the numeric check. An empty cell is accepted. Any other non-numeric text cancels the
     ''' edit.
     ''' </summary>
-    Private Sub GRD_TankVolume_ValidateEdit(eventSender As System.Object, eventArgs As C1.Win.C1FlexGrid.ValidateEditEventArgs)
+    Private Sub GRD_TankVolume_ValidateEdit(eventSender As System.Object, eventArgs As C1.Win.C1FlexGrid.ValidateEditEventArgs) Handles GRD_TankVolume.ValidateEdit
 
         Dim ErrMsg As String
 
@@ -380,7 +380,7 @@ Partial Friend Class TankForm
         Me.Cursor = Cursors.Default
     End Sub
 
-    Private Sub PIC_AreaTableButtonImage_Click(eventSender As System.Object, eventArgs As System.EventArgs)
+    Private Sub PIC_AreaTableButtonImage_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles PIC_AreaTableButtonImage.Click
         BTN_EditAreaGrid_Click(BTN_EditAreaGrid, New System.EventArgs)
     End Sub
 
@@ -661,7 +661,7 @@ Partial Friend Class TankForm
     ''' Column 0 holds the point number and is never edited. The focus tracking is reset as
     ''' well.
     ''' </summary>
-    Private Sub GRD_TankVolume_BeforeEdit(eventSender As System.Object, eventArgs As C1.Win.C1FlexGrid.RowColEventArgs)
+    Private Sub GRD_TankVolume_BeforeEdit(eventSender As System.Object, eventArgs As C1.Win.C1FlexGrid.RowColEventArgs) Handles GRD_TankVolume.BeforeEdit
         If eventArgs.Col < 1 Then
             ColOnFocus = 0
             RowOnFocus = 0
@@ -715,7 +715,7 @@ Partial Friend Class TankForm
         End If
     End Sub
 
-    Private Sub GRD_TankVolume_KeyDownEdit(eventSender As System.Object, eventArgs As C1.Win.C1FlexGrid.KeyEditEventArgs)
+    Private Sub GRD_TankVolume_KeyDownEdit(eventSender As System.Object, eventArgs As C1.Win.C1FlexGrid.KeyEditEventArgs) Handles GRD_TankVolume.KeyDownEdit
 
 
     End Sub

@@ -238,7 +238,7 @@ Partial Class ThreeWayForm
             UpdateGridHeaderCvKvText()
         End If
     End Sub
-    Private Sub CMB_PctOpen_TabIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CMB_PctOpen_TabIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CMB_PctOpen.TabIndexChanged
     End Sub
     Private Sub ThreeWayForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' COMMENT: Implimented automatic font sizing
