@@ -32,7 +32,7 @@ Imports Northwoods.Go
 
       If Not Me.AFTCornerRectangle.IsEmpty Then
         Dim p As Pen
-        If My.Computer.Keyboard.ShiftKeyDown And FORMWorkspace.DiagramWS.AFTPipeDrawStyle <> RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Isometric Then
+        If My.Computer.Keyboard.ShiftKeyDown And FORMWorkspace.DiagramWS.RENVEVIAPipeDrawStyle <> RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Isometric Then
           p = New Pen(Brushes.Red)
           p.Width = 1
           p.DashStyle = System.Drawing.Drawing2D.DashStyle.Dash
@@ -40,7 +40,7 @@ Imports Northwoods.Go
           g.DrawRectangle(p, Me.AFTCornerRectangle.X, Me.AFTCornerRectangle.Y, Me.AFTCornerRectangle.Width, Me.AFTCornerRectangle.Height)
         End If
       End If
-      If FORMWorkspace.DiagramWS.AFTPipeDrawStyle = RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Isometric Then
+      If FORMWorkspace.DiagramWS.RENVEVIAPipeDrawStyle = RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Isometric Then
         If TypeOf view Is RENVEVIADiagram Then
           Dim myview As RENVEVIADiagram
           myview = CType(view, RENVEVIADiagram)
@@ -280,7 +280,7 @@ Imports Northwoods.Go
       End Try
     ElseIf Document.Name.Trim = "" Then
       MyBase.SetPoint(i, p)
-    ElseIf My.Computer.Keyboard.ShiftKeyDown And FORMWorkspace.DiagramWS.AFTPipeDrawStyle <> RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Isometric Then ' SHIFT is held down - Start Orthogonal Sketch
+    ElseIf My.Computer.Keyboard.ShiftKeyDown And FORMWorkspace.DiagramWS.RENVEVIAPipeDrawStyle <> RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Isometric Then ' SHIFT is held down - Start Orthogonal Sketch
       Try
 
         ' The orthogonal sketch applies only when this pipe is the sole selection and the moved

@@ -49,7 +49,7 @@ Public Class AFTViewGrid
 	Public Overrides Function SnapPoint(ByVal p As System.Drawing.PointF, ByVal obj As Northwoods.Go.GoObject, ByVal view As Northwoods.Go.GoView) As System.Drawing.PointF
 		'must not snap to orthogonal axis when in Iso drawing mode
 
-		If CType(view, RENVEVIADiagram).AFTPipeDrawStyle = RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Isometric Then
+		If CType(view, RENVEVIADiagram).RENVEVIAPipeDrawStyle = RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Isometric Then
 			Return GetIsoGridPoint(p)
 		Else
 			Return MyBase.SnapPoint(p, obj, view)
@@ -299,7 +299,7 @@ Public Class AFTViewGrid
 	End Sub
 
 	Protected Overrides Sub DrawGridLines(ByVal g As System.Drawing.Graphics, ByVal view As Northwoods.Go.GoView, ByVal clipRect As System.Drawing.RectangleF)
-		If CType(Me.View, RENVEVIADiagram).AFTPipeDrawStyle = RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Isometric Then
+		If CType(Me.View, RENVEVIADiagram).RENVEVIAPipeDrawStyle = RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Isometric Then
 			DrawIsoGrid(g, CType(view, RENVEVIADiagram).GridLineColor, CType(view, RENVEVIADiagram).GridLineDashStyle)
 		Else
 			MyBase.DrawGridLines(g, view, clipRect)

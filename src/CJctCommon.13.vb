@@ -104,77 +104,77 @@ Partial Friend Class CJctCommon
         End Select
         LabelText = FullLabelText
 
-        GoJunction.RENVEVIALabel.SCLabelColor = WorkspacePref.ClosedJctColor
+        GoJunction.AFTLabel.SCLabelColor = WorkspacePref.ClosedJctColor
         If WorkspacePref.UseClosedSymbols = True Then
             If mvarSpecialCondition > 0 Then 'if there is a special condation then display it
-                GoJunction.RENVEVIALabel.SCLabelText = Trim(WorkspacePref.ClosedJctSymbol)
+                GoJunction.AFTLabel.SCLabelText = Trim(WorkspacePref.ClosedJctSymbol)
             Else
-                GoJunction.RENVEVIALabel.SCLabelText = ""
+                GoJunction.AFTLabel.SCLabelText = ""
             End If
         Else
-            GoJunction.RENVEVIALabel.SCLabelText = ""
+            GoJunction.AFTLabel.SCLabelText = ""
         End If
         ' A single space in the symbol preference means the symbol is turned off.
         If WorkspacePref.GSCVariable = " " Then
         Else
             If IsGSCVariable = True And FORMMDI.gscAccess = gscAccessEnum.gscAccessUse Then
-                GoJunction.RENVEVIALabel.SCLabelText = Trim(WorkspacePref.GSCVariable) & GoJunction.RENVEVIALabel.SCLabelText
+                GoJunction.AFTLabel.SCLabelText = Trim(WorkspacePref.GSCVariable) & GoJunction.AFTLabel.SCLabelText
             End If
         End If
         If WorkspacePref.GSCGoal = " " Then
         Else
             If IsGSCGoal = True And FORMMDI.gscAccess = gscAccessEnum.gscAccessUse Then
-                GoJunction.RENVEVIALabel.SCLabelText = Trim(WorkspacePref.GSCGoal) & GoJunction.RENVEVIALabel.SCLabelText
+                GoJunction.AFTLabel.SCLabelText = Trim(WorkspacePref.GSCGoal) & GoJunction.AFTLabel.SCLabelText
             End If
         End If
         ' Each symbol is prepended, so the symbols applied later appear further left. From left to
         ' right the order is transient, goal, variable, closed.
         If (FORMMDI.AnalysisType = analysisTypeEnum.analysisTypeTransientXTS Or FORMMDI.AnalysisType = analysisTypeEnum.analysisTypeTransientWH) And TransientDataExists() Then
             If TransientSpecialCondition = 1 Then
-                GoJunction.RENVEVIALabel.SCLabelText = Trim(WorkspacePref.TransientSpecialConditionSymbol) & GoJunction.RENVEVIALabel.SCLabelText
+                GoJunction.AFTLabel.SCLabelText = Trim(WorkspacePref.TransientSpecialConditionSymbol) & GoJunction.AFTLabel.SCLabelText
             Else
-                GoJunction.RENVEVIALabel.SCLabelText = Trim(WorkspacePref.TransientExistsSymbol) & GoJunction.RENVEVIALabel.SCLabelText
+                GoJunction.AFTLabel.SCLabelText = Trim(WorkspacePref.TransientExistsSymbol) & GoJunction.AFTLabel.SCLabelText
             End If
         End If
         ' Status symbols are cleared whenever there is no label text, so they never appear alone;
         ' for example, ShowNumber produces no text.
-        If FullLabelText.Trim = "" Then GoJunction.RENVEVIALabel.SCLabelText = ""
+        If FullLabelText.Trim = "" Then GoJunction.AFTLabel.SCLabelText = ""
 
         ' LabelX and LabelY are offsets from the image, so the label moves with the icon.
-        GoJunction.RENVEVIALabel.Left = LabelX + GoJunction.Image.Left
-        GoJunction.RENVEVIALabel.Top = LabelY + GoJunction.Image.Top
+        GoJunction.AFTLabel.Left = LabelX + GoJunction.Image.Left
+        GoJunction.AFTLabel.Top = LabelY + GoJunction.Image.Top
 
         If FORMMenus.tb_View_ShowObjectStatus.Pressed = True And Defined = False Then
-            GoJunction.RENVEVIALabel.TextColor = WorkspacePref.UndefinedColor
+            GoJunction.AFTLabel.TextColor = WorkspacePref.UndefinedColor
         Else
-            GoJunction.RENVEVIALabel.TextColor = WorkspacePref.JctLabelColor
+            GoJunction.AFTLabel.TextColor = WorkspacePref.JctLabelColor
         End If
 
         If WSLabelFont Is Nothing Then
-            GoJunction.RENVEVIALabel.Font = WorkspacePref.Font
+            GoJunction.AFTLabel.Font = WorkspacePref.Font
         Else
-            GoJunction.RENVEVIALabel.Font = WSLabelFont
+            GoJunction.AFTLabel.Font = WSLabelFont
         End If
         ' Only labels at the default location are realigned; a label placed by hand keeps its
         ' position.
         If WSLabelDefaultLocation = True Then
             Select Case WorkspacePref.JctLabelLoc
                 Case labelLocationEnum.labelAbove
-                    GoJunction.RENVEVIAAlignLabel(AFTDiagramAlign.TopCenter)
+                    GoJunction.AFTAlignLabel(AFTDiagramAlign.TopCenter)
                 Case labelLocationEnum.labelAboveRight
-                    GoJunction.RENVEVIAAlignLabel(AFTDiagramAlign.TopRight)
+                    GoJunction.AFTAlignLabel(AFTDiagramAlign.TopRight)
                 Case labelLocationEnum.labelRight
-                    GoJunction.RENVEVIAAlignLabel(AFTDiagramAlign.Right)
+                    GoJunction.AFTAlignLabel(AFTDiagramAlign.Right)
                 Case labelLocationEnum.labelBelowRight
-                    GoJunction.RENVEVIAAlignLabel(AFTDiagramAlign.BottomRight)
+                    GoJunction.AFTAlignLabel(AFTDiagramAlign.BottomRight)
                 Case labelLocationEnum.labelBelow
-                    GoJunction.RENVEVIAAlignLabel(AFTDiagramAlign.BottomCenter)
+                    GoJunction.AFTAlignLabel(AFTDiagramAlign.BottomCenter)
                 Case labelLocationEnum.labelBelowLeft
-                    GoJunction.RENVEVIAAlignLabel(AFTDiagramAlign.BottomLeft)
+                    GoJunction.AFTAlignLabel(AFTDiagramAlign.BottomLeft)
                 Case labelLocationEnum.labelLeft
-                    GoJunction.RENVEVIAAlignLabel(AFTDiagramAlign.Left)
+                    GoJunction.AFTAlignLabel(AFTDiagramAlign.Left)
                 Case labelLocationEnum.labelAboveLeft
-                    GoJunction.RENVEVIAAlignLabel(AFTDiagramAlign.TopLeft)
+                    GoJunction.AFTAlignLabel(AFTDiagramAlign.TopLeft)
             End Select
         Else
         End If

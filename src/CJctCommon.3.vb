@@ -118,7 +118,7 @@ Partial Friend Class CJctCommon
                                 If mvarElevationUnits <> Trim(.ElevationUnits) Then
                                     Dim Msg As String
                                     Msg = "There is an inconsistent units for the outlet elevation at junction J" & ToSTR(Number)
-                                    MsgBox(Msg, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+                                    MsgBox(Msg, MsgBoxStyle.Exclamation, AFTAppName)
                                 End If
                             End If
                         Case jctcomlistItems.jctcomlistUseInElev

@@ -343,7 +343,7 @@ Partial Friend Class CJctCommon
         End Get
         Set(ByVal value As Boolean)
             mGoJunction.Image.Movable = Not value
-            mGoJunction.RENVEVIALabel.Movable = Not value
+            mGoJunction.AFTLabel.Movable = Not value
         End Set
     End Property
 
@@ -351,7 +351,7 @@ Partial Friend Class CJctCommon
         Get
             ' This is the offset of the label's left edge from the image's left edge, not a
             ' diagram coordinate. The setter takes the same offset.
-            Return GoJunction.RENVEVIALabel.Left - GoJunction.Image.Left
+            Return GoJunction.AFTLabel.Left - GoJunction.Image.Left
         End Get
         Set(ByVal value As Single)
             ' Moving the label inside the junction can change the junction's bounds and so its
@@ -359,7 +359,7 @@ Partial Friend Class CJctCommon
             ' so only the label's offset from the image changes.
             Dim OldCenterX As Single = CenterX
             Dim OldCenterY As Single = CenterY
-            GoJunction.RENVEVIALabel.Left = GoJunction.Image.Left + value
+            GoJunction.AFTLabel.Left = GoJunction.Image.Left + value
             If GoJunction.View Is Nothing Then
                 CenterX = OldCenterX
                 CenterY = OldCenterY
@@ -369,14 +369,14 @@ Partial Friend Class CJctCommon
 
     Public Property LabelY() As Single
         Get
-            Return GoJunction.RENVEVIALabel.Top - GoJunction.Image.Top
+            Return GoJunction.AFTLabel.Top - GoJunction.Image.Top
         End Get
         Set(ByVal value As Single)
             ' Same as LabelX: the center is saved before the label moves and restored when no view
             ' is attached.
             Dim OldCenterX As Single = CenterX
             Dim OldCenterY As Single = CenterY
-            GoJunction.RENVEVIALabel.Top = GoJunction.Image.Top + value
+            GoJunction.AFTLabel.Top = GoJunction.Image.Top + value
             If GoJunction.View Is Nothing Then
                 CenterX = OldCenterX
                 CenterY = OldCenterY
@@ -487,10 +487,10 @@ Partial Friend Class CJctCommon
 
     Public Property LabelText() As String
         Get
-            Return GoJunction.RENVEVIALabel.Text
+            Return GoJunction.AFTLabel.Text
         End Get
         Set(ByVal value As String)
-            GoJunction.RENVEVIALabel.Text = value
+            GoJunction.AFTLabel.Text = value
         End Set
     End Property
 

@@ -2494,59 +2494,59 @@ Module COMPDATA
 
         Select Case GlobalMod.FORMMenus.MDIStyle
             Case C1.Win.C1Command.VisualStyle.Classic
-                Dim Renderer As New RENVEVIAToolstripRendererSystem
+                Dim Renderer As New AFTToolstripRendererSystem
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.Office2003Blue
-                Dim Renderer As New RENVEVIAToolstripRendererOffice2003Blue
+                Dim Renderer As New AFTToolstripRendererOffice2003Blue
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.Office2003Olive
-                Dim Renderer As New RENVEVIAToolstripRendererOffice2003Olive
+                Dim Renderer As New AFTToolstripRendererOffice2003Olive
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.Office2003Silver
-                Dim Renderer As New RENVEVIAToolstripRendererOffice2003Silver
+                Dim Renderer As New AFTToolstripRendererOffice2003Silver
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.Office2007Black
-                Dim Renderer As New RENVEVIAToolstripRendererOffice2007Black
+                Dim Renderer As New AFTToolstripRendererOffice2007Black
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.Office2007Blue
-                Dim Renderer As New RENVEVIAToolstripRendererOffice2007Blue
+                Dim Renderer As New AFTToolstripRendererOffice2007Blue
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.Office2007Silver
-                Dim Renderer As New RENVEVIAToolstripRendererOffice2007Silver
+                Dim Renderer As New AFTToolstripRendererOffice2007Silver
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.Office2010Black
-                Dim Renderer As New RENVEVIAToolstripRendererOffice2010Black
+                Dim Renderer As New AFTToolstripRendererOffice2010Black
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.Office2010Blue
-                Dim Renderer As New RENVEVIAToolstripRendererOffice2010Blue
+                Dim Renderer As New AFTToolstripRendererOffice2010Blue
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.Office2010Silver
-                Dim Renderer As New RENVEVIAToolstripRendererOffice2010Silver
+                Dim Renderer As New AFTToolstripRendererOffice2010Silver
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.OfficeXP
-                Dim Renderer As New RENVEVIAToolstripRendererXP
+                Dim Renderer As New AFTToolstripRendererXP
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.System
-                Dim Renderer As New RENVEVIAToolstripRendererSystem
+                Dim Renderer As New AFTToolstripRendererSystem
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.WindowsXP
-                Dim Renderer As New RENVEVIAToolstripRendererXP
+                Dim Renderer As New AFTToolstripRendererXP
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case Else
-                Dim Renderer As New RENVEVIAToolstripRendererOffice2010Silver
+                Dim Renderer As New AFTToolstripRendererOffice2010Silver
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
         End Select
@@ -3487,7 +3487,7 @@ Module COMPDATA
                 Next
                 GoJct.RemoveHexLink()
                 If Not GoJct.Document Is Nothing Then
-                    GoJct.Document.Remove(GoJct.RENVEVIALabel)
+                    GoJct.Document.Remove(GoJct.AFTLabel)
                     GoJct.Document.Remove(GoJct)
                 End If
 
@@ -3888,7 +3888,7 @@ Module COMPDATA
             For JctIndex = 1 To GlobalMod.MaxJctIndex
                 If Not GlobalMod.JctObj(JctIndex).GoJunction Is Nothing Then
                     If Not GlobalMod.JctObj(JctIndex).GoJunction.Document Is Nothing Then
-                        GlobalMod.JctObj(JctIndex).GoJunction.Document.Remove(GlobalMod.JctObj(JctIndex).GoJunction.RENVEVIALabel)
+                        GlobalMod.JctObj(JctIndex).GoJunction.Document.Remove(GlobalMod.JctObj(JctIndex).GoJunction.AFTLabel)
                         GlobalMod.JctObj(JctIndex).GoJunction.Document.Remove(GlobalMod.JctObj(JctIndex).GoJunction)
                     End If
                 End If

@@ -9,7 +9,7 @@ Imports CodeBase.GlobalMod
 
 Partial Friend Class CPipe
 
-    Private mGoPipe As RENVEVIADiagramPipe
+    Private mGoPipe As AFTDiagramPipe
     Private mvarNumber As Int32
     Private mvarName As String
     Private mvarLengthUnits As String

@@ -161,7 +161,7 @@ Partial Class CPipe
         ' A new link object replaces the removed one. It is pointed back at this pipe before its
         ' points are added.
         mGoPipe = New AFTDiagramPipe("")
-        mGoPipe.RENVEVIAPipe = Me
+        mGoPipe.AFTPipe = Me
         For i = 0 To ReversedPipes.Length - 1
             CType(mGoPipe.RealLink, Northwoods.Go.GoStroke).AddPoint(ReversedPipes(i))
         Next

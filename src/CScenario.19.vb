@@ -229,8 +229,8 @@ Partial Friend Class CScenario
 				JctObj(NewJctIndex).Number = NewJctNumber
 				LoadAndSetupJctIcon(NewJctIndex, FORMWorkspace.DiagramWS, True, 0)
 				SetupObjectLabel(JctObj(NewJctIndex).GoJunction)
-				JctObj(NewJctIndex).GoJunction.RENVEVIALabel.Text = JctObj(NewJctIndex).LabelText
-				JctObj(NewJctIndex).GoJunction.RENVEVIAAlignLabel(AFTDiagramAlign.TopCenter)
+				JctObj(NewJctIndex).GoJunction.AFTLabel.Text = JctObj(NewJctIndex).LabelText
+				JctObj(NewJctIndex).GoJunction.AFTAlignLabel(AFTDiagramAlign.TopCenter)
 				JctObj(NewJctIndex).UpdateJctLabel(True)
 				FORMWorkspace.MorphJunction(JctObj(CurJctIndex), JctObj(NewJctIndex))
 				NewJctIndex = MaxJctIndex

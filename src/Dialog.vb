@@ -2395,7 +2395,7 @@ NextGeneralInfo:
         ' Set before reading so that a freshly opened model does not ask to be saved.
         ModelSavedFlag = True
         If Not ErrorTrap Then On Error GoTo 0
-        FORMWorkspace.DiagramWS.AFTClear()
+        FORMWorkspace.DiagramWS.RENVEVIAClear()
         OpenBuildFile(ErrorFlag)
         If EXE_Mode Then On Error Resume Next
         ' Only a successful read updates captions, labels and the recent-files list.

@@ -654,20 +654,20 @@ ErrorHandler:
                         ' OptChosen 0 passes False and 1 passes True. Both options then reset only
                         ' what is in the selected lists, so the set of objects reset depends on
                         ' what AFTBoundsCompute leaves selected.
-                        FORMWorkspace.DiagramWS.AFTBoundsCompute(False)
+                        FORMWorkspace.DiagramWS.RENVEVIABoundsCompute(False)
                     Case 1
-                        FORMWorkspace.DiagramWS.AFTBoundsCompute(True)
+                        FORMWorkspace.DiagramWS.RENVEVIABoundsCompute(True)
                 End Select
 
 
-                For Each Jct In FORMWorkspace.DiagramWS.AFTListJunctionsSelected
+                For Each Jct In FORMWorkspace.DiagramWS.RENVEVIAListJunctionsSelected
                     ' The default flag must be set before the update call, which repositions the
                     ' label from that flag.
                     Jct.AFTJunction.WSLabelDefaultLocation = True 'Use the default position for the label
                     Call Jct.AFTJunction.UpdateJctLabel(True) 'Update the label position on the diagram
                 Next
 
-                For Each Pipe In FORMWorkspace.DiagramWS.AFTListPipesSelected
+                For Each Pipe In FORMWorkspace.DiagramWS.RENVEVIAListPipesSelected
                     Pipe.AFTPipe.WSLabelDefaultLocation = True 'Use the default position for the label
                     Call Pipe.AFTPipe.UpdateLabel(True) 'Update the label position on the diagram
                 Next

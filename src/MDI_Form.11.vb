@@ -334,38 +334,38 @@ Partial Friend Class MDI_Form
 		Select Case PrimaryWindowActive
 			Case PrimaryWindowEnum.WORKSPACE_WINDOW
 				With FORMWorkspace
-                    .DiagramWS.AFTBoundsCompute(True)
-                    GraphExtent = .DiagramWS.AFTBoundsSelectedAll
+                    .DiagramWS.RENVEVIABoundsCompute(True)
+                    GraphExtent = .DiagramWS.RENVEVIABoundsSelectedAll
                     CopyRect = New RectangleF(GraphExtent.Left, GraphExtent.Top, GraphExtent.Right - GraphExtent.Left, GraphExtent.bottom - GraphExtent.Top)
 
                     'Include junction labels in copy
-                    .DiagramWS.AFTSaveSelection() 'save the selection
+                    .DiagramWS.RENVEVIASaveSelection() 'save the selection
                     ' The selection stays empty while the bitmap is built from AFTLastSelection
                     ' and is refilled from that list afterwards. AFTSaveSelection has to run
                     ' first, since the restore reads back AFTLastSelection.
                     .DiagramWS.Selection.Clear()  'temporarily clear the selection
                     Dim JunctionLabels As New List(Of AFTDiagramLabel) '...temporarily build a list of junction labels matching the last selected junctions
-                    For Each o As GoObject In .DiagramWS.AFTLastSelection
+                    For Each o As GoObject In .DiagramWS.RENVEVIALastSelection
                         ' DirectCast throws unless every AFTDiagramImage in the last selection has
                         ' an AFTDiagramJunction as its ParentNode.
                         If TypeOf o Is AFTDiagramImage Then JunctionLabels.Add(DirectCast(CType(o, AFTDiagramImage).ParentNode, AFTDiagramJunction).AFTLabel)
                     Next
                     For Each lbl As AFTDiagramLabel In JunctionLabels 'add the corresponding junction labels to the last selection
-                        .DiagramWS.AFTLastSelection.Add(lbl)
+                        .DiagramWS.RENVEVIALastSelection.Add(lbl)
                     Next
-                    My.Computer.Clipboard.SetImage(.DiagramWS.GetBitmapFromCollection(.DiagramWS.AFTLastSelection))
+                    My.Computer.Clipboard.SetImage(.DiagramWS.GetBitmapFromCollection(.DiagramWS.RENVEVIALastSelection))
                     ' The restored selection also holds the junction labels added above, so after
                     ' a copy the labels stay selected.
-                    .DiagramWS.Selection.AddRange(.DiagramWS.AFTLastSelection) 'retore the selection
-                    .DiagramWS.AFTRemoveSelectionHandles()
+                    .DiagramWS.Selection.AddRange(.DiagramWS.RENVEVIALastSelection) 'retore the selection
+                    .DiagramWS.RENVEVIARemoveSelectionHandles()
                     ' End of Include Junction Labels in Copy
                 End With
 
             Case PrimaryWindowEnum.VISUAL_REPORT_WINDOW
                 With FORMVisual
-                    .DiagramVR.AFTBoundsCompute(True)
+                    .DiagramVR.RENVEVIABoundsCompute(True)
                     ' The visual report is always copied whole at scale 1, not just the selection.
-                    My.Computer.Clipboard.SetImage(.DiagramVR.GetBitmapFromCollection(.DiagramVR.Document, .DiagramVR.AFTBoundsAll, 1.0F, True))
+                    My.Computer.Clipboard.SetImage(.DiagramVR.GetBitmapFromCollection(.DiagramVR.Document, .DiagramVR.RENVEVIABoundsAll, 1.0F, True))
                 End With
 
 			Case PrimaryWindowEnum.GRAPH_RESULTS_WINDOW

@@ -400,7 +400,7 @@ Partial Friend Class MDI_Form
         FORMWorkspace.DiagramWS.AbortTransaction()
 
         '*/ Rotate selected objects
-        FORMWorkspace.DiagramWS.AFTRotateSelection(True)
+        FORMWorkspace.DiagramWS.RENVEVIARotateSelection(True)
 
         '*/ Call sub to properly update data
         SelectionMoved(FORMWorkspace.DiagramWS)
@@ -421,7 +421,7 @@ Partial Friend Class MDI_Form
         FORMWorkspace.DiagramWS.AbortTransaction()
 
         '*/ Rotate selected objects
-        FORMWorkspace.DiagramWS.AFTRotateSelection(True)
+        FORMWorkspace.DiagramWS.RENVEVIARotateSelection(True)
 
         '*/ Call sub to properly update data
         SelectionMoved(FORMWorkspace.DiagramWS)

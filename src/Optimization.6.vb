@@ -107,7 +107,7 @@ Partial Module Optimization
             If NumAddLossCostTypes = 0 Then Exit Sub
             If OptimizationData.ObjectiveCategory = Optimization.optobjCategoryEnum.optobjCatMonetary Then
                 .Dock = DockStyle.Fill
-                .InitRENVEVIAGrid(FORMOutput.Name, True)
+                .InitAFTGrid(FORMOutput.Name, True)
             Else
                 ' Non-monetary objectives leave the grid with only its reset header row.
                 Exit Sub
@@ -227,7 +227,7 @@ Err_Handler:
                 'b/c pipes and add losses cost sources frames have been loaded, load jcts so get same
                 '   sources as the two combined
                 .Dock = DockStyle.Fill
-                .InitRENVEVIAGrid(FORMOutput.Name, True)
+                .InitAFTGrid(FORMOutput.Name, True)
             Else
                 'nothing needed since frame disabled
                 Exit Sub

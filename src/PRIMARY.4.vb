@@ -1222,7 +1222,7 @@ Partial Module PRIMARY
                                 ToolIsEnabled = 0
                                 Exit For
                             Else
-                                If FORMWorkspace.DiagramWS.AFTPipeDrawStyle = AFTDiagram.AFTPipeDrawStyleEnum.Isometric Then
+                                If FORMWorkspace.DiagramWS.RENVEVIAPipeDrawStyle = RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Isometric Then
                                     ToolIsEnabled = 0
                                 Else
                                     ToolIsEnabled = -1

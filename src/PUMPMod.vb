@@ -713,7 +713,7 @@ Module PUMPMod
             ' showing while the user reads it.
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 
-            MsgBox(ErrorMsg, MsgBoxStyle.Critical, GlobalMod.RENVEVIAAppName)
+            MsgBox(ErrorMsg, MsgBoxStyle.Critical, GlobalMod.AFTAppName)
 
         End If
 

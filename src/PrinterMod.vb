@@ -518,8 +518,8 @@ Module PrinterMod
         Select Case FORMMDI.PrimaryWindowActive
             Case PrimaryWindowEnum.WORKSPACE_WINDOW
 
-                printObj = New AFTDiagram
-                FORMWorkspace.DiagramWS.AFTSaveSelection()
+                printObj = New RENVEVIADiagram
+                FORMWorkspace.DiagramWS.RENVEVIASaveSelection()
                 ' Printing works on a copy of the workspace document, so the background
                 ' picture, corner texts and pipe color resets added below do not touch the
                 ' live workspace.
@@ -543,20 +543,20 @@ Module PrinterMod
 
                 End Try
 
-                printObj.AFTPageConfiguration = PrintPageConfigs.Item(1).Clone
-                printObj.AFTPageConfiguration.ExportAs = exportAs
+                printObj.RENVEVIAPageConfiguration = PrintPageConfigs.Item(1).Clone
+                printObj.RENVEVIAPageConfiguration.ExportAs = exportAs
 
 
                 ' The title box's height is handed back to the margin on its side, and the box
                 ' is then switched off. With the workspace defaults the bottom margin goes
                 ' from 175 to 175 - 100 = 75.
-                If printObj.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Top Then
-                    printObj.AFTPageConfiguration.marginTop -= printObj.AFTPageConfiguration.BoxHeight
-                ElseIf printObj.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Bottom Then
-                    printObj.AFTPageConfiguration.marginBottom -= printObj.AFTPageConfiguration.BoxHeight
+                If printObj.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Top Then
+                    printObj.RENVEVIAPageConfiguration.marginTop -= printObj.RENVEVIAPageConfiguration.BoxHeight
+                ElseIf printObj.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Bottom Then
+                    printObj.RENVEVIAPageConfiguration.marginBottom -= printObj.RENVEVIAPageConfiguration.BoxHeight
                 End If
 
-                printObj.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.None
+                printObj.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.None
 
                 'add the background to the document too
                 Try
@@ -607,7 +607,7 @@ Module PrinterMod
                 ' The clone is stored back after printing so the next print of this view
                 ' starts from this layout. Its BoxPosition is already None, so the box height
                 ' is not subtracted from the margin a second time.
-                PrintPageConfigs(1) = printObj.AFTPageConfiguration.Clone
+                PrintPageConfigs(1) = printObj.RENVEVIAPageConfiguration.Clone
 
             Case PrimaryWindowEnum.VISUAL_REPORT_WINDOW
                 'add any background picture to be printed before adding pagenumbers.
@@ -638,43 +638,43 @@ Module PrinterMod
 
                 End Try
 
-                If FORMVisual.DiagramVR.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Top Then
-                    FORMVisual.DiagramVR.AFTPageConfiguration.marginTop -= FORMVisual.DiagramVR.AFTPageConfiguration.BoxHeight
-                ElseIf FORMVisual.DiagramVR.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Bottom Then
-                    FORMVisual.DiagramVR.AFTPageConfiguration.marginBottom -= FORMVisual.DiagramVR.AFTPageConfiguration.BoxHeight
+                If FORMVisual.DiagramVR.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Top Then
+                    FORMVisual.DiagramVR.RENVEVIAPageConfiguration.marginTop -= FORMVisual.DiagramVR.RENVEVIAPageConfiguration.BoxHeight
+                ElseIf FORMVisual.DiagramVR.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Bottom Then
+                    FORMVisual.DiagramVR.RENVEVIAPageConfiguration.marginBottom -= FORMVisual.DiagramVR.RENVEVIAPageConfiguration.BoxHeight
                 End If
 
 
-                FORMVisual.DiagramVR.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.None
-                FORMVisual.DiagramVR.AFTPageConfiguration = PrintPageConfigs(5).Clone
-                FORMVisual.DiagramVR.AFTPageConfiguration.ExportAs = exportAs
+                FORMVisual.DiagramVR.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.None
+                FORMVisual.DiagramVR.RENVEVIAPageConfiguration = PrintPageConfigs(5).Clone
+                FORMVisual.DiagramVR.RENVEVIAPageConfiguration.ExportAs = exportAs
 
                 FORMVisual.DiagramVR.Print()
 
                 ' The layout is stored back after printing so the next print of this view
                 ' starts from it.
-                PrintPageConfigs(5) = FORMVisual.DiagramVR.AFTPageConfiguration.Clone
+                PrintPageConfigs(5) = FORMVisual.DiagramVR.RENVEVIAPageConfiguration.Clone
             Case PrimaryWindowEnum.GRAPH_RESULTS_WINDOW
                 'find monitor that form is currently being displayed on and base screen capture off of that                                                            
 
                 If (FORMGraph.docGraphTiler.Graphs.Count = 0) Then
-                    DiagGraph = New AFTDiagram
+                    DiagGraph = New RENVEVIADiagram
 
                     'add images and options per page
                     GraphPic = CType(FORMGraph.GraphGetImage(Drawing.Imaging.ImageFormat.Png), Drawing.Bitmap)
-                    DiagGraph.AFTCustomPrintObjects.Add(GraphPic)
-                    DiagGraph.AFTCustomPagePrinting = True
+                    DiagGraph.RENVEVIACustomPrintObjects.Add(GraphPic)
+                    DiagGraph.RENVEVIACustomPagePrinting = True
                     DiagGraph.Margin = New Padding(10, 10, 10, 10)
-                    DiagGraph.AFTPageConfiguration = PrintPageConfigs(4).Clone
+                    DiagGraph.RENVEVIAPageConfiguration = PrintPageConfigs(4).Clone
 
-                    If (DiagGraph.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Top) Then
-                        DiagGraph.AFTPageConfiguration.marginTop -= DiagGraph.AFTPageConfiguration.BoxHeight
-                    ElseIf (DiagGraph.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Bottom) Then
-                        DiagGraph.AFTPageConfiguration.marginBottom -= DiagGraph.AFTPageConfiguration.BoxHeight
+                    If (DiagGraph.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Top) Then
+                        DiagGraph.RENVEVIAPageConfiguration.marginTop -= DiagGraph.RENVEVIAPageConfiguration.BoxHeight
+                    ElseIf (DiagGraph.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Bottom) Then
+                        DiagGraph.RENVEVIAPageConfiguration.marginBottom -= DiagGraph.RENVEVIAPageConfiguration.BoxHeight
                     End If
-                    DiagGraph.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.None
+                    DiagGraph.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.None
 
-                    DiagGraph.AFTPageConfiguration.ExportAs = exportAs
+                    DiagGraph.RENVEVIAPageConfiguration.ExportAs = exportAs
 
                     ' The diagram is scaled to fit the page and printed at that scale.
                     DiagGraph.RescaleToFit()
@@ -682,7 +682,7 @@ Module PrinterMod
 
                     DiagGraph.Print()
 
-                    PrintPageConfigs(4) = DiagGraph.AFTPageConfiguration.Clone
+                    PrintPageConfigs(4) = DiagGraph.RENVEVIAPageConfiguration.Clone
 
                 Else
                     Dim r As Rectangle = FORMGraph.docGraphTiler.ClientRectangle
@@ -728,84 +728,84 @@ Module PrinterMod
                     If _subform.ShowDialog = DialogResult.OK Then
                         Select Case _subform.OptChosen
                             Case 0 'single graph
-                                DiagGraph = New AFTDiagram
+                                DiagGraph = New RENVEVIADiagram
 
                                 'add images and options per page
                                 GraphPic = CType(FORMGraph.GraphGetImage(Drawing.Imaging.ImageFormat.Png), Drawing.Bitmap)
-                                DiagGraph.AFTCustomPrintObjects.Add(GraphPic)
-                                DiagGraph.AFTCustomPagePrinting = True
+                                DiagGraph.RENVEVIACustomPrintObjects.Add(GraphPic)
+                                DiagGraph.RENVEVIACustomPagePrinting = True
                                 DiagGraph.Margin = New Padding(10, 10, 10, 10)
-                                DiagGraph.AFTPageConfiguration = PrintPageConfigs(4).Clone
-                                DiagGraph.AFTPageConfiguration.ExportAs = exportAs
+                                DiagGraph.RENVEVIAPageConfiguration = PrintPageConfigs(4).Clone
+                                DiagGraph.RENVEVIAPageConfiguration.ExportAs = exportAs
 
                                 DiagGraph.RescaleToFit()
                                 DiagGraph.PrintScale = DiagGraph.DocScale
 
-                                If (DiagGraph.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Top) Then
-                                    DiagGraph.AFTPageConfiguration.marginTop -= DiagGraph.AFTPageConfiguration.BoxHeight
-                                ElseIf (DiagGraph.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Bottom) Then
-                                    DiagGraph.AFTPageConfiguration.marginBottom -= DiagGraph.AFTPageConfiguration.BoxHeight
+                                If (DiagGraph.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Top) Then
+                                    DiagGraph.RENVEVIAPageConfiguration.marginTop -= DiagGraph.RENVEVIAPageConfiguration.BoxHeight
+                                ElseIf (DiagGraph.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Bottom) Then
+                                    DiagGraph.RENVEVIAPageConfiguration.marginBottom -= DiagGraph.RENVEVIAPageConfiguration.BoxHeight
                                 End If
-                                DiagGraph.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.None
+                                DiagGraph.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.None
 
                                 DiagGraph.Print()
 
-                                PrintPageConfigs(4) = DiagGraph.AFTPageConfiguration.Clone
+                                PrintPageConfigs(4) = DiagGraph.RENVEVIAPageConfiguration.Clone
 
                             Case 1 'all on separate pages (one page per graph)
                                 Dim curImage As Bitmap
-                                DiagGraph = New AFTDiagram
+                                DiagGraph = New RENVEVIADiagram
                                 'add images and options per page
                                 GraphNum = 0
                                 ' The main graph's image comes first, then each tiled graph's
                                 ' image in the order the dictionary yields them.
                                 curImage = CType(FORMGraph.docGraphTiler.GraphTilerMainUC1.Graph.GraphGetImage(Drawing.Imaging.ImageFormat.Png), Drawing.Bitmap)
-                                DiagGraph.AFTCustomPrintObjects.Add(curImage)
-                                DiagGraph.AFTCustomPagePrinting = True
+                                DiagGraph.RENVEVIACustomPrintObjects.Add(curImage)
+                                DiagGraph.RENVEVIACustomPagePrinting = True
                                 For Each _g As GraphForm In FORMGraph.docGraphTiler.Graphs.Values
                                     curImage = CType(_g.GraphGetImage(Drawing.Imaging.ImageFormat.Png), Drawing.Bitmap)
-                                    DiagGraph.AFTCustomPrintObjects.Add(curImage)
+                                    DiagGraph.RENVEVIACustomPrintObjects.Add(curImage)
                                 Next
                                 DiagGraph.Margin = New Padding(10, 10, 10, 10)
-                                DiagGraph.AFTPageConfiguration = PrintPageConfigs(4).Clone
+                                DiagGraph.RENVEVIAPageConfiguration = PrintPageConfigs(4).Clone
 
-                                If (DiagGraph.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Top) Then
-                                    DiagGraph.AFTPageConfiguration.marginTop -= DiagGraph.AFTPageConfiguration.BoxHeight
-                                ElseIf (DiagGraph.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Bottom) Then
-                                    DiagGraph.AFTPageConfiguration.marginBottom -= DiagGraph.AFTPageConfiguration.BoxHeight
+                                If (DiagGraph.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Top) Then
+                                    DiagGraph.RENVEVIAPageConfiguration.marginTop -= DiagGraph.RENVEVIAPageConfiguration.BoxHeight
+                                ElseIf (DiagGraph.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Bottom) Then
+                                    DiagGraph.RENVEVIAPageConfiguration.marginBottom -= DiagGraph.RENVEVIAPageConfiguration.BoxHeight
                                 End If
-                                DiagGraph.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.None
-                                DiagGraph.AFTPageConfiguration.ExportAs = exportAs
+                                DiagGraph.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.None
+                                DiagGraph.RENVEVIAPageConfiguration.ExportAs = exportAs
 
                                 DiagGraph.RescaleToFit()
                                 DiagGraph.PrintScale = DiagGraph.DocScale
 
                                 DiagGraph.Print()
 
-                                PrintPageConfigs(4) = DiagGraph.AFTPageConfiguration.Clone
+                                PrintPageConfigs(4) = DiagGraph.RENVEVIAPageConfiguration.Clone
 
 
                             ' This option prints the screen capture taken above, so the layout
                             ' matches what was on screen.
                             Case 2 'all on one page.
-                                DiagGraph = New AFTDiagram
+                                DiagGraph = New RENVEVIADiagram
                                 'add images and options per page
-                                DiagGraph.AFTCustomPrintObjects.Add(image)
-                                DiagGraph.AFTCustomPagePrinting = True
+                                DiagGraph.RENVEVIACustomPrintObjects.Add(image)
+                                DiagGraph.RENVEVIACustomPagePrinting = True
                                 DiagGraph.Margin = New Padding(10, 10, 10, 10)
-                                DiagGraph.AFTPageConfiguration = PrintPageConfigs(4).Clone
+                                DiagGraph.RENVEVIAPageConfiguration = PrintPageConfigs(4).Clone
 
-                                If (DiagGraph.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Top) Then
-                                    DiagGraph.AFTPageConfiguration.marginTop -= DiagGraph.AFTPageConfiguration.BoxHeight
-                                ElseIf (DiagGraph.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Bottom) Then
-                                    DiagGraph.AFTPageConfiguration.marginBottom -= DiagGraph.AFTPageConfiguration.BoxHeight
+                                If (DiagGraph.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Top) Then
+                                    DiagGraph.RENVEVIAPageConfiguration.marginTop -= DiagGraph.RENVEVIAPageConfiguration.BoxHeight
+                                ElseIf (DiagGraph.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Bottom) Then
+                                    DiagGraph.RENVEVIAPageConfiguration.marginBottom -= DiagGraph.RENVEVIAPageConfiguration.BoxHeight
                                 End If
-                                DiagGraph.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.None
-                                DiagGraph.AFTPageConfiguration.ExportAs = exportAs
+                                DiagGraph.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.None
+                                DiagGraph.RENVEVIAPageConfiguration.ExportAs = exportAs
 
                                 DiagGraph.Print()
 
-                                PrintPageConfigs(4) = DiagGraph.AFTPageConfiguration.Clone
+                                PrintPageConfigs(4) = DiagGraph.RENVEVIAPageConfiguration.Clone
                         End Select
                     End If
                 End If
@@ -813,13 +813,13 @@ Module PrinterMod
 
             Case PrimaryWindowEnum.MODEL_DATA_WINDOW
                 Dim DialogPrinter As New PrinterForm
-                Dim Diag As New AFTDiagram
+                Dim Diag As New RENVEVIADiagram
                 Dim pf As PrintFormatProps = FORMInput.PrintFormat
                 Dim curtop As Single = 10
                 'Set up the formatting for the printer
                 Call FORMInput.SetupPrintFormatting()
-                Diag.AFTCustomPagePrinting = True
-                Diag.AFTCustomPrintSectionNewPage = pf.PrintSectionNewPage
+                Diag.RENVEVIACustomPagePrinting = True
+                Diag.RENVEVIACustomPrintSectionNewPage = pf.PrintSectionNewPage
                 'Create the diagram
                 'Print the various settings
                 SetContent(pf.General, Diag, curtop, pf.Font)
@@ -827,26 +827,26 @@ Module PrinterMod
                 SetContent(pf.Junction, Diag, curtop, pf.Font)
                 'add blank object for when user wants a section to start on a new page.
                 Diag.Document.Add(New GoText())
-                Diag.AFTPageConfiguration = PrintPageConfigs(2).Clone
+                Diag.RENVEVIAPageConfiguration = PrintPageConfigs(2).Clone
                 'Print the report
-                If (Diag.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Top) Then
-                    Diag.AFTPageConfiguration.marginTop -= Diag.AFTPageConfiguration.BoxHeight
-                ElseIf (Diag.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Bottom) Then
-                    Diag.AFTPageConfiguration.marginBottom -= Diag.AFTPageConfiguration.BoxHeight
+                If (Diag.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Top) Then
+                    Diag.RENVEVIAPageConfiguration.marginTop -= Diag.RENVEVIAPageConfiguration.BoxHeight
+                ElseIf (Diag.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Bottom) Then
+                    Diag.RENVEVIAPageConfiguration.marginBottom -= Diag.RENVEVIAPageConfiguration.BoxHeight
                 End If
-                Diag.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.None
-                Diag.AFTPageConfiguration.ExportAs = exportAs
+                Diag.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.None
+                Diag.RENVEVIAPageConfiguration.ExportAs = exportAs
 
                 Diag.Print()
-                PrintPageConfigs(2) = Diag.AFTPageConfiguration.Clone
+                PrintPageConfigs(2) = Diag.RENVEVIAPageConfiguration.Clone
             Case PrimaryWindowEnum.OUTPUT_WINDOW
                 Dim DialogPrinter As New PrinterForm
-                Dim Diag As New AFTDiagram
+                Dim Diag As New RENVEVIADiagram
                 Dim pf As PrintFormatProps = FORMOutput.PrintFormat
                 Dim curtop As Single = 10
                 Call FORMOutput.SetupPrintFormatting()
-                Diag.AFTCustomPagePrinting = True
-                Diag.AFTCustomPrintSectionNewPage = pf.PrintSectionNewPage
+                Diag.RENVEVIACustomPagePrinting = True
+                Diag.RENVEVIACustomPrintSectionNewPage = pf.PrintSectionNewPage
                 ' When model data is requested, the input form is refreshed and its sections
                 ' are added ahead of the output sections. Both use the output report's font.
                 If pf.PrintModelDataExtra Then
@@ -862,16 +862,16 @@ Module PrinterMod
                 SetContent(pf.Junction, Diag, curtop, pf.Font)
                 'add blank object for when user wants a section to start on a new page.
                 Diag.Document.Add(New GoText())
-                Diag.AFTPageConfiguration = PrintPageConfigs(3).Clone
-                If (Diag.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Top) Then
-                    Diag.AFTPageConfiguration.marginTop -= Diag.AFTPageConfiguration.BoxHeight
-                ElseIf (Diag.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Bottom) Then
-                    Diag.AFTPageConfiguration.marginBottom -= Diag.AFTPageConfiguration.BoxHeight
+                Diag.RENVEVIAPageConfiguration = PrintPageConfigs(3).Clone
+                If (Diag.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Top) Then
+                    Diag.RENVEVIAPageConfiguration.marginTop -= Diag.RENVEVIAPageConfiguration.BoxHeight
+                ElseIf (Diag.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Bottom) Then
+                    Diag.RENVEVIAPageConfiguration.marginBottom -= Diag.RENVEVIAPageConfiguration.BoxHeight
                 End If
-                Diag.AFTPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.None
-                Diag.AFTPageConfiguration.ExportAs = exportAs
+                Diag.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.None
+                Diag.RENVEVIAPageConfiguration.ExportAs = exportAs
                 Diag.Print()
-                PrintPageConfigs(3) = Diag.AFTPageConfiguration.Clone
+                PrintPageConfigs(3) = Diag.RENVEVIAPageConfiguration.Clone
         End Select
 
     End Sub

@@ -1302,7 +1302,7 @@ Imports AFTDiagramGlobal
                 Dim jct As AFTDiagramJunction = CType(docobj.Parent, AFTDiagramJunction)
                 ' Answering Yes stops the scan, so one answer covers every locked object.
                 ' Answering No returns before any link is detached or anything is moved.
-                If jct.RENVEVIAJunction.Locked Then
+                If jct.AFTJunction.Locked Then
                     If MsgBox("Some of the objects you are trying to rotate are locked.  Do you still want to rotate the objects?", MsgBoxStyle.YesNo, AFTAppName) = MsgBoxResult.Yes Then
                         Exit For
                     Else
@@ -1311,7 +1311,7 @@ Imports AFTDiagramGlobal
                 End If
             ElseIf TypeOf docobj Is AFTDiagramPipe Then
                 Dim pipe As AFTDiagramPipe = CType(docobj, AFTDiagramPipe)
-                If pipe.RENVEVIAPipe.Locked Then
+                If pipe.AFTPipe.Locked Then
                     If MsgBox("Some of the objects you are trying to rotate are locked.  Do you still want to rotate the objects?", MsgBoxStyle.YesNo, AFTAppName) = MsgBoxResult.Yes Then
                         Exit For
                     Else

@@ -3,7 +3,7 @@ Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
 
-Module SolveMod
+Partial Module SolveMod
 	''' <summary>
 	''' Sized per junction by the solver setup; element 0 is unused.
 	''' </summary>

@@ -429,7 +429,7 @@ Partial Module SolveMod
             COMMON.ShowMessage(Msg, MessageBoxIcon.Error, MessageBoxButtons.OK, 583)
             If Not GlobalMod.BatchMode Then
                 Msg = "Do you still want to run this model?"
-                Answer = MsgBox(Msg, MsgBoxStyle.YesNo, GlobalMod.RENVEVIAAppName)
+                Answer = MsgBox(Msg, MsgBoxStyle.YesNo, GlobalMod.AFTAppName)
                 If Answer = vbYes Then
                     CurvesOK = True
                 End If

@@ -71,7 +71,7 @@ Module Solver3
             .Visible = False
             .Tag = FORMOutput.GridTagPipeTransient
             .Dock = DockStyle.Fill
-            .InitRENVEVIAGrid(FORMOutput.Name, True)
+            .InitAFTGrid(FORMOutput.Name, True)
 
             If I = 1 Then
                 .Enabled = False

@@ -438,7 +438,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                 ' Only a node tagged "n0" may be added; any other selection is refused with a
                 ' message.
                 If TVW_ProjectFluids.SelectedNode.Tag <> "n0" Then
-                    MsgBox("You cannot add a fluid that is already added to the database. Please remove the fluid first by clicking Fluid Database Edit from the Database menu.", MsgBoxStyle.Exclamation, GlobalMod.RENVEVIAAppName)
+                    MsgBox("You cannot add a fluid that is already added to the database. Please remove the fluid first by clicking Fluid Database Edit from the Database menu.", MsgBoxStyle.Exclamation, GlobalMod.AFTAppName)
                     Exit Sub
                 End If
             End If
@@ -449,10 +449,10 @@ Partial Friend Class SystemPropertiesForm_Fathom
                     DPromptResults = .ShowDialog
                     NewFluidName = .TXT_Name.Text
                     If NewFluidName = "User Specified Bayer Liquor" Then
-                        MsgBox("That name is invlid for a database fluid. Please enter a new name.", MsgBoxStyle.Exclamation, GlobalMod.RENVEVIAAppName)
+                        MsgBox("That name is invlid for a database fluid. Please enter a new name.", MsgBoxStyle.Exclamation, GlobalMod.AFTAppName)
                         NewFluidName = ""
                     ElseIf GetCustomFluidIndex(NewFluidName) > 0 Then
-                        MsgBox("That name is already used as a database fluid. Please enter a new name.", MsgBoxStyle.Exclamation, GlobalMod.RENVEVIAAppName)
+                        MsgBox("That name is already used as a database fluid. Please enter a new name.", MsgBoxStyle.Exclamation, GlobalMod.AFTAppName)
                         NewFluidName = ""
                     End If
                 End With
@@ -481,7 +481,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                                 DPromptResults = .ShowDialog
                                 NewFluidName = .TXT_Name.Text
                                 If GetCustomFluidIndex(NewFluidName) > 0 Then
-                                    MsgBox("That name is already used as a database fluid. Please enter a new name.", MsgBoxStyle.Exclamation, GlobalMod.RENVEVIAAppName)
+                                    MsgBox("That name is already used as a database fluid. Please enter a new name.", MsgBoxStyle.Exclamation, GlobalMod.AFTAppName)
                                     NewFluidName = ""
                                 End If
                             End With
@@ -493,7 +493,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
             End If
         End If
         Dim MsgText As String = "Do you want to add '" & NewFluidName & "' to the fluid database?"
-        Msg = MsgBox(MsgText, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, GlobalMod.RENVEVIAAppName)
+        Msg = MsgBox(MsgText, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, GlobalMod.AFTAppName)
         If Msg = MsgBoxResult.Yes Then
             System.Windows.Forms.Cursor.Current = Windows.Forms.Cursors.WaitCursor
             'all good to add fluid
@@ -516,7 +516,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                 Else
                     System.Windows.Forms.Cursor.Current = Windows.Forms.Cursors.Default
                     Dim Msgs As String = "Could not find fluid in database."
-                    MsgBox(Msgs, MsgBoxStyle.Exclamation, GlobalMod.RENVEVIAAppName)
+                    MsgBox(Msgs, MsgBoxStyle.Exclamation, GlobalMod.AFTAppName)
                     Exit Sub
                 End If
             End With

@@ -131,9 +131,9 @@ Friend Class UndefinedObjectsForm
 		If FORMWorkspace.DiagramWS.Selection.Count = 1 Then
 			Dim e As Northwoods.Go.GoCollectionEnumerator = FORMWorkspace.DiagramWS.Selection.GetEnumerator()
 			e.MoveNext()
-			FORMWorkspace.DiagramWS.AFTSetCenter(RENVEVIADiagram.RENVEVIASetCenterEnum.Point, e.Current.Location)
+			FORMWorkspace.DiagramWS.RENVEVIASetCenter(RENVEVIADiagram.RENVEVIASetCenterEnum.Point, e.Current.Location)
 		Else
-			FORMWorkspace.DiagramWS.AFTSetCenter(RENVEVIADiagram.RENVEVIASetCenterEnum.NoChange, New Point(0, 0))
+			FORMWorkspace.DiagramWS.RENVEVIASetCenter(RENVEVIADiagram.RENVEVIASetCenterEnum.NoChange, New Point(0, 0))
 		End If
 
 	End Sub

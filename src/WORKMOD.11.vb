@@ -693,7 +693,7 @@ Partial Module WORKMOD
         Call Lock_Object(CInt((GetLockState() = 1)))
         ' Undo is cleared so no edit can be undone across a change of lock state.
         GlobalMod.FORMWorkspace.UndoFlag = editEnum.EditNone
-        GlobalMod.FORMWorkspace.DiagramWS.AFTReSelectPipes()
+        GlobalMod.FORMWorkspace.DiagramWS.RENVEVIAReSelectPipes()
 
     End Sub
 

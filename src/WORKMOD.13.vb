@@ -456,7 +456,7 @@ UserCancel:
 
         'turn on actual workspace
         FORMWorkspace.DiagramWS.Grid.Visible = True
-        FORMWorkspace.DiagramWS.AFTGridLineColor = COMPDATA.WorkspacePref.GridColor
+        FORMWorkspace.DiagramWS.RENVEVIAGridLineColor = COMPDATA.WorkspacePref.GridColor
         If State Then
             ' A stored style of -1 counts as unset. It is replaced by 0 and drawn as line style.
             If COMPDATA.WorkspacePref.GridLineStyle = -1 Then
@@ -488,7 +488,7 @@ UserCancel:
 
         ' The visual view copies every grid setting from the workspace, so this must come after
         ' the workspace is configured. Both views then draw the same grid.
-        FORMVisual.DiagramVR.AFTGridLineColor = FORMWorkspace.DiagramWS.AFTGridLineColor
+        FORMVisual.DiagramVR.RENVEVIAGridLineColor = FORMWorkspace.DiagramWS.RENVEVIAGridLineColor
         FORMVisual.DiagramVR.GridStyle = FORMWorkspace.DiagramWS.GridStyle
         FORMVisual.DiagramVR.GridCellSize = FORMWorkspace.DiagramWS.GridCellSize
         FORMVisual.DiagramVR.GridCellSizeHeight = FORMWorkspace.DiagramWS.GridCellSizeHeight

@@ -502,15 +502,15 @@ Partial Module WORKMOD
         ' Selected picks whether bounds cover the selection or the whole workspace. Only the flip
         ' uses these bounds.
         If Selected = True Then
-            FORMWorkspace.DiagramWS.AFTBoundsCompute(True)
+            FORMWorkspace.DiagramWS.RENVEVIABoundsCompute(True)
         Else
-            FORMWorkspace.DiagramWS.AFTBoundsCompute(False)
+            FORMWorkspace.DiagramWS.RENVEVIABoundsCompute(False)
         End If
         ' Find dimensions of region, which will be scaled up
-        MaxY = FORMWorkspace.DiagramWS.AFTBoundsSelectedAll.bottom
-        MinX = FORMWorkspace.DiagramWS.AFTBoundsSelectedAll.Left
-        MaxX = FORMWorkspace.DiagramWS.AFTBoundsSelectedAll.Right
-        MinY = FORMWorkspace.DiagramWS.AFTBoundsSelectedAll.Top
+        MaxY = FORMWorkspace.DiagramWS.RENVEVIABoundsSelectedAll.bottom
+        MinX = FORMWorkspace.DiagramWS.RENVEVIABoundsSelectedAll.Left
+        MaxX = FORMWorkspace.DiagramWS.RENVEVIABoundsSelectedAll.Right
+        MinY = FORMWorkspace.DiagramWS.RENVEVIABoundsSelectedAll.Top
 
         ' When this check exits early the function returns False, and the cursor is set to Default
         ' rather than restored.

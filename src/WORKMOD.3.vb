@@ -123,7 +123,7 @@ Partial Module WORKMOD
         If GlobalMod.GeneralDebugFlag = gendebugEnum.gendebugStatup Then DbgWriteGlobalMemoryStatus(False)
         FORMWorkspace.UndoFlag = editEnum.EditNone
 
-        FORMWorkspace.DiagramWS.AFTClear()
+        FORMWorkspace.DiagramWS.RENVEVIAClear()
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default 'reset mouse pointer
         ToolboxLabelStyle = TOOLBOXLabelStyleType.TOOLBOXstyleAbbrev
         ' A reset project starts as saved, with no previous pipe tag and no link colouring.
@@ -255,7 +255,7 @@ Partial Module WORKMOD
             ' while DoingProcessClipStr is set.
             If (My.Computer.Keyboard.ShiftKeyDown Or My.Computer.Keyboard.CtrlKeyDown) And Not DoingProcessClipStr Then
                 'do nothing
-            ElseIf FORMWorkspace.DiagramWS.GridSnapDrag = GoViewSnapStyle.After Or FORMWorkspace.DiagramWS.AFTPipeDrawStyle = RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Isometric Then
+            ElseIf FORMWorkspace.DiagramWS.GridSnapDrag = GoViewSnapStyle.After Or FORMWorkspace.DiagramWS.RENVEVIAPipeDrawStyle = RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Isometric Then
                 ' The junction is snapped first, then moved off any junction it now overlaps.
                 GlobalMod.JctObj(JctIndex).GoJunction.AFTSnapToGrid(WrkSpace)
                 MoveJunctionOffAJunction((GlobalMod.JctObj(JctIndex).GoJunction), WrkSpace, False)

@@ -224,7 +224,7 @@ Partial Module WORKMOD
 					PipeObj(MaxPipeIndex).ParseData(MleStrng, appNumbers.appNumberCurrent, 0.0F)
 					PipeObj(MaxPipeIndex).Number = PipeObj(MaxPipeIndex).Number
 					PipeTagRegister.UnDeleteTag(PipeObj(MaxPipeIndex).Number, ScenarioMgr.CurrentPathName)
-					PipeObj(MaxPipeIndex).GoPipe.RENVEVIAPipe = PipeObj(MaxPipeIndex)
+					PipeObj(MaxPipeIndex).GoPipe.AFTPipe = PipeObj(MaxPipeIndex)
 					
 					'setup pipe's spatial location
 					

@@ -459,7 +459,7 @@ Partial Module WORKMOD
     Friend Sub ChangeWorkspaceCenter(Optional ByRef TypeFlag As ObjSelectEnum = ObjSelectEnum.ObjSelectWorkspaceSelected)
         ' Only the workspace-selected mode recenters; other flags do nothing.
         If TypeFlag = ObjSelectEnum.ObjSelectWorkspaceSelected Then _
-            FORMWorkspace.DiagramWS.AFTSetCenter(RENVEVIADiagram.RENVEVIASetCenterEnum.CenterAllObjects, New Point(0, 0))
+            FORMWorkspace.DiagramWS.RENVEVIASetCenter(RENVEVIADiagram.RENVEVIASetCenterEnum.CenterAllObjects, New Point(0, 0))
     End Sub
 
 #End Region

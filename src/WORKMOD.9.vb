@@ -317,7 +317,7 @@ Partial Module WORKMOD
         oldcursor = Cursor.Current
         Cursor.Current = Cursors.WaitCursor
 
-        FORMWorkspace.DiagramWS.AFTBoundsCompute(True)
+        FORMWorkspace.DiagramWS.RENVEVIABoundsCompute(True)
 
         ClearOutputWindows(False)
 
