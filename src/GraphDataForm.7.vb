@@ -3,9 +3,7 @@ Partial Friend Class GraphDataForm
 
     ' The following variable is used to suppress repetitive checking of the pump curve at full speed check box
 
-    Public Property LoadingTab As Boolean
 
-    Private Property DirtySet As Boolean
 
     Private Sub chklst_PvSMultiplePumps_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chklst_PvSMultiplePumps.SelectedIndexChanged
         ' While this flag is set the whole handler is skipped, so bulk changes to the checked
@@ -159,8 +157,8 @@ Partial Friend Class GraphDataForm
         Dim CurrentUnits As String
         Dim param_unittype As Integer
         Dim ChangeOK As Boolean
-        Dim cmbParam As RENVEVIAComboBox
-        Dim cmd_Units As RENVEVIAComboBox
+        Dim cmbParam As AFTComboBox
+        Dim cmd_Units As AFTComboBox
 
         DirtyLeftTitle = True
         DirtyLegend = True
@@ -178,7 +176,7 @@ Partial Friend Class GraphDataForm
 
         ' if list is empty then clear units combo and exit sub
         If cmbParam.Items.Count = 0 Then
-            cmd_Units.RENVEVIAList.Clear()
+            cmd_Units.AFTList.Clear()
             Exit Sub
         End If
         change_occurred = False
@@ -193,7 +191,7 @@ Partial Friend Class GraphDataForm
             ' A value of -1 marks the "no parameter" entry, so the units list is emptied.
             If param = -1 Then
                 cmd_Units.SelectedIndex = -1
-                cmd_Units.RENVEVIAList.Clear()
+                cmd_Units.AFTList.Clear()
                 Exit Sub
             End If
 
@@ -202,7 +200,7 @@ Partial Friend Class GraphDataForm
             param_unittype = PipeOutputParams(GRAPHICS.PipeProfileParameters(param).InletPipeOutputType).UnitType
             If param_unittype < 0 Then
                 cmd_Units.SelectedIndex = -1
-                cmd_Units.RENVEVIAList.Clear()
+                cmd_Units.AFTList.Clear()
                 new_ptypeUnits = "None"
             Else
                 new_ptypeUnits = ParameterData.PreferredUnits(param_unittype)
@@ -287,11 +285,11 @@ LoadDone:
     ''' is not an RENVEVIAComboBox.
     ''' </summary>
     Private Sub cmb_TransientJunctionsParameter_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmb_TransientJunctionsParameter.SelectedIndexChanged, cmb_TransientJunctionsParameterY2.SelectedIndexChanged
-        Dim cmb As RENVEVIAComboBox = DirectCast(eventSender, RENVEVIAComboBox)
+        Dim cmb As AFTComboBox = DirectCast(eventSender, AFTComboBox)
         Dim param As Integer
         Dim JctOldTransUnits As String
         Dim param_unittype As Integer
-        Dim cmbUnits As RENVEVIAComboBox
+        Dim cmbUnits As AFTComboBox
 
         Dim change_occurred As Boolean
         Dim ChangeOK As Boolean
@@ -347,8 +345,8 @@ LoadDone:
         Dim ChangeOK As Boolean
         Dim L_Stem As String
 
-        Dim cmb1 As RENVEVIAComboBox
-        Dim cmb2 As RENVEVIAComboBox
+        Dim cmb1 As AFTComboBox
+        Dim cmb2 As AFTComboBox
 
         DirtyLeftTitle = True
         DirtyLegend = True
@@ -367,9 +365,9 @@ LoadDone:
         ' Simply clear the RENVEVIAList of the Transient Pipe Units combo and then exit
         ' if the combo box of the Transient Pipe Parameters is currently empty
         If cmb1.Items.Count = 0 Then
-            cmb_TransientPipeYUnits.RENVEVIAList.Clear()
+            cmb_TransientPipeYUnits.AFTList.Clear()
 
-            cmb_TransientPipeYUnitsY2.RENVEVIAList.Clear()
+            cmb_TransientPipeYUnitsY2.AFTList.Clear()
 
             Exit Sub
         End If
@@ -381,13 +379,13 @@ LoadDone:
                 param = CInt(cmb1.SelectedItem.Value)
                 ' A value of -1 marks the "no parameter" entry.
                 If param = -1 Then
-                    cmb2.RENVEVIAList.Clear()
+                    cmb2.AFTList.Clear()
                 Else
                     Dim OutputParam_UnitType As Integer = PipeTransOutputParams(param).UnitType
                     new_ptypeUnits = PipeTransOutputParams(param).HeaderNoUnits
 
                     If OutputParam_UnitType = -1 Then
-                        cmb2.RENVEVIAList.Clear()
+                        cmb2.AFTList.Clear()
                     End If
                     LoadPipeTransientGraphComboBox(cmb2, param, new_ptypeUnits)
 
@@ -408,7 +406,7 @@ LoadDone:
         Dim param As Integer
         Dim DisplayAll As Boolean
 
-        chklst_SolutionsParameters.RENVEVIAList.Clear()
+        chklst_SolutionsParameters.AFTList.Clear()
 
         ' Index 0 lists only parameters with DisplayStatus above 0. Index 1 also lists those at 0.
         ' Negative statuses are never listed. Any other index acts as 0.
@@ -428,7 +426,7 @@ LoadDone:
                                 ' These pipe parameters are never offered in this list.
                                 Case 56, 57, 114
                                 Case Else
-                                    chklst_SolutionsParameters.RENVEVIAListAdd(.OutputCtrlName, param)
+                                    chklst_SolutionsParameters.AFTListAdd(.OutputCtrlName, param)
                             End Select
                         End If
                     End With
@@ -441,7 +439,7 @@ LoadDone:
                                 ' These junction parameters are never offered in this list.
                                 Case 31, 32, 40
                                 Case Else
-                                    chklst_SolutionsParameters.RENVEVIAListAdd(.OutputCtrlName, param)
+                                    chklst_SolutionsParameters.AFTListAdd(.OutputCtrlName, param)
                             End Select
                         End If
                     End With
@@ -506,7 +504,7 @@ LoadDone:
         If lst_PvSSinglePumps.Items.Count = 0 Then Exit Sub
 
         Dim selection_index As Integer
-        Dim i As RENVEVIAListItem
+        Dim i As AFTListItem
 
         ' The visibility of the multiple-pump list decides whether the checked pumps or the single
         ' selection are read.
@@ -522,7 +520,7 @@ LoadDone:
                 End If
             Next
         Else
-            selection_index = lst_PvSSinglePumps.RENVEVIAListSelectedValue
+            selection_index = lst_PvSSinglePumps.AFTListSelectedValue
             ' A tag below 1 means no pump is selected.
             If selection_index >= 1 Then
                 Dim jctIndex As Integer = JctIndexFromTag(selection_index)
@@ -543,7 +541,7 @@ LoadDone:
                     End If
                 Next
             Else
-                selection_index = lst_PvSSinglePumps.RENVEVIAListSelectedValue
+                selection_index = lst_PvSSinglePumps.AFTListSelectedValue
                 If selection_index < 1 Then Exit Sub
                 EfficiencyCurveExists()
                 If JctObj(JctIndexFromTag(selection_index)).JPump.PORLower > -1 And _
@@ -567,8 +565,8 @@ LoadDone:
     ''' selected, or a negative one, it exits before any dirty flag is set.
     ''' </summary>
     Private Sub cmb_XTSParameterY_SelectedIndexChanged(ByVal Sender As Object, ByVal eventArgs As EventArgs) Handles cmb_XTSParameterY.SelectedIndexChanged, cmb_XTSParameterY2.SelectedIndexChanged
-        Dim obj1 As RENVEVIAComboBox
-        Dim obj2 As RENVEVIAComboBox
+        Dim obj1 As AFTComboBox
+        Dim obj2 As AFTComboBox
 
         ' Populate the appropriate controls
         If Sender Is cmb_XTSParameterY Then
@@ -598,7 +596,7 @@ LoadDone:
 
         With obj1
             If .SelectedIndex < 0 Then Exit Sub
-            If .RENVEVIAListSelectedValue = -1 Then
+            If .AFTListSelectedValue = -1 Then
                 obj2.BindStart()
                 obj2.BindEnd()
                 Exit Sub

@@ -204,7 +204,7 @@ Partial Friend Class MDI_Form
                 NumberSelectedPipes = NumberSelectedPipes + 1
             ElseIf TypeOf ITEM Is AFTDiagramJunction Then
                 NumberSelectedJunctions = NumberSelectedJunctions + 1
-            ElseIf TypeOf ITEM Is AFTApp_DLL.AFTDiagramImage Then
+            ElseIf TypeOf ITEM Is AFTDiagramImage Then
                 ' A selected image is counted as a junction because its Parent is an
                 ' AFTDiagramJunction, and the single-object branch below reads the junction
                 ' through that parent.
@@ -400,7 +400,7 @@ Partial Friend Class MDI_Form
         FORMWorkspace.DiagramWS.AbortTransaction()
 
         '*/ Rotate selected objects
-        FORMWorkspace.DiagramWS.AFTRotateSelection(True)
+        FORMWorkspace.DiagramWS.RENVEVIARotateSelection(True)
 
         '*/ Call sub to properly update data
         SelectionMoved(FORMWorkspace.DiagramWS)
@@ -421,7 +421,7 @@ Partial Friend Class MDI_Form
         FORMWorkspace.DiagramWS.AbortTransaction()
 
         '*/ Rotate selected objects
-        FORMWorkspace.DiagramWS.AFTRotateSelection(True)
+        FORMWorkspace.DiagramWS.RENVEVIARotateSelection(True)
 
         '*/ Call sub to properly update data
         SelectionMoved(FORMWorkspace.DiagramWS)

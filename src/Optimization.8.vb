@@ -21,31 +21,6 @@ Partial Module Optimization
     '
     ' ===============================================================================
 
-    ' Orifice, Control Valve, Pump, Pipe code limits
-    Public NumberOfProjectPipeSizeRanges As Integer
-    Public PipeSizeRange( ) As PipeSizeRangeData
-    Public NumberOfProjectCVLists As Integer
-    Public CVLists( ) As CVListData
-    Public NumberOfProjectPumpLists As Integer
-    Public PumpLists( ) As PumpListData
-
-    ' Cost related
-    Public CostSettings As CostInfoType
-
-    ' Optimization Data
-    Public OptimizationData As OptimizationInfo
-
-    ' Optimization.Method
-    Private Method As Integer '0=none, 1=DOT, 2=GA, 3=GSC
-    ' Counts
-    Private NumConstraints As Integer
-    Private NumDesignVariables As Integer
-    Private ContinuousObjective As Double
-    Private FunctionCalls As Integer
-    Private BestFeasibleContinuousObjective As Single
-    Private BestFeasibleDiscreteObjective As Single
-    Public InitialObjectiveValue As Double
-    Public InitialObjectiveFeasible As Boolean
 
     Public Sub LoadOptControlDefaults(ByRef LocalUDT As OptimizationInfo, _
                              Optional ByRef MethodDataOnly As Boolean = False, _
@@ -559,14 +534,14 @@ ErrSkip:
 
     End Sub
 
-    Public Sub LoadPipeSizeRangeList(ByRef SourceControl As RENVEVIAListBox)
+    Public Sub LoadPipeSizeRangeList(ByRef SourceControl As AFTListBox)
         Dim I As Integer
 
         SourceControl.BindStart()
         For I = 1 To NumberOfProjectPipeSizeRanges
             ' The item value is the 1-based position in PipeSizeRange, so reordering the array
             ' changes what a stored selection points to.
-            SourceControl.RENVEVIAListAdd(PipeSizeRange(I).Name, I)
+            SourceControl.AFTListAdd(PipeSizeRange(I).Name, I)
         Next I
         SourceControl.BindEnd()
         ' Setting -1 leaves nothing selected after the reload.
@@ -574,31 +549,31 @@ ErrSkip:
 
     End Sub
 
-    Public Sub LoadPumpList(ByRef SourceControl As RENVEVIAListBox)
+    Public Sub LoadPumpList(ByRef SourceControl As AFTListBox)
         Dim I As Integer
 
         SourceControl.BindStart()
         For I = 1 To NumberOfProjectPumpLists
-            SourceControl.RENVEVIAListAdd(PumpLists(I).ListName, I)
+            SourceControl.AFTListAdd(PumpLists(I).ListName, I)
         Next I
         SourceControl.BindEnd()
         SourceControl.SelectedIndex = -1
 
     End Sub
 
-    Public Sub LoadCVList(ByRef SourceControl As RENVEVIAListBox)
+    Public Sub LoadCVList(ByRef SourceControl As AFTListBox)
         Dim I As Integer
 
         SourceControl.BindStart()
         For I = 1 To NumberOfProjectCVLists
-            SourceControl.RENVEVIAListAdd(CVLists(I).ListName, I)
+            SourceControl.AFTListAdd(CVLists(I).ListName, I)
         Next I
         SourceControl.BindEnd()
         SourceControl.SelectedIndex = -1
 
     End Sub
 
-    Public Sub LoadPipeLinkList(ByRef SourceControl As RENVEVIAComboBox)
+    Public Sub LoadPipeLinkList(ByRef SourceControl As AFTComboBox)
         Dim ElementIndex As Integer
         Dim ElementCount As Integer
         Dim I As Integer
@@ -647,7 +622,7 @@ ErrSkip:
             ' before its display text is read. The number itself is stored as the item value.
             ElementIndex = PipeIndexFromTag(TempIDList(I))
 
-            SourceControl.RENVEVIAListAdd(PipeObj(ElementIndex).NumberAndName(False, 3, False), TempIDList(I))
+            SourceControl.AFTListAdd(PipeObj(ElementIndex).NumberAndName(False, 3, False), TempIDList(I))
 
         Next I
 
@@ -658,7 +633,7 @@ ErrSkip:
 
     End Sub
 
-    Public Sub LoadPumpLinkList(ByRef SourceControl As RENVEVIAComboBox)
+    Public Sub LoadPumpLinkList(ByRef SourceControl As AFTComboBox)
         Dim ElementIndex As Integer
         Dim ElementCount As Integer
         Dim I As Integer
@@ -705,7 +680,7 @@ ErrSkip:
 
             ElementIndex = JctIndexFromTag(TempIDList(I))
 
-            SourceControl.RENVEVIAListAdd(JctObj(ElementIndex).NumberAndName(False, 1, False), TempIDList(I))
+            SourceControl.AFTListAdd(JctObj(ElementIndex).NumberAndName(False, 1, False), TempIDList(I))
 
         Next I
 
@@ -716,7 +691,7 @@ ErrSkip:
 
     End Sub
 
-    Public Sub LoadCVLinkList(ByRef SourceControl As RENVEVIAComboBox)
+    Public Sub LoadCVLinkList(ByRef SourceControl As AFTComboBox)
         Dim ElementIndex As Integer
         Dim ElementCount As Integer
         Dim I As Integer, J As Integer
@@ -761,7 +736,7 @@ ErrSkip:
 
             ElementIndex = JctIndexFromTag(TempIDList(I))
 
-            SourceControl.RENVEVIAListAdd(JctObj(ElementIndex).NumberAndName(False, 1, False), TempIDList(I))
+            SourceControl.AFTListAdd(JctObj(ElementIndex).NumberAndName(False, 1, False), TempIDList(I))
 
         Next I
 

@@ -429,7 +429,7 @@ Partial Module SolveMod
             COMMON.ShowMessage(Msg, MessageBoxIcon.Error, MessageBoxButtons.OK, 583)
             If Not GlobalMod.BatchMode Then
                 Msg = "Do you still want to run this model?"
-                Answer = MsgBox(Msg, MsgBoxStyle.YesNo, GlobalMod.RENVEVIAAppName)
+                Answer = MsgBox(Msg, MsgBoxStyle.YesNo, GlobalMod.AFTAppName)
                 If Answer = vbYes Then
                     CurvesOK = True
                 End If
@@ -468,7 +468,7 @@ Partial Module SolveMod
     End Function
 
     Public Sub DispDetailedOptInfo(ByRef List1 As ListBox)
-        If TypeOf List1 Is RENVEVIAListBox Then
+        If TypeOf List1 Is AFTListBox Then
             List1.DataSource = Nothing
         End If
     End Sub

@@ -9,47 +9,6 @@ Imports RENVEVIA_Fathom.UNITS
 Partial Friend Class SystemPropertiesForm_Fathom
     Inherits System.Windows.Forms.Form
 
-    'Internal Use In Module ----------------------------------------------------------------
-    Private CurrentFluidObj As CFluid ' The fluid that is being displayed.
-    Private LoadFlag As Boolean
-
-    ' Private Fluid List specifically for ChemPak
-    Private TempCPFluidname() As String
-    Private TempCPFluidnameAlias() As String
-    Private NumFluidAlias As Integer
-
-    Dim FormDisplayMode As formmodeEnum
-
-    Public WithEvents BTN_SameAsParent As Button
-    Public WithEvents CHK_ViscosityOverrideAdv As CheckBox
-    Public WithEvents TXT_SlurryViscosityAdv As TextBox
-    Public WithEvents TXT_ThermalConductivity As TextBox
-    Public WithEvents CMB_ThermalConductivityUnits As RENVEVIAComboBox
-    Public WithEvents TXT_SpecificHeat As TextBox
-    Public WithEvents CMB_SpecificHeatUnits As RENVEVIAComboBox
-    Public WithEvents TXT_BulkModulus As TextBox
-    Public WithEvents CMB_BulkModulusUnits As RENVEVIAComboBox
-    Public WithEvents FRM_Constant As GroupBox
-    Public WithEvents _FRM_TabFolder_0 As Panel
-    Public WithEvents CMB_SlurryDensityUnits As RENVEVIAComboBox
-    Public WithEvents CMB_SlurryViscosityUnits As RENVEVIAComboBox
-    Public WithEvents TXT_PureFluidViscosity As TextBox
-    Public WithEvents TXT_PureFluidDensity As TextBox
-    Public WithEvents TXT_PureFluidVP As TextBox
-    Public WithEvents CMB_SlurryVPUnits As RENVEVIAComboBox
-    Public WithEvents TXT_SlurryViscosity As TextBox
-    Public WithEvents TXT_SlurryDensity As TextBox
-    Public WithEvents TXT_SlurryVP As TextBox
-    Public WithEvents CMB_SlurryConcType As RENVEVIAComboBox
-    Public WithEvents CMB_SolidConcentrationUnits As RENVEVIAComboBox
-    Public WithEvents OPT_TermVelParam_K As RadioButton
-    Public WithEvents OPT_TermVelParam_Xi As RadioButton
-    Public WithEvents TXT_SolidTermVelParam As TextBox
-    Public WithEvents CHK_SolidTermVelParamOverride As CheckBox
-    Public WithEvents FRM_SolidProps As GroupBox
-    Public WithEvents TVW_ProjectFluids As TreeView
-    Public WithEvents LVW_AvailableFluids As ListView
-    Public WithEvents TXT_SlurryBulkModulusAdv As TextBox
 
     Private Sub CHK_SolidTermVelParamOverride_CheckStateChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles CHK_SolidTermVelParamOverride.CheckStateChanged
         ' Skipped while loading, so that setting the check box from stored data does not reset the
@@ -149,9 +108,9 @@ Partial Friend Class SystemPropertiesForm_Fathom
                     CMB_SolidConcentrationUnits.BindStart()
                     ' Grams per liter is the only unit for this type, so the list holds just that
                     ' entry and it is selected at once.
-                    CMB_SolidConcentrationUnits.RENVEVIAListAdd("gram/liter", CFluid.conctypeEnum.conctypeGramsPerLiter)
+                    CMB_SolidConcentrationUnits.AFTListAdd("gram/liter", CFluid.conctypeEnum.conctypeGramsPerLiter)
                     CMB_SolidConcentrationUnits.BindEnd()
-                    CMB_SolidConcentrationUnits.RENVEVIAListSetSelectedItem("gram/liter")
+                    CMB_SolidConcentrationUnits.AFTListSetSelectedItem("gram/liter")
                 Case CFluid.conctypeEnum.conctypeVolFraction, CFluid.conctypeEnum.conctypeMassFraction
                     EnableComboBox(CMB_SolidConcentrationUnits, True, False)
                     Load_Percent_Units(CMB_SolidConcentrationUnits, False)
@@ -479,7 +438,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                 ' Only a node tagged "n0" may be added; any other selection is refused with a
                 ' message.
                 If TVW_ProjectFluids.SelectedNode.Tag <> "n0" Then
-                    MsgBox("You cannot add a fluid that is already added to the database. Please remove the fluid first by clicking Fluid Database Edit from the Database menu.", MsgBoxStyle.Exclamation, GlobalMod.RENVEVIAAppName)
+                    MsgBox("You cannot add a fluid that is already added to the database. Please remove the fluid first by clicking Fluid Database Edit from the Database menu.", MsgBoxStyle.Exclamation, GlobalMod.AFTAppName)
                     Exit Sub
                 End If
             End If
@@ -490,10 +449,10 @@ Partial Friend Class SystemPropertiesForm_Fathom
                     DPromptResults = .ShowDialog
                     NewFluidName = .TXT_Name.Text
                     If NewFluidName = "User Specified Bayer Liquor" Then
-                        MsgBox("That name is invlid for a database fluid. Please enter a new name.", MsgBoxStyle.Exclamation, GlobalMod.RENVEVIAAppName)
+                        MsgBox("That name is invlid for a database fluid. Please enter a new name.", MsgBoxStyle.Exclamation, GlobalMod.AFTAppName)
                         NewFluidName = ""
                     ElseIf GetCustomFluidIndex(NewFluidName) > 0 Then
-                        MsgBox("That name is already used as a database fluid. Please enter a new name.", MsgBoxStyle.Exclamation, GlobalMod.RENVEVIAAppName)
+                        MsgBox("That name is already used as a database fluid. Please enter a new name.", MsgBoxStyle.Exclamation, GlobalMod.AFTAppName)
                         NewFluidName = ""
                     End If
                 End With
@@ -522,7 +481,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                                 DPromptResults = .ShowDialog
                                 NewFluidName = .TXT_Name.Text
                                 If GetCustomFluidIndex(NewFluidName) > 0 Then
-                                    MsgBox("That name is already used as a database fluid. Please enter a new name.", MsgBoxStyle.Exclamation, GlobalMod.RENVEVIAAppName)
+                                    MsgBox("That name is already used as a database fluid. Please enter a new name.", MsgBoxStyle.Exclamation, GlobalMod.AFTAppName)
                                     NewFluidName = ""
                                 End If
                             End With
@@ -534,7 +493,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
             End If
         End If
         Dim MsgText As String = "Do you want to add '" & NewFluidName & "' to the fluid database?"
-        Msg = MsgBox(MsgText, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, GlobalMod.RENVEVIAAppName)
+        Msg = MsgBox(MsgText, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, GlobalMod.AFTAppName)
         If Msg = MsgBoxResult.Yes Then
             System.Windows.Forms.Cursor.Current = Windows.Forms.Cursors.WaitCursor
             'all good to add fluid
@@ -557,7 +516,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                 Else
                     System.Windows.Forms.Cursor.Current = Windows.Forms.Cursors.Default
                     Dim Msgs As String = "Could not find fluid in database."
-                    MsgBox(Msgs, MsgBoxStyle.Exclamation, GlobalMod.RENVEVIAAppName)
+                    MsgBox(Msgs, MsgBoxStyle.Exclamation, GlobalMod.AFTAppName)
                     Exit Sub
                 End If
             End With
