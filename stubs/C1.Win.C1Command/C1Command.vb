@@ -1,0 +1,238 @@
+' Stand-in for ComponentOne C1.Win.C1Command (commands, command links, command holder).
+' Own code written from the program's callers: a command keeps its state and shows it on every
+' Windows Forms strip item that a C1CommandLink made for it; clicking such an item raises Click.
+Imports System.ComponentModel
+Imports System.Drawing
+Imports System.Windows.Forms
+
+Namespace C1.Win.C1Command
+
+    Public Delegate Sub ClickEventHandler(ByVal sender As Object, ByVal e As ClickEventArgs)
+
+    ''' <summary>Arguments of C1Command.Click: the link (menu or toolbar item) that was clicked.</summary>
+    Public Class ClickEventArgs
+        Inherits EventArgs
+
+        Private mCallerLink As C1CommandLink
+
+        Public Sub New(ByVal callerLink As C1CommandLink)
+            mCallerLink = callerLink
+        End Sub
+
+        Public ReadOnly Property CallerLink() As C1CommandLink
+            Get
+                Return mCallerLink
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>A command: text, image, state and a Click event, shown through its links.</summary>
+    Public Class C1Command
+        Inherits Component
+
+        Private mName As String = ""
+        Private mText As String = ""
+        Private mToolTipText As String = ""
+        Private mShortcutText As String = ""
+        Private mImage As Image
+        Private mEnabled As Boolean = True
+        Private mVisible As Boolean = True
+        Private mChecked As Boolean
+        Private mPressed As Boolean
+        Private mShortcut As Shortcut = Shortcut.None
+        Private mDropDown As Boolean
+        Private ReadOnly mLinks As New List(Of C1CommandLink)
+
+        Public Event Click As ClickEventHandler
+
+        Public Property Name() As String
+            Get
+                Return mName
+            End Get
+            Set(ByVal value As String)
+                mName = value
+            End Set
+        End Property
+
+        Public Property Text() As String
+            Get
+                Return mText
+            End Get
+            Set(ByVal value As String)
+                mText = value
+                RefreshLinks()
+            End Set
+        End Property
+
+        Public Property ToolTipText() As String
+            Get
+                Return mToolTipText
+            End Get
+            Set(ByVal value As String)
+                mToolTipText = value
+                RefreshLinks()
+            End Set
+        End Property
+
+        Public Property ShortcutText() As String
+            Get
+                Return mShortcutText
+            End Get
+            Set(ByVal value As String)
+                mShortcutText = value
+                RefreshLinks()
+            End Set
+        End Property
+
+        Public Property Image() As Image
+            Get
+                Return mImage
+            End Get
+            Set(ByVal value As Image)
+                mImage = value
+                RefreshLinks()
+            End Set
+        End Property
+
+        Public Property Enabled() As Boolean
+            Get
+                Return mEnabled
+            End Get
+            Set(ByVal value As Boolean)
+                mEnabled = value
+                RefreshLinks()
+            End Set
+        End Property
+
+        Public Property Visible() As Boolean
+            Get
+                Return mVisible
+            End Get
+            Set(ByVal value As Boolean)
+                mVisible = value
+                RefreshLinks()
+            End Set
+        End Property
+
+        Public Property Checked() As Boolean
+            Get
+                Return mChecked
+            End Get
+            Set(ByVal value As Boolean)
+                mChecked = value
+                RefreshLinks()
+            End Set
+        End Property
+
+        ''' <summary>A toolbar button shown pushed in; shown like Checked.</summary>
+        Public Property Pressed() As Boolean
+            Get
+                Return mPressed
+            End Get
+            Set(ByVal value As Boolean)
+                mPressed = value
+                RefreshLinks()
+            End Set
+        End Property
+
+        Public Property Shortcut() As Shortcut
+            Get
+                Return mShortcut
+            End Get
+            Set(ByVal value As Shortcut)
+                mShortcut = value
+                RefreshLinks()
+            End Set
+        End Property
+
+        ''' <summary>On a toolbar the button opens the command's menu.</summary>
+        Public Property DropDown() As Boolean
+            Get
+                Return mDropDown
+            End Get
+            Set(ByVal value As Boolean)
+                mDropDown = value
+            End Set
+        End Property
+
+        ''' <summary>The links that show this command.</summary>
+        Friend ReadOnly Property Links() As List(Of C1CommandLink)
+            Get
+                Return mLinks
+            End Get
+        End Property
+
+        Friend Sub RefreshLinks()
+            For Each link As C1CommandLink In mLinks
+                link.ApplyState()
+            Next
+        End Sub
+
+        ''' <summary>Raises Click as if the command were chosen through the given link.</summary>
+        Public Sub PerformClick()
+            Invoke(New ClickEventArgs(Nothing))
+        End Sub
+
+        Public Overridable Sub Invoke(ByVal e As ClickEventArgs)
+            OnClick(e)
+        End Sub
+
+        Protected Overridable Sub OnClick(ByVal e As ClickEventArgs)
+            RaiseEvent Click(Me, e)
+        End Sub
+
+        Public Overrides Function ToString() As String
+            Return mName
+        End Function
+    End Class
+
+    ''' <summary>A command that shows a Windows Forms control on a toolbar.</summary>
+    Public Class C1CommandControl
+        Inherits C1Command
+
+        Private mControl As Control
+
+        Public Property Control() As Control
+            Get
+                Return mControl
+            End Get
+            Set(ByVal value As Control)
+                mControl = value
+                For Each link As C1CommandLink In Links
+                    link.Rebuild()
+                Next
+            End Set
+        End Property
+    End Class
+
+    ''' <summary>Holds a form's commands.</summary>
+    Public Class C1CommandHolder
+        Inherits Component
+        Implements ISupportInitialize
+
+        Private ReadOnly mCommands As New List(Of C1Command)
+        Private mOwner As Control
+
+        Public ReadOnly Property Commands() As List(Of C1Command)
+            Get
+                Return mCommands
+            End Get
+        End Property
+
+        Public Property Owner() As Control
+            Get
+                Return mOwner
+            End Get
+            Set(ByVal value As Control)
+                mOwner = value
+            End Set
+        End Property
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
+    End Class
+
+End Namespace
