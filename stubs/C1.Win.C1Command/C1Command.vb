@@ -41,6 +41,9 @@ Namespace C1.Win.C1Command
         Private mPressed As Boolean
         Private mShortcut As Shortcut = Shortcut.None
         Private mDropDown As Boolean
+        Private mShowTextAsToolTip As Boolean
+        Private mUserData As Object
+        Private mContextMenu As C1ContextMenu
         Private ReadOnly mLinks As New List(Of C1CommandLink)
 
         Public Event Click As ClickEventHandler
@@ -155,6 +158,37 @@ Namespace C1.Win.C1Command
             End Set
         End Property
 
+        ''' <summary>The command's text serves as the tooltip of its links that have none.</summary>
+        Public Property ShowTextAsToolTip() As Boolean
+            Get
+                Return mShowTextAsToolTip
+            End Get
+            Set(ByVal value As Boolean)
+                mShowTextAsToolTip = value
+                RefreshLinks()
+            End Set
+        End Property
+
+        ''' <summary>Any value the program keeps with the command.</summary>
+        Public Property UserData() As Object
+            Get
+                Return mUserData
+            End Get
+            Set(ByVal value As Object)
+                mUserData = value
+            End Set
+        End Property
+
+        ''' <summary>The context menu that belongs to this command.</summary>
+        Public Property C1ContextMenu() As C1ContextMenu
+            Get
+                Return mContextMenu
+            End Get
+            Set(ByVal value As C1ContextMenu)
+                mContextMenu = value
+            End Set
+        End Property
+
         ''' <summary>The links that show this command.</summary>
         Friend ReadOnly Property Links() As List(Of C1CommandLink)
             Get
@@ -227,6 +261,11 @@ Namespace C1.Win.C1Command
                 mOwner = value
             End Set
         End Property
+
+        ''' <summary>The context menu pops up when the control is right-clicked.</summary>
+        Public Sub SetC1ContextMenu(ByVal control As Control, ByVal menu As C1ContextMenu)
+            control.ContextMenuStrip = If(menu Is Nothing, Nothing, menu.Strip)
+        End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub

@@ -35,6 +35,8 @@ Namespace C1.Win.C1Command
         Private mDelimiter As Boolean
         Private mSortOrder As Integer
         Private mButtonLook As ButtonLookFlags = ButtonLookFlags.Default
+        Private mOwnerDraw As Boolean
+        Private mHidden As Boolean
         Private mItem As ToolStripItem
         Private mSeparator As ToolStripSeparator
 
@@ -79,7 +81,10 @@ Namespace C1.Win.C1Command
 
         Public Property ToolTipText() As String
             Get
-                If mToolTipText Is Nothing AndAlso mCommand IsNot Nothing Then Return mCommand.ToolTipText
+                If mToolTipText Is Nothing AndAlso mCommand IsNot Nothing Then
+                    If mCommand.ToolTipText = "" AndAlso mCommand.ShowTextAsToolTip Then Return Me.Text
+                    Return mCommand.ToolTipText
+                End If
                 Return mToolTipText
             End Get
             Set(ByVal value As String)
@@ -117,6 +122,33 @@ Namespace C1.Win.C1Command
                 mButtonLook = value
                 ApplyState()
             End Set
+        End Property
+
+        ''' <summary>The program paints this link itself.</summary>
+        Public Property OwnerDraw() As Boolean
+            Get
+                Return mOwnerDraw
+            End Get
+            Set(ByVal value As Boolean)
+                mOwnerDraw = value
+            End Set
+        End Property
+
+        ''' <summary>Taken off its toolbar by the user (C1CustomizerForm).</summary>
+        Friend Property Hidden() As Boolean
+            Get
+                Return mHidden
+            End Get
+            Set(ByVal value As Boolean)
+                mHidden = value
+                ApplyState()
+            End Set
+        End Property
+
+        Friend ReadOnly Property LinkOwner() As ILinkOwner
+            Get
+                Return mOwner
+            End Get
         End Property
 
         ''' <summary>Index of this link in its owner's links.</summary>
@@ -195,10 +227,7 @@ Namespace C1.Win.C1Command
         Private Sub ItemDropDownOpening(ByVal sender As Object, ByVal e As EventArgs)
             ' a command menu's drop-down may be shown by several links: it belongs to the opening one
             Dim menuCmd As C1CommandMenu = TryCast(mCommand, C1CommandMenu)
-            If menuCmd IsNot Nothing Then
-                menuCmd.Strip.OwnerItem = CType(sender, ToolStripItem)
-                menuCmd.RaisePopup()
-            End If
+            If menuCmd IsNot Nothing Then menuCmd.OpeningFrom(CType(sender, ToolStripItem))
         End Sub
 
         Private Sub ItemClick(ByVal sender As Object, ByVal e As EventArgs)
@@ -211,13 +240,13 @@ Namespace C1.Win.C1Command
 
         ''' <summary>Shows the command's state on the strip item.</summary>
         Friend Sub ApplyState()
-            If mSeparator IsNot Nothing Then mSeparator.Available = mDelimiter AndAlso (mCommand Is Nothing OrElse mCommand.Visible)
+            If mSeparator IsNot Nothing Then mSeparator.Available = mDelimiter AndAlso Not mHidden AndAlso (mCommand Is Nothing OrElse mCommand.Visible)
             If mItem Is Nothing OrElse mCommand Is Nothing Then Exit Sub
             If Not TypeOf mItem Is ToolStripControlHost Then mItem.Text = Me.Text
             mItem.ToolTipText = Me.ToolTipText
             mItem.Image = mCommand.Image
             mItem.Enabled = mCommand.Enabled
-            mItem.Available = mCommand.Visible
+            mItem.Available = mCommand.Visible AndAlso Not mHidden
             Dim isOn As Boolean = mCommand.Checked OrElse mCommand.Pressed
             If TypeOf mItem Is ToolStripMenuItem Then
                 Dim mi As ToolStripMenuItem = CType(mItem, ToolStripMenuItem)
@@ -261,6 +290,8 @@ Namespace C1.Win.C1Command
         End Sub
 
         Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As C1CommandLink)
+            ' a link shows in one place: it leaves the links it was in
+            If item.LinkOwner IsNot Nothing AndAlso item.LinkOwner IsNot mOwner Then item.LinkOwner.Links.Remove(item)
             MyBase.InsertItem(index, item)
             item.SetOwner(mOwner)
         End Sub

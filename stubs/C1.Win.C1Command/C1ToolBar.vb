@@ -13,13 +13,54 @@ Namespace C1.Win.C1Command
 
         Private ReadOnly mLinks As C1CommandLinks
         Private ReadOnly mStrip As ContextMenuStrip
+        Private mOpeningItem As ToolStripItem
+        Private mHideNonRecentLinks As Boolean
+        Private mVisualStyle As VisualStyle = VisualStyle.Custom
+        Private mLargeMenuDisplay As LargeMenuDisplayEnum
 
         Public Event Popup As EventHandler
 
         Public Sub New()
             mStrip = New ContextMenuStrip()
             mLinks = New C1CommandLinks(Me)
+            AddHandler mStrip.Opening, AddressOf StripOpening
         End Sub
+
+        Public Property HideNonRecentLinks() As Boolean
+            Get
+                Return mHideNonRecentLinks
+            End Get
+            Set(ByVal value As Boolean)
+                mHideNonRecentLinks = value
+            End Set
+        End Property
+
+        Public Property ShowToolTips() As Boolean
+            Get
+                Return mStrip.ShowItemToolTips
+            End Get
+            Set(ByVal value As Boolean)
+                mStrip.ShowItemToolTips = value
+            End Set
+        End Property
+
+        Public Property VisualStyle() As VisualStyle
+            Get
+                Return mVisualStyle
+            End Get
+            Set(ByVal value As VisualStyle)
+                mVisualStyle = value
+            End Set
+        End Property
+
+        Public Property LargeMenuDisplay() As LargeMenuDisplayEnum
+            Get
+                Return mLargeMenuDisplay
+            End Get
+            Set(ByVal value As LargeMenuDisplayEnum)
+                mLargeMenuDisplay = value
+            End Set
+        End Property
 
         Public ReadOnly Property CommandLinks() As C1CommandLinks
             Get
@@ -52,7 +93,15 @@ Namespace C1.Win.C1Command
             End Get
         End Property
 
-        Friend Sub RaisePopup()
+        ''' <summary>A link's item is about to show the drop-down.</summary>
+        Friend Sub OpeningFrom(ByVal item As ToolStripItem)
+            mOpeningItem = item
+        End Sub
+
+        Private Sub StripOpening(ByVal sender As Object, ByVal e As CancelEventArgs)
+            ' the drop-down belongs to the item that opens it, or to no item when it pops up alone
+            mStrip.OwnerItem = mOpeningItem
+            mOpeningItem = Nothing
             OnPopup(EventArgs.Empty)
         End Sub
 
@@ -72,8 +121,6 @@ Namespace C1.Win.C1Command
 
         ''' <summary>Pops the menu up at a point of the control's client area.</summary>
         Public Sub ShowContextMenu(ByVal control As Control, ByVal pos As Point)
-            Strip.OwnerItem = Nothing
-            RaisePopup()
             Strip.Show(control, pos)
         End Sub
     End Class
@@ -137,11 +184,68 @@ Namespace C1.Win.C1Command
 
         Private ReadOnly mLinks As C1CommandLinks
         Private mHolder As C1CommandHolder
+        Private ReadOnly mBorder As New ToolBarBorder()
+        Private mVisualStyle As VisualStyle = VisualStyle.Custom
+        Private mBackHiColor As Color = SystemColors.Highlight
 
         Public Sub New()
             MyBase.New(New ToolStripItem() {})
             mLinks = New C1CommandLinks(Me)
         End Sub
+
+        Public ReadOnly Property Border() As ToolBarBorder
+            Get
+                Return mBorder
+            End Get
+        End Property
+
+        ''' <summary>The user may drag the toolbar by its grip.</summary>
+        Public Property Movable() As Boolean
+            Get
+                Return GripStyle = ToolStripGripStyle.Visible
+            End Get
+            Set(ByVal value As Boolean)
+                GripStyle = If(value, ToolStripGripStyle.Visible, ToolStripGripStyle.Hidden)
+            End Set
+        End Property
+
+        Public Property VisualStyle() As VisualStyle
+            Get
+                Return mVisualStyle
+            End Get
+            Set(ByVal value As VisualStyle)
+                mVisualStyle = value
+            End Set
+        End Property
+
+        Public Property ShowToolTips() As Boolean
+            Get
+                Return ShowItemToolTips
+            End Get
+            Set(ByVal value As Boolean)
+                ShowItemToolTips = value
+            End Set
+        End Property
+
+        ''' <summary>Buttons that do not fit go on to further rows.</summary>
+        Public Property Wrap() As Boolean
+            Get
+                Return LayoutStyle = ToolStripLayoutStyle.Flow
+            End Get
+            Set(ByVal value As Boolean)
+                LayoutStyle = If(value, ToolStripLayoutStyle.Flow, ToolStripLayoutStyle.StackWithOverflow)
+            End Set
+        End Property
+
+        ''' <summary>Back colour of a button under the mouse.</summary>
+        Public Property BackHiColor() As Color
+            Get
+                Return mBackHiColor
+            End Get
+            Set(ByVal value As Color)
+                mBackHiColor = value
+            End Set
+        End Property
 
         Public ReadOnly Property CommandLinks() As C1CommandLinks
             Get
@@ -183,14 +287,136 @@ Namespace C1.Win.C1Command
         End Sub
     End Class
 
+    Public Enum LargeMenuDisplayEnum
+        Auto
+        Always
+        Never
+    End Enum
+
+    ''' <summary>The border of a toolbar: which edges show and how wide.</summary>
+    Public Class ToolBarBorder
+        Private mWidth As Integer = 1
+        Private mLeftEdge As Boolean = True
+        Private mTopEdge As Boolean = True
+        Private mRightEdge As Boolean = True
+        Private mBottomEdge As Boolean = True
+
+        Public Property Width() As Integer
+            Get
+                Return mWidth
+            End Get
+            Set(ByVal value As Integer)
+                mWidth = value
+            End Set
+        End Property
+
+        Public Property LeftEdge() As Boolean
+            Get
+                Return mLeftEdge
+            End Get
+            Set(ByVal value As Boolean)
+                mLeftEdge = value
+            End Set
+        End Property
+
+        Public Property TopEdge() As Boolean
+            Get
+                Return mTopEdge
+            End Get
+            Set(ByVal value As Boolean)
+                mTopEdge = value
+            End Set
+        End Property
+
+        Public Property RightEdge() As Boolean
+            Get
+                Return mRightEdge
+            End Get
+            Set(ByVal value As Boolean)
+                mRightEdge = value
+            End Set
+        End Property
+
+        Public Property BottomEdge() As Boolean
+            Get
+                Return mBottomEdge
+            End Get
+            Set(ByVal value As Boolean)
+                mBottomEdge = value
+            End Set
+        End Property
+    End Class
+
     ''' <summary>A panel along a form's edge that holds toolbars.</summary>
     Public Class C1CommandDock
         Inherits Panel
         Implements ISupportInitialize
 
+        Private mId As Integer
+        Private mAllowFloat As Boolean = True
+        Private mAutoDockTop As Boolean = True
+        Private mAutoDockBottom As Boolean = True
+        Private mAutoDockLeft As Boolean = True
+        Private mAutoDockRight As Boolean = True
+
         Public Sub New()
             Dock = DockStyle.Top
         End Sub
+
+        Public Property Id() As Integer
+            Get
+                Return mId
+            End Get
+            Set(ByVal value As Integer)
+                mId = value
+            End Set
+        End Property
+
+        ''' <summary>The user may tear the docked contents off into a floating window.</summary>
+        Public Property AllowFloat() As Boolean
+            Get
+                Return mAllowFloat
+            End Get
+            Set(ByVal value As Boolean)
+                mAllowFloat = value
+            End Set
+        End Property
+
+        Public Property AutoDockTop() As Boolean
+            Get
+                Return mAutoDockTop
+            End Get
+            Set(ByVal value As Boolean)
+                mAutoDockTop = value
+            End Set
+        End Property
+
+        Public Property AutoDockBottom() As Boolean
+            Get
+                Return mAutoDockBottom
+            End Get
+            Set(ByVal value As Boolean)
+                mAutoDockBottom = value
+            End Set
+        End Property
+
+        Public Property AutoDockLeft() As Boolean
+            Get
+                Return mAutoDockLeft
+            End Get
+            Set(ByVal value As Boolean)
+                mAutoDockLeft = value
+            End Set
+        End Property
+
+        Public Property AutoDockRight() As Boolean
+            Get
+                Return mAutoDockRight
+            End Get
+            Set(ByVal value As Boolean)
+                mAutoDockRight = value
+            End Set
+        End Property
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub

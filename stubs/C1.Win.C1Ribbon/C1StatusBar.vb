@@ -61,6 +61,16 @@ Namespace C1.Win.C1Ribbon
             End Set
         End Property
 
+        ''' <summary>The item's small image.</summary>
+        Public Property SmallImage() As Image
+            Get
+                Return Image
+            End Get
+            Set(ByVal value As Image)
+                Image = value
+            End Set
+        End Property
+
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             MyBase.OnPaint(e)
             If Owner Is Nothing Then Exit Sub
