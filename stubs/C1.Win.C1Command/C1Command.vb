@@ -47,6 +47,7 @@ Namespace C1.Win.C1Command
         Private ReadOnly mLinks As New List(Of C1CommandLink)
 
         Public Event Click As ClickEventHandler
+        Public Event VisibleChanged As EventHandler
 
         Public Property Name() As String
             Get
@@ -112,8 +113,10 @@ Namespace C1.Win.C1Command
                 Return mVisible
             End Get
             Set(ByVal value As Boolean)
+                If value = mVisible Then Exit Property
                 mVisible = value
                 RefreshLinks()
+                RaiseEvent VisibleChanged(Me, EventArgs.Empty)
             End Set
         End Property
 
@@ -239,13 +242,17 @@ Namespace C1.Win.C1Command
         End Property
     End Class
 
-    ''' <summary>Holds a form's commands.</summary>
+    ''' <summary>Holds a form's commands and runs their shortcut keys while that form is active.</summary>
     Public Class C1CommandHolder
         Inherits Component
-        Implements ISupportInitialize
+        Implements ISupportInitialize, IMessageFilter
+
+        Private Const WM_KEYDOWN As Integer = &H100
+        Private Const WM_SYSKEYDOWN As Integer = &H104
 
         Private ReadOnly mCommands As New List(Of C1Command)
         Private mOwner As Control
+        Private mFiltering As Boolean
 
         Public ReadOnly Property Commands() As List(Of C1Command)
             Get
@@ -259,12 +266,42 @@ Namespace C1.Win.C1Command
             End Get
             Set(ByVal value As Control)
                 mOwner = value
+                If mOwner IsNot Nothing AndAlso Not mFiltering Then
+                    Application.AddMessageFilter(Me)
+                    mFiltering = True
+                End If
             End Set
         End Property
 
         ''' <summary>The context menu pops up when the control is right-clicked.</summary>
         Public Sub SetC1ContextMenu(ByVal control As Control, ByVal menu As C1ContextMenu)
             control.ContextMenuStrip = If(menu Is Nothing, Nothing, menu.Strip)
+        End Sub
+
+        Private Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+            If m.Msg <> WM_KEYDOWN AndAlso m.Msg <> WM_SYSKEYDOWN Then Return False
+            Dim keys As Keys = CType(m.WParam.ToInt32() And &HFFFF, Keys) Or Control.ModifierKeys
+            If keys = (keys And Keys.Modifiers) OrElse mOwner Is Nothing Then Return False
+            ' only while the owner's window (or one of its MDI children) is the active one
+            Dim f As Form = mOwner.FindForm()
+            Dim active As Form = Form.ActiveForm
+            If f Is Nothing OrElse active Is Nothing Then Return False
+            If active IsNot f AndAlso active.MdiParent IsNot f Then Return False
+            For Each cmd As C1Command In mCommands
+                If cmd.Shortcut <> Shortcut.None AndAlso CType(cmd.Shortcut, Keys) = keys AndAlso cmd.Enabled AndAlso cmd.Visible Then
+                    cmd.Invoke(New ClickEventArgs(Nothing))
+                    Return True
+                End If
+            Next
+            Return False
+        End Function
+
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If mFiltering Then
+                Application.RemoveMessageFilter(Me)
+                mFiltering = False
+            End If
+            MyBase.Dispose(disposing)
         End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit

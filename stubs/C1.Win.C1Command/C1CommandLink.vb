@@ -251,9 +251,13 @@ Namespace C1.Win.C1Command
             If TypeOf mItem Is ToolStripMenuItem Then
                 Dim mi As ToolStripMenuItem = CType(mItem, ToolStripMenuItem)
                 mi.Checked = isOn
-                mi.ShortcutKeyDisplayString = If(mCommand.ShortcutText = "", Nothing, mCommand.ShortcutText)
-                Dim keys As Keys = CType(mCommand.Shortcut, Keys)
-                If ToolStripManager.IsValidShortcut(keys) OrElse keys = Keys.None Then mi.ShortcutKeys = keys
+                ' the command holder runs the shortcut; the menu only shows it
+                Dim shown As String = mCommand.ShortcutText
+                If shown = "" AndAlso mCommand.Shortcut <> Shortcut.None Then
+                    shown = TypeDescriptor.GetConverter(GetType(Keys)).ConvertToString(CType(mCommand.Shortcut, Keys))
+                End If
+                mi.ShortcutKeyDisplayString = If(shown = "", Nothing, shown)
+                mi.ShowShortcutKeys = (shown <> "")
             ElseIf TypeOf mItem Is ToolStripButton Then
                 CType(mItem, ToolStripButton).Checked = isOn
             End If

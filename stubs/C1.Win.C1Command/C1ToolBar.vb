@@ -191,6 +191,16 @@ Namespace C1.Win.C1Command
         Public Sub New()
             MyBase.New(New ToolStripItem() {})
             mLinks = New C1CommandLinks(Me)
+            AddHandler mBorder.Changed, AddressOf BorderChanged
+        End Sub
+
+        Private Sub BorderChanged(ByVal sender As Object, ByVal e As EventArgs)
+            Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            mBorder.Paint(e.Graphics, ClientRectangle)
         End Sub
 
         Public ReadOnly Property Border() As ToolBarBorder
@@ -293,13 +303,44 @@ Namespace C1.Win.C1Command
         Never
     End Enum
 
-    ''' <summary>The border of a toolbar: which edges show and how wide.</summary>
+    Public Enum BorderStyleEnum
+        None
+        Flat
+        Raised3D
+        Sunken3D
+    End Enum
+
+    ''' <summary>The border of a toolbar: its style, colour, width and which edges show.</summary>
     Public Class ToolBarBorder
+        Private mStyle As BorderStyleEnum = BorderStyleEnum.None
+        Private mDarkColor As Color = SystemColors.ControlDark
         Private mWidth As Integer = 1
         Private mLeftEdge As Boolean = True
         Private mTopEdge As Boolean = True
         Private mRightEdge As Boolean = True
         Private mBottomEdge As Boolean = True
+
+        Friend Event Changed As EventHandler
+
+        Public Property Style() As BorderStyleEnum
+            Get
+                Return mStyle
+            End Get
+            Set(ByVal value As BorderStyleEnum)
+                mStyle = value
+                RaiseEvent Changed(Me, EventArgs.Empty)
+            End Set
+        End Property
+
+        Public Property DarkColor() As Color
+            Get
+                Return mDarkColor
+            End Get
+            Set(ByVal value As Color)
+                mDarkColor = value
+                RaiseEvent Changed(Me, EventArgs.Empty)
+            End Set
+        End Property
 
         Public Property Width() As Integer
             Get
@@ -307,6 +348,7 @@ Namespace C1.Win.C1Command
             End Get
             Set(ByVal value As Integer)
                 mWidth = value
+                RaiseEvent Changed(Me, EventArgs.Empty)
             End Set
         End Property
 
@@ -316,6 +358,7 @@ Namespace C1.Win.C1Command
             End Get
             Set(ByVal value As Boolean)
                 mLeftEdge = value
+                RaiseEvent Changed(Me, EventArgs.Empty)
             End Set
         End Property
 
@@ -325,6 +368,7 @@ Namespace C1.Win.C1Command
             End Get
             Set(ByVal value As Boolean)
                 mTopEdge = value
+                RaiseEvent Changed(Me, EventArgs.Empty)
             End Set
         End Property
 
@@ -334,6 +378,7 @@ Namespace C1.Win.C1Command
             End Get
             Set(ByVal value As Boolean)
                 mRightEdge = value
+                RaiseEvent Changed(Me, EventArgs.Empty)
             End Set
         End Property
 
@@ -343,8 +388,27 @@ Namespace C1.Win.C1Command
             End Get
             Set(ByVal value As Boolean)
                 mBottomEdge = value
+                RaiseEvent Changed(Me, EventArgs.Empty)
             End Set
         End Property
+
+        ''' <summary>Draws the shown edges inside the given bounds.</summary>
+        Friend Sub Paint(ByVal g As Graphics, ByVal r As Rectangle)
+            If mStyle = BorderStyleEnum.None OrElse mWidth <= 0 Then Exit Sub
+            Dim light As Color = If(mStyle = BorderStyleEnum.Flat, mDarkColor, SystemColors.ControlLightLight)
+            Dim dark As Color = mDarkColor
+            If mStyle = BorderStyleEnum.Sunken3D Then
+                light = mDarkColor
+                dark = SystemColors.ControlLightLight
+            End If
+            Using lp As New Pen(light, mWidth), dp As New Pen(dark, mWidth)
+                Dim h As Integer = mWidth \ 2
+                If mTopEdge Then g.DrawLine(lp, r.Left, r.Top + h, r.Right - 1, r.Top + h)
+                If mLeftEdge Then g.DrawLine(lp, r.Left + h, r.Top, r.Left + h, r.Bottom - 1)
+                If mBottomEdge Then g.DrawLine(dp, r.Left, r.Bottom - 1 - h, r.Right - 1, r.Bottom - 1 - h)
+                If mRightEdge Then g.DrawLine(dp, r.Right - 1 - h, r.Top, r.Right - 1 - h, r.Bottom - 1)
+            End Using
+        End Sub
     End Class
 
     ''' <summary>A panel along a form's edge that holds toolbars.</summary>
