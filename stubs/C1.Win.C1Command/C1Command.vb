@@ -205,22 +205,10 @@ Namespace C1.Win.C1Command
             Next
         End Sub
 
-        ''' <summary>Raises Click as if the command were chosen through the given link.</summary>
-        Public Sub PerformClick()
-            Invoke(New ClickEventArgs(Nothing))
-        End Sub
-
-        Public Overridable Sub Invoke(ByVal e As ClickEventArgs)
-            OnClick(e)
-        End Sub
-
-        Protected Overridable Sub OnClick(ByVal e As ClickEventArgs)
+        ''' <summary>Raises Click; the link is the one chosen, Nothing for a shortcut key.</summary>
+        Friend Sub Invoke(ByVal e As ClickEventArgs)
             RaiseEvent Click(Me, e)
         End Sub
-
-        Public Overrides Function ToString() As String
-            Return mName
-        End Function
     End Class
 
     ''' <summary>A command that shows a Windows Forms control on a toolbar.</summary>
@@ -282,11 +270,9 @@ Namespace C1.Win.C1Command
             If m.Msg <> WM_KEYDOWN AndAlso m.Msg <> WM_SYSKEYDOWN Then Return False
             Dim keys As Keys = CType(m.WParam.ToInt32() And &HFFFF, Keys) Or Control.ModifierKeys
             If keys = (keys And Keys.Modifiers) OrElse mOwner Is Nothing Then Return False
-            ' only while the owner's window (or one of its MDI children) is the active one
-            Dim f As Form = mOwner.FindForm()
-            Dim active As Form = Form.ActiveForm
-            If f Is Nothing OrElse active Is Nothing Then Return False
-            If active IsNot f AndAlso active.MdiParent IsNot f Then Return False
+            ' only for keys typed into the owner's window (an MDI child's controls have it as top level too)
+            Dim target As Control = Control.FromChildHandle(m.HWnd)
+            If target Is Nothing OrElse target.TopLevelControl IsNot mOwner.TopLevelControl Then Return False
             For Each cmd As C1Command In mCommands
                 If cmd.Shortcut <> Shortcut.None AndAlso CType(cmd.Shortcut, Keys) = keys AndAlso cmd.Enabled AndAlso cmd.Visible Then
                     cmd.Invoke(New ClickEventArgs(Nothing))

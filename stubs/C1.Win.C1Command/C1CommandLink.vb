@@ -40,13 +40,6 @@ Namespace C1.Win.C1Command
         Private mItem As ToolStripItem
         Private mSeparator As ToolStripSeparator
 
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal command As C1Command)
-            Me.Command = command
-        End Sub
-
         Public Property Command() As C1Command
             Get
                 Return mCommand
@@ -148,14 +141,6 @@ Namespace C1.Win.C1Command
         Friend ReadOnly Property LinkOwner() As ILinkOwner
             Get
                 Return mOwner
-            End Get
-        End Property
-
-        ''' <summary>Index of this link in its owner's links.</summary>
-        Public ReadOnly Property Index() As Integer
-            Get
-                If mOwner Is Nothing Then Return -1
-                Return mOwner.Links.IndexOf(Me)
             End Get
         End Property
 

@@ -253,7 +253,7 @@ Namespace C1.Win.C1Command
             Dim tc As TabControl = TryCast(Parent, TabControl)
             If tc Is Nothing Then Exit Sub
             If mImage Is Nothing Then
-                ImageKey = Nothing
+                If tc.ImageList IsNot Nothing AndAlso ImageKey <> "" Then ImageKey = ""
                 Exit Sub
             End If
             If tc.ImageList Is Nothing Then tc.ImageList = New ImageList() With {.ColorDepth = ColorDepth.Depth32Bit}

@@ -128,7 +128,7 @@ Namespace C1.Win.C1Command
     ''' <summary>The form's menu bar.</summary>
     Public Class C1MainMenu
         Inherits MenuStrip
-        Implements ILinkOwner, ISupportInitialize
+        Implements ILinkOwner
 
         Private ReadOnly mLinks As C1CommandLinks
         Private mHolder As C1CommandHolder
@@ -169,18 +169,12 @@ Namespace C1.Win.C1Command
                 Return mLinks
             End Get
         End Property
-
-        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-        End Sub
-
-        Public Sub EndInit() Implements ISupportInitialize.EndInit
-        End Sub
     End Class
 
     ''' <summary>A toolbar of command links.</summary>
     Public Class C1ToolBar
         Inherits ToolStrip
-        Implements ILinkOwner, ISupportInitialize
+        Implements ILinkOwner
 
         Private ReadOnly mLinks As C1CommandLinks
         Private mHolder As C1CommandHolder
@@ -289,12 +283,6 @@ Namespace C1.Win.C1Command
                 Return mLinks
             End Get
         End Property
-
-        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-        End Sub
-
-        Public Sub EndInit() Implements ISupportInitialize.EndInit
-        End Sub
     End Class
 
     Public Enum LargeMenuDisplayEnum
@@ -424,7 +412,10 @@ Namespace C1.Win.C1Command
         Private mAutoDockRight As Boolean = True
 
         Public Sub New()
+            ' the dock takes the height of the toolbars it shows
             Dock = DockStyle.Top
+            AutoSize = True
+            AutoSizeMode = AutoSizeMode.GrowAndShrink
         End Sub
 
         Public Property Id() As Integer

@@ -21,7 +21,6 @@ Namespace C1.Win.C1Ribbon
     ''' <summary>A status bar of ribbon items.</summary>
     Public Class C1StatusBar
         Inherits StatusStrip
-        Implements ISupportInitialize
 
         Private mVisualStyle As VisualStyle = VisualStyle.Office2010Silver
 
@@ -33,12 +32,6 @@ Namespace C1.Win.C1Ribbon
                 mVisualStyle = value
             End Set
         End Property
-
-        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-        End Sub
-
-        Public Sub EndInit() Implements ISupportInitialize.EndInit
-        End Sub
     End Class
 
     ''' <summary>An item of a status bar: text and image drawn by the strip's renderer.</summary>
