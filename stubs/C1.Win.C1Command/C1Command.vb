@@ -222,6 +222,7 @@ Namespace C1.Win.C1Command
                 Return mControl
             End Get
             Set(ByVal value As Control)
+                If value Is mControl Then Exit Property
                 mControl = value
                 For Each link As C1CommandLink In Links
                     link.Rebuild()
@@ -238,11 +239,11 @@ Namespace C1.Win.C1Command
         Private Const WM_KEYDOWN As Integer = &H100
         Private Const WM_SYSKEYDOWN As Integer = &H104
 
-        Private ReadOnly mCommands As New List(Of C1Command)
+        Private ReadOnly mCommands As New ArrayList()
         Private mOwner As Control
         Private mFiltering As Boolean
 
-        Public ReadOnly Property Commands() As List(Of C1Command)
+        Public ReadOnly Property Commands() As ArrayList
             Get
                 Return mCommands
             End Get

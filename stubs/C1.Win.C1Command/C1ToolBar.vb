@@ -19,11 +19,17 @@ Namespace C1.Win.C1Command
         Private mLargeMenuDisplay As LargeMenuDisplayEnum
 
         Public Event Popup As EventHandler
+        Public Event Closed As EventHandler
 
         Public Sub New()
             mStrip = New ContextMenuStrip()
             mLinks = New C1CommandLinks(Me)
             AddHandler mStrip.Opening, AddressOf StripOpening
+            AddHandler mStrip.Closed, AddressOf StripClosed
+        End Sub
+
+        Private Sub StripClosed(ByVal sender As Object, ByVal e As ToolStripDropDownClosedEventArgs)
+            RaiseEvent Closed(Me, EventArgs.Empty)
         End Sub
 
         Public Property HideNonRecentLinks() As Boolean
@@ -102,11 +108,7 @@ Namespace C1.Win.C1Command
             ' the drop-down belongs to the item that opens it, or to no item when it pops up alone
             mStrip.OwnerItem = mOpeningItem
             mOpeningItem = Nothing
-            OnPopup(EventArgs.Empty)
-        End Sub
-
-        Protected Overridable Sub OnPopup(ByVal e As EventArgs)
-            RaiseEvent Popup(Me, e)
+            RaiseEvent Popup(Me, EventArgs.Empty)
         End Sub
 
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
