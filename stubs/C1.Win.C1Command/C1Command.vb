@@ -205,7 +205,7 @@ Namespace C1.Win.C1Command
             Next
         End Sub
 
-        ''' <summary>Raises Click; the link is the one chosen, Nothing for a shortcut key.</summary>
+        ''' <summary>Raises Click; e names the link that was chosen.</summary>
         Friend Sub Invoke(ByVal e As ClickEventArgs)
             RaiseEvent Click(Me, e)
         End Sub
@@ -275,8 +275,10 @@ Namespace C1.Win.C1Command
             Dim target As Control = Control.FromChildHandle(m.HWnd)
             If target Is Nothing OrElse target.TopLevelControl IsNot mOwner.TopLevelControl Then Return False
             For Each cmd As C1Command In mCommands
+                If cmd Is Nothing Then Continue For
                 If cmd.Shortcut <> Shortcut.None AndAlso CType(cmd.Shortcut, Keys) = keys AndAlso cmd.Enabled AndAlso cmd.Visible Then
-                    cmd.Invoke(New ClickEventArgs(Nothing))
+                    ' a shortcut reaches the command as through its first link
+                    cmd.Invoke(New ClickEventArgs(If(cmd.Links.Count > 0, cmd.Links(0), Nothing)))
                     Return True
                 End If
             Next

@@ -76,7 +76,9 @@ Namespace C1.Win.C1Ribbon
                 textRect = New Rectangle(imgRect.Right + 2, 0, Math.Max(0, Width - imgRect.Right - 2), Height)
             End If
             If Text <> "" Then
-                r.DrawItemText(New ToolStripItemTextRenderEventArgs(e.Graphics, Me, Text, textRect, ForeColor, Font, TextAlign))
+                Dim args As New ToolStripItemTextRenderEventArgs(e.Graphics, Me, Text, textRect, ForeColor, Font, TextAlign)
+                args.TextFormat = args.TextFormat Or TextFormatFlags.SingleLine
+                r.DrawItemText(args)
             End If
         End Sub
     End Class
@@ -90,10 +92,9 @@ Namespace C1.Win.C1Ribbon
     Public Class RibbonSeparator
         Inherits RibbonItem
 
-        Public Sub New()
-            AutoSize = False
-            Width = 6
-        End Sub
+        Public Overrides Function GetPreferredSize(ByVal constrainingSize As Size) As Size
+            Return New Size(6, MyBase.GetPreferredSize(constrainingSize).Height)
+        End Function
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             Dim x As Integer = Width \ 2
