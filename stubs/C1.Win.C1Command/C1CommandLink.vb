@@ -153,7 +153,10 @@ Namespace C1.Win.C1Command
 
         Friend ReadOnly Property Separator() As ToolStripSeparator
             Get
-                If mSeparator Is Nothing Then mSeparator = New ToolStripSeparator()
+                If mSeparator Is Nothing Then
+                    mSeparator = New ToolStripSeparator()
+                    ApplyState()
+                End If
                 Return mSeparator
             End Get
         End Property

@@ -29,9 +29,6 @@ Namespace C1.Win.C1Command
 
     Public Enum TabStyleEnum
         Classic
-        Rounded
-        Sloping
-        Office2003
         Office2007
         ThreeDVerticalColor
     End Enum

@@ -295,9 +295,7 @@ Namespace C1.Win.C1Command
 
     Public Enum BorderStyleEnum
         None
-        Flat
         Raised3D
-        Sunken3D
     End Enum
 
     ''' <summary>The border of a toolbar: its style, colour, width and which edges show.</summary>
@@ -382,16 +380,10 @@ Namespace C1.Win.C1Command
             End Set
         End Property
 
-        ''' <summary>Draws the shown edges inside the given bounds.</summary>
+        ''' <summary>Draws the shown edges inside the given bounds: light top and left, dark bottom and right.</summary>
         Friend Sub Paint(ByVal g As Graphics, ByVal r As Rectangle)
             If mStyle = BorderStyleEnum.None OrElse mWidth <= 0 Then Exit Sub
-            Dim light As Color = If(mStyle = BorderStyleEnum.Flat, mDarkColor, SystemColors.ControlLightLight)
-            Dim dark As Color = mDarkColor
-            If mStyle = BorderStyleEnum.Sunken3D Then
-                light = mDarkColor
-                dark = SystemColors.ControlLightLight
-            End If
-            Using lp As New Pen(light, mWidth), dp As New Pen(dark, mWidth)
+            Using lp As New Pen(SystemColors.ControlLightLight, mWidth), dp As New Pen(mDarkColor, mWidth)
                 Dim h As Integer = mWidth \ 2
                 If mTopEdge Then g.DrawLine(lp, r.Left, r.Top + h, r.Right - 1, r.Top + h)
                 If mLeftEdge Then g.DrawLine(lp, r.Left + h, r.Top, r.Left + h, r.Bottom - 1)
