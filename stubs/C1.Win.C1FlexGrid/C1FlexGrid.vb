@@ -12,6 +12,7 @@ Namespace C1.Win.C1FlexGrid
             mRowsColl = New RowCollection(Me)
             SetRowCount(50)
             SetColCount(10)
+            InitCursor()
         End Sub
 
         Public ReadOnly Property Rows() As RowCollection

@@ -94,6 +94,14 @@ Namespace C1.Win.C1FlexGrid
 
 #Region "Storage"
 
+        ''' <summary>Puts the cursor on the first scrollable cell, without raising events.</summary>
+        Friend Sub InitCursor()
+            mRow = Math.Min(mFixedRows, mRowList.Count - 1)
+            mCol = Math.Min(mFixedCols, mColList.Count - 1)
+            mRowSel = mRow
+            mColSel = mCol
+        End Sub
+
         Friend Sub SetRowCount(ByVal n As Integer)
             If n < 0 Then n = 0
             If n = mRowList.Count Then Return
@@ -741,10 +749,10 @@ Namespace C1.Win.C1FlexGrid
             Return sz
         End Function
 
-        Friend Sub AutoSizeColumns(ByVal c1 As Integer, ByVal c2 As Integer, ByVal extra As Integer)
+        Friend Sub AutoSizeColumns(ByVal r1 As Integer, ByVal c1 As Integer, ByVal r2 As Integer, ByVal c2 As Integer, ByVal extra As Integer)
             For c As Integer = Math.Max(0, c1) To Math.Min(c2, mColList.Count - 1)
                 Dim w As Integer = 0
-                For r As Integer = 0 To mRowList.Count - 1
+                For r As Integer = Math.Max(0, r1) To Math.Min(r2, mRowList.Count - 1)
                     If mRowList(r).Hidden Then Continue For
                     w = Math.Max(w, MeasureCell(r, c, 0).Width)
                 Next
@@ -806,12 +814,10 @@ Namespace C1.Win.C1FlexGrid
 
 #Region "Layout and scrolling"
 
+        ''' <summary>Sizes or shown rows changed: the layout is worked out again when next needed.</summary>
         Friend Sub LayoutChanged()
             mLayoutDirty = True
-            If mUpdating = 0 AndAlso IsHandleCreated Then
-                EnsureLayout()
-                Invalidate()
-            End If
+            If mUpdating = 0 Then Invalidate()
         End Sub
 
         Friend Sub Repaint()
@@ -1087,6 +1093,17 @@ Namespace C1.Win.C1FlexGrid
             If clip.Width <= 0 OrElse clip.Height <= 0 OrElse r2 < r1 OrElse c2 < c1 Then Return
             Dim saved As Drawing2D.GraphicsState = g.Save()
             g.SetClip(clip)
+            If r1 >= mFixedRows Then
+                ' First row reaching into view, by bisection over the row tops.
+                Dim lo As Integer = r1
+                Dim hi As Integer = r2
+                Dim y As Integer = FixedHeight() + mScrollY
+                While lo < hi
+                    Dim mid As Integer = (lo + hi) \ 2
+                    If mRowTops(mid + 1) > y Then hi = mid Else lo = mid + 1
+                End While
+                r1 = lo
+            End If
             For r As Integer = r1 To r2
                 If mRowTops(r + 1) = mRowTops(r) Then Continue For
                 Dim rowRc As Rectangle = CellRect(r, c1)

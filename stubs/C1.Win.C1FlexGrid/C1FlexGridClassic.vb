@@ -161,8 +161,7 @@ Namespace C1.Win.C1FlexGrid.Classic
             MyBase.New()
             SetRowCount(50)
             SetColCount(10)
-            MyBase.Row = 1
-            MyBase.Col = 1
+            InitCursor()
         End Sub
 
         Public Property Rows() As Integer
@@ -212,6 +211,16 @@ Namespace C1.Win.C1FlexGrid.Classic
             End Get
             Set(ByVal value As String)
                 set_TextMatrix(row, col, value)
+            End Set
+        End Property
+
+        ''' <summary>The text of a cell.</summary>
+        Default Public Property Item(ByVal row As Integer, ByVal col As Integer) As Object
+            Get
+                Return get_TextMatrix(row, col)
+            End Get
+            Set(ByVal value As Object)
+                SetCellText(row, col, value)
             End Set
         End Property
 
@@ -528,15 +537,26 @@ Namespace C1.Win.C1FlexGrid.Classic
         End Sub
 
         Public Sub AutoSizeCol(ByVal col As Integer)
-            AutoSizeColumns(col, col, 0)
+            AutoSizeColumns(0, col, Rows - 1, col, 0)
         End Sub
 
         Public Sub AutoSizeCols()
-            AutoSizeColumns(0, Cols - 1, 0)
+            AutoSizeColumns(0, 0, Rows - 1, Cols - 1, 0)
         End Sub
 
         Public Sub AutoSizeCols(ByVal col1 As Integer, ByVal col2 As Integer, ByVal extraSpace As Integer)
-            AutoSizeColumns(col1, col2, extraSpace)
+            AutoSizeColumns(0, col1, Rows - 1, col2, extraSpace)
+        End Sub
+
+        ''' <summary>Fits columns col1 to col2 to the text of rows row1 to row2.</summary>
+        Public Sub AutoSizeCols(ByVal row1 As Integer, ByVal col1 As Integer, ByVal row2 As Integer, ByVal col2 As Integer, _
+                                ByVal extraSpace As Integer, ByVal flags As AutoSizeFlags)
+            AutoSizeColumns(row1, col1, row2, col2, extraSpace)
+        End Sub
+
+        ''' <summary>Fits a column to its text.</summary>
+        Public Shadows Sub AutoSize(ByVal col As Integer)
+            AutoSizeCol(col)
         End Sub
 
         Public Sub AutoSizeRows()
