@@ -1181,8 +1181,7 @@ Namespace C1.Win.C1FlexGrid
             Dim cd As CellData = CellAt(r, c, False)
             Dim isFixed As Boolean = r < mFixedRows OrElse c < mFixedCols
             Dim selected As Boolean = Not isFixed AndAlso mHighLight <> HighLightEnum.Never AndAlso _
-                (Selection.Contains(r, c) OrElse mRowList(r).Selected) AndAlso _
-                (mHighLight = HighLightEnum.Always OrElse Focused)
+                (Selection.Contains(r, c) OrElse mRowList(r).Selected)
             If (flags And DrawCellFlags.Background) <> 0 Then
                 Dim bc As Color
                 If selected Then
@@ -1445,16 +1444,6 @@ Namespace C1.Win.C1FlexGrid
         Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
             If mVBar.Visible Then ScrollTo(mScrollX, mScrollY - Math.Sign(e.Delta) * 3 * DefaultRowHeight)
             MyBase.OnMouseWheel(e)
-        End Sub
-
-        Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
-            MyBase.OnGotFocus(e)
-            Invalidate()
-        End Sub
-
-        Protected Overrides Sub OnLostFocus(ByVal e As EventArgs)
-            MyBase.OnLostFocus(e)
-            Invalidate()
         End Sub
 
         Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean

@@ -26,13 +26,11 @@ Namespace C1.Win.C1FlexGrid.Classic
     End Enum
 
     Public Enum AlignmentSettings
-        flexAlignLeftTop = 0
         flexAlignLeftCenter = 1
         flexAlignLeftBottom = 2
         flexAlignCenterTop = 3
         flexAlignCenterCenter = 4
         flexAlignCenterBottom = 5
-        flexAlignRightTop = 6
         flexAlignRightCenter = 7
         flexAlignRightBottom = 8
     End Enum

@@ -72,7 +72,6 @@ Namespace C1.Win.C1FlexGrid
     Public Enum HighLightEnum
         Never = 0
         Always = 1
-        WithFocus = 2
         flexHighlightNever = Never
     End Enum
 
@@ -161,10 +160,10 @@ Namespace C1.Win.C1FlexGrid
 
     ''' <summary>A rectangle of cells; the corners are kept in order.</summary>
     Public Structure CellRange
-        Public r1 As Integer
-        Public c1 As Integer
-        Public r2 As Integer
-        Public c2 As Integer
+        Friend r1 As Integer
+        Friend c1 As Integer
+        Friend r2 As Integer
+        Friend c2 As Integer
 
         Friend Sub New(ByVal row1 As Integer, ByVal col1 As Integer, ByVal row2 As Integer, ByVal col2 As Integer)
             r1 = Math.Min(row1, row2)
