@@ -393,25 +393,9 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Private mAllowSorting As AllowSortingEnum
         Public Property AllowSorting() As AllowSortingEnum
-            Get
-                Return mAllowSorting
-            End Get
-            Set(ByVal value As AllowSortingEnum)
-                mAllowSorting = value
-            End Set
-        End Property
 
-        Private mAllowMerging As AllowMergingEnum
         Public Property AllowMerging() As AllowMergingEnum
-            Get
-                Return mAllowMerging
-            End Get
-            Set(ByVal value As AllowMergingEnum)
-                mAllowMerging = value
-            End Set
-        End Property
 
         Public Property HighLight() As HighLightEnum
             Get
@@ -433,45 +417,13 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Private mVisualStyle As VisualStyle = VisualStyle.Custom
-        Public Property VisualStyle() As VisualStyle
-            Get
-                Return mVisualStyle
-            End Get
-            Set(ByVal value As VisualStyle)
-                mVisualStyle = value
-            End Set
-        End Property
+        Public Property VisualStyle() As VisualStyle = VisualStyle.Custom
 
-        Private mEditOptions As EditFlags
         Public Property EditOptions() As EditFlags
-            Get
-                Return mEditOptions
-            End Get
-            Set(ByVal value As EditFlags)
-                mEditOptions = value
-            End Set
-        End Property
 
-        Private mShowButtons As ShowButtonsEnum
         Public Property ShowButtons() As ShowButtonsEnum
-            Get
-                Return mShowButtons
-            End Get
-            Set(ByVal value As ShowButtonsEnum)
-                mShowButtons = value
-            End Set
-        End Property
 
-        Private mShowSortPosition As ShowSortPositionEnum
         Public Property ShowSortPosition() As ShowSortPositionEnum
-            Get
-                Return mShowSortPosition
-            End Get
-            Set(ByVal value As ShowSortPositionEnum)
-                mShowSortPosition = value
-            End Set
-        End Property
 
         Public Property ScrollBars() As ScrollBars
             Get
@@ -574,25 +526,9 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Private mNodeOpenPicture As Image
         Public Property NodeOpenPicture() As Image
-            Get
-                Return mNodeOpenPicture
-            End Get
-            Set(ByVal value As Image)
-                mNodeOpenPicture = value
-            End Set
-        End Property
 
-        Private mNodeClosedPicture As Image
         Public Property NodeClosedPicture() As Image
-            Get
-                Return mNodeClosedPicture
-            End Get
-            Set(ByVal value As Image)
-                mNodeClosedPicture = value
-            End Set
-        End Property
 
         Public Sub BeginUpdate()
             mUpdating += 1

@@ -146,14 +146,10 @@ Namespace C1.Win.C1FlexGrid.Classic
     Public Class C1FlexGridClassic
         Inherits C1FlexGridClassicBase
 
-        Private mTextStyle As TextStyleSettings
         Private mTabBehavior As TabBehaviorSettings
         Private mOutlineBar As OutlineBarSettings
         Private mMergeCells As MergeSettings
-        Private mGridLines As GridStyleSettings
-        Private mStyleInfo As String = ""
         Private mColumnInfo As String = ""
-        Private mFrozenRows As Integer
 
         Public Sub New()
             MyBase.New()
@@ -194,14 +190,7 @@ Namespace C1.Win.C1FlexGrid.Classic
             End Set
         End Property
 
-        Public Property StyleInfo() As String
-            Get
-                Return mStyleInfo
-            End Get
-            Set(ByVal value As String)
-                mStyleInfo = value
-            End Set
-        End Property
+        Public Property StyleInfo() As String = ""
 
         Public Shadows Property TextMatrix(ByVal row As Integer, ByVal col As Integer) As String
             Get
@@ -445,22 +434,8 @@ Namespace C1.Win.C1FlexGrid.Classic
         End Property
 
         Public Property GridLines() As GridStyleSettings
-            Get
-                Return mGridLines
-            End Get
-            Set(ByVal value As GridStyleSettings)
-                mGridLines = value
-            End Set
-        End Property
 
         Public Property TextStyle() As TextStyleSettings
-            Get
-                Return mTextStyle
-            End Get
-            Set(ByVal value As TextStyleSettings)
-                mTextStyle = value
-            End Set
-        End Property
 
         Public Property TabBehavior() As TabBehaviorSettings
             Get
@@ -492,13 +467,6 @@ Namespace C1.Win.C1FlexGrid.Classic
         End Property
 
         Public Property FrozenRows() As Integer
-            Get
-                Return mFrozenRows
-            End Get
-            Set(ByVal value As Integer)
-                mFrozenRows = value
-            End Set
-        End Property
 
         ''' <summary>Adds a row from tab-separated text, at the end or at index.</summary>
         Public Function AddItem(ByVal item As String) As Row

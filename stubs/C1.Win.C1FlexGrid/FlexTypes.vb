@@ -249,7 +249,6 @@ Namespace C1.Win.C1FlexGrid
         Friend Alignment As Integer = -1
         Friend FixedAlignment As Integer = -1
         Friend UserData As Object
-        Private mAllowEditing As Boolean = True
 
         Friend Sub New(ByVal g As C1FlexGridBase)
             Grid = g
@@ -273,14 +272,7 @@ Namespace C1.Win.C1FlexGrid
             End Get
         End Property
 
-        Public Property AllowEditing() As Boolean
-            Get
-                Return mAllowEditing
-            End Get
-            Set(ByVal value As Boolean)
-                mAllowEditing = value
-            End Set
-        End Property
+        Public Property AllowEditing() As Boolean = True
     End Class
 
     Public Class ColumnCollection
