@@ -1579,8 +1579,14 @@ Namespace C1.Win.C1FlexGrid
             If sender Is mEditor Then FinishEditing(True)
         End Sub
 
+        ''' <summary>After the list closes the choice is still only in the editor; a picked item is
+        ''' then stored once the list has finished closing.</summary>
         Private Sub EditorComboClosed(ByVal sender As Object, ByVal e As EventArgs)
-            If sender Is mEditor Then RaiseEvent ComboCloseUp(Me, New RowColEventArgs(mEditRow, mEditCol))
+            If sender IsNot mEditor Then Return
+            RaiseEvent ComboCloseUp(Me, New RowColEventArgs(mEditRow, mEditCol))
+            If CType(sender, ComboBox).SelectedIndex >= 0 Then
+                BeginInvoke(New Action(Sub() If sender Is mEditor Then FinishEditing(True)))
+            End If
         End Sub
 
 #End Region
