@@ -670,6 +670,11 @@ Namespace C1.Win.C1FlexGrid
         Friend Function MeasureCell(ByVal r As Integer, ByVal c As Integer, ByVal width As Integer) As Size
             Dim cd As CellData = CellAt(r, c, False)
             If cd Is Nothing Then Return Size.Empty
+            Dim key As String = Nothing
+            If mMeasureCache IsNot Nothing Then
+                key = cd.FontBold & "|" & cd.Checked & "|" & width & "|" & cd.Text
+                If mMeasureCache.ContainsKey(key) Then Return mMeasureCache(key)
+            End If
             Dim f As Font = Font
             If cd.FontBold Then f = New Font(Font, FontStyle.Bold)
             Dim flags As TextFormatFlags = TextFormatFlags.NoPrefix
@@ -682,10 +687,15 @@ Namespace C1.Win.C1FlexGrid
             If cd.Text.Length = 0 Then sz = New Size(0, f.Height)
             If cd.Checked <> 0 Then sz.Width += 16
             If f IsNot Font Then f.Dispose()
+            If key IsNot Nothing Then mMeasureCache(key) = sz
             Return sz
         End Function
 
+        ' Sizes already measured during one auto-size call; texts repeat often in a column.
+        Private mMeasureCache As Dictionary(Of String, Size)
+
         Friend Sub AutoSizeColumns(ByVal r1 As Integer, ByVal c1 As Integer, ByVal r2 As Integer, ByVal c2 As Integer, ByVal extra As Integer)
+            mMeasureCache = New Dictionary(Of String, Size)
             For c As Integer = Math.Max(0, c1) To Math.Min(c2, mColList.Count - 1)
                 Dim w As Integer = 0
                 For r As Integer = Math.Max(0, r1) To Math.Min(r2, mRowList.Count - 1)
@@ -694,6 +704,7 @@ Namespace C1.Win.C1FlexGrid
                 Next
                 mColList(c).WidthValue = w + 8 + extra
             Next
+            mMeasureCache = Nothing
             LayoutChanged()
         End Sub
 
