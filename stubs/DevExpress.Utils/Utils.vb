@@ -99,3 +99,13 @@ Namespace DevExpress.XtraTab
     End Enum
 
 End Namespace
+
+Namespace DevExpress.XtraEditors
+
+    ''' <summary>What a RangeControl asks of its client: the whole range and where to send a selection.</summary>
+    Public Interface IRangeControlClient
+        Function GetRangeLimits(ByRef minimum As Double, ByRef maximum As Double) As Boolean
+        Sub SetSelectedRange(ByVal minimum As Double, ByVal maximum As Double)
+    End Interface
+
+End Namespace

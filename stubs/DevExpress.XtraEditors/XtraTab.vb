@@ -1,0 +1,146 @@
+' Stand-in for DevExpress.XtraTab (tab control and pages): a Windows Forms TabControl whose pages
+' can be hidden and shown again in their place (PageVisible), with the selected-page members.
+Imports System.ComponentModel
+Imports System.Windows.Forms
+
+Namespace DevExpress.XtraTab
+
+    ''' <summary>A tab page that can be hidden from its control without being removed.</summary>
+    <ToolboxItem(False)>
+    Public Class XtraTabPage
+        Inherits TabPage
+
+        Private mPageVisible As Boolean = True
+        Friend Owner As XtraTabControl
+
+        Public Event PageVisibleChanged As EventHandler
+
+        Public Sub New()
+            Me.UseVisualStyleBackColor = True
+        End Sub
+
+        Public Property PageVisible As Boolean
+            Get
+                Return mPageVisible
+            End Get
+            Set(value As Boolean)
+                If value = mPageVisible Then Return
+                mPageVisible = value
+                If Owner IsNot Nothing Then Owner.SyncPages()
+                RaiseEvent PageVisibleChanged(Me, EventArgs.Empty)
+            End Set
+        End Property
+    End Class
+
+    ''' <summary>All pages of an XtraTabControl, shown or hidden, in their order.</summary>
+    Public Class XtraTabPageCollection
+        Inherits System.Collections.ObjectModel.Collection(Of XtraTabPage)
+
+        Private ReadOnly mOwner As XtraTabControl
+
+        Friend Sub New(ByVal owner As XtraTabControl)
+            mOwner = owner
+        End Sub
+
+        Public Sub AddRange(ByVal pages As XtraTabPage())
+            For Each p As XtraTabPage In pages
+                Add(p)
+            Next
+        End Sub
+
+        Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As XtraTabPage)
+            MyBase.InsertItem(index, item)
+            item.Owner = mOwner
+            mOwner.SyncPages()
+        End Sub
+
+        Protected Overrides Sub RemoveItem(ByVal index As Integer)
+            Me(index).Owner = Nothing
+            MyBase.RemoveItem(index)
+            mOwner.SyncPages()
+        End Sub
+
+        Protected Overrides Sub SetItem(ByVal index As Integer, ByVal item As XtraTabPage)
+            MyBase.SetItem(index, item)
+            item.Owner = mOwner
+            mOwner.SyncPages()
+        End Sub
+    End Class
+
+    ''' <summary>A tab control over XtraTabPages; hidden pages keep their place for when they come back.</summary>
+    Public Class XtraTabControl
+        Inherits TabControl
+
+        Private ReadOnly mPages As XtraTabPageCollection
+        Private mSyncing As Boolean
+
+        Public Event SelectedPageChanged As EventHandler
+
+        Public Sub New()
+            mPages = New XtraTabPageCollection(Me)
+        End Sub
+
+        Public Shadows ReadOnly Property TabPages As XtraTabPageCollection
+            Get
+                Return mPages
+            End Get
+        End Property
+
+        Public Property SelectedTabPage As XtraTabPage
+            Get
+                Return TryCast(MyBase.SelectedTab, XtraTabPage)
+            End Get
+            Set(value As XtraTabPage)
+                If value IsNot Nothing AndAlso MyBase.TabPages.Contains(value) Then MyBase.SelectedTab = value
+            End Set
+        End Property
+
+        Public Property SelectedTabPageIndex As Integer
+            Get
+                Return If(SelectedTabPage Is Nothing, -1, mPages.IndexOf(SelectedTabPage))
+            End Get
+            Set(value As Integer)
+                If value >= 0 AndAlso value < mPages.Count Then SelectedTabPage = mPages(value)
+            End Set
+        End Property
+
+        ''' <summary>Shows the visible pages in the order of the page list.</summary>
+        Friend Sub SyncPages()
+            If mSyncing Then Return
+            mSyncing = True
+            Dim selected As TabPage = MyBase.SelectedTab
+            Try
+                Dim shown As New List(Of TabPage)
+                For Each p As XtraTabPage In mPages
+                    If p.PageVisible Then shown.Add(p)
+                Next
+                For Each p As TabPage In MyBase.TabPages.Cast(Of TabPage).ToArray()
+                    If Not shown.Contains(p) Then MyBase.TabPages.Remove(p)
+                Next
+                For i As Integer = 0 To shown.Count - 1
+                    If MyBase.TabPages.IndexOf(shown(i)) <> i Then
+                        MyBase.TabPages.Remove(shown(i))
+                        MyBase.TabPages.Insert(i, shown(i))
+                    End If
+                Next
+                If selected IsNot Nothing AndAlso MyBase.TabPages.Contains(selected) Then MyBase.SelectedTab = selected
+            Finally
+                mSyncing = False
+            End Try
+            If MyBase.SelectedTab IsNot selected Then RaiseEvent SelectedPageChanged(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub OnControlAdded(ByVal e As ControlEventArgs)
+            MyBase.OnControlAdded(e)
+            ' A page added through Controls joins the page list as well.
+            Dim p As XtraTabPage = TryCast(e.Control, XtraTabPage)
+            If p IsNot Nothing AndAlso Not mSyncing AndAlso Not mPages.Contains(p) Then mPages.Add(p)
+        End Sub
+
+        Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
+            MyBase.OnSelectedIndexChanged(e)
+            If Not mSyncing Then RaiseEvent SelectedPageChanged(Me, EventArgs.Empty)
+        End Sub
+    End Class
+
+End Namespace
