@@ -118,7 +118,7 @@ Namespace DevExpress.XtraCharts
     End Class
 
     Public Class CustomDrawSeriesPointEventArgs
-        Inherits CustomDrawSeriesEventArgsBase
+        Inherits CustomDrawSeriesEventArgs
         Public ReadOnly Property SeriesPoint As SeriesPoint
         Public Property LabelText As String = ""
         Public Sub New(ByVal series As Series, ByVal point As SeriesPoint)
@@ -130,6 +130,8 @@ Namespace DevExpress.XtraCharts
     Public Class CrosshairLabelElement
         Public Property Text As String = ""
         Public Property TextColor As Color = Color.Black
+        Public Property Font As Font
+        Public Property MarkerVisible As Boolean = True
     End Class
 
     Public Class CrosshairElement
@@ -303,6 +305,7 @@ Namespace DevExpress.XtraCharts
         Public Sub New()
             Me.Diagram = New XYDiagram
             Me.BackColor = Color.White
+            Annotations.Repository = AnnotationRepository
             SyncLock mCharts
                 mCharts.Add(New WeakReference(Me))
                 If mTimer Is Nothing Then
@@ -544,7 +547,7 @@ Namespace DevExpress.XtraCharts
                 Dim showLabels As Boolean = s.LabelsVisibility = DefaultBoolean.True
                 For Each p As SeriesPoint In s.Points
                     If p.IsEmpty Then Continue For
-                    Dim y As Double = If(p.Values.Length > 0, p.Values(0), 0)
+                    Dim y As Double = If(p.Values.Count > 0, p.Values(0), 0)
                     If Double.IsNaN(y) OrElse Double.IsInfinity(y) Then Continue For
                     Dim dp As New DV.DataPoint(p.NumericalArgument, y)
                     If Not p.Color.IsEmpty Then dp.Color = p.Color
@@ -563,14 +566,29 @@ Namespace DevExpress.XtraCharts
                 index += 1
             Next
 
-            For Each a As Annotation In Annotations.Concat(AnnotationRepository)
+            Dim all As New List(Of Annotation)(AnnotationRepository)
+            For Each a As Annotation In Annotations
+                If Not all.Contains(a) Then all.Add(a)
+            Next
+            For Each s As Series In Series
+                For Each p As SeriesPoint In s.Points
+                    If p.HasAnnotations Then all.AddRange(p.Annotations.Where(Function(x) Not all.Contains(x)))
+                Next
+            Next
+            For Each a As Annotation In all
                 Dim ta As TextAnnotation = TryCast(a, TextAnnotation)
                 If ta Is Nothing OrElse Not ta.Visible Then Continue For
                 Dim callout As New DV.CalloutAnnotation With {.Text = ta.Text, .Font = ta.Font, .ForeColor = ta.TextColor, .BackColor = ta.BackColor, .LineColor = ta.Border.Color}
                 callout.CalloutStyle = If(ta.ShapeKind = ShapeKind.Ellipse, DV.CalloutStyle.Ellipse, If(ta.ShapeKind = ShapeKind.RoundedRectangle, DV.CalloutStyle.RoundedRectangle, DV.CalloutStyle.Rectangle))
                 Dim pa As PaneAnchorPoint = TryCast(ta.AnchorPoint, PaneAnchorPoint)
                 Dim ca As ChartAnchorPoint = TryCast(ta.AnchorPoint, ChartAnchorPoint)
-                If pa IsNot Nothing Then
+                Dim spa As SeriesPointAnchorPoint = TryCast(ta.AnchorPoint, SeriesPointAnchorPoint)
+                If spa IsNot Nothing AndAlso spa.SeriesPoint IsNot Nothing Then
+                    callout.AxisX = area.AxisX
+                    callout.AxisY = area.AxisY
+                    callout.AnchorX = spa.SeriesPoint.NumericalArgument
+                    callout.AnchorY = spa.SeriesPoint.Values(0)
+                ElseIf pa IsNot Nothing Then
                     callout.AxisX = area.AxisX
                     callout.AxisY = area.AxisY
                     callout.AnchorX = Range.ToDouble(pa.AxisXCoordinate.AxisValue)
@@ -623,6 +641,10 @@ Namespace DevExpress.XtraCharts
                 Dim a As DV.ChartArea = DVArea()
                 r.NumericalArgument = a.AxisX.PixelPositionToValue(p.X)
                 r.NumericalValue = a.AxisY.PixelPositionToValue(p.Y)
+                r.AxisValues.Add(New AxisValue With {.Axis = d.AxisX, .NumericalValue = r.NumericalArgument})
+                r.AxisValues.Add(New AxisValue With {.Axis = d.AxisY, .NumericalValue = r.NumericalValue})
+                If d.SecondaryAxesX.Count > 0 Then r.AxisValues.Add(New AxisValue With {.Axis = d.SecondaryAxesX(0), .NumericalValue = a.AxisX2.PixelPositionToValue(p.X)})
+                If d.SecondaryAxesY.Count > 0 Then r.AxisValues.Add(New AxisValue With {.Axis = d.SecondaryAxesY(0), .NumericalValue = a.AxisY2.PixelPositionToValue(p.Y)})
                 Dim x0 As Double = a.AxisX.ValueToPixelPosition(a.AxisX.Minimum), x1 As Double = a.AxisX.ValueToPixelPosition(a.AxisX.Maximum)
                 Dim y0 As Double = a.AxisY.ValueToPixelPosition(a.AxisY.Minimum), y1 As Double = a.AxisY.ValueToPixelPosition(a.AxisY.Maximum)
                 r.IsEmpty = p.X < Math.Min(x0, x1) OrElse p.X > Math.Max(x0, x1) OrElse p.Y < Math.Min(y0, y1) OrElse p.Y > Math.Max(y0, y1)

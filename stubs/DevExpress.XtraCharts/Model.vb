@@ -174,11 +174,12 @@ Namespace DevExpress.XtraCharts
         Inherits ChartElement
 
         Private mArgument As Object
-        Private mValues As Double()
+        Private mValues As List(Of Double)
         Private mColor As Color = Color.Empty
+        Private mAnnotations As AnnotationCollection
 
         Public Sub New()
-            mValues = New Double() {0}
+            mValues = New List(Of Double) From {0}
         End Sub
 
         Public Sub New(ByVal argument As Object)
@@ -187,7 +188,7 @@ Namespace DevExpress.XtraCharts
 
         Public Sub New(ByVal argument As Object, ByVal ParamArray values As Double())
             mArgument = argument
-            mValues = If(values Is Nothing OrElse values.Length = 0, New Double() {0}, values)
+            mValues = If(values Is Nothing OrElse values.Length = 0, New List(Of Double) From {0}, New List(Of Double)(values))
             Touch()
         End Sub
 
@@ -215,14 +216,28 @@ Namespace DevExpress.XtraCharts
             End Set
         End Property
 
-        Public Property Values As Double()
+        Public Property Values As List(Of Double)
             Get
                 Return mValues
             End Get
-            Set(value As Double())
-                mValues = If(value, New Double() {0})
+            Set(value As List(Of Double))
+                mValues = If(value, New List(Of Double) From {0})
                 Touch()
             End Set
+        End Property
+
+        ''' <summary>Annotations anchored at this point.</summary>
+        Public ReadOnly Property Annotations As AnnotationCollection
+            Get
+                If mAnnotations Is Nothing Then mAnnotations = New AnnotationCollection With {.Point = Me}
+                Return mAnnotations
+            End Get
+        End Property
+
+        Friend ReadOnly Property HasAnnotations As Boolean
+            Get
+                Return mAnnotations IsNot Nothing AndAlso mAnnotations.Count > 0
+            End Get
         End Property
 
         Public Property Color As Color
@@ -302,12 +317,41 @@ Namespace DevExpress.XtraCharts
         End Property
     End Class
 
+    Public Class FillStyle
+        Inherits ChartElement
+
+        Private mMode As FillMode = FillMode.Solid
+
+        Public Property FillMode As FillMode
+            Get
+                Return mMode
+            End Get
+            Set(value As FillMode)
+                mMode = value
+                Touch()
+            End Set
+        End Property
+    End Class
+
     Public Class MarkerOptions
         Inherits ChartElement
 
         Private mKind As MarkerKind = MarkerKind.Circle
         Private mSize As Integer = 6
         Private mColor As Color = Color.Empty
+        Private mBorderColor As Color = Color.Empty
+
+        Public ReadOnly Property FillStyle As New FillStyle
+
+        Public Property BorderColor As Color
+            Get
+                Return mBorderColor
+            End Get
+            Set(value As Color)
+                mBorderColor = value
+                Touch()
+            End Set
+        End Property
 
         Public Property Kind As MarkerKind
             Get
@@ -462,7 +506,29 @@ Namespace DevExpress.XtraCharts
         Private mCrosshair As DefaultBoolean = DefaultBoolean.Default
         Private mVisible As Boolean = True
 
+        Private mLegendText As String = ""
+
         Public ReadOnly Property Label As New SeriesLabelBase
+
+        Public Property LegendText As String
+            Get
+                Return mLegendText
+            End Get
+            Set(value As String)
+                mLegendText = If(value, "")
+                Touch()
+            End Set
+        End Property
+
+        ''' <summary>The legend check box of the series; unchecked hides the series.</summary>
+        Public Property CheckedInLegend As Boolean
+            Get
+                Return Visible
+            End Get
+            Set(value As Boolean)
+                Visible = value
+            End Set
+        End Property
 
         Public Property View As SeriesViewBase
             Get
@@ -532,7 +598,6 @@ Namespace DevExpress.XtraCharts
         Inherits SeriesBase
 
         Private mName As String = ""
-        Private mLegendText As String = ""
 
         Public ReadOnly Property Points As New SeriesPointCollection
 
@@ -550,16 +615,6 @@ Namespace DevExpress.XtraCharts
             End Get
             Set(value As String)
                 mName = If(value, "")
-                Touch()
-            End Set
-        End Property
-
-        Public Property LegendText As String
-            Get
-                Return mLegendText
-            End Get
-            Set(value As String)
-                mLegendText = If(value, "")
                 Touch()
             End Set
         End Property
@@ -1189,15 +1244,22 @@ Namespace DevExpress.XtraCharts
         End Sub
     End Class
 
-    Public Class AxisX
+    Public Class Axis
         Inherits Axis2D
+        Friend Sub New(ByVal isX As Boolean)
+            MyBase.New(isX)
+        End Sub
+    End Class
+
+    Public Class AxisX
+        Inherits Axis
         Public Sub New()
             MyBase.New(True)
         End Sub
     End Class
 
     Public Class AxisY
-        Inherits Axis2D
+        Inherits Axis
         Public Sub New()
             MyBase.New(False)
         End Sub
@@ -1268,7 +1330,22 @@ Namespace DevExpress.XtraCharts
         End Sub
     End Class
 
+    Public Class AxisValue
+        Public Property Axis As Axis2D
+        Public Property NumericalValue As Double
+    End Class
+
     Public Class DiagramCoordinates
+        Friend ReadOnly AxisValues As New List(Of AxisValue)
+
+        ''' <summary>The value on the given axis at this point, Nothing for an axis not shown.</summary>
+        Public Function GetAxisValue(ByVal axis As Axis2D) As AxisValue
+            For Each v As AxisValue In AxisValues
+                If v.Axis Is axis Then Return v
+            Next
+            Return Nothing
+        End Function
+
         Public Property NumericalArgument As Double
         Public Property NumericalValue As Double
         Public Property IsEmpty As Boolean
@@ -1437,6 +1514,12 @@ Namespace DevExpress.XtraCharts
         End Property
     End Class
 
+    ''' <summary>Anchors an annotation at a series point.</summary>
+    Public Class SeriesPointAnchorPoint
+        Inherits AnnotationAnchorPoint
+        Public Property SeriesPoint As SeriesPoint
+    End Class
+
     Public Class AnnotationShapePosition
         Inherits ChartElement
     End Class
@@ -1600,6 +1683,17 @@ Namespace DevExpress.XtraCharts
             mText = text
         End Sub
 
+        Private mTextAlignment As StringAlignment = StringAlignment.Center
+
+        Public ReadOnly Property Padding As New AnnotationPadding
+        Public Property AutoSize As Boolean = True
+        Public Property Width As Integer = 100
+        Public Property Height As Integer = 40
+        Public Property RuntimeAnchoring As Boolean
+        Public Property RuntimeMoving As Boolean
+        Public Property RuntimeResizing As Boolean
+        Public Property RuntimeRotation As Boolean
+
         Public Property Text As String
             Get
                 Return mText
@@ -1629,15 +1723,77 @@ Namespace DevExpress.XtraCharts
                 Touch()
             End Set
         End Property
+
+        Public Property TextAlignment As StringAlignment
+            Get
+                Return mTextAlignment
+            End Get
+            Set(value As StringAlignment)
+                mTextAlignment = value
+                Touch()
+            End Set
+        End Property
+
+        ''' <summary>A copy with the same settings; anchor and position are copied too.</summary>
+        Public Function Clone() As Object
+            Dim c As TextAnnotation = CType(MemberwiseClone(), TextAnnotation)
+            Touch()
+            Return c
+        End Function
     End Class
 
+    Public Class AnnotationPadding
+        Inherits ChartElement
+
+        Private mAll As Integer
+
+        Public Property All As Integer
+            Get
+                Return mAll
+            End Get
+            Set(value As Integer)
+                mAll = value
+                Touch()
+            End Set
+        End Property
+    End Class
+
+    ''' <summary>
+    ''' Annotations of a chart or of a series point. A chart's list also keeps its repository in
+    ''' step; a point's list anchors what is added at that point.
+    ''' </summary>
     Public Class AnnotationCollection
         Inherits ChartCollection(Of Annotation)
+
+        Friend Point As SeriesPoint
+        Friend Repository As AnnotationCollection
 
         Public Function AddTextAnnotation(ByVal name As String, ByVal text As String) As TextAnnotation
             Dim a As New TextAnnotation(name, text)
             Add(a)
             Return a
+        End Function
+
+        Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As Annotation)
+            If Point IsNot Nothing Then item.AnchorPoint = New SeriesPointAnchorPoint With {.SeriesPoint = Point}
+            MyBase.InsertItem(index, item)
+            If Repository IsNot Nothing AndAlso Not Repository.Contains(item) Then Repository.Add(item)
+        End Sub
+
+        Protected Overrides Sub RemoveItem(ByVal index As Integer)
+            Dim item As Annotation = Me(index)
+            MyBase.RemoveItem(index)
+            If Repository IsNot Nothing Then Repository.Remove(item)
+        End Sub
+
+        ''' <summary>Removes the annotation, also when it is one of a series point's.</summary>
+        Public Shadows Function Remove(ByVal item As Annotation) As Boolean
+            If item Is Nothing Then Return False
+            If Repository IsNot Nothing Then Repository.Remove(item)
+            If Contains(item) Then Return MyBase.Remove(item)
+            Dim sp As SeriesPointAnchorPoint = TryCast(item.AnchorPoint, SeriesPointAnchorPoint)
+            If sp IsNot Nothing AndAlso sp.SeriesPoint IsNot Nothing AndAlso sp.SeriesPoint.HasAnnotations AndAlso sp.SeriesPoint.Annotations IsNot Me Then Return sp.SeriesPoint.Annotations.Remove(item)
+            Return False
         End Function
     End Class
 

@@ -141,18 +141,84 @@ End Namespace
 
 Namespace DevExpress.XtraTreeList
 
-    ''' <summary>A tree list: a Windows Forms tree view.</summary>
+    ''' <summary>A tree list: a Windows Forms tree view with named columns of node values.</summary>
     Public Class TreeList
         Inherits TreeView
+
+        Public ReadOnly Property Columns As New List(Of Columns.TreeListColumn)
+    End Class
+
+End Namespace
+
+Namespace DevExpress.XtraTreeList.Columns
+
+    Public Class OptionsColumn
+        Public Property FixedWidth As Boolean
+    End Class
+
+    ''' <summary>A column of a tree list; nodes keep a value for each column.</summary>
+    Public Class TreeListColumn
+        Public Property Caption As String = ""
+        Public Property FieldName As String = ""
+        Public Property Width As Integer = 75
+        Public ReadOnly Property OptionsColumn As New OptionsColumn
     End Class
 
 End Namespace
 
 Namespace DevExpress.XtraTreeList.Nodes
 
-    ''' <summary>A node of a TreeList.</summary>
+    ''' <summary>A node of a TreeList, with a value for each column; the first column's value is its text.</summary>
     Public Class TreeListNode
         Inherits TreeNode
+
+        Private ReadOnly mValues As New Dictionary(Of Object, Object)
+
+        Public Sub SetValue(ByVal column As Object, ByVal value As Object)
+            If column Is Nothing Then Return
+            mValues(column) = value
+            Dim list As TreeList = TryCast(Me.TreeView, TreeList)
+            If list Is Nothing OrElse list.Columns.Count = 0 OrElse list.Columns(0) Is column Then Me.Text = Convert.ToString(value)
+        End Sub
+
+        Public Function GetValue(ByVal column As Object) As Object
+            Dim v As Object = Nothing
+            If column IsNot Nothing AndAlso mValues.TryGetValue(column, v) Then Return v
+            Return Nothing
+        End Function
+
+        Public Shadows ReadOnly Property Nodes As TreeListNodes
+            Get
+                Return New TreeListNodes(MyBase.Nodes)
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>The child nodes of a node, as tree list nodes.</summary>
+    Public Class TreeListNodes
+        Implements IEnumerable
+
+        Private ReadOnly mNodes As TreeNodeCollection
+
+        Friend Sub New(ByVal nodes As TreeNodeCollection)
+            mNodes = nodes
+        End Sub
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return mNodes.Count
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal index As Integer) As TreeListNode
+            Get
+                Return CType(mNodes(index), TreeListNode)
+            End Get
+        End Property
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return mNodes.GetEnumerator()
+        End Function
     End Class
 
 End Namespace

@@ -11,7 +11,19 @@ Namespace DevExpress.XtraTab
         Inherits TabPage
 
         Private mPageVisible As Boolean = True
+        Private mImage As System.Drawing.Image
         Friend Owner As XtraTabControl
+
+        ''' <summary>The picture on the page's tab.</summary>
+        Public Property Image As System.Drawing.Image
+            Get
+                Return mImage
+            End Get
+            Set(value As System.Drawing.Image)
+                mImage = value
+                If Owner IsNot Nothing Then Owner.ShowImage(Me)
+            End Set
+        End Property
 
         Public Event PageVisibleChanged As EventHandler
 
@@ -51,6 +63,7 @@ Namespace DevExpress.XtraTab
         Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As XtraTabPage)
             MyBase.InsertItem(index, item)
             item.Owner = mOwner
+            If item.Image IsNot Nothing Then mOwner.ShowImage(item)
             mOwner.SyncPages()
         End Sub
 
@@ -78,6 +91,18 @@ Namespace DevExpress.XtraTab
 
         Public Sub New()
             mPages = New XtraTabPageCollection(Me)
+            Me.ImageList = New ImageList With {.ColorDepth = ColorDepth.Depth32Bit}
+        End Sub
+
+        Friend Sub ShowImage(ByVal page As XtraTabPage)
+            Dim key As String = "p" & page.GetHashCode().ToString()
+            If Me.ImageList.Images.ContainsKey(key) Then Me.ImageList.Images.RemoveByKey(key)
+            If page.Image IsNot Nothing Then
+                Me.ImageList.Images.Add(key, page.Image)
+                page.ImageKey = key
+            Else
+                page.ImageKey = ""
+            End If
         End Sub
 
         Public Shadows ReadOnly Property TabPages As XtraTabPageCollection
