@@ -959,7 +959,7 @@ Namespace DevExpress.XtraCharts
                 max = Math.Max(max, 0)
             End If
             If max = min Then max = min + 1
-            Dim margin As Double = If(mAutoSideMargins, (max - min) * 0.05, (max - min) * mSideMargins / 100.0)
+            Dim margin As Double = If(mAutoSideMargins, (max - min) * 0.05, mSideMargins)
             Return If(lower, min - margin, max + margin)
         End Function
 
@@ -1384,6 +1384,8 @@ Namespace DevExpress.XtraCharts
         Friend Sub New(ByVal x As AxisX, ByVal y As AxisY)
             mAxisX = x
             mAxisY = y
+            x.Name = "Primary AxisX"
+            y.Name = "Primary AxisY"
             x.Diagram = Me
             y.Diagram = Me
             SecondaryAxesX.Diagram = Me
