@@ -345,6 +345,7 @@ Namespace DevExpress.XtraBars.Docking
         Private mDragStart As Point
         Private mDragging As Boolean
         Private mAutoHideExpanded As Boolean
+        Private mAutoHideTimer As Timer
 
         Public ReadOnly Property Options As DockPanelOptions
         Public Property FloatVertical As Boolean
@@ -523,6 +524,8 @@ Namespace DevExpress.XtraBars.Docking
             ElseIf OriginalSize.Width > AutoHideWidth * 2 AndAlso Me.Width <= AutoHideWidth Then
                 Me.Width = OriginalSize.Width
             End If
+            If mContainer IsNot Nothing Then mContainer.Visible = Not Collapsed
+            Invalidate()
             ' Docked side panels sit outside the tabbed area that fills the rest.
             If mDock <> DockingStyle.Fill Then Me.SendToBack()
             MyBase.Visible = mVisibility <> DockVisibility.Hidden
@@ -600,8 +603,25 @@ Namespace DevExpress.XtraBars.Docking
             End Get
         End Property
 
+        Private ReadOnly Property Collapsed As Boolean
+            Get
+                Return mVisibility = DockVisibility.AutoHide AndAlso Not mAutoHideExpanded AndAlso mFloatForm Is Nothing AndAlso Not mTabbed
+            End Get
+        End Property
+
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             MyBase.OnPaint(e)
+            If Collapsed Then
+                ' The hidden panel shows its caption down the strip; pointing at it slides it out.
+                Dim state As Drawing2D.GraphicsState = e.Graphics.Save()
+                e.Graphics.TranslateTransform(AutoHideWidth - 4, 6)
+                e.Graphics.RotateTransform(90)
+                Using b As New SolidBrush(Me.ForeColor)
+                    e.Graphics.DrawString(Me.Text, Me.Font, b, 0, 0)
+                End Using
+                e.Graphics.Restore(state)
+                Return
+            End If
             Dim painter As DockElementsPainter = If(Manager IsNot Nothing, Manager.ElementsPainter, Nothing)
             If painter Is Nothing Then painter = DockElementsPainter.Plain
             painter.CurrentGraphics = e.Graphics
@@ -654,16 +674,24 @@ Namespace DevExpress.XtraBars.Docking
 
         Protected Overrides Sub OnMouseEnter(ByVal e As EventArgs)
             MyBase.OnMouseEnter(e)
-            If mVisibility = DockVisibility.AutoHide AndAlso Not mAutoHideExpanded Then
+            If Collapsed Then
                 mAutoHideExpanded = True
                 ApplyDock()
                 Me.BringToFront()
+                ' The panel slides back once the mouse has left it, also through its content.
+                If mAutoHideTimer Is Nothing Then
+                    mAutoHideTimer = New Timer With {.Interval = 400}
+                    AddHandler mAutoHideTimer.Tick, AddressOf AutoHideTimer_Tick
+                End If
+                mAutoHideTimer.Start()
             End If
         End Sub
 
-        Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
-            MyBase.OnMouseLeave(e)
-            If mVisibility = DockVisibility.AutoHide AndAlso mAutoHideExpanded AndAlso Not Me.ClientRectangle.Contains(Me.PointToClient(Control.MousePosition)) Then
+        Private Sub AutoHideTimer_Tick(ByVal sender As Object, ByVal e As EventArgs)
+            If mVisibility <> DockVisibility.AutoHide OrElse Not mAutoHideExpanded Then
+                mAutoHideTimer.Stop()
+            ElseIf Not Me.ClientRectangle.Contains(Me.PointToClient(Control.MousePosition)) AndAlso Control.MouseButtons = MouseButtons.None Then
+                mAutoHideTimer.Stop()
                 mAutoHideExpanded = False
                 ApplyDock()
             End If
