@@ -64,6 +64,7 @@ Namespace DevExpress.XtraCharts
             Me.BackColor = Color.White
             Me.Diagram = New XYDiagram
             Annotations.Repository = AnnotationRepository
+            AnnotationRepository.Linked = Annotations
             SyncLock mCharts
                 mCharts.Add(New WeakReference(Me))
                 If mTimer Is Nothing Then

@@ -1769,6 +1769,7 @@ Namespace DevExpress.XtraCharts
 
         Friend Point As SeriesPoint
         Friend Repository As AnnotationCollection
+        Friend Linked As AnnotationCollection
 
         Public Function AddTextAnnotation(ByVal name As String, ByVal text As String) As TextAnnotation
             Dim a As New TextAnnotation(name, text)
@@ -1786,6 +1787,19 @@ Namespace DevExpress.XtraCharts
             Dim item As Annotation = Me(index)
             MyBase.RemoveItem(index)
             If Repository IsNot Nothing Then Repository.Remove(item)
+            If Linked IsNot Nothing AndAlso Linked.Contains(item) Then Linked.Remove(item)
+        End Sub
+
+        ''' <summary>A chart's list and its repository are cleared together.</summary>
+        Protected Overrides Sub ClearItems()
+            Dim items As Annotation() = ToArray()
+            MyBase.ClearItems()
+            If Repository IsNot Nothing Then
+                For Each a As Annotation In items
+                    Repository.Remove(a)
+                Next
+            End If
+            If Linked IsNot Nothing Then Linked.Clear()
         End Sub
 
         ''' <summary>Removes the annotation, also when it is one of a series point's.</summary>
