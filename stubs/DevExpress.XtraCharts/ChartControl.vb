@@ -20,6 +20,8 @@ Namespace DevExpress.XtraCharts
         Private mDiagram As Diagram
         Private mPainted As Integer = -1
         Private mCrosshairAt As Point = New Point(-1, -1)
+        Private mDragged As Annotation
+        Private ReadOnly mRangeChanged As New List(Of Axis2D)
 
         ' The layout of the last paint.
         Private mPlot As Rectangle
@@ -60,7 +62,7 @@ Namespace DevExpress.XtraCharts
 
         Public Sub New()
             Me.DoubleBuffered = True
-            Me.SetStyle(ControlStyles.ResizeRedraw Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint Or ControlStyles.OptimizedDoubleBuffer, True)
+            Me.SetStyle(ControlStyles.ResizeRedraw Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.Selectable, True)
             Me.BackColor = Color.White
             Me.Diagram = New XYDiagram
             Annotations.Repository = AnnotationRepository
@@ -130,8 +132,10 @@ Namespace DevExpress.XtraCharts
             ChartElement.Touch()
         End Sub
 
+        ''' <summary>A visual range set in code is reported once the chart lays out again, as one event an axis.</summary>
         Friend Sub OnAxisVisualRangeChanged(ByVal axis As Axis2D)
-            RaiseEvent AxisVisualRangeChanged(Me, New AxisRangeChangedEventArgs(axis))
+            If Not mRangeChanged.Contains(axis) Then mRangeChanged.Add(axis)
+            Invalidate()
         End Sub
 
         Private ReadOnly Property XY As XYDiagram2D
@@ -309,6 +313,11 @@ Namespace DevExpress.XtraCharts
         End Function
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            Do While mRangeChanged.Count > 0
+                Dim axis As Axis2D = mRangeChanged(0)
+                mRangeChanged.RemoveAt(0)
+                RaiseEvent AxisVisualRangeChanged(Me, New AxisRangeChangedEventArgs(axis))
+            Loop
             mPainted = ChartElement.Version
             Try
                 Render(e.Graphics)
@@ -891,6 +900,10 @@ Namespace DevExpress.XtraCharts
 
         Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
             MyBase.OnMouseMove(e)
+            If mDragged IsNot Nothing Then
+                MoveAnnotation(mDragged, e.Location)
+                Return
+            End If
             If CrosshairEnabled = DefaultBoolean.True Then
                 mCrosshairAt = e.Location
                 Invalidate()
@@ -910,6 +923,8 @@ Namespace DevExpress.XtraCharts
         End Sub
 
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+            ' Focus lets the mouse wheel reach the chart.
+            If Not Me.Focused Then Me.Focus()
             MyBase.OnMouseDown(e)
             Dim info As ChartHitInfo = CalcHitInfo(e.Location)
             Dim args As New HotTrackEventArgs(info.HitObject, info.SeriesPoint, info)
@@ -917,6 +932,36 @@ Namespace DevExpress.XtraCharts
             SelectedItems.Clear()
             If Not args.Cancel AndAlso info.HitObject IsNot Nothing Then SelectedItems.Add(info.HitObject)
             If info.HitTest = ChartHitTest.Legend AndAlso Legend.UseCheckBoxes AndAlso info.Series IsNot Nothing Then info.Series.CheckedInLegend = Not info.Series.CheckedInLegend
+            Dim ta As TextAnnotation = TryCast(info.Annotation, TextAnnotation)
+            If e.Button = MouseButtons.Left AndAlso ta IsNot Nothing AndAlso ta.RuntimeMoving Then mDragged = ta
+        End Sub
+
+        Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+            mDragged = Nothing
+            MyBase.OnMouseUp(e)
+        End Sub
+
+        ''' <summary>
+        ''' Moves a dragged annotation: one with a connector keeps its anchor and turns and
+        ''' stretches the connector; one without moves its anchor.
+        ''' </summary>
+        Private Sub MoveAnnotation(ByVal a As Annotation, ByVal p As Point)
+            Dim xy As XYDiagram2D = Me.XY
+            Dim anchor As PointF? = AnchorOf(a, xy)
+            Dim rp As RelativePosition = TryCast(a.ShapePosition, RelativePosition)
+            If rp IsNot Nothing AndAlso a.ConnectorStyle <> AnnotationConnectorStyle.None AndAlso anchor.HasValue Then
+                Dim dx As Double = p.X - anchor.Value.X, dy As Double = anchor.Value.Y - p.Y
+                rp.ConnectorLength = Math.Sqrt(dx * dx + dy * dy)
+                rp.Angle = Math.Atan2(dy, dx) * 180 / Math.PI
+            ElseIf TypeOf a.AnchorPoint Is PaneAnchorPoint AndAlso xy IsNot Nothing Then
+                Dim pa As PaneAnchorPoint = CType(a.AnchorPoint, PaneAnchorPoint)
+                pa.AxisXCoordinate.AxisValue = FromPixel(If(pa.AxisXCoordinate.Axis, xy.AxisX), p.X)
+                pa.AxisYCoordinate.AxisValue = FromPixel(If(pa.AxisYCoordinate.Axis, xy.AxisY), p.Y)
+            ElseIf TypeOf a.AnchorPoint Is ChartAnchorPoint Then
+                CType(a.AnchorPoint, ChartAnchorPoint).X = p.X
+                CType(a.AnchorPoint, ChartAnchorPoint).Y = p.Y
+            End If
+            Invalidate()
         End Sub
 
 #End Region
@@ -934,7 +979,6 @@ Namespace DevExpress.XtraCharts
             If XY Is Nothing Then Return
             RaiseEvent Scroll(Me, New ChartScrollEventArgs(XY.AxisX))
             XY.AxisX.VisualRange.SetMinMaxValues(minimum, maximum)
-            RaiseEvent Zoom(Me, New ChartZoomEventArgs(XY.AxisX))
         End Sub
 
 #End Region
