@@ -93,30 +93,22 @@ Namespace DevExpress.XtraBars.Docking
 
     Public Class ActivePanelChangedEventArgs
         Inherits DockPanelEventArgs
-        Public ReadOnly Property OldPanel As DockPanel
-        Public Sub New(ByVal panel As DockPanel, ByVal oldPanel As DockPanel)
+        Public Sub New(ByVal panel As DockPanel)
             MyBase.New(panel)
-            Me.OldPanel = oldPanel
         End Sub
     End Class
 
     Public Class SizingEventArgs
         Inherits DockPanelEventArgs
-        Public ReadOnly Property NewSize As Size
-        Public Sub New(ByVal panel As DockPanel, ByVal newSize As Size)
+        Public Sub New(ByVal panel As DockPanel)
             MyBase.New(panel)
-            Me.NewSize = newSize
         End Sub
     End Class
 
     Public Class VisibilityChangedEventArgs
         Inherits DockPanelEventArgs
-        Public ReadOnly Property Visibility As DockVisibility
-        Public ReadOnly Property OldVisibility As DockVisibility
-        Public Sub New(ByVal panel As DockPanel, ByVal visibility As DockVisibility, ByVal oldVisibility As DockVisibility)
+        Public Sub New(ByVal panel As DockPanel)
             MyBase.New(panel)
-            Me.Visibility = visibility
-            Me.OldVisibility = oldVisibility
         End Sub
     End Class
 
@@ -150,8 +142,6 @@ Namespace DevExpress.XtraBars.Docking
         Public Property Controller As DevExpress.XtraBars.BarAndDockingController
         Public ReadOnly Property RootPanels As New DockPanelCollection
         Public ReadOnly Property TopZIndexControls As New StringList
-        ''' <summary>The painter that draws panel captions; Nothing uses the plain one.</summary>
-        Public Property ElementsPainter As DockElementsPainter
 
         Public Event ActivePanelChanged(ByVal sender As Object, ByVal e As ActivePanelChangedEventArgs)
         Public Event ClosingPanel(ByVal sender As Object, ByVal e As DockPanelCancelEventArgs)
@@ -187,7 +177,7 @@ Namespace DevExpress.XtraBars.Docking
             End Get
         End Property
 
-        Public ReadOnly Property ActivePanel As DockPanel
+        Friend ReadOnly Property ActivePanel As DockPanel
             Get
                 Return mActivePanel
             End Get
@@ -224,9 +214,8 @@ Namespace DevExpress.XtraBars.Docking
 
         Friend Sub SetActivePanel(ByVal panel As DockPanel)
             If panel Is mActivePanel Then Return
-            Dim old As DockPanel = mActivePanel
             mActivePanel = panel
-            RaiseEvent ActivePanelChanged(Me, New ActivePanelChangedEventArgs(panel, old))
+            RaiseEvent ActivePanelChanged(Me, New ActivePanelChangedEventArgs(panel))
         End Sub
 
         Friend Function OnClosingPanel(ByVal panel As DockPanel) As Boolean
@@ -245,8 +234,8 @@ Namespace DevExpress.XtraBars.Docking
             RaiseEvent EndDocking(Me, New EndDockingEventArgs(panel))
         End Sub
 
-        Friend Sub OnSizing(ByVal panel As DockPanel, ByVal newSize As Size)
-            RaiseEvent Sizing(Me, New SizingEventArgs(panel, newSize))
+        Friend Sub OnSizing(ByVal panel As DockPanel)
+            RaiseEvent Sizing(Me, New SizingEventArgs(panel))
         End Sub
 
         ''' <summary>Puts every panel where its settings say, once the designer has set them all.</summary>
@@ -309,7 +298,6 @@ Namespace DevExpress.XtraBars.Docking
         Public Property AllowDockRight As Boolean = True
         Public Property AllowDockTop As Boolean = True
         Public Property AllowDockAsTabbedDocument As Boolean = True
-        Public Property AllowFloating As Boolean = True
         Public Property ShowMaximizeButton As Boolean = True
 
         Public Property ShowCloseButton As Boolean
@@ -480,7 +468,6 @@ Namespace DevExpress.XtraBars.Docking
             End Get
             Set(value As DockVisibility)
                 If value = mVisibility Then Return
-                Dim old As DockVisibility = mVisibility
                 mVisibility = value
                 mAutoHideExpanded = False
                 If mTabbed Then
@@ -490,7 +477,7 @@ Namespace DevExpress.XtraBars.Docking
                 Else
                     ApplyDock()
                 End If
-                RaiseEvent VisibilityChanged(Me, New VisibilityChangedEventArgs(Me, value, old))
+                RaiseEvent VisibilityChanged(Me, New VisibilityChangedEventArgs(Me))
             End Set
         End Property
 
@@ -622,8 +609,7 @@ Namespace DevExpress.XtraBars.Docking
                 e.Graphics.Restore(state)
                 Return
             End If
-            Dim painter As DockElementsPainter = If(Manager IsNot Nothing, Manager.ElementsPainter, Nothing)
-            If painter Is Nothing Then painter = DockElementsPainter.Plain
+            Dim painter As DockElementsPainter = DockElementsPainter.Plain
             painter.CurrentGraphics = e.Graphics
             Try
                 mDockLayout.DrawCaptionFor(painter)
@@ -659,7 +645,6 @@ Namespace DevExpress.XtraBars.Docking
             If Math.Abs(e.X - mDragStart.X) + Math.Abs(e.Y - mDragStart.Y) < SystemInformation.DragSize.Width * 2 Then Return
             mDragging = False
             ' Dragging a docked caption floats the panel under the mouse.
-            If Not Options.AllowFloating Then Return
             If Manager IsNot Nothing AndAlso Manager.OnStartDocking(Me) Then Return
             FloatSize = Me.ClientSize
             FloatLocation = Control.MousePosition - New Size(mDragStart.X, mDragStart.Y)
@@ -699,7 +684,7 @@ Namespace DevExpress.XtraBars.Docking
 
         Protected Overrides Sub OnSizeChanged(ByVal e As EventArgs)
             MyBase.OnSizeChanged(e)
-            If Manager IsNot Nothing AndAlso mFloatForm Is Nothing AndAlso Not mTabbed Then Manager.OnSizing(Me, Me.Size)
+            If Manager IsNot Nothing AndAlso mFloatForm Is Nothing AndAlso Not mTabbed Then Manager.OnSizing(Me)
         End Sub
 
         Protected Overrides Sub OnParentChanged(ByVal e As EventArgs)
@@ -810,18 +795,10 @@ Namespace DevExpress.XtraBars.Docking.Paint
         Inherits DockElementsPainter
 
         Protected fWindowPainter As Object
-        Private ReadOnly mPaintStyle As DevExpress.XtraBars.Styles.SkinBarManagerPaintStyle
 
         Public Sub New(ByVal paintStyle As DevExpress.XtraBars.Styles.SkinBarManagerPaintStyle)
-            mPaintStyle = paintStyle
             CreateElementPainters()
         End Sub
-
-        Public ReadOnly Property PaintStyle As DevExpress.XtraBars.Styles.SkinBarManagerPaintStyle
-            Get
-                Return mPaintStyle
-            End Get
-        End Property
 
         Public ReadOnly Property WindowPainter As Object
             Get
@@ -845,22 +822,14 @@ Namespace DevExpress.XtraBars.Styles
     ''' <summary>A named paint style; it makes the painter for dock elements.</summary>
     Public Class SkinBarManagerPaintStyle
         Protected fElementsPainter As DockElementsPainter
-        Private ReadOnly mCollection As BarManagerPaintStyleCollection
 
         Public Sub New(ByVal collection As BarManagerPaintStyleCollection)
-            mCollection = collection
             CreatePainters()
         End Sub
 
         Public Overridable ReadOnly Property Name As String
             Get
                 Return "Skin"
-            End Get
-        End Property
-
-        Public ReadOnly Property ElementsPainter As DockElementsPainter
-            Get
-                Return fElementsPainter
             End Get
         End Property
 

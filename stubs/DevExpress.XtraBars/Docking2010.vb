@@ -14,10 +14,6 @@ Namespace DevExpress.XtraBars.Docking2010
 
     Public Class ButtonEventArgs
         Inherits EventArgs
-        Public ReadOnly Property Button As Object
-        Public Sub New(ByVal button As Object)
-            Me.Button = button
-        End Sub
     End Class
 
     Public Class ViewCollection
@@ -244,12 +240,6 @@ Namespace DevExpress.XtraBars.Docking2010.Views
             Set(value As Control)
                 mControl = value
             End Set
-        End Property
-
-        Public ReadOnly Property IsFloating As Boolean
-            Get
-                Return Floating
-            End Get
         End Property
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
@@ -558,7 +548,7 @@ Namespace DevExpress.XtraBars.Docking2010.Views.Tabbed
         Public ReadOnly Property DocumentGroups As New DocumentGroupCollection
         Public ReadOnly Property AppearancePage As New PageAppearance
         Public ReadOnly Property DocumentGroupProperties As New DefaultDocumentGroupProperties
-        Public Property Orientation As Orientation = Orientation.Horizontal
+        Friend Orientation As Orientation = Orientation.Horizontal
 
         Public Sub New()
             mController = New TabbedViewController(Me)

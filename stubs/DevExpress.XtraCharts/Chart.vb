@@ -31,89 +31,32 @@ Namespace DevExpress.XtraCharts
     Public Class ChartHitInfo
         Public Property HitTest As ChartHitTest = ChartHitTest.None
         Public Property HitObject As Object
-        Public Property Series As Series
-        Public Property SeriesPoint As SeriesPoint
-        Public Property Axis As Axis2D
-        Public Property ChartTitle As ChartTitle
-        Public Property Annotation As Annotation
-
-        Public ReadOnly Property InSeries As Boolean
-            Get
-                Return Series IsNot Nothing
-            End Get
-        End Property
-
-        Public ReadOnly Property InSeriesPoint As Boolean
-            Get
-                Return SeriesPoint IsNot Nothing
-            End Get
-        End Property
-
-        Public ReadOnly Property InAxis As Boolean
-            Get
-                Return Axis IsNot Nothing
-            End Get
-        End Property
-
-        Public ReadOnly Property InLegend As Boolean
-            Get
-                Return HitTest = ChartHitTest.Legend
-            End Get
-        End Property
-
-        Public ReadOnly Property InChartTitle As Boolean
-            Get
-                Return ChartTitle IsNot Nothing
-            End Get
-        End Property
-
-        Public ReadOnly Property InAnnotation As Boolean
-            Get
-                Return Annotation IsNot Nothing
-            End Get
-        End Property
-
-        Public ReadOnly Property InDiagram As Boolean
-            Get
-                Return HitTest = ChartHitTest.Diagram OrElse HitTest = ChartHitTest.Series OrElse HitTest = ChartHitTest.SeriesPoint
-            End Get
-        End Property
+        Friend Property Series As Series
+        Friend Property SeriesPoint As SeriesPoint
+        Friend Property Axis As Axis2D
+        Friend Property ChartTitle As ChartTitle
+        Friend Property Annotation As Annotation
     End Class
 
     Public Class HotTrackEventArgs
         Inherits EventArgs
         Public ReadOnly Property [Object] As Object
-        Public ReadOnly Property AdditionalObject As Object
-        Public ReadOnly Property HitInfo As ChartHitInfo
         Public Property Cancel As Boolean
-        Public Sub New(ByVal obj As Object, ByVal additionalObject As Object, ByVal hitInfo As ChartHitInfo)
+        Public Sub New(ByVal obj As Object)
             Me.Object = obj
-            Me.AdditionalObject = additionalObject
-            Me.HitInfo = hitInfo
         End Sub
     End Class
 
-    ''' <summary>Drawing settings of a series or point that a CustomDraw handler may change.</summary>
-    Public Class SeriesDrawOptions
-        Public Property Color As Color
-    End Class
-
-    Public Class CustomDrawSeriesEventArgsBase
+    ''' <summary>Drawing a series: a handler may change the color of its legend text.</summary>
+    Public Class CustomDrawSeriesEventArgs
         Inherits EventArgs
         Public ReadOnly Property Series As Series
-        Public ReadOnly Property SeriesDrawOptions As New SeriesDrawOptions
-        Public Property LegendText As String
         Public Property LegendTextColor As Color
+        Friend Property Color As Color
+        Friend ReadOnly Property LegendText As String
         Public Sub New(ByVal series As Series)
             Me.Series = series
             LegendText = If(series.LegendText <> "", series.LegendText, series.Name)
-        End Sub
-    End Class
-
-    Public Class CustomDrawSeriesEventArgs
-        Inherits CustomDrawSeriesEventArgsBase
-        Public Sub New(ByVal series As Series)
-            MyBase.New(series)
         End Sub
     End Class
 
@@ -129,7 +72,6 @@ Namespace DevExpress.XtraCharts
 
     Public Class CrosshairLabelElement
         Public Property Text As String = ""
-        Public Property TextColor As Color = Color.Black
         Public Property Font As Font
         Public Property MarkerVisible As Boolean = True
     End Class
@@ -138,7 +80,6 @@ Namespace DevExpress.XtraCharts
         Public ReadOnly Property Series As Series
         Public ReadOnly Property SeriesPoint As SeriesPoint
         Public ReadOnly Property LabelElement As New CrosshairLabelElement
-        Public Property Visible As Boolean = True
         Public Sub New(ByVal series As Series, ByVal point As SeriesPoint)
             Me.Series = series
             SeriesPoint = point
@@ -147,23 +88,16 @@ Namespace DevExpress.XtraCharts
 
     Public Class CrosshairElementGroup
         Public ReadOnly Property CrosshairElements As New List(Of CrosshairElement)
-        Public ReadOnly Property HeaderElement As New CrosshairLabelElement
     End Class
 
     Public Class CustomDrawCrosshairEventArgs
         Inherits EventArgs
         Public ReadOnly Property CrosshairElementGroups As New List(Of CrosshairElementGroup)
-        Public ReadOnly Property CrosshairElements As IEnumerable(Of CrosshairElement)
-            Get
-                Return CrosshairElementGroups.SelectMany(Function(g) g.CrosshairElements)
-            End Get
-        End Property
     End Class
 
     Public Class AxisLabelItem
         Public Property Text As String = ""
         Public Property AxisValue As Object
-        Public Property TextColor As Color
         Public Property Axis As Axis2D
     End Class
 
@@ -177,26 +111,14 @@ Namespace DevExpress.XtraCharts
 
     Public Class AxisRangeChangedEventArgs
         Inherits EventArgs
-        Public ReadOnly Property Axis As Axis2D
-        Public Sub New(ByVal axis As Axis2D)
-            Me.Axis = axis
-        End Sub
     End Class
 
     Public Class ChartZoomEventArgs
         Inherits EventArgs
-        Public ReadOnly Property Axis As Axis2D
-        Public Sub New(ByVal axis As Axis2D)
-            Me.Axis = axis
-        End Sub
     End Class
 
     Public Class ChartScrollEventArgs
         Inherits EventArgs
-        Public ReadOnly Property Axis As Axis2D
-        Public Sub New(ByVal axis As Axis2D)
-            Me.Axis = axis
-        End Sub
     End Class
 
     Public Class ChartBorderOptions

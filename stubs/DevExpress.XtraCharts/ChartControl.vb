@@ -120,11 +120,6 @@ Namespace DevExpress.XtraCharts
             Return a
         End Function
 
-        Public Sub RefreshData()
-            ChartElement.Touch()
-            Invalidate()
-        End Sub
-
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
 
@@ -230,7 +225,7 @@ Namespace DevExpress.XtraCharts
         End Function
 
         Private Function LabelText(ByVal axis As Axis2D, ByVal v As Double) As String
-            Dim item As New AxisLabelItem With {.Axis = axis, .AxisValue = v, .Text = v.ToString("G6"), .TextColor = Color.DimGray}
+            Dim item As New AxisLabelItem With {.Axis = axis, .AxisValue = v, .Text = v.ToString("G6")}
             RaiseEvent CustomDrawAxisLabel(Me, New CustomDrawAxisLabelEventArgs(item))
             Return item.Text
         End Function
@@ -316,7 +311,7 @@ Namespace DevExpress.XtraCharts
             Do While mRangeChanged.Count > 0
                 Dim axis As Axis2D = mRangeChanged(0)
                 mRangeChanged.RemoveAt(0)
-                RaiseEvent AxisVisualRangeChanged(Me, New AxisRangeChangedEventArgs(axis))
+                RaiseEvent AxisVisualRangeChanged(Me, New AxisRangeChangedEventArgs)
             Loop
             mPainted = ChartElement.Version
             Try
@@ -339,15 +334,9 @@ Namespace DevExpress.XtraCharts
             For Each t As ChartTitle In Titles
                 If t.Visibility = DefaultBoolean.False OrElse t.Text = "" Then Continue For
                 Dim sz As Size = TextRenderer.MeasureText(g, t.Text, t.Font, New Size(area.Width, Integer.MaxValue), TextFormatFlags.WordBreak)
-                Dim r As Rectangle
-                If t.Dock = ChartTitleDockStyle.Bottom Then
-                    r = New Rectangle(area.Left, area.Bottom - sz.Height, area.Width, sz.Height)
-                    area.Height -= sz.Height + 4
-                Else
-                    r = New Rectangle(area.Left, area.Top, area.Width, sz.Height)
-                    area.Y += sz.Height + 4
-                    area.Height -= sz.Height + 4
-                End If
+                Dim r As New Rectangle(area.Left, area.Top, area.Width, sz.Height)
+                area.Y += sz.Height + 4
+                area.Height -= sz.Height + 4
                 mTitleRects.Add(New KeyValuePair(Of Rectangle, ChartTitle)(r, t))
             Next
 
@@ -464,7 +453,7 @@ Namespace DevExpress.XtraCharts
             Dim index As Integer = 0
             For Each s As Series In Series
                 Dim e As New CustomDrawSeriesEventArgs(s)
-                e.SeriesDrawOptions.Color = SeriesColor(s, index)
+                e.Color = SeriesColor(s, index)
                 e.LegendTextColor = Legend.TextColor
                 RaiseEvent CustomDrawSeries(Me, e)
                 drawInfo.Add(New KeyValuePair(Of Series, CustomDrawSeriesEventArgs)(s, e))
@@ -494,7 +483,7 @@ Namespace DevExpress.XtraCharts
                 Dim clip As Region = g.Clip
                 g.SetClip(mPlot)
                 For Each kv As KeyValuePair(Of Series, CustomDrawSeriesEventArgs) In drawInfo
-                    If kv.Key.Visible Then DrawSeries(g, xy, kv.Key, kv.Value.SeriesDrawOptions.Color)
+                    If kv.Key.Visible Then DrawSeries(g, xy, kv.Key, kv.Value.Color)
                 Next
                 g.Clip = clip
                 DrawConstantLines(g, xy, False)
@@ -520,7 +509,7 @@ Namespace DevExpress.XtraCharts
                         ControlPaint.DrawCheckBox(g, x, kv.Key.Top + (kv.Key.Height - 12) \ 2, 12, 12, If(kv.Value.Visible, ButtonState.Checked Or ButtonState.Flat, ButtonState.Flat))
                         x += 16
                     End If
-                    Using b As New SolidBrush(info.SeriesDrawOptions.Color)
+                    Using b As New SolidBrush(info.Color)
                         g.FillRectangle(b, x, kv.Key.Top + kv.Key.Height \ 2 - 3, 16, 6)
                     End Using
                     TextRenderer.DrawText(g, info.LegendText, Legend.Font, New Point(x + 20, kv.Key.Top), If(info.LegendTextColor.IsEmpty, Legend.TextColor, info.LegendTextColor))
@@ -539,7 +528,7 @@ Namespace DevExpress.XtraCharts
         Private Sub DrawConstantLines(ByVal g As Graphics, ByVal xy As XYDiagram2D, ByVal behind As Boolean)
             For Each axis As Axis2D In New Axis2D() {xy.AxisX, xy.AxisY}
                 For Each cl As ConstantLine In axis.ConstantLines
-                    If Not cl.Visible OrElse cl.ShowBehind <> behind Then Continue For
+                    If cl.ShowBehind <> behind Then Continue For
                     Dim v As Double = Range.ToDouble(cl.AxisValue)
                     If Double.IsNaN(v) Then Continue For
                     Dim p As Single = ToPixel(axis, v)
@@ -547,11 +536,9 @@ Namespace DevExpress.XtraCharts
                         If axis.IsX Then
                             If p < mPlot.Left OrElse p > mPlot.Right Then Continue For
                             g.DrawLine(pen, p, mPlot.Top, p, mPlot.Bottom)
-                            If cl.Title.Visible AndAlso cl.Title.Text <> "" Then TextRenderer.DrawText(g, cl.Title.Text, cl.Title.Font, New Point(CInt(p) + 2, mPlot.Top + 2), cl.Title.TextColor)
                         Else
                             If p < mPlot.Top OrElse p > mPlot.Bottom Then Continue For
                             g.DrawLine(pen, mPlot.Left, p, mPlot.Right, p)
-                            If cl.Title.Visible AndAlso cl.Title.Text <> "" Then TextRenderer.DrawText(g, cl.Title.Text, cl.Title.Font, New Point(mPlot.Left + 2, CInt(p) - 14), cl.Title.TextColor)
                         End If
                     End Using
                 Next
@@ -599,7 +586,7 @@ Namespace DevExpress.XtraCharts
                 Dim used As New List(Of Rectangle)
                 For i As Integer = 0 To pts.Count - 1
                     Dim e As New CustomDrawSeriesPointEventArgs(s, drawn(i)) With {.LabelText = drawn(i).Values(0).ToString("G5")}
-                    e.SeriesDrawOptions.Color = color
+                    e.Color = color
                     RaiseEvent CustomDrawSeriesPoint(Me, e)
                     If String.IsNullOrEmpty(e.LabelText) Then Continue For
                     Dim sz As Size = TextRenderer.MeasureText(g, e.LabelText, Me.Font)
@@ -696,7 +683,7 @@ Namespace DevExpress.XtraCharts
             mAnnotationRects.Clear()
             For Each a As Annotation In AllAnnotations()
                 Dim ta As TextAnnotation = TryCast(a, TextAnnotation)
-                If ta Is Nothing OrElse Not ta.Visible Then Continue For
+                If ta Is Nothing Then Continue For
                 Dim anchor As PointF? = AnchorOf(ta, xy)
                 If Not anchor.HasValue Then Continue For
                 Dim pad As Integer = Math.Max(2, ta.Padding.All)
@@ -756,7 +743,7 @@ Namespace DevExpress.XtraCharts
             End Using
             For Each grp As CrosshairElementGroup In e.CrosshairElementGroups
                 For Each el As CrosshairElement In grp.CrosshairElements
-                    If Not el.Visible OrElse el.SeriesPoint Is Nothing Then Continue For
+                    If el.SeriesPoint Is Nothing Then Continue For
                     Dim p As New PointF(ToPixel(xy.AxisXOf(el.Series), el.SeriesPoint.NumericalArgument), ToPixel(xy.AxisYOf(el.Series), el.SeriesPoint.Values(0)))
                     Dim font As Font = If(el.LabelElement.Font, Me.Font)
                     Dim sz As Size = TextRenderer.MeasureText(g, el.LabelElement.Text, font)
@@ -765,7 +752,7 @@ Namespace DevExpress.XtraCharts
                     If r.Top < 0 Then r.Y = CInt(p.Y) + 8
                     g.FillRectangle(Brushes.White, r)
                     g.DrawRectangle(Pens.Gray, r)
-                    TextRenderer.DrawText(g, el.LabelElement.Text, font, New Point(r.X + 2, r.Y + 2), el.LabelElement.TextColor)
+                    TextRenderer.DrawText(g, el.LabelElement.Text, font, New Point(r.X + 2, r.Y + 2), Color.Black)
                     If el.LabelElement.MarkerVisible Then g.FillEllipse(Brushes.Gray, p.X - 3, p.Y - 3, 6, 6)
                 Next
             Next
@@ -790,7 +777,7 @@ Namespace DevExpress.XtraCharts
 
         Friend Function PointToDiagram(ByVal d As XYDiagram2D, ByVal p As Point) As DiagramCoordinates
             EnsureLayout()
-            Dim r As New DiagramCoordinates With {.AxisX = d.AxisX, .AxisY = d.AxisY}
+            Dim r As New DiagramCoordinates
             r.NumericalArgument = FromPixel(d.AxisX, p.X)
             r.NumericalValue = FromPixel(d.AxisY, p.Y)
             r.AxisValues.Add(New AxisValue With {.Axis = d.AxisX, .NumericalValue = r.NumericalArgument})
@@ -811,7 +798,6 @@ Namespace DevExpress.XtraCharts
             Dim r As New ControlCoordinates
             If Not Single.IsNaN(x) AndAlso Not Single.IsNaN(y) AndAlso Math.Abs(x) < 1000000 AndAlso Math.Abs(y) < 1000000 Then
                 r.Point = New Point(CInt(x), CInt(y))
-                r.Visibility = mPlot.Contains(r.Point)
             End If
             Return r
         End Function
@@ -910,7 +896,7 @@ Namespace DevExpress.XtraCharts
             End If
             If RuntimeHitTesting Then
                 Dim info As ChartHitInfo = CalcHitInfo(e.Location)
-                RaiseEvent ObjectHotTracked(Me, New HotTrackEventArgs(info.HitObject, info.SeriesPoint, info))
+                RaiseEvent ObjectHotTracked(Me, New HotTrackEventArgs(info.HitObject))
             End If
         End Sub
 
@@ -927,7 +913,7 @@ Namespace DevExpress.XtraCharts
             If Not Me.Focused Then Me.Focus()
             MyBase.OnMouseDown(e)
             Dim info As ChartHitInfo = CalcHitInfo(e.Location)
-            Dim args As New HotTrackEventArgs(info.HitObject, info.SeriesPoint, info)
+            Dim args As New HotTrackEventArgs(info.HitObject)
             RaiseEvent ObjectSelected(Me, args)
             SelectedItems.Clear()
             If Not args.Cancel AndAlso info.HitObject IsNot Nothing Then SelectedItems.Add(info.HitObject)
@@ -977,7 +963,7 @@ Namespace DevExpress.XtraCharts
         ''' <summary>A range picked in the range control becomes the visible X range.</summary>
         Private Sub SetSelectedRange(ByVal minimum As Double, ByVal maximum As Double) Implements DevExpress.XtraEditors.IRangeControlClient.SetSelectedRange
             If XY Is Nothing Then Return
-            RaiseEvent Scroll(Me, New ChartScrollEventArgs(XY.AxisX))
+            RaiseEvent Scroll(Me, New ChartScrollEventArgs)
             XY.AxisX.VisualRange.SetMinMaxValues(minimum, maximum)
         End Sub
 

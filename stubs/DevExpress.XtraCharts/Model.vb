@@ -96,13 +96,6 @@ Namespace DevExpress.XtraCharts
         Hatch = 3
     End Enum
 
-    Public Enum ChartTitleDockStyle
-        Top = 0
-        Bottom = 1
-        Left = 2
-        Right = 3
-    End Enum
-
     ''' <summary>
     ''' The base of every chart part. A change anywhere bumps the model's version, and the charts
     ''' redraw from their model when they see a new version.
@@ -175,12 +168,7 @@ Namespace DevExpress.XtraCharts
 
         Private mArgument As Object
         Private mValues As List(Of Double)
-        Private mColor As Color = Color.Empty
         Private mAnnotations As AnnotationCollection
-
-        Public Sub New()
-            mValues = New List(Of Double) From {0}
-        End Sub
 
         Public Sub New(ByVal argument As Object)
             Me.New(argument, New Double() {0})
@@ -240,21 +228,7 @@ Namespace DevExpress.XtraCharts
             End Get
         End Property
 
-        Public Property Color As Color
-            Get
-                Return mColor
-            End Get
-            Set(value As Color)
-                mColor = value
-                Touch()
-            End Set
-        End Property
-
         Public Property IsEmpty As Boolean
-
-        Public Function GetValue(ByVal index As Integer) As Double
-            Return mValues(index)
-        End Function
     End Class
 
     Public Class SeriesPointCollection
@@ -287,7 +261,6 @@ Namespace DevExpress.XtraCharts
             End Set
         End Property
 
-        Public Property TextPattern As String = ""
     End Class
 
     Public Class LineStyle
@@ -487,7 +460,6 @@ Namespace DevExpress.XtraCharts
         Inherits SwiftPlotSeriesViewBase
 
         Public ReadOnly Property LineStyle As New LineStyle With {.Thickness = 1}
-        Public Property Antialiasing As Boolean
 
         Friend Overrides ReadOnly Property Kind As ViewType
             Get
@@ -601,14 +573,6 @@ Namespace DevExpress.XtraCharts
 
         Public ReadOnly Property Points As New SeriesPointCollection
 
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal name As String, ByVal viewType As ViewType)
-            mName = name
-            ChangeView(viewType)
-        End Sub
-
         Public Property Name As String
             Get
                 Return mName
@@ -681,15 +645,6 @@ Namespace DevExpress.XtraCharts
                 Touch()
             End Set
         End Property
-
-        Public Property Visible As Boolean
-            Get
-                Return mVisibility <> DefaultBoolean.False
-            End Get
-            Set(value As Boolean)
-                Visibility = If(value, DefaultBoolean.True, DefaultBoolean.False)
-            End Set
-        End Property
     End Class
 
     Public Class Title
@@ -710,18 +665,6 @@ Namespace DevExpress.XtraCharts
 
     Public Class DockableTitle
         Inherits Title
-
-        Private mDock As ChartTitleDockStyle = ChartTitleDockStyle.Top
-
-        Public Property Dock As ChartTitleDockStyle
-            Get
-                Return mDock
-            End Get
-            Set(value As ChartTitleDockStyle)
-                mDock = value
-                Touch()
-            End Set
-        End Property
     End Class
 
     Public Class ChartTitle
@@ -780,15 +723,6 @@ Namespace DevExpress.XtraCharts
             Set(value As DefaultBoolean)
                 mVisibility = value
                 Touch()
-            End Set
-        End Property
-
-        Public Property Visible As Boolean
-            Get
-                Return mVisibility <> DefaultBoolean.False
-            End Get
-            Set(value As Boolean)
-                Visibility = If(value, DefaultBoolean.True, DefaultBoolean.False)
             End Set
         End Property
 
@@ -1004,14 +938,11 @@ Namespace DevExpress.XtraCharts
             End Set
         End Property
 
-        Public Property AutoGrid As Boolean
+        ''' <summary>True until a grid spacing is set.</summary>
+        Friend ReadOnly Property AutoGrid As Boolean
             Get
                 Return mAutoGrid
             End Get
-            Set(value As Boolean)
-                mAutoGrid = value
-                Touch()
-            End Set
         End Property
     End Class
 
@@ -1055,23 +986,8 @@ Namespace DevExpress.XtraCharts
         Private mShowBehind As Boolean
         Private mShowInLegend As Boolean = True
         Private mLegendText As String = ""
-        Private mVisible As Boolean = True
 
         Public ReadOnly Property LineStyle As New LineStyle With {.Thickness = 1}
-        Public ReadOnly Property Title As New AxisTitle
-        Public Property Name As String = ""
-
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal name As String)
-            Me.Name = name
-        End Sub
-
-        Public Sub New(ByVal name As String, ByVal axisValue As Object)
-            Me.Name = name
-            mValue = axisValue
-        End Sub
 
         Public Property AxisValue As Object
             Get
@@ -1119,16 +1035,6 @@ Namespace DevExpress.XtraCharts
             End Get
             Set(value As String)
                 mLegendText = If(value, "")
-                Touch()
-            End Set
-        End Property
-
-        Public Property Visible As Boolean
-            Get
-                Return mVisible
-            End Get
-            Set(value As Boolean)
-                mVisible = value
                 Touch()
             End Set
         End Property
@@ -1182,13 +1088,10 @@ Namespace DevExpress.XtraCharts
             End Set
         End Property
 
-        Public Property Visible As Boolean
+        Friend ReadOnly Property Visible As Boolean
             Get
                 Return mVisibility <> DefaultBoolean.False
             End Get
-            Set(value As Boolean)
-                Visibility = If(value, DefaultBoolean.True, DefaultBoolean.False)
-            End Set
         End Property
 
         Public Property MinorCount As Integer
@@ -1275,8 +1178,6 @@ Namespace DevExpress.XtraCharts
 
     Public Class SecondaryAxisX
         Inherits AxisX
-        Public Sub New()
-        End Sub
         Public Sub New(ByVal name As String)
             Me.Name = name
         End Sub
@@ -1314,7 +1215,6 @@ Namespace DevExpress.XtraCharts
     Public Class XYDiagramPaneBase
         Inherits ChartElement
         Public Property Name As String = ""
-        Public Property Visible As Boolean = True
     End Class
 
     Public Class XYDiagramDefaultPane
@@ -1323,8 +1223,6 @@ Namespace DevExpress.XtraCharts
 
     Public Class XYDiagramPane
         Inherits XYDiagramPaneBase
-        Public Sub New()
-        End Sub
         Public Sub New(ByVal name As String)
             Me.Name = name
         End Sub
@@ -1349,26 +1247,16 @@ Namespace DevExpress.XtraCharts
         Public Property NumericalArgument As Double
         Public Property NumericalValue As Double
         Public Property IsEmpty As Boolean
-        Public Property AxisX As Axis2D
-        Public Property AxisY As Axis2D
-
-        Public ReadOnly Property ArgumentScaleType As Integer
-            Get
-                Return 0
-            End Get
-        End Property
     End Class
 
     Public Class ControlCoordinates
         Public Property Point As Point
-        Public Property Visibility As Boolean
     End Class
 
     ''' <summary>The diagram with X and Y axes, secondary axes and panes.</summary>
     Public Class XYDiagram2D
         Inherits Diagram
 
-        Private mRotated As Boolean
         Private ReadOnly mAxisX As AxisX
         Private ReadOnly mAxisY As AxisY
 
@@ -1402,16 +1290,6 @@ Namespace DevExpress.XtraCharts
             Get
                 Return mAxisY
             End Get
-        End Property
-
-        Public Property Rotated As Boolean
-            Get
-                Return mRotated
-            End Get
-            Set(value As Boolean)
-                mRotated = value
-                Touch()
-            End Set
         End Property
 
         Friend Function AxisXOf(ByVal s As Series) As Axis2D
@@ -1466,7 +1344,7 @@ Namespace DevExpress.XtraCharts
 
         Private mValue As Object
 
-        Public Property Axis As Axis2D
+        Friend Property Axis As Axis2D
 
         Public Property AxisValue As Object
             Get
@@ -1597,7 +1475,6 @@ Namespace DevExpress.XtraCharts
 
         Private mAnchor As AnnotationAnchorPoint = New ChartAnchorPoint
         Private mPosition As AnnotationShapePosition = New RelativePosition
-        Private mVisible As Boolean = True
         Private mShape As ShapeKind = ShapeKind.Rectangle
         Private mConnector As AnnotationConnectorStyle = AnnotationConnectorStyle.Line
         Private mBackColor As Color = Color.White
@@ -1621,16 +1498,6 @@ Namespace DevExpress.XtraCharts
             End Get
             Set(value As AnnotationShapePosition)
                 mPosition = value
-                Touch()
-            End Set
-        End Property
-
-        Public Property Visible As Boolean
-            Get
-                Return mVisible
-            End Get
-            Set(value As Boolean)
-                mVisible = value
                 Touch()
             End Set
         End Property
@@ -1672,13 +1539,6 @@ Namespace DevExpress.XtraCharts
         Private mText As String = ""
         Private mFont As Font = New Font("Tahoma", 8.25F)
         Private mTextColor As Color = Color.Black
-
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal name As String)
-            Me.Name = name
-        End Sub
 
         Public Sub New(ByVal name As String, ByVal text As String)
             Me.Name = name
@@ -1820,17 +1680,10 @@ Namespace DevExpress.XtraCharts
 #End Region
 
     Public Class PaletteEntry
-        Public Property Color As Color
-        Public Property Color2 As Color
+        Public ReadOnly Property Color As Color
 
         Public Sub New(ByVal color As Color)
             Me.Color = color
-            Me.Color2 = color
-        End Sub
-
-        Public Sub New(ByVal color As Color, ByVal color2 As Color)
-            Me.Color = color
-            Me.Color2 = color2
         End Sub
     End Class
 

@@ -62,7 +62,7 @@ Namespace DevExpress.XtraCharts.Wizard
                     For Each p As WizardPage In g.Pages
                         Dim page As New TabPage(p.Caption)
                         Dim grid As New PropertyGrid With {.Dock = DockStyle.Fill, .SelectedObjects = p.Parts.Where(Function(o) o IsNot Nothing).ToArray()}
-                        AddHandler grid.PropertyValueChanged, Sub() mChart.RefreshData()
+                        AddHandler grid.PropertyValueChanged, Sub() ChartElement.Touch()
                         page.Controls.Add(grid)
                         tabs.TabPages.Add(page)
                     Next

@@ -141,7 +141,7 @@ End Namespace
 
 Namespace DevExpress.XtraTreeList
 
-    ''' <summary>A tree list: a Windows Forms tree view with named columns of node values.</summary>
+    ''' <summary>A tree list: a Windows Forms tree view with columns.</summary>
     Public Class TreeList
         Inherits TreeView
 
@@ -156,10 +156,8 @@ Namespace DevExpress.XtraTreeList.Columns
         Public Property FixedWidth As Boolean
     End Class
 
-    ''' <summary>A column of a tree list; nodes keep a value for each column.</summary>
+    ''' <summary>A column of a tree list.</summary>
     Public Class TreeListColumn
-        Public Property Caption As String = ""
-        Public Property FieldName As String = ""
         Public Property Width As Integer = 75
         Public ReadOnly Property OptionsColumn As New OptionsColumn
     End Class
@@ -168,24 +166,15 @@ End Namespace
 
 Namespace DevExpress.XtraTreeList.Nodes
 
-    ''' <summary>A node of a TreeList, with a value for each column; the first column's value is its text.</summary>
+    ''' <summary>A node of a TreeList; the value of its first column is its text.</summary>
     Public Class TreeListNode
         Inherits TreeNode
 
-        Private ReadOnly mValues As New Dictionary(Of Object, Object)
-
         Public Sub SetValue(ByVal column As Object, ByVal value As Object)
             If column Is Nothing Then Return
-            mValues(column) = value
             Dim list As TreeList = TryCast(Me.TreeView, TreeList)
             If list Is Nothing OrElse list.Columns.Count = 0 OrElse list.Columns(0) Is column Then Me.Text = Convert.ToString(value)
         End Sub
-
-        Public Function GetValue(ByVal column As Object) As Object
-            Dim v As Object = Nothing
-            If column IsNot Nothing AndAlso mValues.TryGetValue(column, v) Then Return v
-            Return Nothing
-        End Function
 
         Public Shadows ReadOnly Property Nodes As TreeListNodes
             Get

@@ -25,8 +25,6 @@ Namespace DevExpress.XtraTab
             End Set
         End Property
 
-        Public Event PageVisibleChanged As EventHandler
-
         Public Sub New()
             Me.UseVisualStyleBackColor = True
         End Sub
@@ -39,7 +37,6 @@ Namespace DevExpress.XtraTab
                 If value = mPageVisible Then Return
                 mPageVisible = value
                 If Owner IsNot Nothing Then Owner.SyncPages()
-                RaiseEvent PageVisibleChanged(Me, EventArgs.Empty)
             End Set
         End Property
     End Class
@@ -52,12 +49,6 @@ Namespace DevExpress.XtraTab
 
         Friend Sub New(ByVal owner As XtraTabControl)
             mOwner = owner
-        End Sub
-
-        Public Sub AddRange(ByVal pages As XtraTabPage())
-            For Each p As XtraTabPage In pages
-                Add(p)
-            Next
         End Sub
 
         Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As XtraTabPage)
