@@ -528,7 +528,7 @@ Namespace DevExpress.XtraCharts
         Private Sub DrawConstantLines(ByVal g As Graphics, ByVal xy As XYDiagram2D, ByVal behind As Boolean)
             For Each axis As Axis2D In New Axis2D() {xy.AxisX, xy.AxisY}
                 For Each cl As ConstantLine In axis.ConstantLines
-                    If cl.ShowBehind <> behind Then Continue For
+                    If Not cl.Visible OrElse cl.ShowBehind <> behind Then Continue For
                     Dim v As Double = Range.ToDouble(cl.AxisValue)
                     If Double.IsNaN(v) Then Continue For
                     Dim p As Single = ToPixel(axis, v)
@@ -683,7 +683,7 @@ Namespace DevExpress.XtraCharts
             mAnnotationRects.Clear()
             For Each a As Annotation In AllAnnotations()
                 Dim ta As TextAnnotation = TryCast(a, TextAnnotation)
-                If ta Is Nothing Then Continue For
+                If ta Is Nothing OrElse Not ta.Visible Then Continue For
                 Dim anchor As PointF? = AnchorOf(ta, xy)
                 If Not anchor.HasValue Then Continue For
                 Dim pad As Integer = Math.Max(2, ta.Padding.All)
@@ -789,6 +789,10 @@ Namespace DevExpress.XtraCharts
                 r.AxisValues.Add(New AxisValue With {.Axis = a, .NumericalValue = FromPixel(a, p.Y)})
             Next
             r.IsEmpty = Not mPlot.Contains(p)
+            If Not r.IsEmpty Then
+                r.AxisX = d.AxisX
+                r.AxisY = d.AxisY
+            End If
             Return r
         End Function
 

@@ -460,6 +460,7 @@ Namespace DevExpress.XtraCharts
         Inherits SwiftPlotSeriesViewBase
 
         Public ReadOnly Property LineStyle As New LineStyle With {.Thickness = 1}
+        Public Property Antialiasing As Boolean
 
         Friend Overrides ReadOnly Property Kind As ViewType
             Get
@@ -986,6 +987,17 @@ Namespace DevExpress.XtraCharts
         Private mShowBehind As Boolean
         Private mShowInLegend As Boolean = True
         Private mLegendText As String = ""
+        Private mVisible As Boolean = True
+
+        Public Property Visible As Boolean
+            Get
+                Return mVisible
+            End Get
+            Set(value As Boolean)
+                mVisible = value
+                Touch()
+            End Set
+        End Property
 
         Public ReadOnly Property LineStyle As New LineStyle With {.Thickness = 1}
 
@@ -1247,6 +1259,9 @@ Namespace DevExpress.XtraCharts
         Public Property NumericalArgument As Double
         Public Property NumericalValue As Double
         Public Property IsEmpty As Boolean
+        ''' <summary>The axes at the point; Nothing outside the diagram.</summary>
+        Public Property AxisX As Axis2D
+        Public Property AxisY As Axis2D
     End Class
 
     Public Class ControlCoordinates
@@ -1475,6 +1490,7 @@ Namespace DevExpress.XtraCharts
 
         Private mAnchor As AnnotationAnchorPoint = New ChartAnchorPoint
         Private mPosition As AnnotationShapePosition = New RelativePosition
+        Private mVisible As Boolean = True
         Private mShape As ShapeKind = ShapeKind.Rectangle
         Private mConnector As AnnotationConnectorStyle = AnnotationConnectorStyle.Line
         Private mBackColor As Color = Color.White
@@ -1498,6 +1514,16 @@ Namespace DevExpress.XtraCharts
             End Get
             Set(value As AnnotationShapePosition)
                 mPosition = value
+                Touch()
+            End Set
+        End Property
+
+        Public Property Visible As Boolean
+            Get
+                Return mVisible
+            End Get
+            Set(value As Boolean)
+                mVisible = value
                 Touch()
             End Set
         End Property
