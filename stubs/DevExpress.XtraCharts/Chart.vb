@@ -1,11 +1,6 @@
-' Stand-in for DevExpress.XtraCharts.ChartControl: keeps the chart model (Model.vb) and draws it
-' with GDI+ (Mono's DataVisualization chart cannot draw): titles, legend, axes with their ticks,
-' grid and titles, constant lines, series as lines or markers, labels, annotations and the
-' crosshair; hit testing and the mapping between points and values use the same layout.
-Imports System.ComponentModel
+' Stand-in for DevExpress.XtraCharts (the chart's events and hit information): what ChartControl
+' (ChartControl.vb) hands to its handlers while it draws, is pointed at or is clicked.
 Imports System.Drawing
-Imports System.Windows.Forms
-Imports DevExpress.Utils
 
 Namespace DevExpress.XtraCharts
 

@@ -1,5 +1,7 @@
 ' Stand-in for DevExpress.XtraCharts.ChartControl: a Windows Forms control that keeps the chart
-' model and draws it with GDI+. The layout of the last paint (plot area, axis bands, titles,
+' model and draws it with GDI+ (Mono's DataVisualization chart cannot draw): titles, legend, axes
+' with ticks, grid and titles, constant lines, series as lines or markers, labels, annotations
+' and the crosshair. The layout of the last paint (plot area, axis bands, titles,
 ' legend items, annotations) serves hit testing and the mapping between points and values.
 Imports System.ComponentModel
 Imports System.Drawing

@@ -1,7 +1,6 @@
 ' Stand-in for DevExpress.XtraCharts (the chart model): series and their points and views, the
 ' XY and swift-plot diagrams with their primary and secondary axes, ranges and panes, titles,
-' legend, constant lines and annotations. ChartControl (Chart.vb) draws this model through
-' System.Windows.Forms.DataVisualization.
+' legend, constant lines and annotations. ChartControl (ChartControl.vb) draws this model.
 Imports System.Drawing
 Imports DevExpress.Utils
 
