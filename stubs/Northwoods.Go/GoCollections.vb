@@ -86,6 +86,20 @@ Namespace Northwoods.Go
             End Get
         End Property
 
+        Public ReadOnly Property Last As GoObject
+            Get
+                If Items.Count = 0 Then Return Nothing
+                Return Items(Items.Count - 1)
+            End Get
+        End Property
+
+        Public Sub AddRange(ByVal coll As IEnumerable(Of GoObject))
+            If coll Is Nothing Then Exit Sub
+            For Each o As GoObject In coll
+                Add(o)
+            Next
+        End Sub
+
         Public Function GetEnumerator() As GoCollectionEnumerator
             Return New GoCollectionEnumerator(Items.ToArray())
         End Function

@@ -76,6 +76,30 @@ Namespace Northwoods.Go
             Bounds = RectangleF.FromLTRB(l, t, Math.Max(mBounds.Right, r.Right), Math.Max(mBounds.Bottom, r.Bottom))
         End Sub
 
+        Public Property TopLeft As PointF
+            Get
+                Return mBounds.Location
+            End Get
+            Set(ByVal value As PointF)
+                Bounds = New RectangleF(value, mBounds.Size)
+            End Set
+        End Property
+
+        Public Function Contains(ByVal obj As GoObject) As Boolean
+            Return obj IsNot Nothing AndAlso obj.Document Is Me
+        End Function
+
+        ''' <summary>A new document holding copies of this one's objects, with the same name and bounds.</summary>
+        Public Function Copy() As GoDocument
+            Dim d As New GoDocument
+            d.Name = Name
+            d.mBounds = mBounds
+            For Each o As GoObject In Me
+                d.DefaultLayer.Add(o.Copy())
+            Next
+            Return d
+        End Function
+
         Public Sub Add(ByVal obj As GoObject)
             If TypeOf obj Is IGoLink Then LinksLayer.Add(obj) Else DefaultLayer.Add(obj)
         End Sub
@@ -558,6 +582,11 @@ Namespace Northwoods.Go
             If SkipEvent(e) Then Exit Sub
             mCurrent.AddEdit(e)
         End Sub
+
+        ''' <summary>Ends the open transaction without recording it.</summary>
+        Public Function AbortTransaction() As Boolean
+            Return EndTransaction(False, "", "")
+        End Function
 
         Public Overridable Function StartTransaction() As Boolean
             mLevel += 1

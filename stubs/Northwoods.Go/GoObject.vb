@@ -17,6 +17,8 @@ Namespace Northwoods.Go
         Friend mBounds As RectangleF
         Friend mParent As GoGroup
         <NonSerialized()> Friend mLayer As GoLayer
+        ''' <summary>The view owning an object kept outside the layers (the view's grid).</summary>
+        <NonSerialized()> Friend mOwnerView As GoView
         Private mVisible As Boolean = True
 
         Public Property Printable As Boolean = True
@@ -219,7 +221,7 @@ Namespace Northwoods.Go
         Public ReadOnly Property View As GoView
             Get
                 Dim l As GoLayer = Layer
-                If l Is Nothing Then Return Nothing
+                If l Is Nothing Then Return TopLevelObject.mOwnerView
                 Return l.View
             End Get
         End Property
@@ -274,7 +276,10 @@ Namespace Northwoods.Go
         ''' <summary>Repaints every view that shows this object.</summary>
         Public Sub InvalidateViews()
             Dim l As GoLayer = Layer
-            If l Is Nothing Then Exit Sub
+            If l Is Nothing Then
+                If TopLevelObject.mOwnerView IsNot Nothing Then TopLevelObject.mOwnerView.Invalidate()
+                Exit Sub
+            End If
             For Each v As GoView In GoView.ViewsOf(l.Document, l.View)
                 v.Invalidate()
             Next
@@ -348,6 +353,7 @@ Namespace Northwoods.Go
             Dim o As GoObject = CType(MemberwiseClone(), GoObject)
             o.mParent = Nothing
             o.mLayer = Nothing
+            o.mOwnerView = Nothing
             o.CopyInternals()
             Return o
         End Function

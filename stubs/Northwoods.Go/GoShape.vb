@@ -173,6 +173,14 @@ Namespace Northwoods.Go
             l.FromPort = Me
         End Sub
 
+        ''' <summary>Disconnects l from this port.</summary>
+        Public Sub RemoveLink(ByVal l As IGoLink)
+            If l Is Nothing Then Exit Sub
+            If l.FromPort Is Me Then l.FromPort = Nothing
+            If l.ToPort Is Me Then l.ToPort = Nothing
+            mLinks.Remove(CType(l, GoObject))
+        End Sub
+
         Friend Sub AttachLink(ByVal l As GoObject)
             If Not mLinks.Contains(l) Then mLinks.Add(l)
         End Sub
@@ -382,6 +390,23 @@ Namespace Northwoods.Go
             If FromArrow Then
                 CalculateArrowhead(mPoints(1), mPoints(0), False, poly)
                 DrawArrowhead(g, view, Pen, fill, False, 0, 0, poly)
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' The points an arrowhead on segment startIndex-endIndex is drawn between: from the segment's
+        ''' start to half an arrowhead past its middle, so the arrowhead sits in the middle.
+        ''' </summary>
+        Public Sub CalculateArrowPoints(ByVal startIndex As Integer, ByVal endIndex As Integer, ByRef anchor As PointF, ByRef endPoint As PointF)
+            Dim a As PointF = GetPoint(startIndex), b As PointF = GetPoint(endIndex)
+            Dim dx As Double = b.X - a.X, dy As Double = b.Y - a.Y
+            Dim d As Double = Math.Sqrt(dx * dx + dy * dy)
+            anchor = a
+            If d = 0 Then
+                endPoint = b
+            Else
+                Dim half As Double = d / 2 + ToArrowLength / 2
+                endPoint = New PointF(CSng(a.X + dx / d * half), CSng(a.Y + dy / d * half))
             End If
         End Sub
 

@@ -154,47 +154,65 @@ Namespace Northwoods.Go
             Return p
         End Function
 
-        ''' <summary>Draws the grid over the visible part of the view; minor marks are left out when too dense.</summary>
+        ''' <summary>Draws the grid over the visible part of the view in its style.</summary>
         Public Overrides Sub Paint(ByVal g As Graphics, ByVal view As GoView)
-            If Style = GoViewGridStyle.None OrElse CellSize.Width <= 0 OrElse CellSize.Height <= 0 Then Exit Sub
-            Dim ext As RectangleF = view.DocExtent
-            Dim cw As Single = CellSize.Width, ch As Single = CellSize.Height
-            Dim fx As Integer = Math.Max(MajorLineFrequency.Width, 0), fy As Integer = Math.Max(MajorLineFrequency.Height, 0)
-            Dim minorShown As Boolean = cw * view.DocScale >= 4 AndAlso ch * view.DocScale >= 4
-            Dim i0 As Integer = CInt(Math.Floor((ext.Left - Origin.X) / cw)), i1 As Integer = CInt(Math.Ceiling((ext.Right - Origin.X) / cw))
-            Dim j0 As Integer = CInt(Math.Floor((ext.Top - Origin.Y) / ch)), j1 As Integer = CInt(Math.Ceiling((ext.Bottom - Origin.Y) / ch))
+            If CellSize.Width <= 0 OrElse CellSize.Height <= 0 Then Exit Sub
+            Dim clip As RectangleF = view.DocExtent
+            Select Case Style
+                Case GoViewGridStyle.Line
+                    DrawGridLines(g, view, clip)
+                Case GoViewGridStyle.Dot
+                    DrawGridDots(g, view, clip)
+                Case GoViewGridStyle.Cross
+                    DrawGridCrosses(g, view, New SizeF(4 / view.DocScale, 4 / view.DocScale), clip)
+            End Select
+        End Sub
+
+        ''' <summary>The grid lines between lo and hi, each with whether it is a major one; minor ones only when at least 4 pixels apart.</summary>
+        Private Function GridIndexes(ByVal lo As Single, ByVal hi As Single, ByVal origin As Single, ByVal cell As Single, ByVal freq As Integer, ByVal view As GoView) As List(Of KeyValuePair(Of Single, Boolean))
+            Dim result As New List(Of KeyValuePair(Of Single, Boolean))
+            Dim minorShown As Boolean = cell * view.DocScale >= 4
+            Dim i0 As Integer = CInt(Math.Floor((lo - origin) / cell)), i1 As Integer = CInt(Math.Ceiling((hi - origin) / cell))
+            For i As Integer = i0 To i1
+                Dim isMajor As Boolean = freq > 0 AndAlso i Mod freq = 0
+                If isMajor OrElse minorShown Then result.Add(New KeyValuePair(Of Single, Boolean)(origin + i * cell, isMajor))
+            Next
+            Return result
+        End Function
+
+        Protected Overridable Sub DrawGridLines(ByVal g As Graphics, ByVal view As GoView, ByVal clipRect As RectangleF)
             Using minor As Pen = MakePen(LineColor, LineWidth, LineDashStyle, LineDashPattern, view),
                   major As Pen = MakePen(MajorLineColor, MajorLineWidth, MajorLineDashStyle, MajorLineDashPattern, view)
-                If Style = GoViewGridStyle.Line Then
-                    For i As Integer = i0 To i1
-                        Dim isMajor As Boolean = fx > 0 AndAlso i Mod fx = 0
-                        If Not isMajor AndAlso Not minorShown Then Continue For
-                        Dim x As Single = Origin.X + i * cw
-                        g.DrawLine(If(isMajor, major, minor), x, ext.Top, x, ext.Bottom)
+                For Each x As KeyValuePair(Of Single, Boolean) In GridIndexes(clipRect.Left, clipRect.Right, Origin.X, CellSize.Width, MajorLineFrequency.Width, view)
+                    g.DrawLine(If(x.Value, major, minor), x.Key, clipRect.Top, x.Key, clipRect.Bottom)
+                Next
+                For Each y As KeyValuePair(Of Single, Boolean) In GridIndexes(clipRect.Top, clipRect.Bottom, Origin.Y, CellSize.Height, MajorLineFrequency.Height, view)
+                    g.DrawLine(If(y.Value, major, minor), clipRect.Left, y.Key, clipRect.Right, y.Key)
+                Next
+            End Using
+        End Sub
+
+        Protected Overridable Sub DrawGridDots(ByVal g As Graphics, ByVal view As GoView, ByVal clipRect As RectangleF)
+            Dim d As Single = 1 / view.DocScale
+            Using minor As New SolidBrush(LineColor), major As New SolidBrush(MajorLineColor)
+                For Each x As KeyValuePair(Of Single, Boolean) In GridIndexes(clipRect.Left, clipRect.Right, Origin.X, CellSize.Width, MajorLineFrequency.Width, view)
+                    For Each y As KeyValuePair(Of Single, Boolean) In GridIndexes(clipRect.Top, clipRect.Bottom, Origin.Y, CellSize.Height, MajorLineFrequency.Height, view)
+                        g.FillRectangle(If(x.Value OrElse y.Value, major, minor), x.Key - d / 2, y.Key - d / 2, d, d)
                     Next
-                    For j As Integer = j0 To j1
-                        Dim isMajor As Boolean = fy > 0 AndAlso j Mod fy = 0
-                        If Not isMajor AndAlso Not minorShown Then Continue For
-                        Dim y As Single = Origin.Y + j * ch
-                        g.DrawLine(If(isMajor, major, minor), ext.Left, y, ext.Right, y)
+                Next
+            End Using
+        End Sub
+
+        Protected Overridable Sub DrawGridCrosses(ByVal g As Graphics, ByVal view As GoView, ByVal cross As SizeF, ByVal clipRect As RectangleF)
+            Using minor As Pen = MakePen(LineColor, LineWidth, DashStyle.Solid, Nothing, view),
+                  major As Pen = MakePen(MajorLineColor, MajorLineWidth, DashStyle.Solid, Nothing, view)
+                For Each x As KeyValuePair(Of Single, Boolean) In GridIndexes(clipRect.Left, clipRect.Right, Origin.X, CellSize.Width, MajorLineFrequency.Width, view)
+                    For Each y As KeyValuePair(Of Single, Boolean) In GridIndexes(clipRect.Top, clipRect.Bottom, Origin.Y, CellSize.Height, MajorLineFrequency.Height, view)
+                        Dim pn As Pen = If(x.Value OrElse y.Value, major, minor)
+                        g.DrawLine(pn, x.Key - cross.Width / 2, y.Key, x.Key + cross.Width / 2, y.Key)
+                        g.DrawLine(pn, x.Key, y.Key - cross.Height / 2, x.Key, y.Key + cross.Height / 2)
                     Next
-                ElseIf minorShown Then
-                    Dim d As Single = 2 / view.DocScale
-                    For i As Integer = i0 To i1
-                        For j As Integer = j0 To j1
-                            Dim x As Single = Origin.X + i * cw, y As Single = Origin.Y + j * ch
-                            Dim pn As Pen = If((fx > 0 AndAlso i Mod fx = 0) OrElse (fy > 0 AndAlso j Mod fy = 0), major, minor)
-                            If Style = GoViewGridStyle.Cross Then
-                                g.DrawLine(pn, x - d, y, x + d, y)
-                                g.DrawLine(pn, x, y - d, x, y + d)
-                            Else
-                                Using b As New SolidBrush(pn.Color)
-                                    g.FillRectangle(b, x - d / 4, y - d / 4, d / 2, d / 2)
-                                End Using
-                            End If
-                        Next
-                    Next
-                End If
+                Next
             End Using
         End Sub
     End Class
@@ -591,7 +609,10 @@ Namespace Northwoods.Go
 
         Public ReadOnly Property Grid As GoGrid
             Get
-                If mGrid Is Nothing Then mGrid = CreateGrid()
+                If mGrid Is Nothing Then
+                    mGrid = CreateGrid()
+                    mGrid.mOwnerView = Me
+                End If
                 Return mGrid
             End Get
         End Property
@@ -613,6 +634,24 @@ Namespace Northwoods.Go
             Set(ByVal value As SizeF)
                 Grid.CellSize = value
                 Invalidate()
+            End Set
+        End Property
+
+        Public Property GridCellSizeWidth As Single
+            Get
+                Return GridCellSize.Width
+            End Get
+            Set(ByVal value As Single)
+                GridCellSize = New SizeF(value, GridCellSize.Height)
+            End Set
+        End Property
+
+        Public Property GridCellSizeHeight As Single
+            Get
+                Return GridCellSize.Height
+            End Get
+            Set(ByVal value As Single)
+                GridCellSize = New SizeF(GridCellSize.Width, value)
             End Set
         End Property
 
@@ -1070,6 +1109,7 @@ Namespace Northwoods.Go
             Dim r As RectangleF = mObserved.DocExtent
             If mRect.Bounds <> r Then
                 mRect.Bounds = r
+                RescaleToFit()
                 Invalidate()
             End If
         End Sub
