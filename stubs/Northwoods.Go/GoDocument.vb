@@ -158,13 +158,7 @@ Namespace Northwoods.Go
                 If Not ls(li).Visible Then Continue For
                 Dim objs As GoObject() = ls(li).ItemsArray()
                 For i As Integer = objs.Length - 1 To 0 Step -1
-                    Dim r As GoObject = objs(i).PickDeep(p)
-                    If r Is Nothing Then Continue For
-                    If selectableOnly Then
-                        While r IsNot Nothing AndAlso Not r.CanSelect()
-                            r = r.Parent
-                        End While
-                    End If
+                    Dim r As GoObject = objs(i).PickDeep(p, selectableOnly)
                     If r IsNot Nothing Then Return r
                 Next
             Next
@@ -185,12 +179,7 @@ Namespace Northwoods.Go
                 Dim objs As GoObject() = ls(li).ItemsArray()
                 For i As Integer = objs.Length - 1 To 0 Step -1
                     If result.Count >= max Then Exit Sub
-                    Dim r As GoObject = objs(i).PickDeep(p)
-                    If selectableOnly Then
-                        While r IsNot Nothing AndAlso Not r.CanSelect()
-                            r = r.Parent
-                        End While
-                    End If
+                    Dim r As GoObject = objs(i).PickDeep(p, selectableOnly)
                     If r IsNot Nothing Then result.Add(r)
                 Next
             Next

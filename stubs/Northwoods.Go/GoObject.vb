@@ -162,11 +162,11 @@ Namespace Northwoods.Go
             Return p.X >= mBounds.Left AndAlso p.X <= mBounds.Right AndAlso p.Y >= mBounds.Top AndAlso p.Y <= mBounds.Bottom
         End Function
 
-        ''' <summary>The deepest visible object under p, this one or a child.</summary>
-        Friend Overridable Function PickDeep(ByVal p As PointF) As GoObject
-            If Not Visible Then Return Nothing
-            If ContainsPoint(p) Then Return Me
-            Return Nothing
+        ''' <summary>The deepest visible object under p (this one or a child), or the deepest selectable one.</summary>
+        Friend Overridable Function PickDeep(ByVal p As PointF, ByVal selectableOnly As Boolean) As GoObject
+            If Not Visible OrElse Not ContainsPoint(p) Then Return Nothing
+            If selectableOnly AndAlso Not CanSelect() Then Return Nothing
+            Return Me
         End Function
 #End Region
 
@@ -470,15 +470,24 @@ Namespace Northwoods.Go
             Next
         End Sub
 
-        Friend Overrides Function PickDeep(ByVal p As PointF) As GoObject
+        ''' <summary>
+        ''' The deepest child under p; when only selectable objects count and no selectable child is
+        ''' hit, the group itself if it is selectable and a part of it is under p.
+        ''' </summary>
+        Friend Overrides Function PickDeep(ByVal p As PointF, ByVal selectableOnly As Boolean) As GoObject
             If Not Visible Then Return Nothing
             For i As Integer = mChildren.Count - 1 To 0 Step -1
-                Dim r As GoObject = mChildren(i).PickDeep(p)
+                Dim r As GoObject = mChildren(i).PickDeep(p, selectableOnly)
                 If r IsNot Nothing Then Return r
             Next
-            If PickableBackground AndAlso ContainsPoint(p) Then Return Me
-            If mChildren.Count = 0 AndAlso ContainsPoint(p) Then Return Me
-            Return Nothing
+            If selectableOnly AndAlso Not CanSelect() Then Return Nothing
+            Dim hit As Boolean = (PickableBackground OrElse mChildren.Count = 0) AndAlso ContainsPoint(p)
+            If Not hit AndAlso selectableOnly Then
+                For Each c As GoObject In mChildren
+                    If c.PickDeep(p, False) IsNot Nothing Then hit = True : Exit For
+                Next
+            End If
+            Return If(hit, Me, Nothing)
         End Function
 
         Friend Overrides Sub CopyInternals()

@@ -151,7 +151,7 @@ Namespace Northwoods.Go
         End Sub
 
         Public Overrides Sub DoMouseMove()
-            If FirstInput.Buttons = MouseButtons.None OrElse Control.MouseButtons = MouseButtons.None Then Exit Sub
+            If FirstInput.Buttons = MouseButtons.None OrElse LastInput.Buttons = MouseButtons.None Then Exit Sub
             Dim d As Size = SystemInformation.DragSize
             If Math.Abs(LastInput.ViewPoint.X - FirstInput.ViewPoint.X) <= d.Width \ 2 AndAlso Math.Abs(LastInput.ViewPoint.Y - FirstInput.ViewPoint.Y) <= d.Height \ 2 Then Exit Sub
             Dim t As GoTool = StartFirst(View.MouseMoveTools)
