@@ -528,6 +528,37 @@ Namespace Northwoods.Go
                 mText = value
             End Set
         End Property
+
+        ''' <summary>The links at any port of this node.</summary>
+        Public ReadOnly Property Links As GoCollection
+            Get
+                Return PortLinks(0)
+            End Get
+        End Property
+
+        ''' <summary>The links arriving at a port of this node.</summary>
+        Public ReadOnly Property SourceLinks As GoCollection
+            Get
+                Return PortLinks(1)
+            End Get
+        End Property
+
+        ''' <summary>The links leaving from a port of this node.</summary>
+        Public ReadOnly Property DestinationLinks As GoCollection
+            Get
+                Return PortLinks(2)
+            End Get
+        End Property
+
+        Private Function PortLinks(ByVal which As Integer) As GoCollection
+            Dim c As New GoCollection
+            For Each o As GoObject In AllChildren()
+                Dim port As GoPort = TryCast(o, GoPort)
+                If port Is Nothing Then Continue For
+                c.AddRange(If(which = 0, port.Links, If(which = 1, port.SourceLinks, port.DestinationLinks)))
+            Next
+            Return c
+        End Function
     End Class
 
 End Namespace
