@@ -210,7 +210,7 @@ Namespace Northwoods.Go
 
         Public Property AllowPrint As Boolean = True
         Public Property AllowSelect As Boolean = True
-        Public Property AllowMove As Boolean = True
+        Friend Property AllowMove As Boolean = True
         Public Property Visible As Boolean = True
 
         Friend Sub New(ByVal doc As GoDocument, ByVal view As GoView)

@@ -61,15 +61,6 @@ Namespace Northwoods.Go
             End Set
         End Property
 
-        Public Property Size As SizeF
-            Get
-                Return mBounds.Size
-            End Get
-            Set(ByVal value As SizeF)
-                Bounds = New RectangleF(mBounds.Location, value)
-            End Set
-        End Property
-
         Friend Sub IncludeBounds(ByVal r As RectangleF)
             If r.Right <= mBounds.Right AndAlso r.Bottom <= mBounds.Bottom AndAlso r.Left >= mBounds.Left AndAlso r.Top >= mBounds.Top Then Exit Sub
             Dim l As Single = Math.Min(mBounds.Left, r.Left), t As Single = Math.Min(mBounds.Top, r.Top)
@@ -115,16 +106,6 @@ Namespace Northwoods.Go
                 l.Clear()
             Next
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Dim n As Integer = 0
-                For Each l As GoLayer In mLayers
-                    n += l.Count
-                Next
-                Return n
-            End Get
-        End Property
 
         ''' <summary>The union of the bounds of all objects.</summary>
         Public Function ComputeBounds() As RectangleF
@@ -267,11 +248,11 @@ Namespace Northwoods.Go
             Return mUndoManager.EndTransaction(False, "", "")
         End Function
 
-        Public Function CanUndo() As Boolean
+        Friend Function CanUndo() As Boolean
             Return mUndoManager IsNot Nothing AndAlso mUndoManager.CanUndo()
         End Function
 
-        Public Function CanRedo() As Boolean
+        Friend Function CanRedo() As Boolean
             Return mUndoManager IsNot Nothing AndAlso mUndoManager.CanRedo()
         End Function
 
@@ -319,16 +300,16 @@ Namespace Northwoods.Go
         Inherits EventArgs
         Implements IGoUndoableEdit
 
-        Public Property Document As GoDocument
-        Public Property Hint As Integer
+        Friend Property Document As GoDocument
+        Friend Property Hint As Integer
         Public Property SubHint As Integer
         Public Property GoObject As GoObject
-        Public Property OldInt As Integer
-        Public Property OldValue As Object
-        Public Property OldRect As RectangleF
-        Public Property NewInt As Integer
-        Public Property NewValue As Object
-        Public Property NewRect As RectangleF
+        Friend Property OldInt As Integer
+        Friend Property OldValue As Object
+        Friend Property OldRect As RectangleF
+        Friend Property NewInt As Integer
+        Friend Property NewValue As Object
+        Friend Property NewRect As RectangleF
 
         Friend Sub New(ByVal doc As GoDocument, ByVal hint As Integer, ByVal subhint As Integer, ByVal obj As GoObject, ByVal oldI As Integer, ByVal oldVal As Object, ByVal oldRect As RectangleF, ByVal newI As Integer, ByVal newVal As Object, ByVal newRect As RectangleF)
             Document = doc
@@ -411,7 +392,7 @@ Namespace Northwoods.Go
         Private mEdits As New List(Of IGoUndoableEdit)
 
         Public Property Name As String = ""
-        Public Property IsComplete As Boolean
+        Friend Property IsComplete As Boolean
 
         Public ReadOnly Property AllEdits As IList(Of IGoUndoableEdit)
             Get
@@ -419,7 +400,7 @@ Namespace Northwoods.Go
             End Get
         End Property
 
-        Public Sub AddEdit(ByVal edit As IGoUndoableEdit)
+        Friend Sub AddEdit(ByVal edit As IGoUndoableEdit)
             mEdits.Add(edit)
         End Sub
 
@@ -470,20 +451,7 @@ Namespace Northwoods.Go
 
         Public Property MaximumEditCount As Integer = 999
 
-        Public ReadOnly Property IsUndoing As Boolean
-        Public ReadOnly Property IsRedoing As Boolean
-
-        Public ReadOnly Property TransactionLevel As Integer
-            Get
-                Return mLevel
-            End Get
-        End Property
-
-        Public ReadOnly Property CurrentEdit As GoUndoManagerCompoundEdit
-            Get
-                Return mCurrent
-            End Get
-        End Property
+        Private mUndoing As Boolean
 
         Public Overridable ReadOnly Property EditToUndo As IGoUndoableEdit
             Get
@@ -528,11 +496,11 @@ Namespace Northwoods.Go
         Public Overridable Sub Undo()
             If Not CanUndo() Then Exit Sub
             Dim e As IGoUndoableEdit = EditToUndo
-            _IsUndoing = True
+            mUndoing = True
             Try
                 e.Undo()
             Finally
-                _IsUndoing = False
+                mUndoing = False
             End Try
             mIndex -= 1
         End Sub
@@ -540,11 +508,11 @@ Namespace Northwoods.Go
         Public Overridable Sub Redo()
             If Not CanRedo() Then Exit Sub
             Dim e As IGoUndoableEdit = EditToRedo
-            _IsRedoing = True
+            mUndoing = True
             Try
                 e.Redo()
             Finally
-                _IsRedoing = False
+                mUndoing = False
             End Try
             mIndex += 1
         End Sub
@@ -561,7 +529,7 @@ Namespace Northwoods.Go
 
         ''' <summary>True when a change is not to be recorded.</summary>
         Public Overridable Function SkipEvent(ByVal evt As GoChangedEventArgs) As Boolean
-            If _IsUndoing OrElse _IsRedoing Then Return True
+            If mUndoing Then Return True
             If evt.Document IsNot Nothing AndAlso evt.Document.SkipsUndoManager Then Return True
             Return mCurrent Is Nothing
         End Function

@@ -189,7 +189,7 @@ Namespace Northwoods.Go
             End Get
         End Property
 
-        Public ReadOnly Property TopLevelObject As GoObject
+        Friend ReadOnly Property TopLevelObject As GoObject
             Get
                 Dim o As GoObject = Me
                 While o.mParent IsNot Nothing
@@ -232,12 +232,6 @@ Namespace Northwoods.Go
             End Get
         End Property
 
-        Public ReadOnly Property IsInView As Boolean
-            Get
-                Return View IsNot Nothing
-            End Get
-        End Property
-
         Public Overridable Property Visible As Boolean
             Get
                 Return mVisible
@@ -250,13 +244,13 @@ Namespace Northwoods.Go
             End Set
         End Property
 
-        Public Function CanSelect() As Boolean
+        Friend Function CanSelect() As Boolean
             If Not Selectable Then Return False
             Dim l As GoLayer = Layer
             Return l Is Nothing OrElse l.AllowSelect
         End Function
 
-        Public Function CanMove() As Boolean
+        Friend Function CanMove() As Boolean
             If Not Movable Then Return False
             Dim l As GoLayer = Layer
             Return l Is Nothing OrElse l.AllowMove

@@ -73,7 +73,7 @@ Namespace Northwoods.Go
             If pen IsNot Nothing Then g.DrawEllipse(pen, x, y, width, height)
         End Sub
 
-        Public Shared Sub DrawRectangle(ByVal g As Graphics, ByVal view As GoView, ByVal pen As Pen, ByVal brush As Brush, ByVal x As Single, ByVal y As Single, ByVal width As Single, ByVal height As Single)
+        Friend Shared Sub DrawRectangle(ByVal g As Graphics, ByVal view As GoView, ByVal pen As Pen, ByVal brush As Brush, ByVal x As Single, ByVal y As Single, ByVal width As Single, ByVal height As Single)
             If brush IsNot Nothing Then g.FillRectangle(brush, x, y, width, height)
             If pen IsNot Nothing Then g.DrawRectangle(pen, x, y, width, height)
         End Sub
@@ -120,7 +120,7 @@ Namespace Northwoods.Go
         End Sub
 
         ''' <summary>Where links attach: the center of the port.</summary>
-        Public Overridable Function GetLinkPoint() As PointF
+        Friend Function GetLinkPoint() As PointF
             Return Center
         End Function
 
@@ -263,19 +263,9 @@ Namespace Northwoods.Go
             ReplacePoints(pts.ToArray())
         End Sub
 
-        Public Overridable Sub RemovePoint(ByVal i As Integer)
-            Dim pts As New List(Of PointF)(mPoints)
-            pts.RemoveAt(i)
-            ReplacePoints(pts.ToArray())
-        End Sub
-
         Public Overridable Sub ClearPoints()
             ReplacePoints(New PointF() {})
         End Sub
-
-        Public Function CopyPointsArray() As PointF()
-            Return mPoints.ToArray()
-        End Function
 
         ''' <summary>Stores new points, recomputes the bounds and records the change for undo.</summary>
         Private Sub ReplacePoints(ByVal pts As PointF())

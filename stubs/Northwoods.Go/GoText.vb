@@ -15,12 +15,8 @@ Namespace Northwoods.Go
         Private mText As String = ""
         <NonSerialized()> Private mFont As Font = New Font("Microsoft Sans Serif", 10)
         Private mTextColor As Color = Color.Black
-        Private mBackgroundColor As Color = Color.White
 
         Public Property AutoResizes As Boolean = True
-        Public Property TransparentBackground As Boolean = True
-        Public Property Multiline As Boolean = True
-        Public Property Editable As Boolean
 
         Public Sub New()
             Resizable = False
@@ -54,33 +50,6 @@ Namespace Northwoods.Go
             End Set
         End Property
 
-        Public Property FamilyName As String
-            Get
-                Return mFont.FontFamily.Name
-            End Get
-            Set(ByVal value As String)
-                Font = New Font(value, mFont.Size, mFont.Style)
-            End Set
-        End Property
-
-        Public Property FontSize As Single
-            Get
-                Return mFont.Size
-            End Get
-            Set(ByVal value As Single)
-                Font = New Font(mFont.FontFamily, value, mFont.Style)
-            End Set
-        End Property
-
-        Public Property Bold As Boolean
-            Get
-                Return mFont.Bold
-            End Get
-            Set(ByVal value As Boolean)
-                Font = New Font(mFont, If(value, mFont.Style Or FontStyle.Bold, mFont.Style And Not FontStyle.Bold))
-            End Set
-        End Property
-
         Public Property TextColor As Color
             Get
                 Return mTextColor
@@ -90,16 +59,6 @@ Namespace Northwoods.Go
                 Dim old As Color = mTextColor
                 mTextColor = value
                 Changed(ChangedTextColor, 0, old, NullRect, 0, value, NullRect)
-                InvalidateViews()
-            End Set
-        End Property
-
-        Public Property BackgroundColor As Color
-            Get
-                Return mBackgroundColor
-            End Get
-            Set(ByVal value As Color)
-                mBackgroundColor = value
                 InvalidateViews()
             End Set
         End Property
@@ -121,11 +80,6 @@ Namespace Northwoods.Go
         End Sub
 
         Public Overrides Sub Paint(ByVal g As Graphics, ByVal view As GoView)
-            If Not TransparentBackground Then
-                Using b As New SolidBrush(mBackgroundColor)
-                    g.FillRectangle(b, Bounds)
-                End Using
-            End If
             If mText = "" Then Exit Sub
             Using b As New SolidBrush(mTextColor)
                 g.DrawString(mText, mFont, b, Bounds.Location)

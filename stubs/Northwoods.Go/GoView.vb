@@ -42,8 +42,6 @@ Namespace Northwoods.Go
         Public Property DocPoint As PointF
         Public Property Buttons As MouseButtons
         Public Property Modifiers As Keys
-        Public Property Delta As Integer
-        Public Property DoubleClick As Boolean
 
         Public Sub New()
         End Sub
@@ -54,8 +52,6 @@ Namespace Northwoods.Go
             DocPoint = evt.DocPoint
             Buttons = evt.Buttons
             Modifiers = evt.Modifiers
-            Delta = evt.Delta
-            DoubleClick = evt.DoubleClick
         End Sub
 
         Public ReadOnly Property Shift As Boolean
@@ -70,11 +66,6 @@ Namespace Northwoods.Go
             End Get
         End Property
 
-        Public ReadOnly Property Alt As Boolean
-            Get
-                Return (Modifiers And Keys.Alt) = Keys.Alt
-            End Get
-        End Property
     End Class
 
     ''' <summary>A mouse event on an object.</summary>
@@ -107,7 +98,6 @@ Namespace Northwoods.Go
 
         Public Property Style As GoViewGridStyle = GoViewGridStyle.None
         Public Property CellSize As SizeF = New SizeF(10, 10)
-        Public Property Origin As PointF
         Public Property SnapOpaque As Boolean
         Public Property LineColor As Color = Color.LightGray
         Public Property MajorLineColor As Color = Color.Gray
@@ -142,8 +132,8 @@ Namespace Northwoods.Go
         ''' <summary>The grid point nearest p.</summary>
         Public Overridable Function SnapPoint(ByVal p As PointF, ByVal obj As GoObject, ByVal view As GoView) As PointF
             If CellSize.Width <= 0 OrElse CellSize.Height <= 0 Then Return p
-            Dim x As Single = Origin.X + CSng(Math.Round((p.X - Origin.X) / CellSize.Width)) * CellSize.Width
-            Dim y As Single = Origin.Y + CSng(Math.Round((p.Y - Origin.Y) / CellSize.Height)) * CellSize.Height
+            Dim x As Single = CSng(Math.Round(p.X / CellSize.Width)) * CellSize.Width
+            Dim y As Single = CSng(Math.Round(p.Y / CellSize.Height)) * CellSize.Height
             Return New PointF(x, y)
         End Function
 
@@ -169,13 +159,13 @@ Namespace Northwoods.Go
         End Sub
 
         ''' <summary>The grid lines between lo and hi, each with whether it is a major one; minor ones only when at least 4 pixels apart.</summary>
-        Private Function GridIndexes(ByVal lo As Single, ByVal hi As Single, ByVal origin As Single, ByVal cell As Single, ByVal freq As Integer, ByVal view As GoView) As List(Of KeyValuePair(Of Single, Boolean))
+        Private Function GridIndexes(ByVal lo As Single, ByVal hi As Single, ByVal cell As Single, ByVal freq As Integer, ByVal view As GoView) As List(Of KeyValuePair(Of Single, Boolean))
             Dim result As New List(Of KeyValuePair(Of Single, Boolean))
             Dim minorShown As Boolean = cell * view.DocScale >= 4
-            Dim i0 As Integer = CInt(Math.Floor((lo - origin) / cell)), i1 As Integer = CInt(Math.Ceiling((hi - origin) / cell))
+            Dim i0 As Integer = CInt(Math.Floor(lo / cell)), i1 As Integer = CInt(Math.Ceiling(hi / cell))
             For i As Integer = i0 To i1
                 Dim isMajor As Boolean = freq > 0 AndAlso i Mod freq = 0
-                If isMajor OrElse minorShown Then result.Add(New KeyValuePair(Of Single, Boolean)(origin + i * cell, isMajor))
+                If isMajor OrElse minorShown Then result.Add(New KeyValuePair(Of Single, Boolean)(i * cell, isMajor))
             Next
             Return result
         End Function
@@ -183,10 +173,10 @@ Namespace Northwoods.Go
         Protected Overridable Sub DrawGridLines(ByVal g As Graphics, ByVal view As GoView, ByVal clipRect As RectangleF)
             Using minor As Pen = MakePen(LineColor, LineWidth, LineDashStyle, LineDashPattern, view),
                   major As Pen = MakePen(MajorLineColor, MajorLineWidth, MajorLineDashStyle, MajorLineDashPattern, view)
-                For Each x As KeyValuePair(Of Single, Boolean) In GridIndexes(clipRect.Left, clipRect.Right, Origin.X, CellSize.Width, MajorLineFrequency.Width, view)
+                For Each x As KeyValuePair(Of Single, Boolean) In GridIndexes(clipRect.Left, clipRect.Right, CellSize.Width, MajorLineFrequency.Width, view)
                     g.DrawLine(If(x.Value, major, minor), x.Key, clipRect.Top, x.Key, clipRect.Bottom)
                 Next
-                For Each y As KeyValuePair(Of Single, Boolean) In GridIndexes(clipRect.Top, clipRect.Bottom, Origin.Y, CellSize.Height, MajorLineFrequency.Height, view)
+                For Each y As KeyValuePair(Of Single, Boolean) In GridIndexes(clipRect.Top, clipRect.Bottom, CellSize.Height, MajorLineFrequency.Height, view)
                     g.DrawLine(If(y.Value, major, minor), clipRect.Left, y.Key, clipRect.Right, y.Key)
                 Next
             End Using
@@ -195,8 +185,8 @@ Namespace Northwoods.Go
         Protected Overridable Sub DrawGridDots(ByVal g As Graphics, ByVal view As GoView, ByVal clipRect As RectangleF)
             Dim d As Single = 1 / view.DocScale
             Using minor As New SolidBrush(LineColor), major As New SolidBrush(MajorLineColor)
-                For Each x As KeyValuePair(Of Single, Boolean) In GridIndexes(clipRect.Left, clipRect.Right, Origin.X, CellSize.Width, MajorLineFrequency.Width, view)
-                    For Each y As KeyValuePair(Of Single, Boolean) In GridIndexes(clipRect.Top, clipRect.Bottom, Origin.Y, CellSize.Height, MajorLineFrequency.Height, view)
+                For Each x As KeyValuePair(Of Single, Boolean) In GridIndexes(clipRect.Left, clipRect.Right, CellSize.Width, MajorLineFrequency.Width, view)
+                    For Each y As KeyValuePair(Of Single, Boolean) In GridIndexes(clipRect.Top, clipRect.Bottom, CellSize.Height, MajorLineFrequency.Height, view)
                         g.FillRectangle(If(x.Value OrElse y.Value, major, minor), x.Key - d / 2, y.Key - d / 2, d, d)
                     Next
                 Next
@@ -206,8 +196,8 @@ Namespace Northwoods.Go
         Protected Overridable Sub DrawGridCrosses(ByVal g As Graphics, ByVal view As GoView, ByVal cross As SizeF, ByVal clipRect As RectangleF)
             Using minor As Pen = MakePen(LineColor, LineWidth, DashStyle.Solid, Nothing, view),
                   major As Pen = MakePen(MajorLineColor, MajorLineWidth, DashStyle.Solid, Nothing, view)
-                For Each x As KeyValuePair(Of Single, Boolean) In GridIndexes(clipRect.Left, clipRect.Right, Origin.X, CellSize.Width, MajorLineFrequency.Width, view)
-                    For Each y As KeyValuePair(Of Single, Boolean) In GridIndexes(clipRect.Top, clipRect.Bottom, Origin.Y, CellSize.Height, MajorLineFrequency.Height, view)
+                For Each x As KeyValuePair(Of Single, Boolean) In GridIndexes(clipRect.Left, clipRect.Right, CellSize.Width, MajorLineFrequency.Width, view)
+                    For Each y As KeyValuePair(Of Single, Boolean) In GridIndexes(clipRect.Top, clipRect.Bottom, CellSize.Height, MajorLineFrequency.Height, view)
                         Dim pn As Pen = If(x.Value OrElse y.Value, major, minor)
                         g.DrawLine(pn, x.Key - cross.Width / 2, y.Key, x.Key + cross.Width / 2, y.Key)
                         g.DrawLine(pn, x.Key, y.Key - cross.Height / 2, x.Key, y.Key + cross.Height / 2)
@@ -258,9 +248,7 @@ Namespace Northwoods.Go
 
         Public Event ObjectSingleClicked As GoObjectEventHandler
         Public Event ObjectDoubleClicked As GoObjectEventHandler
-        Public Event ObjectContextClicked As GoObjectEventHandler
         Public Event BackgroundSingleClicked As GoInputEventHandler
-        Public Event BackgroundDoubleClicked As GoInputEventHandler
         Public Event SelectionMoved As EventHandler
 
         Public Sub New()
@@ -403,14 +391,6 @@ Namespace Northwoods.Go
 
         Public Function AbortTransaction() As Boolean
             Return mDocument.AbortTransaction()
-        End Function
-
-        Public Function CanUndo() As Boolean
-            Return mDocument.CanUndo()
-        End Function
-
-        Public Function CanRedo() As Boolean
-            Return mDocument.CanRedo()
         End Function
 
         Public Sub Undo()
@@ -556,17 +536,8 @@ Namespace Northwoods.Go
             Invalidate()
         End Sub
 
-        Public Function ConvertDocToView(ByVal p As PointF) As Point
-            Return New Point(CInt((p.X - mDocPosition.X) * mDocScale), CInt((p.Y - mDocPosition.Y) * mDocScale))
-        End Function
-
         Public Function ConvertViewToDoc(ByVal p As Point) As PointF
             Return New PointF(p.X / mDocScale + mDocPosition.X, p.Y / mDocScale + mDocPosition.Y)
-        End Function
-
-        Public Function ConvertDocToView(ByVal r As RectangleF) As Rectangle
-            Dim p As Point = ConvertDocToView(r.Location)
-            Return New Rectangle(p.X, p.Y, CInt(r.Width * mDocScale), CInt(r.Height * mDocScale))
         End Function
 
         Public Function ConvertViewToDoc(ByVal r As Rectangle) As RectangleF
@@ -893,21 +864,19 @@ Namespace Northwoods.Go
             Return Nothing
         End Function
 
-        Private Function MakeInput(ByVal e As MouseEventArgs, ByVal dbl As Boolean) As GoInputEventArgs
+        Private Function MakeInput(ByVal e As MouseEventArgs) As GoInputEventArgs
             Dim evt As New GoInputEventArgs
             evt.ViewPoint = e.Location
             evt.DocPoint = ConvertViewToDoc(e.Location)
             evt.Buttons = e.Button
             evt.Modifiers = Control.ModifierKeys
-            evt.Delta = e.Delta
-            evt.DoubleClick = dbl
             Return evt
         End Function
 
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
             MyBase.OnMouseDown(e)
             Focus()
-            mFirstInput = MakeInput(e, e.Clicks > 1)
+            mFirstInput = MakeInput(e)
             mLastInput = mFirstInput
             If e.Clicks > 1 Then Exit Sub
             mTool.DoMouseDown()
@@ -915,26 +884,22 @@ Namespace Northwoods.Go
 
         Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
             MyBase.OnMouseMove(e)
-            mLastInput = MakeInput(e, False)
+            mLastInput = MakeInput(e)
             mTool.DoMouseMove()
         End Sub
 
         Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
             MyBase.OnMouseUp(e)
-            mLastInput = MakeInput(e, False)
+            mLastInput = MakeInput(e)
             mTool.DoMouseUp()
             If e.Button = MouseButtons.Right Then DoContextClick(e.Location)
         End Sub
 
         Protected Overrides Sub OnMouseDoubleClick(ByVal e As MouseEventArgs)
             MyBase.OnMouseDoubleClick(e)
-            mLastInput = MakeInput(e, True)
+            mLastInput = MakeInput(e)
             Dim obj As GoObject = PickObject(True, False, mLastInput.DocPoint, True)
-            If obj IsNot Nothing Then
-                RaiseEvent ObjectDoubleClicked(Me, New GoObjectEventArgs(obj, mLastInput))
-            Else
-                RaiseEvent BackgroundDoubleClicked(Me, mLastInput)
-            End If
+            If obj IsNot Nothing Then RaiseEvent ObjectDoubleClicked(Me, New GoObjectEventArgs(obj, mLastInput))
         End Sub
 
         Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
@@ -950,8 +915,6 @@ Namespace Northwoods.Go
         ''' <summary>Shows the context menu of the object under the mouse, or of its nearest ancestor having one.</summary>
         Private Sub DoContextClick(ByVal viewPt As Point)
             Dim docPt As PointF = ConvertViewToDoc(viewPt)
-            Dim sel As GoObject = PickObject(True, False, docPt, True)
-            If sel IsNot Nothing Then RaiseEvent ObjectContextClicked(Me, New GoObjectEventArgs(sel, mLastInput))
             Dim o As GoObject = PickObject(True, False, docPt, False)
             While o IsNot Nothing
                 Dim cms As ContextMenuStrip = o.GetContextMenuStrip(Me)
