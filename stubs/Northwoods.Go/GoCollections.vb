@@ -150,10 +150,11 @@ Namespace Northwoods.Go
         Public Overrides Sub Add(ByVal obj As GoObject)
             If obj Is Nothing OrElse Items.Contains(obj) Then Exit Sub
             Items.Add(obj)
+            If mView Is Nothing Then Exit Sub
             Dim so As GoObject = obj.SelectionObject
             If so Is Nothing Then so = obj
             so.AddSelectionHandles(Me, obj)
-            If mView IsNot Nothing Then mView.Invalidate()
+            mView.Invalidate()
         End Sub
 
         Public Overrides Sub Remove(ByVal obj As GoObject)
