@@ -135,13 +135,7 @@ Namespace Northwoods.Go
             mView = view
         End Sub
 
-        Public ReadOnly Property View As GoView
-            Get
-                Return mView
-            End Get
-        End Property
-
-        Public ReadOnly Property Primary As GoObject
+        Friend ReadOnly Property Primary As GoObject
             Get
                 Return First
             End Get
@@ -210,30 +204,24 @@ Namespace Northwoods.Go
         Private mView As GoView
 
         Public Property AllowPrint As Boolean = True
-        Public Property AllowSelect As Boolean = True
+        Friend Property AllowSelect As Boolean = True
         Friend Property AllowMove As Boolean = True
-        Public Property Visible As Boolean = True
+        Friend Property Visible As Boolean = True
 
         Friend Sub New(ByVal doc As GoDocument, ByVal view As GoView)
             mDocument = doc
             mView = view
         End Sub
 
-        Public ReadOnly Property Document As GoDocument
+        Friend ReadOnly Property Document As GoDocument
             Get
                 Return mDocument
             End Get
         End Property
 
-        Public ReadOnly Property View As GoView
+        Friend ReadOnly Property View As GoView
             Get
                 Return mView
-            End Get
-        End Property
-
-        Public ReadOnly Property IsInDocument As Boolean
-            Get
-                Return mDocument IsNot Nothing
             End Get
         End Property
 

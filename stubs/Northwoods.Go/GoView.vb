@@ -84,10 +84,7 @@ Namespace Northwoods.Go
     Public Class GoContextMenu
         Inherits ContextMenu
 
-        Public ReadOnly Property View As GoView
-
         Public Sub New(ByVal view As GoView)
-            _View = view
         End Sub
     End Class
 
