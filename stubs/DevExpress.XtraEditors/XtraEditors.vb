@@ -159,6 +159,7 @@ Namespace DevExpress.XtraTreeList.Columns
     ''' <summary>A column of a tree list.</summary>
     Public Class TreeListColumn
         Public Property Width As Integer = 75
+        Public Property Visible As Boolean = True
         Public ReadOnly Property OptionsColumn As New OptionsColumn
     End Class
 
