@@ -8,7 +8,7 @@ Option Compare Text
 ''' it is drawn. The fields below the tree edit the selected line: parameter, units and the
 ''' maximum, minimum, steady state and design alert curves.
 ''' </summary>
-Public Class GraphDatMultiGraph
+Friend Class GraphDatMultiGraph
 
     Public Event Changed()
 
