@@ -1,0 +1,221 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class UserOptionsForm
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.TAB_Options = New System.Windows.Forms.TabControl()
+        Me.TAB_General = New System.Windows.Forms.TabPage()
+        Me.TAB_NFPA = New System.Windows.Forms.TabPage()
+        Me.CHK_ShowStartUpWindow = New System.Windows.Forms.CheckBox()
+        Me.CHK_HighlightRequired = New System.Windows.Forms.CheckBox()
+        Me.CHK_ConfirmClearOutput = New System.Windows.Forms.CheckBox()
+        Me.CHK_SaveLastScenario = New System.Windows.Forms.CheckBox()
+        Me.CHK_AutoSave = New System.Windows.Forms.CheckBox()
+        Me.LBL_AutoSaveMinutes = New System.Windows.Forms.Label()
+        Me.NUM_AutoSaveMinutes = New System.Windows.Forms.NumericUpDown()
+        Me.LBL_DefaultFolder = New System.Windows.Forms.Label()
+        Me.TXT_DefaultFolder = New System.Windows.Forms.TextBox()
+        Me.BTN_Browse = New System.Windows.Forms.Button()
+        Me.NFPA_Options = New CodeBase.OptionsInterfaceNFPA()
+        Me.BTN_OK = New System.Windows.Forms.Button()
+        Me.BTN_Cancel = New System.Windows.Forms.Button()
+        Me.TAB_Options.SuspendLayout()
+        Me.TAB_General.SuspendLayout()
+        Me.TAB_NFPA.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'TAB_Options
+        '
+        Me.TAB_Options.Location = New System.Drawing.Point(8, 8)
+        Me.TAB_Options.Size = New System.Drawing.Size(460, 300)
+        Me.TAB_Options.Name = "TAB_Options"
+        Me.TAB_Options.TabIndex = 0
+        Me.TAB_Options.Controls.Add(Me.TAB_General)
+        Me.TAB_Options.Controls.Add(Me.TAB_NFPA)
+        '
+        'TAB_General
+        '
+        Me.TAB_General.Name = "TAB_General"
+        Me.TAB_General.Text = "General"
+        Me.TAB_General.Controls.Add(Me.CHK_ShowStartUpWindow)
+        Me.TAB_General.Controls.Add(Me.CHK_HighlightRequired)
+        Me.TAB_General.Controls.Add(Me.CHK_ConfirmClearOutput)
+        Me.TAB_General.Controls.Add(Me.CHK_SaveLastScenario)
+        Me.TAB_General.Controls.Add(Me.CHK_AutoSave)
+        Me.TAB_General.Controls.Add(Me.LBL_AutoSaveMinutes)
+        Me.TAB_General.Controls.Add(Me.NUM_AutoSaveMinutes)
+        Me.TAB_General.Controls.Add(Me.LBL_DefaultFolder)
+        Me.TAB_General.Controls.Add(Me.TXT_DefaultFolder)
+        Me.TAB_General.Controls.Add(Me.BTN_Browse)
+        '
+        'TAB_NFPA
+        '
+        Me.TAB_NFPA.Name = "TAB_NFPA"
+        Me.TAB_NFPA.Text = "NFPA"
+        Me.TAB_NFPA.Controls.Add(Me.NFPA_Options)
+        '
+        'CHK_ShowStartUpWindow
+        '
+        Me.CHK_ShowStartUpWindow.Location = New System.Drawing.Point(10, 10)
+        Me.CHK_ShowStartUpWindow.Size = New System.Drawing.Size(400, 20)
+        Me.CHK_ShowStartUpWindow.Name = "CHK_ShowStartUpWindow"
+        Me.CHK_ShowStartUpWindow.Text = "Show the startup window"
+        Me.CHK_ShowStartUpWindow.TabIndex = 0
+        '
+        'CHK_HighlightRequired
+        '
+        Me.CHK_HighlightRequired.Location = New System.Drawing.Point(10, 34)
+        Me.CHK_HighlightRequired.Size = New System.Drawing.Size(400, 20)
+        Me.CHK_HighlightRequired.Name = "CHK_HighlightRequired"
+        Me.CHK_HighlightRequired.Text = "Highlight required entries"
+        Me.CHK_HighlightRequired.TabIndex = 1
+        '
+        'CHK_ConfirmClearOutput
+        '
+        Me.CHK_ConfirmClearOutput.Location = New System.Drawing.Point(10, 58)
+        Me.CHK_ConfirmClearOutput.Size = New System.Drawing.Size(400, 20)
+        Me.CHK_ConfirmClearOutput.Name = "CHK_ConfirmClearOutput"
+        Me.CHK_ConfirmClearOutput.Text = "Confirm before the output is cleared"
+        Me.CHK_ConfirmClearOutput.TabIndex = 2
+        '
+        'CHK_SaveLastScenario
+        '
+        Me.CHK_SaveLastScenario.Location = New System.Drawing.Point(10, 82)
+        Me.CHK_SaveLastScenario.Size = New System.Drawing.Size(400, 20)
+        Me.CHK_SaveLastScenario.Name = "CHK_SaveLastScenario"
+        Me.CHK_SaveLastScenario.Text = "Open the last scenario used"
+        Me.CHK_SaveLastScenario.TabIndex = 3
+        '
+        'CHK_AutoSave
+        '
+        Me.CHK_AutoSave.Location = New System.Drawing.Point(10, 106)
+        Me.CHK_AutoSave.Size = New System.Drawing.Size(400, 20)
+        Me.CHK_AutoSave.Name = "CHK_AutoSave"
+        Me.CHK_AutoSave.Text = "Save the model automatically"
+        Me.CHK_AutoSave.TabIndex = 4
+        '
+        'LBL_AutoSaveMinutes
+        '
+        Me.LBL_AutoSaveMinutes.Location = New System.Drawing.Point(28, 133)
+        Me.LBL_AutoSaveMinutes.Size = New System.Drawing.Size(150, 17)
+        Me.LBL_AutoSaveMinutes.Name = "LBL_AutoSaveMinutes"
+        Me.LBL_AutoSaveMinutes.Text = "Minutes between saves"
+        '
+        'NUM_AutoSaveMinutes
+        '
+        Me.NUM_AutoSaveMinutes.Location = New System.Drawing.Point(180, 130)
+        Me.NUM_AutoSaveMinutes.Size = New System.Drawing.Size(60, 20)
+        Me.NUM_AutoSaveMinutes.Name = "NUM_AutoSaveMinutes"
+        Me.NUM_AutoSaveMinutes.Minimum = 1
+        Me.NUM_AutoSaveMinutes.Maximum = 600
+        Me.NUM_AutoSaveMinutes.Value = 10
+        Me.NUM_AutoSaveMinutes.TabIndex = 5
+        '
+        'LBL_DefaultFolder
+        '
+        Me.LBL_DefaultFolder.Location = New System.Drawing.Point(10, 163)
+        Me.LBL_DefaultFolder.Size = New System.Drawing.Size(100, 17)
+        Me.LBL_DefaultFolder.Name = "LBL_DefaultFolder"
+        Me.LBL_DefaultFolder.Text = "Default Folder"
+        '
+        'TXT_DefaultFolder
+        '
+        Me.TXT_DefaultFolder.Location = New System.Drawing.Point(112, 160)
+        Me.TXT_DefaultFolder.Size = New System.Drawing.Size(260, 20)
+        Me.TXT_DefaultFolder.Name = "TXT_DefaultFolder"
+        Me.TXT_DefaultFolder.TabIndex = 6
+        '
+        'BTN_Browse
+        '
+        Me.BTN_Browse.Location = New System.Drawing.Point(378, 158)
+        Me.BTN_Browse.Size = New System.Drawing.Size(64, 24)
+        Me.BTN_Browse.Name = "BTN_Browse"
+        Me.BTN_Browse.Text = "Browse..."
+        Me.BTN_Browse.TabIndex = 7
+        '
+        'NFPA_Options
+        '
+        Me.NFPA_Options.Location = New System.Drawing.Point(4, 4)
+        Me.NFPA_Options.Size = New System.Drawing.Size(440, 260)
+        Me.NFPA_Options.Name = "NFPA_Options"
+        Me.NFPA_Options.TabIndex = 0
+        '
+        'BTN_OK
+        '
+        Me.BTN_OK.Location = New System.Drawing.Point(292, 316)
+        Me.BTN_OK.Size = New System.Drawing.Size(84, 27)
+        Me.BTN_OK.Name = "BTN_OK"
+        Me.BTN_OK.Text = "&OK"
+        Me.BTN_OK.TabIndex = 1
+        '
+        'BTN_Cancel
+        '
+        Me.BTN_Cancel.Location = New System.Drawing.Point(384, 316)
+        Me.BTN_Cancel.Size = New System.Drawing.Size(84, 27)
+        Me.BTN_Cancel.Name = "BTN_Cancel"
+        Me.BTN_Cancel.Text = "&Cancel"
+        Me.BTN_Cancel.TabIndex = 2
+        '
+        'UserOptionsForm
+        '
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(476, 352)
+        Me.Controls.Add(Me.TAB_Options)
+        Me.Controls.Add(Me.BTN_OK)
+        Me.Controls.Add(Me.BTN_Cancel)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.AcceptButton = Me.BTN_OK
+        Me.CancelButton = Me.BTN_Cancel
+        Me.Name = "UserOptionsForm"
+        Me.Text = "User Options"
+        Me.TAB_Options.ResumeLayout(False)
+        Me.TAB_Options.PerformLayout()
+        Me.TAB_General.ResumeLayout(False)
+        Me.TAB_General.PerformLayout()
+        Me.TAB_NFPA.ResumeLayout(False)
+        Me.TAB_NFPA.PerformLayout()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Public WithEvents TAB_Options As System.Windows.Forms.TabControl
+    Public WithEvents TAB_General As System.Windows.Forms.TabPage
+    Public WithEvents TAB_NFPA As System.Windows.Forms.TabPage
+    Public WithEvents CHK_ShowStartUpWindow As System.Windows.Forms.CheckBox
+    Public WithEvents CHK_HighlightRequired As System.Windows.Forms.CheckBox
+    Public WithEvents CHK_ConfirmClearOutput As System.Windows.Forms.CheckBox
+    Public WithEvents CHK_SaveLastScenario As System.Windows.Forms.CheckBox
+    Public WithEvents CHK_AutoSave As System.Windows.Forms.CheckBox
+    Friend WithEvents LBL_AutoSaveMinutes As System.Windows.Forms.Label
+    Public WithEvents NUM_AutoSaveMinutes As System.Windows.Forms.NumericUpDown
+    Friend WithEvents LBL_DefaultFolder As System.Windows.Forms.Label
+    Public WithEvents TXT_DefaultFolder As System.Windows.Forms.TextBox
+    Public WithEvents BTN_Browse As System.Windows.Forms.Button
+    Public WithEvents NFPA_Options As CodeBase.OptionsInterfaceNFPA
+    Public WithEvents BTN_OK As System.Windows.Forms.Button
+    Public WithEvents BTN_Cancel As System.Windows.Forms.Button
+End Class
