@@ -47,7 +47,10 @@ Public Class CheckListUC
             Case 2
                 FORMMDI.MNU_AnalysisFluid()
             Case 3
-                FORMMDI.MNU_ViewUndefined(Me.FindForm())
+                ' A check list dialog is closed once the list of undefined objects is done; the
+                ' one docked in the main window stays.
+                Dim Owner As Form = Me.FindForm()
+                FORMMDI.MNU_ViewUndefined(If(Owner IsNot Nothing AndAlso Owner.TopLevel, Owner, Nothing))
             Case 4, 6
                 FORMMDI.MNU_AnalysisOptimization()
             Case 5
