@@ -66,6 +66,6 @@ Friend Class GeneralOptionsForm
     End Sub
 
     Private Sub BTN_Help_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTN_Help.Click
-        Help.ShowHelp(Me, FORMMDI.Application_Help.HelpNamespace, HelpNavigator.TopicId, CStr(HelpID))
+        Get_Help(HelpID)
     End Sub
 End Class

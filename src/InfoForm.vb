@@ -109,6 +109,6 @@ Friend Class InfoForm
     End Sub
 
     Private Sub BTN_Help_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTN_Help.Click
-        Help.ShowHelp(Me, FORMMDI.Application_Help.HelpNamespace, HelpNavigator.TopicId, CStr(HelpTopic))
+        Get_Help(HelpTopic)
     End Sub
 End Class
