@@ -102,7 +102,7 @@ Partial Class InfoForm
         Me.BTN_Print.Size = New System.Drawing.Size(72, 27)
         Me.BTN_Print.Name = "BTN_Print"
         Me.BTN_Print.Anchor = System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left
-        Me.BTN_Print.Text = "&Copy"
+        Me.BTN_Print.Text = "&Print"
         Me.BTN_Print.TabIndex = 5
         '
         'BTN_Help

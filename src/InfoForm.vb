@@ -98,14 +98,15 @@ Friend Class InfoForm
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
-    ' Copies the header and lines to the clipboard, one line each.
+    ' Prints the header and the lines.
     Private Sub BTN_Print_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTN_Print.Click
-        Dim Contents As New System.Text.StringBuilder
-        Contents.AppendLine(LBL_Header.Text)
+        LST_Info.AFTList.Clear()
+        If LBL_Header.Text <> "" Then LST_Info.AFTList.Add(New AFTListItem(LBL_Header.Text, -1))
         For Each Item As Object In LST_Info.Items
-            Contents.AppendLine(CStr(Item))
+            LST_Info.AFTList.Add(New AFTListItem(CStr(Item), -1))
         Next
-        My.Computer.Clipboard.SetText(Contents.ToString)
+        PrinterMod.PrintText(LST_Info)
+        LST_Info.AFTList.Clear()
     End Sub
 
     Private Sub BTN_Help_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTN_Help.Click
