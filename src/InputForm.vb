@@ -6,7 +6,7 @@ Option Explicit On
 ''' INPUTMOD fills from the model. The junction tables are made here and put into the tab pages
 ''' that FillMDJctGrid builds.
 ''' </summary>
-Public Class InputForm
+Friend Class InputForm
 
     ''' <summary>The Model Data table of one junction type.</summary>
     Public Class JunctionInputGrid
@@ -18,7 +18,7 @@ Public Class InputForm
     ' The junction tables by junction type (1 to 29).
     Public GRDLST_JunctionInput As New List(Of AFTGrid)
 
-    Public PrintFormat As PrintFormatProps
+    Friend PrintFormat As PrintFormatProps
     ' The table or list that last had the focus, for Edit Copy.
     Public ActiveControlLast As Control
     ' The object a property window opened from here asks to show on return.

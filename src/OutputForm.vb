@@ -6,7 +6,7 @@ Option Explicit On
 ''' tables that OUTPUT and SolveMod fill after a run. The grids are made here and are moved into
 ''' the tab pages that the display routines build.
 ''' </summary>
-Public Class OutputForm
+Friend Class OutputForm
 
     ''' <summary>Index of a summary grid in GRDLST_Summary; 9 holds the junction deltas and 10 is unused.</summary>
     Public Enum summarygridEnum
@@ -40,7 +40,7 @@ Public Class OutputForm
     Public GRDLST_JunctionOutput As New List(Of AFTGrid)
     Public GRDLST_JunctionConstraints As New List(Of AFTGrid)
 
-    Public PrintFormat As PrintFormatProps
+    Friend PrintFormat As PrintFormatProps
     Public DesignAlertsExist As Boolean
     Public tb_ZoomGlobalTrackEnable As Boolean = True
 

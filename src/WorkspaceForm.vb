@@ -8,7 +8,7 @@ Imports Northwoods.Go
 ''' this form keeps the state they share (undo, the object being opened, the last view) and hands
 ''' the diagram's events on to them.
 ''' </summary>
-Public Class WorkspaceForm
+Friend Class WorkspaceForm
 
     ' Undo state of the last workspace edit, read by WORKMOD's undo and menu routines.
     Public UndoFlag As editEnum = editEnum.EditNone
@@ -68,7 +68,7 @@ Public Class WorkspaceForm
             AddHandler BTN_AlertText.Click, AddressOf FORMMDI.BTN_AlertText_Click
         End If
         For I = 1 To 29
-            IMG_Toolbox(I).Visible = VERSION.IsJctTypeValidForApp(I)
+            IMG_Toolbox(I).Visible = IsJctTypeValidForApp(I)
             IMG_Toolbox(I).Text = COMPDATA.JunctionTypeText(I)
             IMG_Toolbox(I).ToolTipText = COMPDATA.JunctionTypeText(I)
         Next I
