@@ -24,6 +24,7 @@ Partial Class VisualForm
     Public WithEvents tb_ZoomGlobalTrack As System.Windows.Forms.TrackBar
     Public WithEvents tb_ZoomGlobalTrackHost As C1.Win.C1Ribbon.RibbonControlHost
     Public WithEvents DiagramVR As RENVEVIADiagram
+    Public WithEvents LBL_TimeStep As System.Windows.Forms.Label
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.
@@ -39,6 +40,7 @@ Partial Class VisualForm
         Me.tb_ZoomGlobalTrack = New System.Windows.Forms.TrackBar()
         Me.tb_ZoomGlobalTrackHost = New C1.Win.C1Ribbon.RibbonControlHost(Me.tb_ZoomGlobalTrack)
         Me.DiagramVR = New RENVEVIADiagram()
+        Me.LBL_TimeStep = New System.Windows.Forms.Label()
         Me.SBR.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -86,12 +88,21 @@ Partial Class VisualForm
         Me.DiagramVR.Dock = System.Windows.Forms.DockStyle.Fill
         Me.DiagramVR.Name = "DiagramVR"
         '
+        'LBL_TimeStep
+        '
+        Me.LBL_TimeStep.AutoSize = False
+        Me.LBL_TimeStep.Dock = System.Windows.Forms.DockStyle.Top
+        Me.LBL_TimeStep.Height = 20
+        Me.LBL_TimeStep.Name = "LBL_TimeStep"
+        Me.LBL_TimeStep.Visible = False
+        '
         'VisualForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(900, 600)
         Me.Controls.Add(Me.DiagramVR)
+        Me.Controls.Add(Me.LBL_TimeStep)
         Me.Controls.Add(Me.SBR)
         Me.Name = "VisualForm"
         Me.Text = "Visual Report"

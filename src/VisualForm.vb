@@ -8,7 +8,7 @@ Option Explicit On
 Friend Class VisualForm
 
     Public tb_ZoomGlobalTrackEnable As Boolean = True
-    ' The transient time step the report shows (-1 for the steady or last results).
+    ' The transient time step the report shows (-1 for the steady or last results); LBL_TimeStep shows its time.
     Public CurrentStep As Integer = -1
     ' Print options of the visual report (nonzero is on).
     Public AllBW As Integer = 0

@@ -108,6 +108,11 @@ Namespace C1.Win.C1Command
             If dp Is Nothing OrElse Not dp.Hiding Then mAllPages.Remove(TryCast(e.Control, TabPage))
         End Sub
 
+        ''' <summary>Brings the selected page's tab into view in the tab strip.</summary>
+        Public Sub ScrollToSelectedTab()
+            If SelectedIndex >= 0 Then SelectTab(SelectedIndex)
+        End Sub
+
         ''' <summary>Hides a page's tab, keeping the page for ShowPage.</summary>
         Friend Sub HidePage(ByVal page As C1DockingTabPage)
             If Not TabPages.Contains(page) Then Exit Sub
