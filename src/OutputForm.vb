@@ -135,10 +135,7 @@ Friend Class OutputForm
     ''' <summary>The transient time step shown in the output, from the time slider.</summary>
     Public ReadOnly Property CurrentStep() As Integer
         Get
-            If PIC_TimeStep.Visible Then
-                Return SLD_TimeStep.Value * Math.Max(1, COMPDATA.TransientControl.Frequency)
-            End If
-            Return -1
+            Return SLD_TimeStep.Value * Math.Max(1, COMPDATA.TransientControl.Frequency)
         End Get
     End Property
 
