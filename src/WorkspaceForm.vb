@@ -36,6 +36,9 @@ Friend Class WorkspaceForm
     Private mPanStart As Point
     Private mPanning As Boolean
     Private mRightDownPoint As Point
+    ' Where a pipe drawn with the Pipe Drawing Tool starts (document coordinates).
+    Private mPipeStart As PointF
+    Private mDrawingPipe As Boolean
     ' The view saved by SaveLastWorkspaceView for View > Last View.
     Private mLastViewSaved As Boolean
     Private mLastViewPosition As PointF
@@ -374,12 +377,15 @@ Friend Class WorkspaceForm
 
 #End Region
 
-#Region " Mouse: panning and the properties tip "
+#Region " Mouse: panning, drawing pipes and the properties tip "
 
     Private Sub DiagramWS_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles DiagramWS.MouseDown
         If e.Button = MouseButtons.Left And mWorkspaceMode = workspaceModeEnum.workspaceModePan Then
             mPanning = True
             mPanStart = e.Location
+        ElseIf e.Button = MouseButtons.Left And ToolboxPipe.Checked Then
+            mDrawingPipe = True
+            mPipeStart = DiagramWS.ConvertViewToDoc(e.Location)
         ElseIf e.Button = MouseButtons.Right Then
             ToolTipPropertiesShown = False
             mRightDownPoint = e.Location
@@ -398,6 +404,35 @@ Friend Class WorkspaceForm
     Private Sub DiagramWS_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles DiagramWS.MouseUp
         mPanning = False
         TimerRightMouseDown.Stop()
+        If mDrawingPipe Then
+            mDrawingPipe = False
+            Dim PipeEnd As PointF = DiagramWS.ConvertViewToDoc(e.Location)
+            If Math.Abs(PipeEnd.X - mPipeStart.X) + Math.Abs(PipeEnd.Y - mPipeStart.Y) > 8 Then AddPipeFromToolbox(mPipeStart, PipeEnd)
+        End If
+    End Sub
+
+    ''' <summary>Adds a straight pipe between two points; the automatic connection joins its ends to the junctions there.</summary>
+    Private Sub AddPipeFromToolbox(ByVal FromPoint As PointF, ByVal ToPoint As PointF)
+        If Not WORKMOD.OKToAddNewPipe() Then Exit Sub
+        Dim NewTag As Integer = WORKMOD.FindAvailPipeNum(-1)
+        MaxPipeIndex = MaxPipeIndex + 1
+        ReDim Preserve PipeObj(MaxPipeIndex)
+        PipeObj(MaxPipeIndex) = New CPipe
+        With PipeObj(MaxPipeIndex)
+            .PipeIndex = MaxPipeIndex
+            .ScenarioName = COMPDATA.ScenarioMgr.CurrentPathName
+            .UpdateTagOnly(NewTag)
+            CType(.GoPipe.RealLink, GoStroke).AddPoint(FromPoint)
+            CType(.GoPipe.RealLink, GoStroke).AddPoint(ToPoint)
+            DiagramWS.Document.Add(.GoPipe)
+            .GoPipe.AFTPipe = PipeObj(MaxPipeIndex)
+            DiagramWS.Document.LinksLayer.MoveBefore(Nothing, .GoPipe)
+            .UpdateLabel(True)
+        End With
+        Call COMPDATA.AutoConnectAll(True)
+        Call WORKMOD.PipeChangeEffect(MaxPipeIndex)
+        Call COMPDATA.ModelChangeEffect(-1, False, False)
+        UpdateSelectionCount()
     End Sub
 
     ''' <summary>Holding the right button on a pipe or junction shows its data in a tip.</summary>
