@@ -54,6 +54,13 @@ Friend Class GraphTabber
         AddGraphTab(FORMGraph, True)
     End Sub
 
+    ''' <summary>The graph of the tab brought forward becomes the current graph.</summary>
+    Private Sub TabbedView1_DocumentActivated(ByVal sender As Object, ByVal e As DevExpress.XtraBars.Docking2010.Views.DocumentEventArgs) Handles TabbedView1.DocumentActivated
+        Dim Tiler As GraphTilerUC = TryCast(e.Document.Control, GraphTilerUC)
+        If Tiler Is Nothing OrElse Tiler.GraphTilerMainUC1.Graph Is Nothing Then Exit Sub
+        If Tiler.GraphTilerMainUC1.Graph IsNot FORMGraph Then Graph.SetGraphForm(Tiler.GraphTilerMainUC1.Graph)
+    End Sub
+
     ''' <summary>Names each tab after its graph; a graph whose format changed is marked with *.</summary>
     Public Sub SetTabStyles()
         For Each doc As BaseDocument In TabbedView1.Documents
