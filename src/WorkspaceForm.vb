@@ -53,7 +53,7 @@ Friend Class WorkspaceForm
             Dim b As New ToolStripButton
             b.Name = "IMG_Toolbox_" & I
             b.Tag = I
-            b.DisplayStyle = ToolStripItemDisplayStyle.Text
+            b.DisplayStyle = ToolStripItemDisplayStyle.ImageAndText
             AddHandler b.Click, AddressOf IMG_Toolbox_Click
             IMG_Toolbox.Add(b)
             TS_Toolbox.Items.Add(b)
@@ -71,10 +71,10 @@ Friend Class WorkspaceForm
             AddHandler BTN_AlertText.Click, AddressOf FORMMDI.BTN_AlertText_Click
         End If
         For I = 1 To 29
-            IMG_Toolbox(I).Visible = IsJctTypeValidForApp(I)
             IMG_Toolbox(I).Text = COMPDATA.JunctionTypeText(I)
             IMG_Toolbox(I).ToolTipText = COMPDATA.JunctionTypeText(I)
         Next I
+        Call WORKMOD.ArrangeWorkspaceToolbox()
         Try
             DiagramWS.BackColor = WORKMOD.GetWorkspaceColor()
             Call WORKMOD.UpdateViewSettings(COMPDATA.WorkspacePref, DiagramWS, Nothing, False)
