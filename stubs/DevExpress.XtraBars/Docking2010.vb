@@ -2,6 +2,7 @@
 ' the manager's container and shows each document group as a Windows Forms TabControl; a document
 ' is a tab that hosts its control (a dock panel of the same form, found by ControlName). Tabs are
 ' activated, moved between groups, reordered, floated on a double-click and docked back.
+Imports System.Linq
 Imports System.ComponentModel
 Imports System.Drawing
 Imports System.Windows.Forms
@@ -741,6 +742,24 @@ Namespace DevExpress.XtraBars.Docking2010.Views.Tabbed
                 HookGroup(d.Group)
             End If
             RebuildTabs(d.Group)
+        End Sub
+
+        ''' <summary>Makes a document for the control and shows it as a tab.</summary>
+        Public Function AddDocument(ByVal control As Control) As BaseDocument
+            Dim doc As BaseDocument = CreateDocument(control)
+            Documents.Add(doc)
+            Build()
+            Return doc
+        End Function
+
+        ''' <summary>Takes the document that hosts the control away, with its tab.</summary>
+        Public Sub RemoveDocument(ByVal control As Control)
+            For Each d As Document In Documents.OfType(Of Document)().Where(Function(x) x.Control Is control).ToList()
+                RemovePage(d)
+                If d.Group IsNot Nothing Then d.Group.Items.Remove(d)
+                Documents.Remove(d)
+            Next
+            Arrange()
         End Sub
 
         Friend Overrides Sub RemovePage(ByVal doc As BaseDocument)

@@ -1,4 +1,4 @@
-' Stand-in for DevExpress.XtraEditors (the range control) and DevExpress.XtraTreeList (tree list):
+' Stand-in for DevExpress.XtraEditors (the range control and the group control) and DevExpress.XtraTreeList (tree list):
 ' the range control shows the whole range of its client (a chart) and the part selected in it;
 ' dragging over it selects a new part and hands it to the client.
 Imports System.ComponentModel
@@ -135,6 +135,11 @@ Namespace DevExpress.XtraEditors
 
         Public Sub EndInit() Implements ISupportInitialize.EndInit
         End Sub
+    End Class
+
+    ''' <summary>A captioned group box that holds the controls put into it.</summary>
+    Public Class GroupControl
+        Inherits GroupBox
     End Class
 
 End Namespace

@@ -247,6 +247,8 @@ Namespace Northwoods.Go
         Public Event ObjectDoubleClicked As GoObjectEventHandler
         Public Event BackgroundSingleClicked As GoInputEventHandler
         Public Event SelectionMoved As EventHandler
+        ' Raised when a mouse gesture that may have changed the selection ends.
+        Public Event SelectionFinished As EventHandler
 
         Public Sub New()
             SetStyle(ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw Or ControlStyles.Selectable, True)
@@ -889,6 +891,7 @@ Namespace Northwoods.Go
             MyBase.OnMouseUp(e)
             mLastInput = MakeInput(e)
             mTool.DoMouseUp()
+            RaiseEvent SelectionFinished(Me, EventArgs.Empty)
             If e.Button = MouseButtons.Right Then DoContextClick(e.Location)
         End Sub
 
