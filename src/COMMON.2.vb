@@ -1,0 +1,151 @@
+Option Compare Text
+Option Strict Off
+Option Explicit On
+
+''' <summary>
+''' The output's special values, root results, yes/no texts, run times and launching of files
+''' and web pages.
+''' </summary>
+Partial Module COMMON
+
+    ''' <summary>
+    ''' What CommonNumbers.FindRoot found.
+    ''' </summary>
+    Public Enum rootEnum
+        rootNone = 0
+        RootUnique = 1
+        RootMultiple = 2
+        RootUniqueUnsatisfactory = 3
+        RootMultipleUnsatisfactory = 4
+        RootImaginary = 5
+        RootError = 6
+    End Enum
+
+    ' A special output value is a flag that stands in an output array in place of a number:
+    ' flag N is -N times this step. Real results are never this far below zero.
+    Private Const SpecialOutputStep As Double = 1.0E+20
+
+    ''' <summary>
+    ''' The special output value number Index (1 "See General", 2 "See Losses", 3 "N/A", 4 "No
+    ''' Solution", higher numbers the other special values). With Threshold set, the bound just
+    ''' above flag Index+1 instead: a value above GetSpecialOutputFlags(0, True) is a real number,
+    ''' one above GetSpecialOutputFlags(N, True) and not above that is one of flags 1 to N.
+    ''' </summary>
+    Public Function GetSpecialOutputFlags(ByVal Index As Integer, Optional ByVal Threshold As Boolean = False) As Double
+        If Threshold Then
+            Return -(Index + 0.5) * SpecialOutputStep
+        Else
+            Return -Index * SpecialOutputStep
+        End If
+    End Function
+
+    ''' <summary>
+    ''' The number of the special value Value stands for, or 0 when it is a real number.
+    ''' </summary>
+    Private Function SpecialOutputFlagNumber(ByVal Value As Double) As Integer
+        If Value > GetSpecialOutputFlags(0, True) Then Return 0
+        Return CInt(Math.Round(-Value / SpecialOutputStep))
+    End Function
+
+    ''' <summary>
+    ''' The text the output shows for a special value; a real number is given as it is.
+    ''' </summary>
+    Public Function GetSpecialOutputText(ByVal Value As Double) As String
+        Select Case SpecialOutputFlagNumber(Value)
+            Case 0
+                Return ToSTR(Value)
+            Case 1
+                Return LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, "See General", "", "", "", "")
+            Case 2
+                Return LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, "See Losses", "", "", "", "")
+            Case 3
+                Return GetSpecialOutputTextNA()
+            Case 4
+                Return LanguageObj.GetLangString(LangGroupEnum.langgroupJCT_STATUS, "No Solution", "", "", "", "")
+            Case Else
+                Return LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, "Not Used", "", "", "", "")
+        End Select
+    End Function
+
+    ''' <summary>
+    ''' The text of a value that does not apply.
+    ''' </summary>
+    Public Function GetSpecialOutputTextNA() As String
+        Return LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, "N/A", "", "", "", "")
+    End Function
+
+    ''' <summary>
+    ''' "Yes" for an applied item, "No" otherwise.
+    ''' </summary>
+    Public Function GetAppliedYesNo(ByVal Applied As Boolean) As String
+        If Applied Then
+            Return LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, "Yes", "", "", "", "")
+        Else
+            Return LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, "No", "", "", "", "")
+        End If
+    End Function
+
+    ''' <summary>
+    ''' Seconds since StartTime, a value of DateAndTime.Timer; a run past midnight counts on.
+    ''' </summary>
+    Public Function CurrentRunTime(ByVal StartTime As Double) As Single
+        Dim Elapsed As Double = DateAndTime.Timer - StartTime
+        If Elapsed < 0 Then Elapsed += 86400.0#
+        Return CSng(Elapsed)
+    End Function
+
+    ''' <summary>
+    ''' A time in seconds as hours, minutes and seconds, e.g. 3725.5 as "1 hr 2 min 5.50 sec".
+    ''' ShowDays gives whole days apart; ShowZero keeps the leading parts that are zero; Decimals
+    ''' is the seconds' decimal places; LastPart -1 shows down to the seconds, 1 to the minutes,
+    ''' 2 to the hours.
+    ''' </summary>
+    Public Function TimeDisplay(ByVal Seconds As Double, ByVal ShowDays As Boolean, ByVal ShowZero As Boolean, ByVal Decimals As Integer, ByVal LastPart As Integer) As String
+        Dim Days, Hours, Minutes As Long
+        Dim Parts As New List(Of String)
+        Dim Fmt As String = "0"
+
+        If Decimals > 0 Then Fmt = "0." & New String("0"c, Decimals)
+        If ShowDays Then
+            Days = CLng(Int(Seconds / 86400.0#))
+            Seconds -= Days * 86400.0#
+        End If
+        Hours = CLng(Int(Seconds / 3600.0#))
+        Seconds -= Hours * 3600.0#
+        Minutes = CLng(Int(Seconds / 60.0#))
+        Seconds -= Minutes * 60.0#
+
+        If ShowDays And (Days > 0 Or ShowZero) Then Parts.Add(Days & " day")
+        If Hours > 0 Or ShowZero Or Parts.Count > 0 Then Parts.Add(Hours & " hr")
+        If LastPart <> 2 Then
+            If Minutes > 0 Or ShowZero Or Parts.Count > 0 Then Parts.Add(Minutes & " min")
+            If LastPart <> 1 Then Parts.Add(Format(Seconds, Fmt) & " sec")
+        End If
+        Return String.Join(" ", Parts.ToArray())
+    End Function
+
+    ''' <summary>
+    ''' Opens a file or a web page (Flag 1) with the program the system has for it; with Wait
+    ''' the call returns when that program ends. False when there is nothing to open or it could
+    ''' not be opened.
+    ''' </summary>
+    Public Function LaunchApp(ByVal Target As String, Optional ByVal Flag As Integer = 0, Optional ByVal Wait As Boolean = False, Optional ByVal Arguments As String = Nothing) As Boolean
+        If CommonStrings.EmptyString(Target) Then Return False
+        If Flag <> 1 And Not IO.File.Exists(Target) Then
+            MsgBox("The file " & Target & " could not be found.", MsgBoxStyle.Exclamation)
+            Return False
+        End If
+        Try
+            Dim Info As New ProcessStartInfo(Target)
+            Info.UseShellExecute = True
+            If Arguments IsNot Nothing Then Info.Arguments = Arguments
+            Dim Proc As Process = Process.Start(Info)
+            If Wait And Proc IsNot Nothing Then Proc.WaitForExit()
+            Return True
+        Catch ex As Exception
+            MsgBox("Could not open " & Target & ": " & ex.Message, MsgBoxStyle.Exclamation)
+            Return False
+        End Try
+    End Function
+
+End Module
