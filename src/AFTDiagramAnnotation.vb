@@ -326,7 +326,7 @@ Friend Class AFTDiagramAnnotation
     ''' <summary>
     ''' Any exception while drawing is swallowed, so an unreadable image leaves the area blank.
     ''' </summary>
-    Public Sub DrawBitmap(ByVal g As Graphics, ByVal imgrect As RectangleF)
+    Public Sub DrawBitmap(ByVal g As Drawing.Graphics, ByVal imgrect As RectangleF)
         Try
             Try
                 If Not Img Is Nothing Then
@@ -396,7 +396,7 @@ Friend Class AFTDiagramAnnotation
     ''' edges join at diameter/2 insets: x = 0, width = 100, d = 20 gives a top line from 10 to 90.
     ''' An odd d rounds half to even, so d = 15 uses 8.
     ''' </summary>
-    Public Sub DrawRoundedRectangle(ByVal objGraphics As Graphics, ByVal p As Pen, ByVal m_intxAxis As Integer, ByVal m_intyAxis As Integer, ByVal m_intWidth _
+    Public Sub DrawRoundedRectangle(ByVal objGraphics As Drawing.Graphics, ByVal p As Pen, ByVal m_intxAxis As Integer, ByVal m_intyAxis As Integer, ByVal m_intWidth _
     As Integer, ByVal m_intHeight As Integer, ByVal m_diameter As Integer)
         Dim rectangle As RectangleF = New RectangleF(m_intxAxis, m_intyAxis, m_intWidth, m_intHeight)
         Dim arc As RectangleF = New RectangleF(rectangle.Location, New SizeF(CSng(m_diameter), CSng(m_diameter)))
@@ -426,7 +426,7 @@ Friend Class AFTDiagramAnnotation
     ''' one pixel longer so no seam shows against the pies: x = 0, width = 100, d = 20 gives a
     ''' horizontal band from 9 to 90.
     ''' </summary>
-    Public Sub FillRoundedRectangle(ByVal objGraphics As Graphics, ByVal b As Brush, ByVal m_intxAxis As Integer, ByVal m_intyAxis As Integer, ByVal m_intWidth _
+    Public Sub FillRoundedRectangle(ByVal objGraphics As Drawing.Graphics, ByVal b As Brush, ByVal m_intxAxis As Integer, ByVal m_intyAxis As Integer, ByVal m_intWidth _
      As Integer, ByVal m_intHeight As Integer, ByVal m_diameter As Integer)
         Dim rectangle As RectangleF = New RectangleF(m_intxAxis, m_intyAxis, m_intWidth, m_intHeight)
         Dim arc As RectangleF = New RectangleF(rectangle.Location, New SizeF(CSng(m_diameter), CSng(m_diameter)))

@@ -336,7 +336,7 @@ Friend Class AFTDiagramHexLink
         MyBase.New()
     End Sub
 
-    Public Overrides Sub Paint(ByVal g As Graphics, ByVal view As GoView)
+    Public Overrides Sub Paint(ByVal g As Drawing.Graphics, ByVal view As GoView)
         Dim pnCsx1 As New Pen(System.Drawing.Brushes.SkyBlue)
         Dim pnCsx2 As New Pen(System.Drawing.Brushes.Tomato)
         g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias

@@ -377,7 +377,7 @@ Public Class AFTScreenRecorder
             newHeight = size.Height
         End If
         Dim newImage As Image = New Bitmap(newWidth, newHeight)
-        Using graphicsHandle As Graphics = Graphics.FromImage(newImage)
+        Using graphicsHandle As Drawing.Graphics = Drawing.Graphics.FromImage(newImage)
             graphicsHandle.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
             graphicsHandle.DrawImage(image, 0, 0, newWidth, newHeight)
         End Using
@@ -394,7 +394,7 @@ Public Class AFTScreenRecorder
         'requires System.Drawing.dll and System.Drawing.Imaging
 
         'retrieve mainscreen dc
-        Dim g As Graphics
+        Dim g As Drawing.Graphics
         Dim Screenhdc As Integer = CreateDC("DISPLAY", vbNullString, vbNullString, IntPtr.Zero)
         'create compatible hdc from screen
         Dim memhdc As Integer = CreateCompatibleDC(New IntPtr(Screenhdc))
@@ -406,7 +406,7 @@ Public Class AFTScreenRecorder
         'create new image
         image = New Bitmap(wid, hei)
         retval = image
-        g = Graphics.FromImage(retval)
+        g = Drawing.Graphics.FromImage(retval)
         Dim hdc As IntPtr = g.GetHdc
 
         ' Whiteness ignores the source and fills the memory bitmap with white.

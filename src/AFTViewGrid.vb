@@ -416,7 +416,7 @@ Public Class AFTViewGrid
 	''' Corners are indexed 1 to 4 in Stored_Corners. A pen width of 0 draws one pixel wide at any
 	''' zoom.
 	''' </summary>
-	Public Sub DrawIsoGrid(ByVal graphicsobject As Graphics, ByVal linecolor As Color, ByVal dashstyle As DashStyle)
+	Public Sub DrawIsoGrid(ByVal graphicsobject As Drawing.Graphics, ByVal linecolor As Color, ByVal dashstyle As DashStyle)
 		Dim Black As New Pen(linecolor, 2)
 		Dim Gray As New Pen(linecolor, 0)
 		Dim GrayLight As New Pen(ControlPaint.LightLight(linecolor), 0)

@@ -28,7 +28,7 @@ Friend Class GoAFTLegend
 		End If
 		TextSections.Add(New GoAFTLegendTextSection(text, sectionfont, align, textcolor, mapcolor, pad))
 
-		Dim g As Graphics = FORMVisual.DiagramVR.CreateGraphics
+		Dim g As Drawing.Graphics = FORMVisual.DiagramVR.CreateGraphics
 
 		Dim sectionsize As SizeF = g.MeasureString(text, sectionfont, New SizeF(Me.Width - pad.Left - pad.Right, 2000))
 
@@ -41,7 +41,7 @@ Friend Class GoAFTLegend
 		End If
 
 	End Sub
-	Public Overrides Sub Paint(g As Graphics, view As GoView)
+	Public Overrides Sub Paint(g As Drawing.Graphics, view As GoView)
 
 		Dim legendWidth As Single = 200
 

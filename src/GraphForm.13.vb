@@ -190,7 +190,7 @@ Partial Class GraphForm
     Public Function ImageStack(images As SortedList(Of Integer, Bitmap)) As Bitmap
         Dim height As Integer
         Dim brush As SolidBrush
-        Dim g As Graphics
+        Dim g As Drawing.Graphics
         Dim width As Integer
         Dim stackedPic As Bitmap
         Dim runningHeight As Integer
@@ -203,7 +203,7 @@ Partial Class GraphForm
         Next
 
         stackedPic = New Bitmap(width, height)
-        g = Graphics.FromImage(stackedPic)
+        g = Drawing.Graphics.FromImage(stackedPic)
         brush = New SolidBrush(Color.White)
         g.FillRectangle(brush, 0, 0, width, height)
 

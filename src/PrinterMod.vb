@@ -703,7 +703,7 @@ Module PrinterMod
                     Application.DoEvents()
 
                     Dim image As New Bitmap(r.Width, r.Height, Drawing.Imaging.PixelFormat.Format32bppRgb)
-                    Dim gX As Drawing.Graphics = Graphics.FromImage(image)
+                    Dim gX As Drawing.Graphics = Drawing.Graphics.FromImage(image)
                     ' CopyFromScreen copies whatever is on screen at that spot, so the tiler
                     ' must be visible and uncovered during the capture.
                     gX.CopyFromScreen(locationOnForm.X, locationOnForm.Y, 0, 0, r.Size, CopyPixelOperation.SourceCopy)

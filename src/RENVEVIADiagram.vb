@@ -1190,7 +1190,7 @@ Imports AFTDiagramGlobal
     ''' the page yet, so the item cannot fit even on an empty page. The notice is drawn and True is
     ''' returned to cancel, which stops an endless run of empty pages.
     ''' </summary>
-    Public Function CheckPageinfo(ByVal Firstpage As Boolean, ByVal pgcount As Integer, ByVal objcount As Integer, ByVal g As Graphics) As Boolean
+    Public Function CheckPageinfo(ByVal Firstpage As Boolean, ByVal pgcount As Integer, ByVal objcount As Integer, ByVal g As Drawing.Graphics) As Boolean
         If Firstpage = True Then
             g.DrawString("Print Preview is unable to render the document.", FORMMDI.Font, Brushes.Black, New RectangleF(10, 10, 400, 20))
             g.DrawString("Try changing the margin widths or try changing the page size in 'Page Setup'.", FORMMDI.Font, Brushes.Black, New RectangleF(10, 30, 400, 100))
@@ -1225,7 +1225,7 @@ Imports AFTDiagramGlobal
         MyBase.Print()
     End Sub
 
-    Protected Overrides Sub PrintView(g As Graphics, clipRect As RectangleF)
+    Protected Overrides Sub PrintView(g As Drawing.Graphics, clipRect As RectangleF)
         MyBase.PrintView(g, clipRect)
     End Sub
 

@@ -420,7 +420,7 @@ Class RENVEVIAPageConfig
 
 
 
-    Sub DrawBox(ByVal rect As Rectangle, ByVal pn As Pen, ByVal e As Graphics, ByVal pageNum As Integer, ByVal maxPageNum As Integer, ByVal username As String)
+    Sub DrawBox(ByVal rect As Rectangle, ByVal pn As Pen, ByVal e As Drawing.Graphics, ByVal pageNum As Integer, ByVal maxPageNum As Integer, ByVal username As String)
         'draws a box at sel.boxposition with header font
         'username is the rootfile name.  
         Dim wdt As Single = (rect.Right - rect.Left) \ 3

@@ -75,7 +75,7 @@ Public Class RENVEVIAPanel
             ' Applying an orientation also resets TextAlign, TextDirection and GradientAngle, and
             ' resizes the panel. Values outside the three cases are stored without any of these
             ' changes.
-            Dim g As Graphics = CreateGraphics()
+            Dim g As Drawing.Graphics = CreateGraphics()
             Dim fsize As SizeF = g.MeasureString(Text, Font)
             Select Case Value
                 Case Windows.Forms.ToolStripTextDirection.Inherit, Windows.Forms.ToolStripTextDirection.Horizontal

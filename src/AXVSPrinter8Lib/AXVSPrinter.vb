@@ -13,7 +13,7 @@ Namespace AXVSPrinter8Lib
         Inherits System.Windows.Forms.Control
 
         Private Const TwipsPerInch As Single = 1440
-        Private mItems As New List(Of Action(Of Graphics))
+        Private mItems As New List(Of Action(Of Drawing.Graphics))
 
         Public CurrentX As Single
         Public CurrentY As Single
@@ -23,14 +23,14 @@ Namespace AXVSPrinter8Lib
 
         Public ReadOnly Property TwipsPerPixelX() As Single
             Get
-                Using g As Graphics = CreateGraphics()
+                Using g As Drawing.Graphics = CreateGraphics()
                     Return TwipsPerInch / g.DpiX
                 End Using
             End Get
         End Property
 
         Private Function Measure(ByVal Text As String) As SizeF
-            Using g As Graphics = CreateGraphics()
+            Using g As Drawing.Graphics = CreateGraphics()
                 g.PageUnit = GraphicsUnit.Point
                 Dim s As SizeF = g.MeasureString(If(Text, ""), Font)
                 Return New SizeF(s.Width * 20, s.Height * 20)
@@ -68,7 +68,7 @@ Namespace AXVSPrinter8Lib
         Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
             MyBase.OnPaint(e)
             e.Graphics.PageUnit = GraphicsUnit.Point
-            For Each item As Action(Of Graphics) In mItems
+            For Each item As Action(Of Drawing.Graphics) In mItems
                 item(e.Graphics)
             Next
         End Sub

@@ -1,0 +1,322 @@
+Option Compare Text
+Option Strict Off
+Option Explicit On
+
+''' <summary>
+''' Graph and Visual Report settings, the graph globals the graph windows share, and the
+''' drawing of curves on the pump graph.
+''' </summary>
+Module GRAPHICS
+
+    ''' <summary>
+    ''' The Visual Report settings. Index 0 of a pair is for input, 1 for output; colour maps have
+    ''' rows 0 to 2.
+    ''' </summary>
+    Public Structure VisualPrefInfo
+        Dim VRParamFilter() As Integer
+        Dim NumPipeParams() As Integer
+        Dim NumJctParams() As Integer
+        Dim PipeParameters(,) As Integer
+        Dim JctParameters(,) As Integer
+        Dim PipeUnits(,) As String
+        Dim JctUnits(,) As String
+
+        Dim ShowTitle As Integer
+        Dim ShowFilename As Integer
+        Dim ShowComment As Integer
+        Dim ShowUnits As Integer
+        Dim ShowOnFirstPipe As Integer
+        Dim UseClosedSymbols As Integer
+        Dim UseClosedStyle As Integer
+        Dim ShowBackgroundPicture As Integer
+        Dim ShowGrid As Integer
+        Dim ShowScenarioName As Integer
+        Dim ShowTime As Integer
+        Dim VRShowLinkedPipes As Integer
+
+        Dim AutoRefresh As Integer
+        Dim Digits As Integer
+        Dim Font As Font
+        Dim TitleFont As Font
+        Dim LegendFont As Font
+        Dim VRTitleX As Single
+        Dim VRTitleY As Single
+        Dim VRLegendX As Single
+        Dim VRLegendY As Single
+
+        Dim VRColorMapOptions As Integer
+        Dim VRColorMaps() As Integer
+        Dim VRColorMapParam() As Integer
+        Dim VRColorMapUnits() As String
+        Dim VRColorMapAbs() As Integer
+        Dim VRColorMapValue(,) As Single
+        Dim VRColorMapOper(,) As Integer
+        Dim VRColorMapColor(,) As Integer
+
+        Dim MaxVRImages As Integer
+        Dim CurrentVRImage As Integer
+
+        ''' <summary>
+        ''' Makes the arrays, all empty.
+        ''' </summary>
+        Public Sub Initialize()
+            ReDim VRParamFilter(1)
+            ReDim NumPipeParams(1)
+            ReDim NumJctParams(1)
+            ReDim PipeParameters(1, 167)
+            ReDim JctParameters(1, 66)
+            ReDim PipeUnits(1, 167)
+            ReDim JctUnits(1, 66)
+            ReDim VRColorMaps(2)
+            ReDim VRColorMapParam(2)
+            ReDim VRColorMapUnits(2)
+            ReDim VRColorMapAbs(2)
+            ReDim VRColorMapValue(2, 0)
+            ReDim VRColorMapOper(2, 0)
+            ReDim VRColorMapColor(2, 0)
+        End Sub
+
+        ''' <summary>
+        ''' Takes every setting of Source, with copies of its arrays.
+        ''' </summary>
+        Public Sub CopyMeFrom(ByRef Source As VisualPrefInfo)
+            ShowTitle = Source.ShowTitle : ShowFilename = Source.ShowFilename : ShowComment = Source.ShowComment
+            ShowUnits = Source.ShowUnits : ShowOnFirstPipe = Source.ShowOnFirstPipe
+            UseClosedSymbols = Source.UseClosedSymbols : UseClosedStyle = Source.UseClosedStyle
+            ShowBackgroundPicture = Source.ShowBackgroundPicture : ShowGrid = Source.ShowGrid
+            ShowScenarioName = Source.ShowScenarioName : ShowTime = Source.ShowTime : VRShowLinkedPipes = Source.VRShowLinkedPipes
+            AutoRefresh = Source.AutoRefresh : Digits = Source.Digits
+            Font = Source.Font : TitleFont = Source.TitleFont : LegendFont = Source.LegendFont
+            VRTitleX = Source.VRTitleX : VRTitleY = Source.VRTitleY : VRLegendX = Source.VRLegendX : VRLegendY = Source.VRLegendY
+            VRColorMapOptions = Source.VRColorMapOptions
+            MaxVRImages = Source.MaxVRImages : CurrentVRImage = Source.CurrentVRImage
+            If Source.VRParamFilter Is Nothing Then
+                Initialize()
+                Exit Sub
+            End If
+            VRParamFilter = CType(Source.VRParamFilter.Clone(), Integer())
+            NumPipeParams = CType(Source.NumPipeParams.Clone(), Integer())
+            NumJctParams = CType(Source.NumJctParams.Clone(), Integer())
+            PipeParameters = CType(Source.PipeParameters.Clone(), Integer(,))
+            JctParameters = CType(Source.JctParameters.Clone(), Integer(,))
+            PipeUnits = CType(Source.PipeUnits.Clone(), String(,))
+            JctUnits = CType(Source.JctUnits.Clone(), String(,))
+            VRColorMaps = CType(Source.VRColorMaps.Clone(), Integer())
+            VRColorMapParam = CType(Source.VRColorMapParam.Clone(), Integer())
+            VRColorMapUnits = CType(Source.VRColorMapUnits.Clone(), String())
+            VRColorMapAbs = CType(Source.VRColorMapAbs.Clone(), Integer())
+            VRColorMapValue = CType(Source.VRColorMapValue.Clone(), Single(,))
+            VRColorMapOper = CType(Source.VRColorMapOper.Clone(), Integer(,))
+            VRColorMapColor = CType(Source.VRColorMapColor.Clone(), Integer(,))
+        End Sub
+    End Structure
+
+    ''' <summary>
+    ''' The colours and line thicknesses of the graphs' lines.
+    ''' </summary>
+    Public Structure GraphPrefInfo
+        Dim Palette As Integer
+        Dim BackgroundColor As Color
+        Dim GraphLineColor() As Color
+        Dim GraphLineThickness() As Integer
+
+        ''' <summary>
+        ''' Makes the line arrays, for lines 0 to 10.
+        ''' </summary>
+        Public Sub Initialize()
+            ReDim GraphLineColor(10)
+            ReDim GraphLineThickness(10)
+        End Sub
+    End Structure
+
+    ''' <summary>
+    ''' A quantity a pipe profile graph can show, with the pipe output parameters it is read from
+    ''' at the pipes' inlets and outlets.
+    ''' </summary>
+    Public Structure PipeProfileParameterInfo
+        Dim Description As String
+        Dim InletPipeOutputType As Integer
+        Dim OutletPipeOutputType As Integer
+    End Structure
+
+    Public VisualOutput As VisualPrefInfo = DefaultVRSettings()
+    Public GraphPreference As GraphPrefInfo
+    Public PipeProfileParameters() As PipeProfileParameterInfo
+
+    ' The graph globals the graph windows share: the titles of the plotted sets, which of them
+    ' show, the graph list and the format the next graph takes.
+    Public NumSetTitles() As String
+    Public NumSetTitlesVisible() As Boolean
+    Public CurrentGraphSets As New List(Of CGraphSet)
+    Public CurrentGraphFormat As String = ""
+
+    ''' <summary>
+    ''' Set when a change to the model means the Workspace and Visual Report must be drawn again.
+    ''' </summary>
+    Public GraphicsChange As Boolean
+
+    ''' <summary>
+    ''' The number of pipe profile parameters.
+    ''' </summary>
+    Public ReadOnly Property NumPipeProfileParameters() As Integer
+        Get
+            If PipeProfileParameters Is Nothing Then Return 0
+            Return PipeProfileParameters.Length
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The pipe profile parameters, in alphabetical order, with the pipe output parameters they
+    ''' take at pipe inlets and outlets.
+    ''' </summary>
+    Public Sub LoadPipeProfileParameters()
+        Dim Names() As String = {"Energy Gradeline", "Elevation", "Friction Factor", "Hydraulic Gradeline", "Mass Flow Rate", _
+            "Stagnation Pressure", "Static Pressure", "Residence Time", "Reynolds Number", "Temperature", "Velocity", "Volumetric Flow Rate"}
+        Dim Inlet() As Integer = {29, 130, 86, 27, 4, 11, 8, 128, 89, 35, 7, 3}
+        Dim Outlet() As Integer = {30, 131, 86, 28, 4, 12, 9, 128, 89, 36, 7, 3}
+        Dim i As Integer
+
+        ReDim PipeProfileParameters(Names.Length - 1)
+        For i = 0 To Names.Length - 1
+            PipeProfileParameters(i).Description = Names(i)
+            PipeProfileParameters(i).InletPipeOutputType = Inlet(i)
+            PipeProfileParameters(i).OutletPipeOutputType = Outlet(i)
+        Next i
+    End Sub
+
+    ''' <summary>
+    ''' The Visual Report's default settings: title, file name, units and grid shown, closed
+    ''' objects drawn in their own style, four digits, 8 point Arial (the title 10 point bold),
+    ''' nothing listed and no colour maps.
+    ''' </summary>
+    Public Sub ResetVRSettings(ByRef VRData As VisualPrefInfo)
+        Dim MaxImages As Integer = VRData.MaxVRImages
+
+        VRData = New VisualPrefInfo
+        VRData.Initialize()
+        VRData.MaxVRImages = MaxImages
+        VRData.CurrentVRImage = 1
+        VRData.ShowTitle = 1
+        VRData.ShowFilename = 1
+        VRData.ShowUnits = 1
+        VRData.ShowGrid = 1
+        VRData.UseClosedSymbols = 1
+        VRData.UseClosedStyle = 1
+        VRData.AutoRefresh = 1
+        VRData.Digits = 4
+        VRData.Font = New Font("Arial", 8.0!)
+        VRData.TitleFont = New Font("Arial", 10.0!, FontStyle.Bold)
+        VRData.LegendFont = New Font("Arial", 8.0!)
+    End Sub
+
+    Private Function DefaultVRSettings() As VisualPrefInfo
+        Dim VRData As New VisualPrefInfo
+        ResetVRSettings(VRData)
+        Return VRData
+    End Function
+
+    ''' <summary>
+    ''' Clears the results held by the pipes and junctions, so the output windows show none.
+    ''' With Confirm, when there are results, the user is asked first; Cancel comes back True
+    ''' when the user keeps them. The other flags are kept for the callers' sake: every window
+    ''' reads the results from the objects.
+    ''' </summary>
+    Public Sub ClearOutputWindows(Optional ByVal ShowNoms As Boolean = False, Optional ByVal ClearGraphs As Boolean = True, Optional ByVal Confirm As Boolean = False, Optional ByRef Cancel As Boolean = False, Optional ByVal ClearScenarioResults As Boolean = False)
+        Dim i As Integer
+        Dim ResultsExist As Boolean
+
+        Cancel = False
+        For i = 1 To MaxPipeIndex
+            If PipeObj(i).OutputFlowPipe <> 0 Then ResultsExist = True : Exit For
+        Next i
+        If Not ResultsExist Then Exit Sub
+
+        If Confirm Then
+            If MsgBox("This change clears the output of the last run. Continue?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No Then
+                Cancel = True
+                Exit Sub
+            End If
+        End If
+
+        For i = 1 To MaxPipeIndex
+            PipeObj(i).ClearOutput()
+        Next i
+        For i = 1 To MaxJctIndex
+            JctObj(i).ClearOutput()
+        Next i
+        GraphicsChange = True
+    End Sub
+
+    ''' <summary>
+    ''' Draws a polynomial curve y = C0 + C1 x + ... (CurveType 1) as a series of NumPoints points
+    ''' from XMin up to the runout (when there is one) or XMax, on the left axis or, with OnY2, the
+    ''' right one.
+    ''' </summary>
+    Public Sub DrawCurveOnGraph(ByVal Graph As C1.Win.C1Chart.C1Chart, ByVal CurveType As Integer, ByVal NumConstants As Integer, ByVal Constants() As Single, ByVal XMax As Single, ByVal XMin As Single, ByVal NumPoints As Integer, ByVal OnY2 As Boolean, ByVal Runout As Single, ByVal Label As String)
+        Dim XEnd As Single = XMax
+        Dim Order As Integer = NumConstants - 1
+        Dim i As Integer
+
+        If Runout > 0 And Runout < XMax Then XEnd = Runout
+        If NumPoints < 2 Then NumPoints = 2
+        Dim X(NumPoints - 1) As Single
+        Dim Y(NumPoints - 1) As Single
+        For i = 0 To NumPoints - 1
+            X(i) = XMin + (XEnd - XMin) * i / (NumPoints - 1)
+            Y(i) = CommonNumbers.GetPolyValue(X(i), Constants, Order)
+        Next i
+        AddSeries(Graph, X, Y, OnY2, Label)
+    End Sub
+
+    ''' <summary>
+    ''' Draws a raw data set's points: X against the Y of group YGroup, each scaled by its factor.
+    ''' </summary>
+    Public Sub DrawXYDataOnGraph(ByVal Graph As C1.Win.C1Chart.C1Chart, ByVal Data As CRawDataSet, ByVal YGroup As Integer, ByVal OnY2 As Boolean, ByVal XFactor As Single, ByVal YFactor As Single, ByVal Label As String)
+        Dim i As Integer
+        Dim N As Integer = Data.NumDataPoints
+
+        If N < 1 Then Exit Sub
+        Dim X(N - 1) As Single
+        Dim Y(N - 1) As Single
+        For i = 1 To N
+            X(i - 1) = Data.XValue(i) * XFactor
+            Y(i - 1) = Data.YValue(i, YGroup) * YFactor
+        Next i
+        AddSeries(Graph, X, Y, OnY2, Label)
+    End Sub
+
+    Private Sub AddSeries(ByVal Graph As C1.Win.C1Chart.C1Chart, ByVal X() As Single, ByVal Y() As Single, ByVal OnY2 As Boolean, ByVal Label As String)
+        Dim s As New C1.Win.C1Chart.ChartDataSeries
+        s.X.CopyDataIn(X)
+        s.Y.CopyDataIn(Y)
+        s.Label = Label
+        s.LegendEntry = Label <> ""
+        If OnY2 Then
+            Graph.ChartGroups.Group1.ChartData.SeriesList.Add(s)
+        Else
+            Graph.ChartGroups.Group0.ChartData.SeriesList.Add(s)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The number format of axis labels that run up to MaxValue: fewer decimals for larger
+    ''' ranges, e.g. "#,##0" from 1000, "0.0" from 1, "0.00##" below.
+    ''' </summary>
+    Public Function GraphNumberFormat(ByVal MaxValue As Double) As String
+        Dim Size As Double = Math.Abs(MaxValue)
+        If Size >= 1000 Then Return "#,##0"
+        If Size >= 10 Then Return "0"
+        If Size >= 1 Then Return "0.0"
+        Return "0.00##"
+    End Function
+
+    ''' <summary>
+    ''' Gives a chart the graph preferences' background and shows its header and legend.
+    ''' </summary>
+    Public Sub SetDefaultGraphStyle(ByVal Graph As C1.Win.C1Chart.C1Chart)
+        If Not GraphPreference.BackgroundColor.IsEmpty Then Graph.BackColor = GraphPreference.BackgroundColor
+        Graph.Header.Visible = True
+        Graph.Legend.Visible = True
+    End Sub
+
+End Module
