@@ -216,7 +216,7 @@ Public Class AFTJunctionImages
 
         Return foreColor
     End Function
-    Public Sub DrawString(ByVal g As Graphics, ByVal b As Bitmap, ByVal Center As PointF, ByVal s As String, ByVal ft As Font, ByVal r As RotateFlipType)
+    Public Sub DrawString(ByVal g As Drawing.Graphics, ByVal b As Bitmap, ByVal Center As PointF, ByVal s As String, ByVal ft As Font, ByVal r As RotateFlipType)
         Dim sz As SizeF = New SizeF(g.MeasureString(s, ft))
         Dim fmt As StringFormat = New StringFormat()
         fmt.Alignment = StringAlignment.Center
@@ -295,7 +295,7 @@ Public Class AFTJunctionImages
         recolorImageMap.NewColor = c
         Dim recolorImageMapArray() As ColorMap = {recolorImageMap}
         recolorImageAttributes.SetRemapTable(recolorImageMapArray, ColorAdjustType.Bitmap)
-        Dim g As Graphics = Graphics.FromImage(b)
+        Dim g As Drawing.Graphics = Drawing.Graphics.FromImage(b)
         g.DrawImage(bmp, recolorImageRectangle, 0, 0, width, height, GraphicsUnit.Pixel, recolorImageAttributes)
         Return bmp
     End Function

@@ -151,6 +151,11 @@ Module GRAPHICS
     Public CurrentGraphFormat As String = ""
 
     ''' <summary>
+    ''' A graph set made at start-up and let go at the end.
+    ''' </summary>
+    Public GraphSetObj As CGraphSet
+
+    ''' <summary>
     ''' Set when a change to the model means the Workspace and Visual Report must be drawn again.
     ''' </summary>
     Public GraphicsChange As Boolean
