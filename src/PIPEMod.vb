@@ -142,7 +142,7 @@ Module PIPEMod
         Dim Models() As String = {"Newtonian", "Pulp Stock: Duffy Method", "Pulp Stock: BHRA Method", "Power Law", "Bingham Plastic"}
         Dim i As Integer
 
-        List.Items.Clear()
+        List.AFTList.Clear()
         For i = 0 To Models.Length - 1
             If NewtonianOnly And i > 0 Then Exit For
             List.AFTListAdd(Models(i), i)
@@ -158,7 +158,7 @@ Module PIPEMod
     Public Sub LoadPipesIntoList(ByVal List As AFTCheckedListBox, ByVal ClearFirst As Boolean, ByVal OutputOnly As Boolean, ByVal SelectedOnly As Boolean)
         Dim i As Integer
 
-        If ClearFirst Then List.Items.Clear()
+        If ClearFirst Then List.AFTList.Clear()
         For i = 1 To MaxPipeIndex
             With PipeObj(i)
                 If OutputOnly And .ShowInOutput = 0 Then Continue For
