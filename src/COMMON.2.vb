@@ -148,4 +148,57 @@ Partial Module COMMON
         End Try
     End Function
 
+    ''' <summary>
+    ''' True when entries 1 to Count of Values all equal Value.
+    ''' </summary>
+    Public Function IsBoolArrayAll(ByVal Value As Boolean, ByRef Values() As Boolean, ByVal Count As Integer) As Boolean
+        Dim i As Integer
+        For i = 1 To Count
+            If Values(i) <> Value Then Return False
+        Next i
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' The text of a run-time error number.
+    ''' </summary>
+    Public Function errorDescription(ByVal ErrorNumber As Integer) As String
+        Return ErrorToString(ErrorNumber)
+    End Function
+
+    ''' <summary>
+    ''' Tells the user of an error in a routine.
+    ''' </summary>
+    Public Sub DisplayErrMsg(ByVal Routine As String, ByVal Description As String)
+        MsgBox("An error occurred in " & Routine & ":" & vbCrLf & Description, MsgBoxStyle.Exclamation)
+    End Sub
+
+    ''' <summary>
+    ''' Tells the user of an error in a routine, with what it means for the model; a Major one as
+    ''' critical.
+    ''' </summary>
+    Public Sub HandleError(ByVal Major As Boolean, ByVal Routine As String, ByVal ErrorNumber As Integer, ByVal Description As String, ByVal Advice As String)
+        Dim Style As MsgBoxStyle = If(Major, MsgBoxStyle.Critical, MsgBoxStyle.Exclamation)
+        MsgBox("Error " & ErrorNumber & " in " & Routine & ": " & Description & vbCrLf & vbCrLf & Advice, Style)
+    End Sub
+
+    ''' <summary>
+    ''' Tells the user of the error just raised (Err) in a routine.
+    ''' </summary>
+    Public Sub ShowError(ByVal Routine As String)
+        DisplayErrMsg(Routine, Err.Description)
+    End Sub
+
+    ''' <summary>
+    ''' Asked when a window is left with Cancel (Cancel set): True when the user keeps working in
+    ''' it instead of dropping the changes. False, with nothing asked, otherwise.
+    ''' </summary>
+    Public Function UserCancelCheck(ByRef Cancel As Boolean) As Boolean
+        If Not Cancel Then Return False
+        If MsgBox("Discard the changes made in this window?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No Then
+            Return True
+        End If
+        Return False
+    End Function
+
 End Module

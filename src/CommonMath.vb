@@ -114,4 +114,15 @@ Module CommonMath
         Next i
     End Sub
 
+    ''' <summary>
+    ''' The name of a matrix method: 0 Gaussian elimination, 1 with pivoting, 2 LU decomposition.
+    ''' </summary>
+    Public Function GetMatrixMethodText(ByVal MatrixMethod As Integer) As String
+        Select Case MatrixMethod
+            Case 1 : Return "Gaussian Elimination with Pivoting"
+            Case 2 : Return "LU Decomposition"
+            Case Else : Return "Gaussian Elimination"
+        End Select
+    End Function
+
 End Module

@@ -324,4 +324,41 @@ Module GRAPHICS
         Graph.Legend.Visible = True
     End Sub
 
+    ' The colours linked pipes take on the Workspace while there are few of them.
+    Private ReadOnly LinkColors() As Color = {Color.Red, Color.Blue, Color.Green, Color.Magenta, Color.DarkOrange, Color.DarkCyan}
+
+    ''' <summary>
+    ''' The colour after Current for the next linked pipe: the next of six colours when NumColors is
+    ''' 0, else the hue NumColors-th of a turn on from Current's (full strength), so that NumColors
+    ''' pipes all differ.
+    ''' </summary>
+    Public Function GetNextColor(ByVal Current As Color, ByVal NumColors As Integer) As Color
+        Dim i As Integer
+
+        If NumColors <= 0 Then
+            For i = 0 To LinkColors.Length - 1
+                If LinkColors(i).ToArgb() = Current.ToArgb() Then Return LinkColors((i + 1) Mod LinkColors.Length)
+            Next i
+            Return LinkColors(0)
+        End If
+        If Current.GetSaturation() = 0 Then Return ColorFromHue(0)
+        Return ColorFromHue((Current.GetHue() + 360.0! / NumColors) Mod 360.0!)
+    End Function
+
+    ' A colour of full saturation and brightness at a hue in degrees.
+    Private Function ColorFromHue(ByVal Hue As Single) As Color
+        Dim Sector As Integer = CInt(Math.Floor(Hue / 60)) Mod 6
+        Dim Fraction As Single = Hue / 60 - CSng(Math.Floor(Hue / 60))
+        Dim Up As Integer = CInt(255 * Fraction)
+        Dim Down As Integer = 255 - Up
+        Select Case Sector
+            Case 0 : Return Color.FromArgb(255, Up, 0)
+            Case 1 : Return Color.FromArgb(Down, 255, 0)
+            Case 2 : Return Color.FromArgb(0, 255, Up)
+            Case 3 : Return Color.FromArgb(0, Down, 255)
+            Case 4 : Return Color.FromArgb(Up, 0, 255)
+            Case Else : Return Color.FromArgb(255, 0, Down)
+        End Select
+    End Function
+
 End Module

@@ -307,4 +307,19 @@ Module PIPEMod
         End Select
     End Function
 
+    ''' <summary>
+    ''' Sets the Workspace's largest and smallest pipe diameters (feet) from all pipes.
+    ''' </summary>
+    Public Sub FindMaxMinDia()
+        Dim i As Integer
+        Dim D As Single
+
+        If MaxPipeIndex < 1 Then Exit Sub
+        For i = 1 To MaxPipeIndex
+            D = PipeObj(i).IDFeet(diaChangeEnum.diaInput)
+            If i = 1 Or D > COMPDATA.WorkspacePref.MaxDiameter Then COMPDATA.WorkspacePref.MaxDiameter = D
+            If i = 1 Or D < COMPDATA.WorkspacePref.MinDiameter Then COMPDATA.WorkspacePref.MinDiameter = D
+        Next i
+    End Sub
+
 End Module
