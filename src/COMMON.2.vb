@@ -201,4 +201,12 @@ Partial Module COMMON
         Return False
     End Function
 
+    ''' <summary>
+    ''' The number format of a format index: 1 to 3 decimals for 1 to 3, "0" otherwise.
+    ''' </summary>
+    Public Function GetNumberFormatTextFromIndex(ByVal Index As Integer) As String
+        If Index < 1 Or Index > 3 Then Return "0"
+        Return "0." & New String("0"c, Index)
+    End Function
+
 End Module

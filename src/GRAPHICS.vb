@@ -361,4 +361,24 @@ Module GRAPHICS
         End Select
     End Function
 
+    ''' <summary>
+    ''' A graph's data as text, for the clipboard: for each series (or only OnlySeries) its name, then
+    ''' one line a point, the argument and the value split by Separator; a blank line between series.
+    ''' </summary>
+    Public Function CopyGraphDataToStr(ByVal Chart As DevExpress.XtraCharts.ChartControl, ByVal OnlySeries As DevExpress.XtraCharts.Series, ByVal Separator As String) As String
+        Dim Text As New System.Text.StringBuilder
+
+        For Each S As DevExpress.XtraCharts.Series In Chart.Series
+            If OnlySeries IsNot Nothing AndAlso S IsNot OnlySeries Then Continue For
+            If Text.Length > 0 Then Text.Append(vbCrLf)
+            Text.Append(S.Name & vbCrLf)
+            For Each P As DevExpress.XtraCharts.SeriesPoint In S.Points
+                Text.Append(P.Argument & Separator)
+                If Not P.IsEmpty Then Text.Append(ToSTR(P.Values(0)))
+                Text.Append(vbCrLf)
+            Next
+        Next
+        Return Text.ToString()
+    End Function
+
 End Module
