@@ -209,4 +209,26 @@ Partial Module COMMON
         Return "0." & New String("0"c, Index)
     End Function
 
+    ''' <summary>
+    ''' The index of the connected database with this description, 0 when there is none.
+    ''' </summary>
+    Public Function GetDBIndex(ByVal Description As String) As Integer
+        Dim i As Integer
+        For i = 1 To COMPDATA.NumDatabases
+            If COMPDATA.DatabaseObj(i) IsNot Nothing AndAlso Trim(COMPDATA.DatabaseObj(i).Description) = Trim(Description) Then Return i
+        Next i
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' The index of the database fluid with this name, 0 when there is none.
+    ''' </summary>
+    Public Function GetCustomFluidIndex(ByVal FluidName As String) As Integer
+        Dim i As Integer
+        For i = 1 To COMPDATA.NumCustomFluids
+            If COMPDATA.CustomFluidObj(i) IsNot Nothing AndAlso Trim(COMPDATA.CustomFluidObj(i).FluidName) = Trim(FluidName) Then Return i
+        Next i
+        Return 0
+    End Function
+
 End Module
