@@ -125,7 +125,11 @@ Module COMPDATA
         objtypePipeRangeSet = 37
         objtypeSlurryTransient = 38
         objtypeForceSet = 39
-        objtypeLast = 39 'always set to last type of object
+        objtypeCVTransient = 40
+        objtypePRVTransient = 41
+        objtypeFCVTransient = 42
+        objtypePSVTransient = 43
+        objtypeLast = 43 'always set to last type of object
     End Enum
     Friend Enum PipeDrawModeEnum
         Line = 0
