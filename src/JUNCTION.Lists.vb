@@ -94,7 +94,7 @@ Partial Module JUNCTION
     Public Sub LoadJctsIntoList(ByVal List As AFTCheckedListBox, ByVal ObjType As Integer, ByVal SelectedOnly As Boolean, ByVal Unused1 As Integer, ByVal OutputOnly As Boolean, ByVal Unused2 As Boolean, ByVal ClearFirst As Boolean, ByVal Unused3 As Boolean)
         Dim i As Integer
 
-        If ClearFirst Then List.AFTList.Clear()
+        If ClearFirst Then List.BindStart()
         For i = 1 To MaxJctIndex
             With JctObj(i)
                 If SelectedOnly And Not .Selected Then Continue For
@@ -103,6 +103,7 @@ Partial Module JUNCTION
                 List.AFTListAdd(.NumberAndName(True, 1, False), i)
             End With
         Next i
+        List.BindEnd()
     End Sub
 
     Private Function IsJctOfObjType(ByVal Jct As CJctCommon, ByVal ObjType As Integer) As Boolean
@@ -132,10 +133,11 @@ Partial Module JUNCTION
     ''' Fills an event parameter list with every transient event parameter, valued by its number.
     ''' </summary>
     Public Sub LoadEventsinCombo(ByVal List As AFTComboBox)
-        List.AFTList.Clear()
+        List.BindStart()
         For Each EventParameter As Integer In [Enum].GetValues(GetType(eventEnum))
             List.AFTListAdd(GetEventText(EventParameter, False), EventParameter)
         Next
+        List.BindEnd()
         If List.Items.Count > 0 Then List.SelectedIndex = 0
     End Sub
 

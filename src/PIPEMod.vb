@@ -142,11 +142,12 @@ Module PIPEMod
         Dim Models() As String = {"Newtonian", "Pulp Stock: Duffy Method", "Pulp Stock: BHRA Method", "Power Law", "Bingham Plastic"}
         Dim i As Integer
 
-        List.AFTList.Clear()
+        List.BindStart()
         For i = 0 To Models.Length - 1
             If NewtonianOnly And i > 0 Then Exit For
             List.AFTListAdd(Models(i), i)
         Next i
+        List.BindEnd()
         If Selected >= 0 And Selected < List.Items.Count Then List.SelectedIndex = Selected Else List.SelectedIndex = 0
     End Sub
 
@@ -158,7 +159,7 @@ Module PIPEMod
     Public Sub LoadPipesIntoList(ByVal List As AFTCheckedListBox, ByVal ClearFirst As Boolean, ByVal OutputOnly As Boolean, ByVal SelectedOnly As Boolean)
         Dim i As Integer
 
-        If ClearFirst Then List.AFTList.Clear()
+        If ClearFirst Then List.BindStart()
         For i = 1 To MaxPipeIndex
             With PipeObj(i)
                 If OutputOnly And .ShowInOutput = 0 Then Continue For
@@ -166,6 +167,7 @@ Module PIPEMod
                 List.AFTListAdd(.NumberAndName(True, 1, False), i)
             End With
         Next i
+        List.BindEnd()
     End Sub
 
     ''' <summary>
