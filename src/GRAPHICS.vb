@@ -381,4 +381,17 @@ Module GRAPHICS
         Return Text.ToString()
     End Function
 
+    ''' <summary>
+    ''' The two numbers of an "x,y" position line; ErrLocation tells when the line has no two numbers.
+    ''' </summary>
+    Public Sub ReadXYValues(ByVal DataLine As String, ByRef X As Single, ByRef Y As Single, ByRef ErrLocation As String)
+        Dim Fields() As String = Split(DataLine, ",")
+        If Fields.Length < 2 OrElse Not IsNumeric(Fields(0)) OrElse Not IsNumeric(Fields(1)) Then
+            ErrLocation = "ReadXYValues: """ & DataLine & """ is not a position"
+            Exit Sub
+        End If
+        X = CSingle(Fields(0), True, False)
+        Y = CSingle(Fields(1), True, False)
+    End Sub
+
 End Module

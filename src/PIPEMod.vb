@@ -324,4 +324,12 @@ Module PIPEMod
         Next i
     End Sub
 
+    ''' <summary>
+    ''' True when the pipe (an index) has fittings or losses.
+    ''' </summary>
+    Public Function AddnlLossExist(ByVal PipeIndex As Integer) As Boolean
+        If PipeIndex < 1 Or PipeIndex > MaxPipeIndex Then Return False
+        Return PipeObj(PipeIndex).AddLossObj.NumAddLosses > 0
+    End Function
+
 End Module
