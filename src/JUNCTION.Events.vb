@@ -48,7 +48,7 @@ Partial Module JUNCTION
         End Select
         FirstObject.BindEnd()
         FirstObject.Visible = Kind <> 0 : FirstLabel.Visible = Kind <> 0
-        LoadPipeEnds(FirstLocation, Kind < 0)
+        LoadPipeEnds(FirstLocation, Kind < 0, 1)
 
         SecondObject.BindStart()
         If Kind = -2 Then
@@ -59,7 +59,7 @@ Partial Module JUNCTION
         End If
         SecondObject.BindEnd()
         SecondObject.Visible = Kind = -2 : SecondLabel.Visible = Kind = -2
-        LoadPipeEnds(SecondLocation, Kind = -2)
+        LoadPipeEnds(SecondLocation, Kind = -2, 0)
 
         ' What is waited for.
         Operation.BindStart()
@@ -81,12 +81,13 @@ Partial Module JUNCTION
         If Kind <= 2 Then LoadEventUnits(EventParameter, ValueUnits)
     End Sub
 
-    ' Inlet and outlet, for a pipe end list that shows.
-    Private Sub LoadPipeEnds(ByVal List As Object, ByVal Show As Boolean)
+    ' Inlet and outlet, for a pipe end list that shows. The first location holds 1 for the inlet,
+    ' the second location 0, as the junctions' event descriptions read them.
+    Private Sub LoadPipeEnds(ByVal List As Object, ByVal Show As Boolean, ByVal InletValue As Integer)
         List.BindStart()
         If Show Then
-            List.AFTListAdd("Inlet", 1)
-            List.AFTListAdd("Outlet", 0)
+            List.AFTListAdd("Inlet", InletValue)
+            List.AFTListAdd("Outlet", 1 - InletValue)
         End If
         List.BindEnd()
         List.Visible = Show
