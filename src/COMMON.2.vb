@@ -24,19 +24,20 @@ Partial Module COMMON
     ' A special output value is a flag that stands in an output array in place of a number:
     ' flag N is -N times this step. Real results are never this far below zero.
     Private Const SpecialOutputStep As Double = 1.0E+20
+    ' Index 0 is the threshold itself; as a flag it is "not used", kept below all the others.
+    Private Const NotUsedFlagNumber As Integer = 1000
 
     ''' <summary>
     ''' The special output value number Index (1 "See General", 2 "See Losses", 3 "N/A", 4 "No
-    ''' Solution", higher numbers the other special values). With Threshold set, the bound just
-    ''' above flag Index+1 instead: a value above GetSpecialOutputFlags(0, True) is a real number,
-    ''' one above GetSpecialOutputFlags(N, True) and not above that is one of flags 1 to N.
+    ''' Solution", 0 "Not Used", higher numbers other values that do not apply). With Threshold
+    ''' set, the bound just below flag Index instead: a value above GetSpecialOutputFlags(0, True)
+    ''' is a real number, one above GetSpecialOutputFlags(N, True) and not above that is one of
+    ''' flags 1 to N.
     ''' </summary>
     Public Function GetSpecialOutputFlags(ByVal Index As Integer, Optional ByVal Threshold As Boolean = False) As Double
-        If Threshold Then
-            Return -(Index + 0.5) * SpecialOutputStep
-        Else
-            Return -Index * SpecialOutputStep
-        End If
+        If Threshold Then Return -(Index + 0.5) * SpecialOutputStep
+        If Index = 0 Then Index = NotUsedFlagNumber
+        Return -Index * SpecialOutputStep
     End Function
 
     ''' <summary>
@@ -58,12 +59,12 @@ Partial Module COMMON
                 Return LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, "See General", "", "", "", "")
             Case 2
                 Return LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, "See Losses", "", "", "", "")
-            Case 3
-                Return GetSpecialOutputTextNA()
             Case 4
                 Return LanguageObj.GetLangString(LangGroupEnum.langgroupJCT_STATUS, "No Solution", "", "", "", "")
-            Case Else
+            Case NotUsedFlagNumber
                 Return LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, "Not Used", "", "", "", "")
+            Case Else
+                Return GetSpecialOutputTextNA()
         End Select
     End Function
 
