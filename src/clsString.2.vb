@@ -3,39 +3,16 @@ Option Strict Off
 Option Explicit On
 
 ''' <summary>
-''' A text built up piece by piece (clipboard texts, archived run data).
+''' The separate items a clsString holds beside its text (archived junction messages), each with
+''' a number kept with it.
 ''' </summary>
-Friend Class clsString
+Partial Friend Class clsString
 
-    Private mvarText As New System.Text.StringBuilder
     Private mvarItems As New List(Of String)
     Private mvarItemsLongData As New List(Of Long)
 
     ''' <summary>
-    ''' Adds Text at the end.
-    ''' </summary>
-    Public Sub Add(ByVal Text As String)
-        mvarText.Append(Text)
-    End Sub
-
-    ''' <summary>
-    ''' Empties the text.
-    ''' </summary>
-    Public Sub Clear()
-        mvarText.Length = 0
-        mvarItems.Clear()
-        mvarItemsLongData.Clear()
-    End Sub
-
-    ''' <summary>
-    ''' The text as built so far.
-    ''' </summary>
-    Public Function Data() As String
-        Return mvarText.ToString()
-    End Function
-
-    ''' <summary>
-    ''' The number of separate items held beside the text.
+    ''' The number of items.
     ''' </summary>
     Public ReadOnly Property NumArrayItems() As Integer
         Get
