@@ -143,22 +143,10 @@ Module GRAPHICS
     Public GraphPreference As GraphPrefInfo
     Public PipeProfileParameters() As PipeProfileParameterInfo
 
-    ' The graph globals the graph windows share: the titles of the plotted sets, which of them
-    ' show, the graph list and the format the next graph takes.
+    ' The titles of the plotted sets of a graph and which of them show. The graph list, its
+    ' format, GraphSetObj and GraphicsChange are GlobalMod's.
     Public NumSetTitles() As String
     Public NumSetTitlesVisible() As Boolean
-    Public CurrentGraphSets As New List(Of CGraphSet)
-    Public CurrentGraphFormat As String = ""
-
-    ''' <summary>
-    ''' A graph set made at start-up and let go at the end.
-    ''' </summary>
-    Public GraphSetObj As CGraphSet
-
-    ''' <summary>
-    ''' Set when a change to the model means the Workspace and Visual Report must be drawn again.
-    ''' </summary>
-    Public GraphicsChange As Boolean
 
     ''' <summary>
     ''' The number of pipe profile parameters.
