@@ -133,7 +133,7 @@ Public Class AFTTrackBar
 
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
         MyBase.OnPaint(e)
-        Dim g As Graphics = e.Graphics
+        Dim g As Drawing.Graphics = e.Graphics
         Dim r As Rectangle = BarRect()
         Using b As New Drawing2D.LinearGradientBrush(r, ColorBarOuter, ColorBarInner, Drawing2D.LinearGradientMode.Vertical)
             g.FillRectangle(b, r)
