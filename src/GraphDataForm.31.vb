@@ -34,7 +34,7 @@ Partial Friend Class GraphDataForm
             If COMPDATA.PipeTransOutputParams(Index).UnitType = -1 Then Exit Sub
 
 
-            UNITS.LoadUnitsInCombo(Combo, COMPDATA.PipeTransOutputParams(Index).UnitType)
+            CodeBase.UNITS.LoadUnitsInCombo(Combo, COMPDATA.PipeTransOutputParams(Index).UnitType)
             ' An unknown unit string leaves whatever selection LoadUnitsInCombo made.
             If CommonStrings.UnitsExist(Units) Then
                 NoSelect = Change_ComboBox_ListIndex(Combo, Units)
@@ -58,7 +58,7 @@ Partial Friend Class GraphDataForm
         Dim NoSelect As Boolean
         If OutputParam.UnitType = -1 Then Exit Sub
 
-        UNITS.LoadUnitsInCombo(Combo, OutputParam.UnitType)
+        CodeBase.UNITS.LoadUnitsInCombo(Combo, OutputParam.UnitType)
 
         If UnitsExist(Units) Then
             NoSelect = Change_ComboBox_ListIndex(Combo, Units)

@@ -1,0 +1,101 @@
+Option Compare Text
+Option Strict Off
+Option Explicit On
+
+''' <summary>
+''' Start-up and general routines: messages, delays, the application number, the start-up
+''' dialog.
+''' </summary>
+Partial Module COMMON
+
+    ''' <summary>
+    ''' Shows a message box with the program name as its title.
+    ''' </summary>
+    Public Function ShowMessage(ByVal Message As String, ByVal Style As MsgBoxStyle, Optional ByVal HelpContextID As Integer = -1) As MsgBoxResult
+        Return MsgBox(Message, Style, AFTAppName)
+    End Function
+
+    ''' <summary>
+    ''' Shows a message box with the program name as its title. HelpContextID is -1 when there is
+    ''' no help topic.
+    ''' </summary>
+    Public Function ShowMessage(ByVal Message As String, ByVal Icon As MessageBoxIcon, ByVal Buttons As MessageBoxButtons, ByVal HelpContextID As Integer) As DialogResult
+        Return MessageBox.Show(Message, AFTAppName, Buttons, Icon)
+    End Function
+
+    ''' <summary>
+    ''' Waits the given number of tenths of a second, keeping the windows painted.
+    ''' </summary>
+    Public Sub Delay(ByVal Tenths As Single)
+        Dim Watch As Stopwatch = Stopwatch.StartNew()
+        Do While Watch.ElapsedMilliseconds < Tenths * 100
+            Application.DoEvents()
+            System.Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' The number of this application (appNumbers); AppName is given its name.
+    ''' </summary>
+    Public Function GetAppNumber(Optional ByRef AppName As String = "") As Integer
+        AppName = GetAppVersionString(5)
+        Return appNumbers.appNumberPSIM
+    End Function
+
+    ''' <summary>
+    ''' Writes the memory in use to the debug file, and shows it when ShowMsg is set.
+    ''' </summary>
+    Public Sub DbgWriteGlobalMemoryStatus(ByVal ShowMsg As Boolean)
+        Dim Text As String
+        Text = "Memory: managed " & Format(GC.GetTotalMemory(False) / 1024, "#,##0") & " KB, working set " &
+               Format(Environment.WorkingSet / 1024, "#,##0") & " KB"
+        WriteDebugLineToFile(Text, 0)
+        If ShowMsg Then ShowMessage(Text, MsgBoxStyle.Information)
+    End Sub
+
+    ''' <summary>
+    ''' Start-up step for the debug call tree; the program records no calls, so there is nothing
+    ''' to set up.
+    ''' </summary>
+    Public Sub InitializeCallTree()
+    End Sub
+
+    ''' <summary>
+    ''' The start-up dialog: the user starts a new model in US or metric units, with water at a
+    ''' temperature or with the fluid left for later, or opens a model file.
+    ''' </summary>
+    Public Sub SetupPSIM()
+        Dim Startup As New PSIMStartupForm
+        Dim UnitSystem As Integer
+        Dim i As Integer
+
+        If Startup.ShowDialog() <> DialogResult.OK Then
+            Startup.Dispose()
+            Exit Sub
+        End If
+
+        If Startup.FileToOpen = "None" Then
+            If Startup.OPT_O1_UnitSystem_BothMetric.Checked Then
+                UnitSystem = unitsystemEnum.unitsystemSI
+            Else
+                UnitSystem = unitsystemEnum.unitsystemEnglish
+            End If
+            COMPDATA.ParameterData.UnitSystem = UnitSystem
+            COMPDATA.ParameterData.SIDefault = (UnitSystem = unitsystemEnum.unitsystemSI)
+            For i = 0 To UBound(COMPDATA.ParameterData.PreferredUnits)
+                COMPDATA.ParameterData.PreferredUnits(i) = GetDefaultUnits(i, UnitSystem)
+            Next i
+
+            If Startup.OPT_O1_Water.Checked Then
+                COMPDATA.SystemData.Temperature = CSingle(Startup.TXT_O1_Temperature.Text, False, False)
+                COMPDATA.SystemData.TemperatureUnits = Startup.CMB_O1_TemperatureUnits.Text
+            End If
+        ElseIf Len(Startup.FileToOpen) > 0 Then
+            ProjectPathName = Startup.FileToOpen
+            ProjectName = GetFileNameOnly(ProjectPathName)
+            Dialog.OpenNamedBuildFile()
+        End If
+        Startup.Dispose()
+    End Sub
+
+End Module

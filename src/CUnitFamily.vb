@@ -1,0 +1,56 @@
+Option Compare Text
+Option Strict Off
+Option Explicit On
+
+''' <summary>
+''' One family of units that measure the same thing (lengths, pressures, ...). UnitType(1 to
+''' NumUnits) holds the units; a value in a unit times its ConvertMultiply, plus ConvertAdd, is
+''' the value in BaseUnit. iUnitDefault(system) is the index of the default unit of a unit system.
+''' </summary>
+Friend Class CUnitFamily
+    Public Name As String
+    Public BaseUnit As String
+    Public NumUnits As Integer
+    Public UnitType() As CUnitType
+    Public iUnitDefault(3) As Integer
+
+    Public Sub New()
+        MyBase.New()
+        Name = ""
+        BaseUnit = ""
+        NumUnits = 0
+        ReDim UnitType(0)
+    End Sub
+
+    ''' <summary>
+    ''' Adds a unit and returns its index.
+    ''' </summary>
+    Public Function AddUnit(ByVal UnitName As String, ByVal Multiply As Double, Optional ByVal Add As Double = 0, Optional ByVal IsAbsolute As Boolean = True, Optional ByVal System As Integer = 0) As Integer
+        Dim NewUnit As New CUnitType
+        NewUnit.Name = UnitName
+        NewUnit.Description = UnitName
+        NewUnit.ConvertMultiply = Multiply
+        NewUnit.ConvertAdd = Add
+        NewUnit.UsesOffset = (Add <> 0) Or Not IsAbsolute
+        NewUnit.IsAbsloute = IsAbsolute
+        NewUnit.UnitSystem = System
+        NumUnits = NumUnits + 1
+        ReDim Preserve UnitType(NumUnits)
+        UnitType(NumUnits) = NewUnit
+        Return NumUnits
+    End Function
+
+    ''' <summary>
+    ''' The index of the unit with this name (case ignored), or 0.
+    ''' </summary>
+    Public Function UnitIndex(ByVal UnitName As String) As Integer
+        Dim i As Integer
+        If UnitName Is Nothing Then Return 0
+        UnitName = Trim(UnitName)
+        For i = 1 To NumUnits
+            If UnitType(i).Name = UnitName Then Return i
+        Next i
+        Return 0
+    End Function
+
+End Class
