@@ -291,7 +291,7 @@ ErrorHandler:
 
   End Function
 
-  Public Function BuildFilePath(ByRef FileName As String, ByVal RootPathType As Integer, Optional ByRef PathType As Integer = 0) As String
+  Public Function BuildFilePath(ByRef FileName As String, Optional ByVal RootPathType As Integer = 1, Optional ByRef PathType As Integer = 0) As String
     Dim RootPath As String
     Dim intSpecialFolder As Integer
 
@@ -554,7 +554,7 @@ ErrorHandler:
 
   End Function
 
-  Public Sub WriteDebugLineToFile(ByRef DebugLine As String, ByVal FileNum As Integer, Optional ByRef FileName As String = "", Optional ByRef PathType As Integer = 1, Optional ByVal WriteToLogFile As Integer = 0, Optional ByVal DoNotWriteTime As Boolean = False)
+  Public Sub WriteDebugLineToFile(ByRef DebugLine As String, Optional ByVal FileNum As Integer = 0, Optional ByRef FileName As String = "", Optional ByRef PathType As Integer = 1, Optional ByVal WriteToLogFile As Integer = 0, Optional ByVal DoNotWriteTime As Boolean = False)
     Dim IsClose As Boolean
     Dim LogWriteFile As String
     Dim TempName As String
