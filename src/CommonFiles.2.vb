@@ -26,6 +26,16 @@ Partial Module CommonFiles
     JalbeliaDLLObj = CPathObj.pathtypeEnum.pathtypeJalbeliaDLL
   End Enum
 
+  ' Other names callers use for some of the files.
+  Public Enum PathEnum
+    ChempakPath = PathTypeEnum.ChemPakObj
+    FACTORY_TOOLBARS_PATH = PathTypeEnum.InternalTBObj
+  End Enum
+
+  Public Enum PathObjEnum
+    FileToolbarsDefault = PathTypeEnum.InternalTBObj
+  End Enum
+
   Public PathObj(CPathObj.pathtypeEnum.pathtypeMax) As CPathObj
 
   ''' <summary>

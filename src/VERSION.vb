@@ -7,6 +7,111 @@ Option Explicit On
 ''' </summary>
 Module VERSION
 
+    ''' <summary>
+    ''' Junction kinds under the names the solver and input files use for them, valued by the
+    ''' junction type (JunctionTypeEnum) they are in this program. Kinds this program has no
+    ''' junction for get values from 101 on, which no junction has.
+    ''' </summary>
+    Public Enum JctTypeEnum
+        JctTypeAreaChange = JunctionTypeEnum.AREA_CHANGE
+        jctPipeExpandContract = JunctionTypeEnum.AREA_CHANGE
+        JctTypeBranch = JunctionTypeEnum.BRANCH
+        jctTypeJunction = JunctionTypeEnum.BRANCH
+        jctFourWayCross = JunctionTypeEnum.BRANCH
+        jctPlenum = JunctionTypeEnum.BRANCH
+        Branch = JunctionTypeEnum.BRANCH
+        MultiConnector = JunctionTypeEnum.BRANCH
+        RegularJct = JunctionTypeEnum.BRANCH
+        jctTypeCV = JunctionTypeEnum.CHECK_VALVE
+        jctCheckValve = JunctionTypeEnum.CHECK_VALVE
+        CheckValve = JunctionTypeEnum.CHECK_VALVE
+        JctTypeControlValve = JunctionTypeEnum.CONTROL_VALVE
+        jctTypePCV = JunctionTypeEnum.CONTROL_VALVE
+        jctTypePRVCV = JunctionTypeEnum.CONTROL_VALVE
+        jctTypePressureReducing = JunctionTypeEnum.CONTROL_VALVE
+        jctTypePressureSustaining = JunctionTypeEnum.CONTROL_VALVE
+        jctCFV = JunctionTypeEnum.CONTROL_VALVE
+        jctCtrlValve = JunctionTypeEnum.CONTROL_VALVE
+        ControlValve = JunctionTypeEnum.CONTROL_VALVE
+        FlowControlValve = JunctionTypeEnum.CONTROL_VALVE
+        JCT_CONTROL_VALVE = JunctionTypeEnum.CONTROL_VALVE
+        JCT_FLOW_CONTROL = JunctionTypeEnum.CONTROL_VALVE
+        JctType90Bend = JunctionTypeEnum.ELBOW
+        Elbow = JunctionTypeEnum.ELBOW
+        JctTypeFlow = JunctionTypeEnum.FLOW_KNOWN
+        FlowKnown = JunctionTypeEnum.FLOW_KNOWN
+        JctTypeGeneralComponent = JunctionTypeEnum.GENERAL_COMPONENT
+        JCT_GENERIC_X_TO_Y = JunctionTypeEnum.GENERAL_COMPONENT
+        JctTypeHEX = JunctionTypeEnum.HEAT_EXCHANGER
+        HeatExchanger = JunctionTypeEnum.HEAT_EXCHANGER
+        jcttypeJetPump = JunctionTypeEnum.JET_PUMP
+        JctTypeOrifice = JunctionTypeEnum.ORIFICE
+        Orifice = JunctionTypeEnum.ORIFICE
+        JctTypePressure = JunctionTypeEnum.PRESSURE_KNOWN
+        jcttypeKnownPressure = JunctionTypeEnum.PRESSURE_KNOWN
+        jcttypeFIXEDPRES = JunctionTypeEnum.PRESSURE_KNOWN
+        PressureKnown = JunctionTypeEnum.PRESSURE_KNOWN
+        JctTypePump = JunctionTypeEnum.Pump
+        JctType_pump = JunctionTypeEnum.Pump
+        jctPump = JunctionTypeEnum.Pump
+        eJTpump = JunctionTypeEnum.Pump
+        Pump = JunctionTypeEnum.Pump
+        JCT_PUMP = JunctionTypeEnum.Pump
+        jctTypePSV = JunctionTypeEnum.RELIEF_VALVE
+        jctTypeReliefValve = JunctionTypeEnum.RELIEF_VALVE
+        JCT_SAFETY_VALVE = JunctionTypeEnum.RELIEF_VALVE
+        JctTypeReservoir = JunctionTypeEnum.RESERVOIR
+        jcttypeTank = JunctionTypeEnum.RESERVOIR
+        Tank = JunctionTypeEnum.RESERVOIR
+        JctTypeSprayHeader = JunctionTypeEnum.SPRAY
+        jcttypeSpray = JunctionTypeEnum.SPRAY
+        TYPE_Spray = JunctionTypeEnum.SPRAY
+        jctFogNozzle = JunctionTypeEnum.SPRAY
+        jctSprayNozzle = JunctionTypeEnum.SPRAY
+        Spray = JunctionTypeEnum.SPRAY
+        JctTypeTee = JunctionTypeEnum.TEE_WYE
+        jctTeeBranchFlowCombining = JunctionTypeEnum.TEE_WYE
+        jctTeeFlowSplit = JunctionTypeEnum.TEE_WYE
+        jctTeeWye = JunctionTypeEnum.TEE_WYE
+        jctWyeFlowSplit = JunctionTypeEnum.TEE_WYE
+        JctTypeThreeWayValve = JunctionTypeEnum.THREEWAY_VALVE
+        JctTypeValve = JunctionTypeEnum.VALVE
+        jctTypeGV = JunctionTypeEnum.VALVE
+        jctTwoWayValve = JunctionTypeEnum.VALVE
+        jctValve = JunctionTypeEnum.VALVE
+        eJTvalve = JunctionTypeEnum.VALVE
+        Valve = JunctionTypeEnum.VALVE
+        JCT_VALVE = JunctionTypeEnum.VALVE
+        LiquidAccumulator = 23
+        SurgeTank = 24
+        JCT_TURBINE = 29
+        jcttypeInsulation = 101
+        jctTypePIPECrossing = 102
+        jctTypeVSD = 103
+        CheckSphere = 104
+        FloatOpen = 105
+        NLTransformer = 106
+        Open = 107
+        eJTconduction = 108
+        jctSAV = 109
+        jctSDV = 110
+        jctVariableGeometry = 111
+        Compressor = 112
+        Filterbed = 113
+        HydroTurbine = 114
+        Internal = 115
+        NozzEduct = 116
+        Source = 117
+        junctionTypeCnx = 118
+        junctionTypeGO = 119
+        jcttypePRESBLEED = 120
+        JCT_LOSS_FROM_TO = 121
+        JCT_LOSS_FROM_TO_INVERSE = 122
+        JCT_RCV = 123
+        JCT_TANK_MIXER = 124
+        JCT_TURBINE_WH = 125
+    End Enum
+
     Private Const APP_NAME As String = "PSIM"
     Private Const APP_VERSION_MAJOR As Integer = 2
     Private Const APP_VERSION_MINOR As Integer = 0
