@@ -13,6 +13,9 @@ Friend Class CUnitFamily
     Public NumUnits As Integer
     Public UnitType() As CUnitType
     Public iUnitDefault(3) As Integer
+    ' The factors in full precision: base = value * Multiply(i) + Offset(i).
+    Public Multiply() As Double
+    Public Offset() As Double
 
     Public Sub New()
         MyBase.New()
@@ -20,23 +23,29 @@ Friend Class CUnitFamily
         BaseUnit = ""
         NumUnits = 0
         ReDim UnitType(0)
+        ReDim Multiply(0)
+        ReDim Offset(0)
     End Sub
 
     ''' <summary>
     ''' Adds a unit and returns its index.
     ''' </summary>
-    Public Function AddUnit(ByVal UnitName As String, ByVal Multiply As Double, Optional ByVal Add As Double = 0, Optional ByVal IsAbsolute As Boolean = True, Optional ByVal System As Integer = 0) As Integer
+    Public Function AddUnit(ByVal UnitName As String, ByVal Factor As Double, Optional ByVal AddValue As Double = 0, Optional ByVal IsAbsolute As Boolean = True, Optional ByVal System As Integer = 0) As Integer
         Dim NewUnit As New CUnitType
         NewUnit.Name = UnitName
         NewUnit.Description = UnitName
-        NewUnit.ConvertMultiply = Multiply
-        NewUnit.ConvertAdd = Add
-        NewUnit.UsesOffset = (Add <> 0) Or Not IsAbsolute
+        NewUnit.ConvertMultiply = Factor
+        NewUnit.ConvertAdd = AddValue
+        NewUnit.UsesOffset = (AddValue <> 0) Or Not IsAbsolute
         NewUnit.IsAbsloute = IsAbsolute
         NewUnit.UnitSystem = System
         NumUnits = NumUnits + 1
         ReDim Preserve UnitType(NumUnits)
+        ReDim Preserve Multiply(NumUnits)
+        ReDim Preserve Offset(NumUnits)
         UnitType(NumUnits) = NewUnit
+        Multiply(NumUnits) = Factor
+        Offset(NumUnits) = AddValue
         Return NumUnits
     End Function
 

@@ -317,31 +317,34 @@ Module UNITS
     End Function
 
     ''' <summary>
-    ''' The unit with this name: first in the given family, then in any family. Nothing when no
-    ''' family has it (e.g. "None").
+    ''' Finds the unit with this name: first in the given family, then in any family. False when
+    ''' no family has it (e.g. "None").
     ''' </summary>
-    Private Function FindUnit(ByVal UnitName As String, Optional ByVal UnitType As Integer = -1) As CUnitType
-        Dim F As CUnitFamily
-        Dim i, j As Integer
+    Private Function FindUnit(ByVal UnitName As String, ByVal UnitType As Integer, ByRef Family As CUnitFamily, ByRef Index As Integer) As Boolean
+        Dim i As Integer
         CheckUnitArray()
-        F = GetFamily(UnitType)
-        If F IsNot Nothing Then
-            j = F.UnitIndex(UnitName)
-            If j > 0 Then Return F.UnitType(j)
+        Family = GetFamily(UnitType)
+        If Family IsNot Nothing Then
+            Index = Family.UnitIndex(UnitName)
+            If Index > 0 Then Return True
         End If
         For i = 0 To MaxUnitFamily
-            j = UnitFamily(i).UnitIndex(UnitName)
-            If j > 0 Then Return UnitFamily(i).UnitType(j)
+            Family = UnitFamily(i)
+            Index = Family.UnitIndex(UnitName)
+            If Index > 0 Then Return True
         Next i
-        Return Nothing
+        Family = Nothing
+        Index = 0
+        Return False
     End Function
 
     ' Value in base units per unit, 1 for an unknown unit.
     Private Function FactorToBase(ByVal UnitName As String, ByVal UnitType As Integer) As Double
-        Dim U As CUnitType = FindUnit(UnitName, UnitType)
-        If U Is Nothing Then Return 1
-        If U.ConvertMultiply = 0 Then Return 1
-        Return U.ConvertMultiply
+        Dim F As CUnitFamily = Nothing
+        Dim j As Integer
+        If Not FindUnit(UnitName, UnitType, F, j) Then Return 1
+        If F.Multiply(j) = 0 Then Return 1
+        Return F.Multiply(j)
     End Function
 
     Public Function GetUnitFamilyName(ByVal UnitType As Integer) As String
@@ -398,9 +401,10 @@ Module UNITS
     End Function
 
     Public Function IsPressAbsolute(ByVal UnitName As String) As Boolean
-        Dim U As CUnitType = FindUnit(UnitName, UnitTypeEnum.UnitType_Pressure)
-        If U Is Nothing Then Return True
-        Return U.IsAbsloute
+        Dim F As CUnitFamily = Nothing
+        Dim j As Integer
+        If Not FindUnit(UnitName, UnitTypeEnum.UnitType_Pressure, F, j) Then Return True
+        Return F.UnitType(j).IsAbsloute
     End Function
 
 #End Region
@@ -443,20 +447,19 @@ Module UNITS
     ''' </summary>
     Public Function ConvertPressure(ByVal Value As Double, ByVal FromUnits As String, Optional ByVal ToUnits As String = "", Optional ByVal PAmbient As Double = -1) As Double
         Dim PSIA As Double
-        Dim U As CUnitType
+        Dim F As CUnitFamily = Nothing
+        Dim j As Integer
 
-        U = FindUnit(FromUnits, UnitTypeEnum.UnitType_Pressure)
-        If U Is Nothing Then
-            PSIA = Value
+        If FindUnit(FromUnits, UnitTypeEnum.UnitType_Pressure, F, j) Then
+            PSIA = Value * F.Multiply(j)
+            If Not F.UnitType(j).IsAbsloute Then PSIA = PSIA + AmbientPSIA(PAmbient)
         Else
-            PSIA = Value * U.ConvertMultiply
-            If Not U.IsAbsloute Then PSIA = PSIA + AmbientPSIA(PAmbient)
+            PSIA = Value
         End If
 
-        U = FindUnit(ToUnits, UnitTypeEnum.UnitType_Pressure)
-        If U Is Nothing Then Return PSIA
-        If Not U.IsAbsloute Then PSIA = PSIA - AmbientPSIA(PAmbient)
-        Return PSIA / U.ConvertMultiply
+        If Not FindUnit(ToUnits, UnitTypeEnum.UnitType_Pressure, F, j) Then Return PSIA
+        If Not F.UnitType(j).IsAbsloute Then PSIA = PSIA - AmbientPSIA(PAmbient)
+        Return PSIA / F.Multiply(j)
     End Function
 
     ''' <summary>
@@ -464,8 +467,9 @@ Module UNITS
     ''' gives bar, ...). Absolute units are returned as they are.
     ''' </summary>
     Public Sub CnvToAbsPress(ByVal Value As Double, ByVal Units As String, ByRef AbsValue As Double, ByRef AbsUnits As String)
-        Dim U As CUnitType = FindUnit(Units, UnitTypeEnum.UnitType_Pressure)
-        If U Is Nothing OrElse U.IsAbsloute Then
+        Dim F As CUnitFamily = Nothing
+        Dim j As Integer
+        If Not FindUnit(Units, UnitTypeEnum.UnitType_Pressure, F, j) OrElse F.UnitType(j).IsAbsloute Then
             AbsValue = Value
             AbsUnits = Units
             Exit Sub
@@ -486,31 +490,31 @@ Module UNITS
     ''' </summary>
     Public Function ConvertTemperature(ByVal Value As Double, ByVal FromUnits As String, Optional ByVal ToUnits As String = "") As Double
         Dim Rankine As Double
-        Dim U As CUnitType
+        Dim F As CUnitFamily = Nothing
+        Dim j As Integer
 
-        U = FindUnit(FromUnits, UnitTypeEnum.UnitType_Temperature)
-        If U Is Nothing Then
-            Rankine = Value
+        If FindUnit(FromUnits, UnitTypeEnum.UnitType_Temperature, F, j) Then
+            Rankine = Value * F.Multiply(j) + F.Offset(j)
         Else
-            Rankine = Value * U.ConvertMultiply + U.ConvertAdd
+            Rankine = Value
         End If
 
-        U = FindUnit(ToUnits, UnitTypeEnum.UnitType_Temperature)
-        If U Is Nothing Then Return Rankine
-        Return (Rankine - U.ConvertAdd) / U.ConvertMultiply
+        If Not FindUnit(ToUnits, UnitTypeEnum.UnitType_Temperature, F, j) Then Return Rankine
+        Return (Rankine - F.Offset(j)) / F.Multiply(j)
     End Function
 
     ''' <summary>
     ''' Factor and offset that turn deg. R into Units: value = deg. R * Factor + Offset.
     ''' </summary>
     Public Sub GetTemperatureConversionConstants(ByVal Units As String, ByRef Factor As Single, ByRef Offset As Single)
-        Dim U As CUnitType = FindUnit(Units, UnitTypeEnum.UnitType_Temperature)
-        If U Is Nothing Then
+        Dim F As CUnitFamily = Nothing
+        Dim j As Integer
+        If FindUnit(Units, UnitTypeEnum.UnitType_Temperature, F, j) Then
+            Factor = 1 / F.Multiply(j)
+            Offset = -F.Offset(j) / F.Multiply(j)
+        Else
             Factor = 1
             Offset = 0
-        Else
-            Factor = 1 / U.ConvertMultiply
-            Offset = -U.ConvertAdd / U.ConvertMultiply
         End If
     End Sub
 
