@@ -50,6 +50,23 @@ Friend Class CUnitFamily
     End Function
 
     ''' <summary>
+    ''' Removes the unit at Index; the ones after it move up.
+    ''' </summary>
+    Public Sub RemoveUnit(ByVal Index As Integer)
+        Dim i As Integer
+        If Index < 1 Or Index > NumUnits Then Exit Sub
+        For i = Index To NumUnits - 1
+            UnitType(i) = UnitType(i + 1)
+            Multiply(i) = Multiply(i + 1)
+            Offset(i) = Offset(i + 1)
+        Next i
+        NumUnits = NumUnits - 1
+        ReDim Preserve UnitType(NumUnits)
+        ReDim Preserve Multiply(NumUnits)
+        ReDim Preserve Offset(NumUnits)
+    End Sub
+
+    ''' <summary>
     ''' The index of the unit with this name (case ignored), or 0.
     ''' </summary>
     Public Function UnitIndex(ByVal UnitName As String) As Integer

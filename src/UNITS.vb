@@ -693,6 +693,37 @@ Module UNITS
         Return 1 / FactorToBase(Units, 30)
     End Function
 
+    ''' <summary>
+    ''' Makes every preferred unit available (Status 1) in its family.
+    ''' </summary>
+    Public Sub MakeAllPreferredUnitsAvailable()
+        Dim i, j As Integer
+        CheckUnitArray()
+        If COMPDATA.ParameterData.PreferredUnits Is Nothing Then Exit Sub
+        For i = 0 To Math.Min(MaxUnitFamily, UBound(COMPDATA.ParameterData.PreferredUnits))
+            j = UnitFamily(i).UnitIndex(COMPDATA.ParameterData.PreferredUnits(i))
+            If j > 0 Then UnitFamily(i).UnitType(j).Status = 1
+        Next i
+    End Sub
+
+    ' Custom units (Source other than 0) are ones a user added; nothing in the program adds any and
+    ' no unit's configuration changes, so there is nothing of either to write.
+    Public Sub WriteCustomUnits(ByVal FileNum As Integer)
+    End Sub
+
+    Public Sub WriteUnitConfig(ByVal FileNum As Integer)
+    End Sub
+
+    Public Sub RemoveAllCustomUnits()
+        Dim i, j As Integer
+        CheckUnitArray()
+        For i = 0 To MaxUnitFamily
+            For j = UnitFamily(i).NumUnits To 1 Step -1
+                If UnitFamily(i).UnitType(j).Source <> 0 Then UnitFamily(i).RemoveUnit(j)
+            Next j
+        Next i
+    End Sub
+
 #End Region
 
 #Region " Unit lists "
