@@ -366,6 +366,105 @@ Module IOFILES
 
 #End Region
 
+#Region " Workspace preferences "
+
+    ''' <summary>
+    ''' Writes the workspace preferences into the model file, one "Field= value" line for each
+    ''' field of COMPDATA.WorkspacePref: colours as OLE colours, symbols as character codes.
+    ''' </summary>
+    Public Sub SaveWorkspacePref(ByVal FileNum As Integer)
+        If EXE_Mode Then On Error Resume Next
+        Dim Boxed As Object = COMPDATA.WorkspacePref
+        For Each Field As System.Reflection.FieldInfo In GetType(COMPDATA.WorkspaceInfo).GetFields()
+            PrintLine(FileNum, Field.Name & "= " & WorkspaceValueText(Field.GetValue(Boxed)))
+        Next
+    End Sub
+
+    Private Function WorkspaceValueText(ByVal Value As Object) As String
+        Dim i, j As Integer
+        If Value Is Nothing Then Return ""
+        If TypeOf Value Is Color Then Return ToSTR(ColorTranslator.ToOle(CType(Value, Color)))
+        If TypeOf Value Is Font Then Return FontToString(CType(Value, Font))
+        If TypeOf Value Is Boolean Then Return CBooleanWrite(CBool(Value))
+        If TypeOf Value Is Char Then Return ToSTR(AscW(CChar(Value)))
+        If TypeOf Value Is Single Or TypeOf Value Is Double Then Return CDecimalWrite(ToSTR(CDbl(Value)))
+        If TypeOf Value Is String Then Return CStr(Value)
+        If TypeOf Value Is Single(,) Then
+            ' rows, columns, then the values row by row
+            Dim Values As Single(,) = CType(Value, Single(,))
+            Dim Text As String = ToSTR(UBound(Values, 1)) & "," & ToSTR(UBound(Values, 2))
+            For i = 0 To UBound(Values, 1)
+                For j = 0 To UBound(Values, 2)
+                    Text = Text & "," & CDecimalWrite(ToSTR(Values(i, j)))
+                Next j
+            Next i
+            Return Text
+        End If
+        Return ToSTR(CInt(Value))
+    End Function
+
+    ''' <summary>
+    ''' Reads back what SaveWorkspacePref wrote; a field with no line keeps its value. ErrStr is
+    ''' "" when the section held any of them.
+    ''' </summary>
+    Public Sub WorkspacePrefRead(ByRef LastAppNum As Integer, ByRef ErrStr As String)
+        If EXE_Mode Then On Error Resume Next
+        Dim Boxed As Object = COMPDATA.WorkspacePref
+        Dim NumFound As Integer
+        Dim AnyFound As Boolean = False
+        Dim Value As String = ""
+        Dim ErrLocation As String = ""
+        Dim i, j, k As Integer
+
+        For Each Field As System.Reflection.FieldInfo In GetType(COMPDATA.WorkspaceInfo).GetFields()
+            READMOD.GetInputLine(Field.Name, NumFound, Value, ErrLocation)
+            If NumFound > 0 Then
+                AnyFound = True
+                Dim FieldType As Type = Field.FieldType
+                If FieldType Is GetType(Color) Then
+                    Field.SetValue(Boxed, ColorTranslator.FromOle(CInteger(Value)))
+                ElseIf FieldType Is GetType(Font) Then
+                    If Len(Value) > 0 Then Field.SetValue(Boxed, FontFromString(Value))
+                ElseIf FieldType Is GetType(Boolean) Then
+                    Field.SetValue(Boxed, CBoolean(Value))
+                ElseIf FieldType Is GetType(Char) Then
+                    Field.SetValue(Boxed, ChrW(CInteger(Value)))
+                ElseIf FieldType Is GetType(Single) Then
+                    Field.SetValue(Boxed, CSingle(Value, True))
+                ElseIf FieldType Is GetType(Double) Then
+                    Field.SetValue(Boxed, CDouble(Value, True))
+                ElseIf FieldType Is GetType(String) Then
+                    Field.SetValue(Boxed, Value)
+                ElseIf FieldType Is GetType(Single(,)) Then
+                    Dim Parts() As String = Split(Value, ",")
+                    If UBound(Parts) >= 1 Then
+                        Dim Values(CInteger(Parts(0)), CInteger(Parts(1))) As Single
+                        k = 2
+                        For i = 0 To UBound(Values, 1)
+                            For j = 0 To UBound(Values, 2)
+                                If k <= UBound(Parts) Then Values(i, j) = CSingle(Parts(k), True)
+                                k = k + 1
+                            Next j
+                        Next i
+                        Field.SetValue(Boxed, Values)
+                    End If
+                ElseIf FieldType.IsEnum Then
+                    Field.SetValue(Boxed, [Enum].ToObject(FieldType, CInteger(Value)))
+                Else
+                    Field.SetValue(Boxed, Convert.ChangeType(CInteger(Value), FieldType))
+                End If
+            End If
+        Next
+        COMPDATA.WorkspacePref = CType(Boxed, COMPDATA.WorkspaceInfo)
+        If AnyFound Then
+            ErrStr = ""
+        Else
+            ErrStr = "Reading Workspace Preferences"
+        End If
+    End Sub
+
+#End Region
+
 #Region " Model file backups "
 
     ''' <summary>

@@ -90,6 +90,29 @@ Module UNITS
         upsi = 11
     End Enum
 
+    ' Other names callers give some unit types.
+    Public Enum unitGroupEnum
+        unitLength = 0
+    End Enum
+
+    Public Enum EnumPreferredUnitsIndex
+        jctFlow = 4
+        JctMassFlow = 5
+    End Enum
+
+    Public Enum UnitsConstant
+        unitsPower = 21
+    End Enum
+
+    Public Enum ParameterEnum
+        parameterTime = 24
+        Time = 24
+    End Enum
+
+    Public Enum ALITEMSEnum
+        alUnitsTime = 24
+    End Enum
+
     Public Const PRESSURE_UNITS As Integer = 6
     Public Const VOLUME_FLOW_UNITS As Integer = 4
 
@@ -780,6 +803,19 @@ Module UNITS
         End If
         Return Result
     End Function
+
+    ''' <summary>
+    ''' The units of an initial pressure: lengths for a head, pressures for a pressure.
+    ''' </summary>
+    Public Sub LoadInitialPressureUnits(ByVal PressureType As Integer, ByVal Combo As Object, Optional ByVal Differential As Boolean = False)
+        If PressureType = InitialPressureTypeEnum.iptHead Then
+            LoadUnitsInList(Combo, UnitTypeEnum.UnitType_Length)
+        ElseIf Differential Then
+            LoadUnitsInList(Combo, UnitTypeEnum.UnitType_PressureLoss)
+        Else
+            LoadUnitsInList(Combo, UnitTypeEnum.UnitType_Pressure)
+        End If
+    End Sub
 
     Public Sub Load_Length_Units(ByVal Combo As Object)
         LoadUnitsInList(Combo, UnitTypeEnum.UnitType_Length)
