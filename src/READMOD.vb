@@ -352,33 +352,33 @@ Module READMOD
         End If
     End Function
 
-    Public Sub GetStringData(ByRef DataString As String, ByRef Pos As Integer, ByVal SepType As Integer, ByRef Value As String, ByRef ErrCode As Integer, Optional ByVal TrimString As Boolean = True)
+    Public Sub GetStringData(ByRef DataString As String, ByRef Pos As Integer, ByVal SepType As Integer, ByRef Value As String, Optional ByRef ErrCode As Integer = 0, Optional ByVal TrimString As Boolean = True)
         Dim Field As String = NextField(DataString, Pos, SepType, ErrCode)
         If TrimString Then Field = Trim(Field)
         Value = Field
     End Sub
 
-    Public Sub GetIntegerData(ByRef DataString As String, ByRef Pos As Integer, ByVal SepType As Integer, ByRef Value As Integer, ByRef ErrCode As Integer)
+    Public Sub GetIntegerData(ByRef DataString As String, ByRef Pos As Integer, ByVal SepType As Integer, ByRef Value As Integer, Optional ByRef ErrCode As Integer = 0)
         Dim Field As String = NextField(DataString, Pos, SepType, ErrCode)
         If ErrCode = 0 Then Value = CInteger(CDecimalRead(Field))
     End Sub
 
-    Public Sub GetLongData(ByRef DataString As String, ByRef Pos As Integer, ByVal SepType As Integer, ByRef Value As Long, ByRef ErrCode As Integer)
+    Public Sub GetLongData(ByRef DataString As String, ByRef Pos As Integer, ByVal SepType As Integer, ByRef Value As Long, Optional ByRef ErrCode As Integer = 0)
         Dim Field As String = NextField(DataString, Pos, SepType, ErrCode)
         If ErrCode = 0 Then Value = CLong(CDecimalRead(Field))
     End Sub
 
-    Public Sub GetSingleData(ByRef DataString As String, ByRef Pos As Integer, ByVal SepType As Integer, ByRef Value As Single, ByRef ErrCode As Integer)
+    Public Sub GetSingleData(ByRef DataString As String, ByRef Pos As Integer, ByVal SepType As Integer, ByRef Value As Single, Optional ByRef ErrCode As Integer = 0)
         Dim Field As String = NextField(DataString, Pos, SepType, ErrCode)
         If ErrCode = 0 Then Value = CSingle(Field, True)
     End Sub
 
-    Public Sub GetDoubleData(ByRef DataString As String, ByRef Pos As Integer, ByVal SepType As Integer, ByRef Value As Double, ByRef ErrCode As Integer)
+    Public Sub GetDoubleData(ByRef DataString As String, ByRef Pos As Integer, ByVal SepType As Integer, ByRef Value As Double, Optional ByRef ErrCode As Integer = 0)
         Dim Field As String = NextField(DataString, Pos, SepType, ErrCode)
         If ErrCode = 0 Then Value = CDouble(Field, True)
     End Sub
 
-    Public Sub GetBooleanData(ByRef DataString As String, ByRef Pos As Integer, ByVal SepType As Integer, ByRef Value As Boolean, ByRef ErrCode As Integer)
+    Public Sub GetBooleanData(ByRef DataString As String, ByRef Pos As Integer, ByVal SepType As Integer, ByRef Value As Boolean, Optional ByRef ErrCode As Integer = 0)
         Dim Field As String = NextField(DataString, Pos, SepType, ErrCode)
         If ErrCode = 0 Then Value = CBoolean(Field)
     End Sub

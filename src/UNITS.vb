@@ -804,6 +804,15 @@ Module UNITS
         Return Result
     End Function
 
+    ' Adds "None" at the top of a unit list.
+    Private Sub AddNoneUnit(ByVal Combo As Object)
+        If TypeOf Combo Is ComboBox Then
+            CType(Combo, ComboBox).Items.Insert(0, "None")
+        ElseIf TypeOf Combo Is ListBox Then
+            CType(Combo, ListBox).Items.Insert(0, "None")
+        End If
+    End Sub
+
     ''' <summary>
     ''' The units of an initial pressure: lengths for a head, pressures for a pressure.
     ''' </summary>
@@ -817,59 +826,77 @@ Module UNITS
         End If
     End Sub
 
-    Public Sub Load_Length_Units(ByVal Combo As Object)
+    Public Sub Load_Length_Units(ByVal Combo As Object, Optional ByVal AddNone As Boolean = False)
         LoadUnitsInList(Combo, UnitTypeEnum.UnitType_Length)
+        If AddNone Then AddNoneUnit(Combo)
     End Sub
-    Public Sub Load_Diameter_Units(ByVal Combo As Object)
+    Public Sub Load_Diameter_Units(ByVal Combo As Object, Optional ByVal AddNone As Boolean = False)
         LoadUnitsInList(Combo, UnitTypeEnum.UnitType_Diameter)
+        If AddNone Then AddNoneUnit(Combo)
     End Sub
-    Public Sub Load_Area_Units(ByVal Combo As Object)
+    Public Sub Load_Area_Units(ByVal Combo As Object, Optional ByVal AddNone As Boolean = False)
         LoadUnitsInList(Combo, UnitTypeEnum.UnitType_Area)
+        If AddNone Then AddNoneUnit(Combo)
     End Sub
-    Public Sub Load_Volume_Units(ByVal Combo As Object)
+    Public Sub Load_Volume_Units(ByVal Combo As Object, Optional ByVal AddNone As Boolean = False)
         LoadUnitsInList(Combo, UnitTypeEnum.UnitType_Volume)
+        If AddNone Then AddNoneUnit(Combo)
     End Sub
-    Public Sub Load_Velocity_Units(ByVal Combo As Object)
+    Public Sub Load_Velocity_Units(ByVal Combo As Object, Optional ByVal AddNone As Boolean = False)
         LoadUnitsInList(Combo, UnitTypeEnum.UnitType_Velocity)
+        If AddNone Then AddNoneUnit(Combo)
     End Sub
-    Public Sub Load_VolumetricFlowRate_Units(ByVal Combo As Object)
+    Public Sub Load_VolumetricFlowRate_Units(ByVal Combo As Object, Optional ByVal AddNone As Boolean = False)
         LoadUnitsInList(Combo, UnitTypeEnum.UnitType_VolumeFlow)
+        If AddNone Then AddNoneUnit(Combo)
     End Sub
-    Public Sub Load_MassFlowRate_Units(ByVal Combo As Object)
+    Public Sub Load_MassFlowRate_Units(ByVal Combo As Object, Optional ByVal AddNone As Boolean = False)
         LoadUnitsInList(Combo, UnitTypeEnum.UnitType_MassFlow)
+        If AddNone Then AddNoneUnit(Combo)
     End Sub
-    Public Sub Load_Pressure_Units(ByVal Combo As Object)
+    Public Sub Load_Pressure_Units(ByVal Combo As Object, Optional ByVal AddNone As Boolean = False)
         LoadUnitsInList(Combo, UnitTypeEnum.UnitType_Pressure)
+        If AddNone Then AddNoneUnit(Combo)
     End Sub
-    Public Sub Load_PressureAbsolute_Units(ByVal Combo As Object)
+    Public Sub Load_PressureAbsolute_Units(ByVal Combo As Object, Optional ByVal AddNone As Boolean = False)
         LoadUnitsInList(Combo, UnitTypeEnum.UnitType_PressureAbsolute)
+        If AddNone Then AddNoneUnit(Combo)
     End Sub
-    Public Sub Load_PressureDifferential_Units(ByVal Combo As Object)
+    Public Sub Load_PressureDifferential_Units(ByVal Combo As Object, Optional ByVal AddNone As Boolean = False)
         LoadUnitsInList(Combo, UnitTypeEnum.UnitType_PressureLoss)
+        If AddNone Then AddNoneUnit(Combo)
     End Sub
-    Public Sub Load_Temperature_Units(ByVal Combo As Object)
+    Public Sub Load_Temperature_Units(ByVal Combo As Object, Optional ByVal AddNone As Boolean = False)
         LoadUnitsInList(Combo, UnitTypeEnum.UnitType_Temperature)
+        If AddNone Then AddNoneUnit(Combo)
     End Sub
-    Public Sub Load_Density_Units(ByVal Combo As Object)
+    Public Sub Load_Density_Units(ByVal Combo As Object, Optional ByVal AddNone As Boolean = False)
         LoadUnitsInList(Combo, UnitTypeEnum.UnitType_Density)
+        If AddNone Then AddNoneUnit(Combo)
     End Sub
-    Public Sub Load_Viscosity_Units(ByVal Combo As Object)
+    Public Sub Load_Viscosity_Units(ByVal Combo As Object, Optional ByVal AddNone As Boolean = False)
         LoadUnitsInList(Combo, UnitTypeEnum.UnitType_Viscosity)
+        If AddNone Then AddNoneUnit(Combo)
     End Sub
-    Public Sub Load_Force_Units(ByVal Combo As Object)
+    Public Sub Load_Force_Units(ByVal Combo As Object, Optional ByVal AddNone As Boolean = False)
         LoadUnitsInList(Combo, UnitTypeEnum.UnitType_Force)
+        If AddNone Then AddNoneUnit(Combo)
     End Sub
-    Public Sub Load_Time_Units(ByVal Combo As Object)
+    Public Sub Load_Time_Units(ByVal Combo As Object, Optional ByVal AddNone As Boolean = False)
         LoadUnitsInList(Combo, UnitTypeEnum.UnitType_Time)
+        If AddNone Then AddNoneUnit(Combo)
     End Sub
-    Public Sub Load_Percent_Units(ByVal Combo As Object)
+    Public Sub Load_Percent_Units(ByVal Combo As Object, Optional ByVal AddNone As Boolean = False)
         LoadUnitsInList(Combo, UnitTypeEnum.UnitType_Percent)
+        If AddNone Then AddNoneUnit(Combo)
     End Sub
-    Public Sub Load_SpecificHeat_Units(ByVal Combo As Object)
+    Public Sub Load_SpecificHeat_Units(ByVal Combo As Object, Optional ByVal AddNone As Boolean = False)
         LoadUnitsInList(Combo, UnitTypeEnum.UnitType_SpecificHeat)
+        If AddNone Then AddNoneUnit(Combo)
     End Sub
-    Public Sub Load_Conductivity_Units(ByVal Combo As Object)
+    Public Sub Load_Conductivity_Units(ByVal Combo As Object, Optional ByVal AddNone As Boolean = False)
         LoadUnitsInList(Combo, UnitTypeEnum.UnitType_Conductivity)
+        If AddNone Then AddNoneUnit(Combo)
     End Sub
 
 #End Region
