@@ -234,6 +234,23 @@ Module IOFILES
     End Sub
 
     ''' <summary>
+    ''' The databases connected beyond the static ones: [Databases] Number and Database1 to
+    ''' DatabaseN, each in the form CDatabaseObject.BuildDBString gives.
+    ''' </summary>
+    Public Sub Read_INI_Database()
+        If EXE_Mode Then On Error Resume Next
+        Dim Count As Integer = CInteger(INIRead("Databases", "Number", "0"))
+        Dim i As Integer
+        If Count < 0 Then Count = 0
+        ReDim Preserve COMPDATA.DatabaseObj(COMPDATA.NumStaticDatabases + Count)
+        For i = 1 To Count
+            COMPDATA.DatabaseObj(COMPDATA.NumStaticDatabases + i) = New CDatabaseObject
+            COMPDATA.DatabaseObj(COMPDATA.NumStaticDatabases + i).ParseDBInfo(INIRead("Databases", "Database" & ToSTR(i), ""), "")
+        Next i
+        COMPDATA.NumDatabases = COMPDATA.NumStaticDatabases + Count
+    End Sub
+
+    ''' <summary>
     ''' The output preferences of a new parent scenario: the program's defaults (the INI file keeps
     ''' none of its own).
     ''' </summary>
