@@ -43,14 +43,10 @@ Partial Module CommonFiles
     FileToolbarsDefault = PathTypeEnum.InternalTBObj
   End Enum
 
-  Public PathObj(CPathObj.pathtypeEnum.pathtypeMax) As CPathObj
-
   ''' <summary>
-  ''' Decimal and thousands separators of the user's settings; files always use ".".
+  ''' The decimal and thousands separators of the user's settings (DecimalSymbol,
+  ''' ThousandSepSymbol); files always use ".".
   ''' </summary>
-  Public DecimalSymbol As String = "."
-  Public ThousandSepSymbol As String = ","
-
   Public Sub SetRegionalSettings()
     DecimalSymbol = GetDecimalSymbol()
     ThousandSepSymbol = GetThousandSepSymbol()
@@ -72,6 +68,7 @@ Partial Module CommonFiles
       UserPath = ExePath
     End Try
 
+    ReDim PathObj(CPathObj.pathtypeEnum.pathtypeMax)
     For i = 0 To CPathObj.pathtypeEnum.pathtypeMax
       PathObj(i) = New CPathObj
     Next i
