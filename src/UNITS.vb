@@ -284,6 +284,15 @@ Module UNITS
             F = NewFamily(i, "No Units", "None", "None", "None")
             F.AddUnit("None", 1)
         Next i
+
+        ' The default unit of each system, by its index in the family.
+        For i = 0 To MaxUnitFamily
+            F = UnitFamily(i)
+            F.iUnitDefault(unitsystemEnum.unitsystemEnglish) = F.UnitIndex(mDefaultNames(i, 0))
+            F.iUnitDefault(unitsystemEnum.unitsystemSI) = F.UnitIndex(mDefaultNames(i, 1))
+            F.iUnitDefault(unitsystemEnum.unitsystemALL) = F.iUnitDefault(unitsystemEnum.unitsystemEnglish)
+            F.iUnitDefault(unitsystemEnum.unitsystemUserDefined) = F.iUnitDefault(unitsystemEnum.unitsystemEnglish)
+        Next i
     End Sub
 
     Private Function NewFamily(ByVal Index As Integer, ByVal Name As String, ByVal BaseUnit As String, ByVal EnglishDefault As String, ByVal SIDefault As String) As CUnitFamily
