@@ -768,24 +768,13 @@ Module UNITS
         Dim F As CUnitFamily = GetFamily(UnitType)
         Dim i As Integer
         If F Is Nothing Or ListControl Is Nothing Then Exit Sub
-        If TypeOf ListControl Is AFTComboBox Then
-            Dim Combo As AFTComboBox = ListControl
-            If ClearFirst Then Combo.Items.Clear()
+        If TypeOf ListControl Is AFTListControl Then
+            ' AFT lists are bound: rebuilt between BindStart and BindEnd.
+            ListControl.BindStart()
             For i = 1 To F.NumUnits
-                Combo.AFTListAdd(F.UnitType(i).Name, i)
+                ListControl.AFTListAdd(F.UnitType(i).Name, i)
             Next i
-        ElseIf TypeOf ListControl Is ComboBox Then
-            Dim Combo As ComboBox = ListControl
-            If ClearFirst Then Combo.Items.Clear()
-            For i = 1 To F.NumUnits
-                Combo.Items.Add(F.UnitType(i).Name)
-            Next i
-        ElseIf TypeOf ListControl Is ListBox Then
-            Dim List As ListBox = ListControl
-            If ClearFirst Then List.Items.Clear()
-            For i = 1 To F.NumUnits
-                List.Items.Add(F.UnitType(i).Name)
-            Next i
+            ListControl.BindEnd()
         Else
             If ClearFirst Then ListControl.Items.Clear()
             For i = 1 To F.NumUnits
@@ -815,10 +804,10 @@ Module UNITS
 
     ' Adds "None" at the top of a unit list.
     Private Sub AddNoneUnit(ByVal Combo As Object)
-        If TypeOf Combo Is ComboBox Then
-            CType(Combo, ComboBox).Items.Insert(0, "None")
-        ElseIf TypeOf Combo Is ListBox Then
-            CType(Combo, ListBox).Items.Insert(0, "None")
+        If TypeOf Combo Is AFTListControl Then
+            Combo.AFTListInsert(0, "None", 0)
+        ElseIf TypeOf Combo Is ComboBox Or TypeOf Combo Is ListBox Then
+            Combo.Items.Insert(0, "None")
         End If
     End Sub
 
