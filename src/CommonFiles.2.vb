@@ -32,13 +32,6 @@ Partial Module CommonFiles
     FACTORY_TOOLBARS_PATH = PathTypeEnum.InternalTBObj
   End Enum
 
-  ' Where BuildFilePath puts a kind of file (its RootPathType).
-  Public Enum FileTypeEnum
-    ProgramFolder = 1
-    DebugText = 6
-    ProjectFolder = 7
-  End Enum
-
   Public Enum PathObjEnum
     FileToolbarsDefault = PathTypeEnum.InternalTBObj
   End Enum

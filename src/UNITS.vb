@@ -90,29 +90,6 @@ Module UNITS
         upsi = 11
     End Enum
 
-    ' Other names callers give some unit types.
-    Public Enum unitGroupEnum
-        unitLength = 0
-    End Enum
-
-    Public Enum EnumPreferredUnitsIndex
-        jctFlow = 4
-        JctMassFlow = 5
-    End Enum
-
-    Public Enum UnitsConstant
-        unitsPower = 21
-    End Enum
-
-    Public Enum ParameterEnum
-        parameterTime = 24
-        Time = 24
-    End Enum
-
-    Public Enum ALITEMSEnum
-        alUnitsTime = 24
-    End Enum
-
     Public Const PRESSURE_UNITS As Integer = 6
     Public Const VOLUME_FLOW_UNITS As Integer = 4
 

@@ -112,13 +112,6 @@ Module VERSION
         JCT_TURBINE_WH = 125
     End Enum
 
-    ''' <summary>
-    ''' Data versions of the junction types' saved data.
-    ''' </summary>
-    Public Enum VersionNumbers
-        jctTank = 8
-    End Enum
-
     Private Const APP_NAME As String = "PSIM"
     Private Const APP_VERSION_MAJOR As Integer = 2
     Private Const APP_VERSION_MINOR As Integer = 0
