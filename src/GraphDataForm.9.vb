@@ -515,18 +515,18 @@ Partial Friend Class GraphDataForm
                             Case 0 'Volumetric
                                 Select Case .PumpConfig(.CurrentConfig).RunoutFlowType
                                     Case 0 'Volumetric
-                                        PumpData(PumpIndex).FlowEndOfCurve = PumpData(PumpIndex).FlowEndOfCurve * UNITS.GetConversionFactor(4, .PumpConfig(.CurrentConfig).RunoutFlowUnits, Units)
+                                        PumpData(PumpIndex).FlowEndOfCurve = PumpData(PumpIndex).FlowEndOfCurve * CodeBase.UNITS.GetConversionFactor(4, .PumpConfig(.CurrentConfig).RunoutFlowUnits, Units)
                                     Case 1 'Mass
                                         ' To get a volumetric end point from a mass runout, the
                                         ' value goes to lbm/sec, is divided by the density of the
                                         ' pump's first connected pipe to give ft3/sec, and then
                                         ' goes to the display units. For example, 10 lbm/sec at
                                         ' rho 62.4 gives about 0.160 ft3/sec.
-                                        PumpData(PumpIndex).FlowEndOfCurve = PumpData(PumpIndex).FlowEndOfCurve * UNITS.GetConversionFactor(5, .PumpConfig(.CurrentConfig).RunoutFlowUnits, "lbm/sec")
+                                        PumpData(PumpIndex).FlowEndOfCurve = PumpData(PumpIndex).FlowEndOfCurve * CodeBase.UNITS.GetConversionFactor(5, .PumpConfig(.CurrentConfig).RunoutFlowUnits, "lbm/sec")
                                         PipeIndex = JctObj(JctIndex).PipeIndex(1)
                                         DensityTempSingle = PipeObj(PipeIndex).rho
                                         PumpData(PumpIndex).FlowEndOfCurve = PumpData(PumpIndex).FlowEndOfCurve / DensityTempSingle
-                                        PumpData(PumpIndex).FlowEndOfCurve = PumpData(PumpIndex).FlowEndOfCurve * UNITS.GetConversionFactor(4, "ft3/sec", Units)
+                                        PumpData(PumpIndex).FlowEndOfCurve = PumpData(PumpIndex).FlowEndOfCurve * CodeBase.UNITS.GetConversionFactor(4, "ft3/sec", Units)
                                     ' Any other runout flow type leaves the scaled runout value
                                     ' unconverted.
                                     Case Else
@@ -539,13 +539,13 @@ Partial Friend Class GraphDataForm
                                         ' This is the reverse chain: ft3/sec times the first
                                         ' connected pipe's density gives lbm/sec, which is then
                                         ' converted to the display units.
-                                        PumpData(PumpIndex).FlowEndOfCurve = PumpData(PumpIndex).FlowEndOfCurve * UNITS.GetConversionFactor(4, .PumpConfig(.CurrentConfig).RunoutFlowUnits, "ft3/sec")
+                                        PumpData(PumpIndex).FlowEndOfCurve = PumpData(PumpIndex).FlowEndOfCurve * CodeBase.UNITS.GetConversionFactor(4, .PumpConfig(.CurrentConfig).RunoutFlowUnits, "ft3/sec")
                                         PipeIndex = JctObj(JctIndex).PipeIndex(1)
                                         DensityTempSingle = PipeObj(PipeIndex).rho
                                         PumpData(PumpIndex).FlowEndOfCurve = PumpData(PumpIndex).FlowEndOfCurve * DensityTempSingle
-                                        PumpData(PumpIndex).FlowEndOfCurve = PumpData(PumpIndex).FlowEndOfCurve * UNITS.GetConversionFactor(5, "lbm/sec", Units)
+                                        PumpData(PumpIndex).FlowEndOfCurve = PumpData(PumpIndex).FlowEndOfCurve * CodeBase.UNITS.GetConversionFactor(5, "lbm/sec", Units)
                                     Case 1 'Mass
-                                        PumpData(PumpIndex).FlowEndOfCurve = PumpData(PumpIndex).FlowEndOfCurve * UNITS.GetConversionFactor(5, .PumpConfig(.CurrentConfig).RunoutFlowUnits, Units)
+                                        PumpData(PumpIndex).FlowEndOfCurve = PumpData(PumpIndex).FlowEndOfCurve * CodeBase.UNITS.GetConversionFactor(5, .PumpConfig(.CurrentConfig).RunoutFlowUnits, Units)
                                 End Select
                         End Select
 

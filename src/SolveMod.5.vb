@@ -605,7 +605,7 @@ Partial Module SolveMod
                                         If TempArray(count) > COMMON.GetSpecialOutputFlags(0, True) Then
                                             ' The looked-up area is taken to ft² from the data's
                                             ' own units, then to Units.
-                                            TempArray(count) = ConversionFactor * TempArray(count) * UNITS.Convert_To_Feet_Squared(JctObj(JIndex).JControlValve.OpenPctInfo.YUnits(2))
+                                            TempArray(count) = ConversionFactor * TempArray(count) * CodeBase.UNITS.Convert_To_Feet_Squared(JctObj(JIndex).JControlValve.OpenPctInfo.YUnits(2))
                                         End If
                                     Else
                                         'closed
@@ -634,7 +634,7 @@ Partial Module SolveMod
                                             TempArray(count) = JctObj(JIndex).JValve.GetAreaFromCV(Kv)
                                         End If
                                         If TempArray(count) > COMMON.GetSpecialOutputFlags(0, True) Then
-                                            TempArray(count) = ConversionFactor * TempArray(count) * UNITS.Convert_To_Feet_Squared(JctObj(JIndex).JValve.OpenPctInfo.YUnits(2))
+                                            TempArray(count) = ConversionFactor * TempArray(count) * CodeBase.UNITS.Convert_To_Feet_Squared(JctObj(JIndex).JValve.OpenPctInfo.YUnits(2))
                                         End If
                                     Else
                                         'closed
@@ -654,7 +654,7 @@ Partial Module SolveMod
                                     If TempArray(count) > COMMON.GetSpecialOutputFlags(0, True) Then
                                         ' Three-way legs skip the data-point check. The area goes
                                         ' from the data's units to ft², then to Units.
-                                        TempArray(count) = TempArray(count) * UNITS.Convert_To_Feet_Squared(JctObj(JIndex).JThreeWayValve.OpenPctInfo.YUnits(2))
+                                        TempArray(count) = TempArray(count) * CodeBase.UNITS.Convert_To_Feet_Squared(JctObj(JIndex).JThreeWayValve.OpenPctInfo.YUnits(2))
                                         TempArray(count) = ConversionFactor * TempArray(count)
                                     End If
 
