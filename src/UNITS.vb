@@ -329,13 +329,18 @@ Module UNITS
     ''' Finds the unit with this name: first in the given family, then in any family. False when
     ''' no family has it (e.g. "None").
     ''' </summary>
-    Private Function FindUnit(ByVal UnitName As String, ByVal UnitType As Integer, ByRef Family As CUnitFamily, ByRef Index As Integer) As Boolean
+    Private Function FindUnit(ByVal UnitName As String, ByVal UnitType As Integer, ByRef Family As CUnitFamily, ByRef Index As Integer, Optional ByVal SearchAll As Boolean = True) As Boolean
         Dim i As Integer
         CheckUnitArray()
         Family = GetFamily(UnitType)
         If Family IsNot Nothing Then
             Index = Family.UnitIndex(UnitName)
             If Index > 0 Then Return True
+        End If
+        If Not SearchAll Then
+            Family = Nothing
+            Index = 0
+            Return False
         End If
         For i = 0 To MaxUnitFamily
             Family = UnitFamily(i)
@@ -412,7 +417,7 @@ Module UNITS
     Public Function IsPressAbsolute(ByVal UnitName As String) As Boolean
         Dim F As CUnitFamily = Nothing
         Dim j As Integer
-        If Not FindUnit(UnitName, UnitTypeEnum.UnitType_Pressure, F, j) Then Return True
+        If Not FindPressureUnit(UnitName, F, j) Then Return True
         Return F.UnitType(j).IsAbsloute
     End Function
 
@@ -443,6 +448,12 @@ Module UNITS
         End Select
     End Function
 
+    ' A pressure unit: of the pressures, else of the pressure differences.
+    Private Function FindPressureUnit(ByVal UnitName As String, ByRef Family As CUnitFamily, ByRef Index As Integer) As Boolean
+        If FindUnit(UnitName, UnitTypeEnum.UnitType_Pressure, Family, Index, False) Then Return True
+        Return FindUnit(UnitName, UnitTypeEnum.UnitType_PressureLoss, Family, Index, False)
+    End Function
+
     ' The ambient pressure in psia for gauge units: the one given, else the system's.
     Private Function AmbientPSIA(ByVal PAmbient As Double) As Double
         If PAmbient > 0 And PAmbient < 1.0E+20 Then Return PAmbient
@@ -459,14 +470,14 @@ Module UNITS
         Dim F As CUnitFamily = Nothing
         Dim j As Integer
 
-        If FindUnit(FromUnits, UnitTypeEnum.UnitType_Pressure, F, j) Then
+        If FindPressureUnit(FromUnits, F, j) Then
             PSIA = Value * F.Multiply(j)
             If Not F.UnitType(j).IsAbsloute Then PSIA = PSIA + AmbientPSIA(PAmbient)
         Else
             PSIA = Value
         End If
 
-        If Not FindUnit(ToUnits, UnitTypeEnum.UnitType_Pressure, F, j) Then Return PSIA
+        If Not FindPressureUnit(ToUnits, F, j) Then Return PSIA
         If Not F.UnitType(j).IsAbsloute Then PSIA = PSIA - AmbientPSIA(PAmbient)
         Return PSIA / F.Multiply(j)
     End Function
@@ -478,7 +489,7 @@ Module UNITS
     Public Sub CnvToAbsPress(ByVal Value As Double, ByVal Units As String, ByRef AbsValue As Double, ByRef AbsUnits As String)
         Dim F As CUnitFamily = Nothing
         Dim j As Integer
-        If Not FindUnit(Units, UnitTypeEnum.UnitType_Pressure, F, j) OrElse F.UnitType(j).IsAbsloute Then
+        If Not FindPressureUnit(Units, F, j) OrElse F.UnitType(j).IsAbsloute Then
             AbsValue = Value
             AbsUnits = Units
             Exit Sub
@@ -502,13 +513,13 @@ Module UNITS
         Dim F As CUnitFamily = Nothing
         Dim j As Integer
 
-        If FindUnit(FromUnits, UnitTypeEnum.UnitType_Temperature, F, j) Then
+        If FindUnit(FromUnits, UnitTypeEnum.UnitType_Temperature, F, j, False) Then
             Rankine = Value * F.Multiply(j) + F.Offset(j)
         Else
             Rankine = Value
         End If
 
-        If Not FindUnit(ToUnits, UnitTypeEnum.UnitType_Temperature, F, j) Then Return Rankine
+        If Not FindUnit(ToUnits, UnitTypeEnum.UnitType_Temperature, F, j, False) Then Return Rankine
         Return (Rankine - F.Offset(j)) / F.Multiply(j)
     End Function
 
@@ -518,7 +529,7 @@ Module UNITS
     Public Sub GetTemperatureConversionConstants(ByVal Units As String, ByRef Factor As Single, ByRef Offset As Single)
         Dim F As CUnitFamily = Nothing
         Dim j As Integer
-        If FindUnit(Units, UnitTypeEnum.UnitType_Temperature, F, j) Then
+        If FindUnit(Units, UnitTypeEnum.UnitType_Temperature, F, j, False) Then
             Factor = 1 / F.Multiply(j)
             Offset = -F.Offset(j) / F.Multiply(j)
         Else
