@@ -188,14 +188,12 @@ Module VERSION
     End Function
 
     ''' <summary>
-    ''' True for the junction types this program builds models with: those it has junction
-    ''' classes for.
+    ''' True for the junction types this program offers: those its toolbox holds by default
+    ''' (COMPDATA.LoadToolboxPrefDefaults gives them a position).
     ''' </summary>
     Public Function IsJctTypeValidForApp(ByVal JctType As Integer) As Boolean
         Select Case JctType
-            Case JunctionTypeEnum.BRANCH, JunctionTypeEnum.CONTROL_VALVE, JunctionTypeEnum.ELBOW,
-                 JunctionTypeEnum.PRESSURE_KNOWN, JunctionTypeEnum.Pump, JunctionTypeEnum.RESERVOIR,
-                 JunctionTypeEnum.SPRAY, JunctionTypeEnum.VALVE
+            Case 1 To 9, 12, 15, 16, 17, 20, 27
                 Return True
             Case Else
                 Return False
