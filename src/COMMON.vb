@@ -61,13 +61,16 @@ Partial Module COMMON
     End Sub
 
     ''' <summary>
-    ''' The start-up dialog: the user starts a new model in US or metric units, with water at a
-    ''' temperature or with the fluid left for later, or opens a model file.
+    ''' The start-up dialog, unless the general preferences turn it off: the user starts a new
+    ''' model in US or metric units, with water at a temperature or with the fluid left for later,
+    ''' or opens a model file.
     ''' </summary>
     Public Sub SetupPSIM()
-        Dim Startup As New PSIMStartupForm
         Dim UnitSystem As Integer
         Dim i As Integer
+
+        If Not COMPDATA.GeneralPref.ShowStartUpWindow Then Exit Sub
+        Dim Startup As New PSIMStartupForm
 
         If Startup.ShowDialog() <> DialogResult.OK Then
             Startup.Dispose()
