@@ -610,7 +610,7 @@ Partial Friend Class MDI_Form
             Case UNITS.unitsystemEnum.unitsystemSI
                 FileName = AppNameVer & " Quick Start Metric.pdf"
         End Select
-        Dim WebSiteRegPath As String = BuildFilePath(FileName, AppSubFolder:=1)
+        Dim WebSiteRegPath As String = BuildFilePath(FileName, 1)
         Dim ReturnStatus As Boolean = LaunchApp(WebSiteRegPath)
 
     End Sub
