@@ -68,7 +68,7 @@ Friend Class SpecForm
         If UnitType >= 0 Then
             E.UnitsCombo = New AFTComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
             E.UnitsCombo.BindStart()
-            UNITS.LoadUnitsInCombo(E.UnitsCombo, UnitType, False)
+            LoadUnitsInCombo(E.UnitsCombo, UnitType, False)
             E.UnitsCombo.BindEnd()
         End If
         Entries(Caption) = E

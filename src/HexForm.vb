@@ -1,0 +1,25 @@
+Option Compare Text
+Option Strict Off
+Option Explicit On
+
+' The property window of a heat exchanger junction: the entries its class checks and the solver reads.
+Friend Class HexForm
+
+    Protected Overrides Sub LoadTypeData()
+        With FormJctObj.JHeatExch
+            AddValue("Loss Factor (K)", .LossValueUser, Unset:=-1)
+            AddValue("Heat Rate", .HeatRate, .HeatRateUnits, UnitTypeEnum.UnitType_HeatRate)
+            AddValue("Second Inlet Temperature", .SecondInletTemp, .SecondInletTempUnits, UnitTypeEnum.UnitType_Temperature)
+        End With
+    End Sub
+
+    Protected Overrides Function SaveTypeData() As Boolean
+        With FormJctObj.JHeatExch
+            .LossValueUser = EntryValue("Loss Factor (K)")
+            .HeatRateUnits = EntryUnits("Heat Rate") : .HeatRate = EntryValue("Heat Rate")
+            .SecondInletTempUnits = EntryUnits("Second Inlet Temperature") : .SecondInletTemp = EntryValue("Second Inlet Temperature")
+        End With
+        SaveTypeData = True
+    End Function
+
+End Class
