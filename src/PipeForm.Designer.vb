@@ -1,0 +1,21 @@
+Option Compare Text
+Option Strict Off
+Option Explicit On
+
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Friend Class PipeForm
+    Inherits SpecForm
+
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.SuspendLayout()
+        Me.Name = "PipeForm"
+        Me.Text = "Pipe Properties"
+        Me.ResumeLayout(False)
+    End Sub
+
+End Class
