@@ -67,9 +67,7 @@ Friend Class SpecForm
         Dim E As New Entry With {.Edit = New TextBox, .Unset = Unset, .Numeric = True}
         If UnitType >= 0 Then
             E.UnitsCombo = New AFTComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
-            E.UnitsCombo.BindStart()
-            LoadUnitsInCombo(E.UnitsCombo, UnitType, False)
-            E.UnitsCombo.BindEnd()
+            LoadUnitsInCombo(E.UnitsCombo, UnitType)
         End If
         Entries(Caption) = E
         AddEntry(Caption, E.Edit, E.UnitsCombo)
