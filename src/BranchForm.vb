@@ -7,10 +7,18 @@ Friend Class BranchForm
 
     Protected Overrides Sub LoadTypeData()
         With FormJctObj.JBranch
-            AddChoice("Imposed Flow Type", {"Volumetric", "Mass"}, .BoundaryFlowType)
-            AddValue("Imposed Flow", .BoundaryFlow, .BoundaryFlowUnits, If(.BoundaryFlowType = 1, UnitTypeEnum.UnitType_MassFlow, UnitTypeEnum.UnitType_VolumeFlow))
+            AddHandler AddChoice("Imposed Flow Type", {"Volumetric", "Mass"}, .BoundaryFlowType).SelectedIndexChanged, AddressOf FlowType_Changed
+            AddValue("Imposed Flow", .BoundaryFlow, .BoundaryFlowUnits, FlowUnitType(.BoundaryFlowType))
             AddValue("Imposed Flow Temperature", .BoundaryTemperature, .BoundaryTemperatureUnits, UnitTypeEnum.UnitType_Temperature)
         End With
+    End Sub
+
+    Private Function FlowUnitType(ByVal FlowType As Integer) As Integer
+        If FlowType = 1 Then FlowUnitType = UnitTypeEnum.UnitType_MassFlow Else FlowUnitType = UnitTypeEnum.UnitType_VolumeFlow
+    End Function
+
+    Private Sub FlowType_Changed(ByVal sender As Object, ByVal e As EventArgs)
+        SetEntryUnitType("Imposed Flow", FlowUnitType(EntryChoice("Imposed Flow Type")))
     End Sub
 
     Protected Overrides Function SaveTypeData() As Boolean

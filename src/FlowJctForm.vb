@@ -7,10 +7,18 @@ Friend Class FlowJctForm
 
     Protected Overrides Sub LoadTypeData()
         With FormJctObj.JFlowKnown
-            AddChoice("Flow Type", {"Volumetric", "Mass"}, .FlowType)
-            AddValue("Flow", .Flow, .FlowUnits, If(.FlowType = 1, UnitTypeEnum.UnitType_MassFlow, UnitTypeEnum.UnitType_VolumeFlow))
+            AddHandler AddChoice("Flow Type", {"Volumetric", "Mass"}, .FlowType).SelectedIndexChanged, AddressOf FlowType_Changed
+            AddValue("Flow", .Flow, .FlowUnits, FlowUnitType(.FlowType))
             AddValue("Temperature", .Temperature, .TemperatureUnits, UnitTypeEnum.UnitType_Temperature)
         End With
+    End Sub
+
+    Private Function FlowUnitType(ByVal FlowType As Integer) As Integer
+        If FlowType = 1 Then FlowUnitType = UnitTypeEnum.UnitType_MassFlow Else FlowUnitType = UnitTypeEnum.UnitType_VolumeFlow
+    End Function
+
+    Private Sub FlowType_Changed(ByVal sender As Object, ByVal e As EventArgs)
+        SetEntryUnitType("Flow", FlowUnitType(EntryChoice("Flow Type")))
     End Sub
 
     Protected Overrides Function SaveTypeData() As Boolean

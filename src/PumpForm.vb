@@ -8,16 +8,32 @@ Friend Class PumpForm
     Protected Overrides Sub LoadTypeData()
         With FormJctObj.JPump
             AddValue("Speed (%)", .Speed)
-            AddValue("Control Setting", .ControlValue, .ControlUnits, UnitTypeEnum.UnitType_VolumeFlow)
+            AddHandler AddChoice("Control", {"None", "Volumetric Flow", "Mass Flow", "Discharge Head", "Discharge Pressure", "Suction Head", "Suction Pressure"}, .ControlType).SelectedIndexChanged, AddressOf Control_Changed
+            AddValue("Control Setting", .ControlValue, .ControlUnits, ControlUnitType(.ControlType))
             AddCheck("Submerged Pump", .SubmergedPump = -1)
             AddValue("Submerged Pump Pressure", .SubmergedPumpPressure, .SubmergedPumpPressureUnits, UnitTypeEnum.UnitType_Pressure)
             AddCheck("Integral Check Valve", .IntegralCheckValve)
         End With
     End Sub
 
+    ' Control types 1 and 2 set a volumetric or mass flow, 3 and 5 a head, 4 and 6 a pressure.
+    Private Function ControlUnitType(ByVal ControlType As Integer) As Integer
+        Select Case ControlType
+            Case 2 : ControlUnitType = UnitTypeEnum.UnitType_MassFlow
+            Case 3, 5 : ControlUnitType = UnitTypeEnum.UnitType_Length
+            Case 4, 6 : ControlUnitType = UnitTypeEnum.UnitType_Pressure
+            Case Else : ControlUnitType = UnitTypeEnum.UnitType_VolumeFlow
+        End Select
+    End Function
+
+    Private Sub Control_Changed(ByVal sender As Object, ByVal e As EventArgs)
+        SetEntryUnitType("Control Setting", ControlUnitType(EntryChoice("Control")))
+    End Sub
+
     Protected Overrides Function SaveTypeData() As Boolean
         With FormJctObj.JPump
             .Speed = EntryValue("Speed (%)")
+            .ControlType = EntryChoice("Control")
             .ControlUnits = EntryUnits("Control Setting") : .ControlValue = EntryValue("Control Setting")
             .SubmergedPump = If(EntryChecked("Submerged Pump"), -1, 0)
             .SubmergedPumpPressureUnits = EntryUnits("Submerged Pump Pressure") : .SubmergedPumpPressure = EntryValue("Submerged Pump Pressure")

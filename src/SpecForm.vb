@@ -79,8 +79,9 @@ Friend Class SpecForm
         End If
     End Sub
 
-    ' A list of choices; Values gives each item's value (0, 1, 2 … when left out).
-    Protected Sub AddChoice(ByVal Caption As String, ByVal Items() As String, ByVal Current As Integer, Optional ByVal Values() As Integer = Nothing)
+    ' A list of choices; Values gives each item's value (0, 1, 2 … when left out). Returns the
+    ' list, so a window can follow its changes.
+    Protected Function AddChoice(ByVal Caption As String, ByVal Items() As String, ByVal Current As Integer, Optional ByVal Values() As Integer = Nothing) As ComboBox
         Dim C As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
         Dim E As New Entry With {.Edit = C, .Unset = Current}
         E.Values = If(Values, Enumerable.Range(0, Items.Length).ToArray)
@@ -88,6 +89,16 @@ Friend Class SpecForm
         C.SelectedIndex = Array.IndexOf(E.Values, Current)
         Entries(Caption) = E
         AddEntry(Caption, C)
+        AddChoice = C
+    End Function
+
+    ' Refills the units list of an entry with the units of UnitType, keeping the units shown when
+    ' they are among them.
+    Protected Sub SetEntryUnitType(ByVal Caption As String, ByVal UnitType As Integer)
+        Dim Combo As AFTComboBox = Entries(Caption).UnitsCombo
+        Dim Shown As String = Combo.Text
+        LoadUnitsInCombo(Combo, UnitType)
+        If Not Change_ComboBox_ListIndex(Combo, Shown) And Combo.Items.Count > 0 Then Combo.SelectedIndex = 0
     End Sub
 
     Protected Sub AddCheck(ByVal Caption As String, ByVal Checked As Boolean)
