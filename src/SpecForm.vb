@@ -72,7 +72,7 @@ Friend Class SpecForm
         Entries(Caption) = E
         AddEntry(Caption, E.Edit, E.UnitsCombo)
         If E.UnitsCombo IsNot Nothing Then
-            If Not Change_ComboBox_ListIndex(E.UnitsCombo, Units) And E.UnitsCombo.Items.Count > 0 Then E.UnitsCombo.SelectedIndex = 0
+            If Not Change_ComboBox_ListIndex(E.UnitsCombo, Units) Then SelectPreferredUnits(E.UnitsCombo, UnitType)
             If UnitsExist(Units) Then E.Edit.Text = ToSTR(Value)
         ElseIf Value <> Unset Then
             E.Edit.Text = ToSTR(Value)
@@ -98,7 +98,13 @@ Friend Class SpecForm
         Dim Combo As AFTComboBox = Entries(Caption).UnitsCombo
         Dim Shown As String = Combo.Text
         LoadUnitsInCombo(Combo, UnitType)
-        If Not Change_ComboBox_ListIndex(Combo, Shown) And Combo.Items.Count > 0 Then Combo.SelectedIndex = 0
+        If Not Change_ComboBox_ListIndex(Combo, Shown) Then SelectPreferredUnits(Combo, UnitType)
+    End Sub
+
+    ' Shows the preferred units of UnitType, else the first units of the list.
+    Private Sub SelectPreferredUnits(ByVal Combo As AFTComboBox, ByVal UnitType As Integer)
+        If Change_ComboBox_ListIndex(Combo, COMPDATA.ParameterData.PreferredUnits(UnitType)) Then Exit Sub
+        If Combo.Items.Count > 0 Then Combo.SelectedIndex = 0
     End Sub
 
     Protected Sub AddCheck(ByVal Caption As String, ByVal Checked As Boolean)
