@@ -418,6 +418,8 @@ Imports AFTDiagramGlobal
         Point
         All
         SelectionNoRescale
+        NoChange
+        CenterAllObjects
     End Enum
     ''' <summary>
     ''' For Selection, the zoom fits the selection bounds into the view and is capped at 1, so it
@@ -458,6 +460,10 @@ Imports AFTDiagramGlobal
             Case RENVEVIASetCenterEnum.Point
                 Dim g As Integer = Me.RENVEVIABoundsAll.Right
                 Me.RescaleWithCenter(Me.DocScale, p)
+
+            Case RENVEVIASetCenterEnum.CenterAllObjects
+                Dim rct As RectangleF = Document.ComputeBounds()
+                Me.RescaleWithCenter(Me.DocScale, New PointF(rct.X + rct.Width / 2, rct.Y + rct.Height / 2))
 
         End Select
 

@@ -105,7 +105,7 @@ Partial Module WORKMOD
 
             ' The offset is the distance from the selection's top-left corner to the free spot
             ' found below and to the right of it.
-            StartPt = Diagram.RENVEVIAGetAvailableRectangle(Diagram.RENVEVIABoundsSelectedAll, New PointF(Diagram.RENVEVIABoundsSelectedAll.Right, Diagram.RENVEVIABoundsSelectedAll.bottom))
+            StartPt = Diagram.RENVEVIAGetAvailableRectangle(Diagram.RENVEVIABoundsSelectedAll, New PointF(Diagram.RENVEVIABoundsSelectedAll.Right, Diagram.RENVEVIABoundsSelectedAll.bottom)).Location
             AwayX = StartPt.X - Diagram.RENVEVIABoundsSelectedAll.Left
             AwayY = StartPt.Y - Diagram.RENVEVIABoundsSelectedAll.Top
 

@@ -196,7 +196,7 @@ Partial Module WORKMOD
 
 
 
-        Vw.RENVEVIAGridLineColor = Settings.GridColor()
+        Vw.RENVEVIAGridLineColor = Settings.GridColor
 
         Vw.Font = Settings.Font
 
