@@ -140,6 +140,22 @@ Imports Northwoods.Go
         End If
     End Sub
 
+    ''' <summary>The center of the icon, where the pipes end; a move snaps it to the grid.</summary>
+    Public Overrides Property Location() As PointF
+        Get
+            Return mImage.Center
+        End Get
+        Set(ByVal value As PointF)
+            MoveJunction(value, Nothing)
+        End Set
+    End Property
+
+    ''' <summary>A locked junction (its icon not movable) stays where it is when the user drags it.</summary>
+    Public Overrides Sub DoMove(ByVal view As GoView, ByVal origLoc As PointF, ByVal newLoc As PointF)
+        If Not mImage.Movable AndAlso view IsNot Nothing AndAlso TypeOf view.Tool Is GoToolDragging Then Exit Sub
+        MyBase.DoMove(view, origLoc, newLoc)
+    End Sub
+
     ''' <summary>Moves the junction so its icon is centered on p; its pipes follow their ports.</summary>
     Friend Sub MoveJunction(ByVal p As PointF, ByVal view As GoView)
         Dim c As PointF = mImage.Center

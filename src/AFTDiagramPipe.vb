@@ -28,6 +28,7 @@ Imports Northwoods.Go
             Return CType(MidLabel, AFTDiagramLabel)
         End Get
         Set(ByVal value As AFTDiagramLabel)
+            If value Is MidLabel Then Exit Property
             If value IsNot Nothing Then
                 value.ParentObj = Me
                 value.ViewName = "DiagramWS"
