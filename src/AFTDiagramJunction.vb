@@ -140,7 +140,7 @@ Imports Northwoods.Go
         End If
     End Sub
 
-    ''' <summary>The center of the icon, where the pipes end; a move snaps it to the grid.</summary>
+    ''' <summary>The center of the icon, where the pipes end; the view snaps this point when the junction is dragged.</summary>
     Public Overrides Property Location() As PointF
         Get
             Return mImage.Center
