@@ -24,8 +24,10 @@ Imports Northwoods.Go
         mPort = New GoPort
         mPort.Selectable = False
         mPort.Center = mImage.Center
-        Add(mImage)
+        ' The port comes first, so when the node moves its children the icon moves last and
+        ' finds the port already at its center.
         Add(mPort)
+        Add(mImage)
         AFTLabel = New AFTDiagramLabel
     End Sub
 
