@@ -13,12 +13,14 @@ Imports Northwoods.Go
 
     Friend Property clipstring As String = ""
     Friend Property Offset As WORKMOD.ProcessClipStrOffsetEnum
-    ''' <summary>Added to the move from the copied objects' top-left corner to this picture's.</summary>
+    ''' <summary>Added by ProcessClipStr to the move from the copied objects' top-left corner to this picture's.</summary>
     Friend Property DeltaX As Single
     Friend Property DeltaY As Single
 
     ''' <summary>The bounds of the copied objects, as the diagram computes selection bounds.</summary>
     Private mSourceBounds As RectangleF
+    ''' <summary>The margin of the picture around the objects, so a straight pipe still shows.</summary>
+    Private Const Margin As Single = 4
     <NonSerialized()> Private mWaitingView As RENVEVIADiagram
 
     Public Sub New(ByVal sel As GoSelection)
@@ -47,9 +49,10 @@ Imports Northwoods.Go
             first = False
         Next
         If first Then mSourceBounds = New RectangleF(0, 0, 1, 1)
+        Dim pic As RectangleF = RectangleF.Inflate(mSourceBounds, Margin, Margin)
         AutoResizes = False
-        Image = view.GetBitmapFromCollection(parts, mSourceBounds, 1, False)
-        Bounds = mSourceBounds
+        Image = view.GetBitmapFromCollection(parts, pic, 1, False)
+        Bounds = pic
     End Sub
 
     ''' <summary>Puts the picture where Offset says the objects go.</summary>
@@ -69,7 +72,7 @@ Imports Northwoods.Go
             Case WORKMOD.ProcessClipStrOffsetEnum.GridSize
                 p = New PointF(p.X + view.GridCellSize.Width, p.Y + view.GridCellSize.Height)
         End Select
-        Position = p
+        Position = New PointF(p.X - Margin, p.Y - Margin)
     End Sub
 
     ''' <summary>
@@ -94,9 +97,9 @@ Imports Northwoods.Go
         End If
         If IsInDocument Then Document.Remove(Me)
         ' ProcessClipStr measures from the diagram's last selection bounds; this brings the move back
-        ' to one from the copied objects to the picture.
-        DeltaX = view.RENVEVIABoundsSelectedAll.Left - mSourceBounds.Left
-        DeltaY = view.RENVEVIABoundsSelectedAll.Top - mSourceBounds.Top
+        ' to one from the copied objects to the picture's inner corner.
+        DeltaX = Margin + view.RENVEVIABoundsSelectedAll.Left - mSourceBounds.Left
+        DeltaY = Margin + view.RENVEVIABoundsSelectedAll.Top - mSourceBounds.Top
         Call WorkspacePasteCopy(view, WORKMOD.ProcessClipStrOffsetEnum.PrePasteLocation, 0)
         Call FORMMDI.SetForPrePaste(False)
     End Sub
