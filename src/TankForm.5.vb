@@ -416,7 +416,7 @@ Partial Friend Class TankForm
 
 #Region "Form Property - FormUsage"
 
-    Public Property FormUsage() As GlobalMod.specwinUsageEnum
+    Public Property FormUsage() As GlobalMod.specwinUsageEnum Implements iCommonJunctionForm.FormUsage
         Get
             FormUsage = mvarFormUsage
         End Get

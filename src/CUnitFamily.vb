@@ -1,0 +1,5 @@
+Option Compare Text
+
+Friend Class CUnitFamily
+
+End Class

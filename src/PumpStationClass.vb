@@ -1,0 +1,9 @@
+Option Compare Text
+
+Partial Module GlobalMod
+
+    Friend Class PumpStationClass
+
+    End Class
+
+End Module
