@@ -5,12 +5,10 @@ Friend Class CFluid
     Public Enum FluidTypeENum
         Liquid = 0
         LiquidGas = 1
-        Gas = 2
     End Enum
 
     Public Enum IndependentVariableTypeEnum
         Temperature = 0
-        Enthalpy = 1
     End Enum
 
     Public Enum SolutionFluidTypeEnum
