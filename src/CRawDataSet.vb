@@ -198,6 +198,11 @@ Friend Class CRawDataSet
         RefKey = Source.RefKey
     End Sub
 
+    ' True when Other holds other points or units.
+    Public Function HasDataChanged(ByRef Other As CRawDataSet) As Boolean
+        Return Other.BuildDataSetData(True) <> BuildDataSetData(True)
+    End Function
+
     Public Function GetMaxXValue() As Single
         Dim i As Integer
         If mvarNumDataPoints = 0 Then Return 0
