@@ -37,7 +37,11 @@ Friend Class CTransientOutput
         Next Line
     End Sub
 
+    ' The first step written after the file was read or closed starts a new run.
     Public Sub WriteCurrentOutput()
+        If Not mvarWriting Then
+            OpenFile(True)
+        End If
         Dim StepData As New Dictionary(Of String, String)
         For i As Integer = 1 To MaxPipeIndex
             StepData(Key(TransObjTypeEnum.TransObjTypePipe, i)) = PipeObj(i).ArchiveOutput
