@@ -332,7 +332,7 @@ Friend Partial Class CPipe
 
                             'Resistance 1
 
-                            CTemp = Me.mvarHTResistance.Item(1)
+                            CTemp = Me.mvarHTResistance(1)
                             GridString = GridString & Chr(9) & COMMON.GetAppliedYesNo(CTemp.Applied)
                             If CTemp.Applied = 0 Then
                                 GridString = GridString & Chr(9) & Chr(9)
@@ -358,7 +358,7 @@ Friend Partial Class CPipe
                             CTemp = Nothing
 
                             'Resistance 2
-                            CTemp = Me.mvarHTResistance.Item(2)
+                            CTemp = Me.mvarHTResistance(2)
                             GridString = GridString & Chr(9) & COMMON.GetAppliedYesNo(CTemp.Applied)
                             If CTemp.Applied = 0 Then
                                 GridString = GridString & Chr(9) & Chr(9)
@@ -406,7 +406,7 @@ Friend Partial Class CPipe
 
                             'Resistance 6
 
-                            CTemp = Me.mvarHTResistance.Item(6)
+                            CTemp = Me.mvarHTResistance(6)
                             GridString = GridString & Chr(9) & COMMON.GetAppliedYesNo(CTemp.Applied)
                             If CTemp.Applied = 0 Then
                                 GridString = GridString & Chr(9) & Chr(9)

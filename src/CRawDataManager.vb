@@ -84,6 +84,15 @@ Friend Class CRawDataManager
         mvarRefs.RemoveAll(Function(r) r.ScenarioNumber = ScenarioNumber)
     End Sub
 
+    ' The scenario of each object that refers to set Key.
+    Friend Function ReferenceScenarios(ByVal Key As String) As List(Of Integer)
+        Dim List As New List(Of Integer)
+        For Each r As RawDataReference In mvarRefs
+            If r.Key = Key Then List.Add(r.ScenarioNumber)
+        Next r
+        Return List
+    End Function
+
     Public Function IsObjectReferenced(ByVal Key As String, ByVal Tag As Integer) As Boolean
         Return mvarRefs.Exists(Function(r) r.Key = Key And r.Tag = Tag)
     End Function

@@ -198,6 +198,44 @@ Friend Class CRawDataSet
         RefKey = Source.RefKey
     End Sub
 
+    ' The objects referring to this set (by its key, in COMPDATA.RawDataManager).
+    Public ReadOnly Property NumRefObjects() As Integer
+        Get
+            Return COMPDATA.RawDataManager.ReferenceScenarios(RefKey).Count
+        End Get
+    End Property
+
+    Public ReadOnly Property RefObjectScenarioNum(ByVal Index As Integer) As Integer
+        Get
+            Dim List As List(Of Integer) = COMPDATA.RawDataManager.ReferenceScenarios(RefKey)
+            If Index > 0 And Index <= List.Count Then Return List(Index - 1)
+            Return 0
+        End Get
+    End Property
+
+    Public ReadOnly Property NumRefObjsFromScenario(ByVal ScenarioNumber As Integer) As Integer
+        Get
+            Return COMPDATA.RawDataManager.ReferenceScenarios(RefKey).FindAll(Function(n) n = ScenarioNumber).Count
+        End Get
+    End Property
+
+    ' True when column YGroup holds a valid value at any point.
+    Public ReadOnly Property YDataExists(ByVal YGroup As Integer) As Boolean
+        Get
+            Return NumValidYDataPoints(YGroup) > 0
+        End Get
+    End Property
+
+    ' The X where column YGroup is largest.
+    Public Function GetIndependentAtMaxValue(ByVal YGroup As Integer) As Single
+        If mvarNumDataPoints = 0 Or YGroup < 1 Or YGroup > mvarNumYGroups Then Return 0
+        Dim Best As Integer = 1
+        For i As Integer = 2 To mvarNumDataPoints
+            If mvarYValue(i, YGroup) > mvarYValue(Best, YGroup) Then Best = i
+        Next i
+        Return mvarXValue(Best)
+    End Function
+
     ' True when Other holds other points or units.
     Public Function HasDataChanged(ByRef Other As CRawDataSet) As Boolean
         Return Other.BuildDataSetData(True) <> BuildDataSetData(True)

@@ -269,8 +269,8 @@ Partial Friend Class GraphDataForm
                 strMsg = strMsg & vbCrLf & "Flow (lbm/sec), dP (psid)"
                 ' The raw data is listed with only the first Y series of the piping dP curve.
                 For i = 1 To .PumpStationPipingdP.NumDataPoints
-                    strMsg = strMsg & vbCrLf & .PumpStationPipingdP.get_XValue(i).ToString
-                    strMsg = strMsg & "," & .PumpStationPipingdP.get_YValue(i, 1).ToString
+                    strMsg = strMsg & vbCrLf & .PumpStationPipingdP.XValue(i).ToString
+                    strMsg = strMsg & "," & .PumpStationPipingdP.YValue(i, 1).ToString
                 Next i
             End If
             strMsg = strMsg & vbCrLf

@@ -57,12 +57,12 @@ Partial Module OUTPUT
                     List1.Items.Add(OutString)
                     ' The unit row uses converted X units and the Y units of column 1, matching
                     ' the values printed in the loop.
-                    OutString = ConvertXUnitString(.AmbientPressureTable.XUnits) & vbTab & .AmbientPressureTable.get_YUnits(1)
+                    OutString = ConvertXUnitString(.AmbientPressureTable.XUnits) & vbTab & .AmbientPressureTable.YUnits(1)
                     List1.Items.Add(OutString)
                     ' A table with no data points prints only the heading and unit rows.
                     For I = 1 To .AmbientPressureTable.NumDataPoints
-                        OutString = ToSTR(.AmbientPressureTable.get_XValue(I)) & vbTab & _
-                            ToSTR(.AmbientPressureTable.get_YValue(I, 1))
+                        OutString = ToSTR(.AmbientPressureTable.XValue(I)) & vbTab & _
+                            ToSTR(.AmbientPressureTable.YValue(I, 1))
                         List1.Items.Add(OutString)
                     Next I
             End Select

@@ -143,7 +143,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
             ' For fluid data and all data, the current fluid is reset to the first project fluid
             ' after the scenario is updated.
             CurrentFluidObj = Nothing
-            CurrentFluidObj = COMPDATA.SystemData.ProjectFluid.Item(1)
+            CurrentFluidObj = COMPDATA.SystemData.ProjectFluid(1)
         ElseIf Selection = Me.mViscosityModelData.Name Then
             With COMPDATA.ScenarioMgr.Scenario(COMPDATA.ScenarioMgr.CurrentNumber)
                 .SetSysPropsSameAsParent_Fathom(2)
@@ -162,7 +162,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                 .SetSysPropsSameAsParent_Fathom(0)
             End With
             CurrentFluidObj = Nothing
-            CurrentFluidObj = COMPDATA.SystemData.ProjectFluid.Item(1)
+            CurrentFluidObj = COMPDATA.SystemData.ProjectFluid(1)
         End If
 
 
