@@ -376,7 +376,7 @@ Friend Partial Class CPipe
 
                             For index = 3 To 5
 
-                                VTempObject = Me.mvarHTResistance.Item(index)
+                                VTempObject = Me.mvarHTResistance(index)
 
                                 GridString = GridString & Chr(9) & COMMON.GetAppliedYesNo(VTempObject.Applied)
                                 If VTempObject.Applied = 0 Then
@@ -385,7 +385,7 @@ Friend Partial Class CPipe
                                     ' -1 is the Visual Basic True value, so only a flag of exactly
                                     ' -1 reads as "Internal". Every other value, including 1,
                                     ' shows "External".
-                                    If Me.mvarHTResistance.Item(index).InternalResistanceFlag = -1 Then
+                                    If Me.mvarHTResistance(index).InternalResistanceFlag = -1 Then
                                         GridString = GridString & Chr(9) & "Internal"
                                     Else
                                         GridString = GridString & Chr(9) & "External"
@@ -431,12 +431,12 @@ Friend Partial Class CPipe
                             For index = 3 To 5
                                 If (index = 3) Then
 
-                                    CTemp = Me.mvarHTResistance.Item(index)
+                                    CTemp = Me.mvarHTResistance(index)
                                     GridString = GridString & Chr(9) & COMMON.GetAppliedYesNo(CTemp.Applied)
                                     If CTemp.Applied = 0 Then
                                         GridString = GridString & Chr(9) & Chr(9) & Chr(9) & Chr(9)
                                     Else
-                                        If Me.mvarHTResistance.Item(index).InternalResistanceFlag = -1 Then
+                                        If Me.mvarHTResistance(index).InternalResistanceFlag = -1 Then
                                             GridString = GridString & Chr(9) & "Internal"
                                         Else
                                             GridString = GridString & Chr(9) & "External"
@@ -470,13 +470,13 @@ Friend Partial Class CPipe
                         GridString = GridString & Chr(9) & Me.ThicknessUnits
 
                         index = 3
-                        VTempObject = Me.mvarHTResistance.Item(index)
+                        VTempObject = Me.mvarHTResistance(index)
                         GridString = GridString & Chr(9) & COMMON.GetAppliedYesNo(VTempObject.Applied)
 
                         If VTempObject.Applied = 0 Then
                             GridString = GridString & Chr(9) & Chr(9) & Chr(9)
                         Else
-                            If Me.mvarHTResistance.Item(index).InternalResistanceFlag = -1 Then
+                            If Me.mvarHTResistance(index).InternalResistanceFlag = -1 Then
                                 GridString = GridString & Chr(9) & "Internal"
                             Else
                                 GridString = GridString & Chr(9) & "External"
