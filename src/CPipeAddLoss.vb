@@ -56,6 +56,22 @@ Module AdditionalLossClass
             End Get
         End Property
 
+        Public ReadOnly Property AddLoss(ByVal Index As Integer) As CAddLoss.addlossCatEnum
+            Get
+                Return Category(Index)
+            End Get
+        End Property
+
+        ' ID of the loss manager's item; 0 for a loss not in the manager's list.
+        Public ReadOnly Property Id(ByVal Index As Integer) As Integer
+            Get
+                If mvarLossIndex(Index - 1) <= 0 Then Return 0
+                Dim Item As CAddLoss = COMPDATA.AddLossMgr.AddLossItem(mvarLossIndex(Index - 1))
+                If Item Is Nothing Then Return 0
+                Return Item.ID
+            End Get
+        End Property
+
         ' A loss already on the pipe gains the quantity; a new one is appended.
         Public Sub AddNewLoss(ByVal LossCategory As CAddLoss.addlossCatEnum, ByVal RefID As Integer, ByVal LocalQuantity As Integer, Optional ByVal LocalAngle As Single = 0, Optional ByVal LocalAreaRatio As Single = 0, Optional ByRef AddLossIndex As Integer = 0)
             If LossCategory <> CAddLoss.addlossCatEnum.addlossCatSpecial Then
@@ -136,6 +152,10 @@ Module AdditionalLossClass
                 Case 4 : Return (1 - r) ^ 2
             End Select
             Return 0
+        End Function
+
+        Public Function CalcSpecialAddLoss(ByVal Index As Integer) As Single
+            Return CSng(SpecialK(Index - 1))
         End Function
 
         ' The sum of quantity times K; DynamicOnly sums only the losses that depend on the flow
