@@ -13,14 +13,10 @@ Friend Class clsString
         mvarText.Append(Text)
     End Sub
 
-    Public Property Data() As String
+    Public ReadOnly Property Data() As String
         Get
             Return mvarText.ToString
         End Get
-        Set(ByVal Value As String)
-            mvarText.Length = 0
-            mvarText.Append(Value)
-        End Set
     End Property
 
 End Class
