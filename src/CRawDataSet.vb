@@ -329,11 +329,11 @@ Friend Class CRawDataSet
         Next i
     End Sub
 
-    Private Shared Function SolverFactor(ByVal Units As String) As Double
-        If Len(Units) = 0 Or Units = "None" Then Return 1
-        Dim Family As Integer = UNITS.GetUnitFamilyIndexFromUnitName(Units)
+    Private Shared Function SolverFactor(ByVal UnitName As String) As Double
+        If Len(UnitName) = 0 Or UnitName = "None" Then Return 1
+        Dim Family As Integer = UNITS.GetUnitFamilyIndexFromUnitName(UnitName)
         If Family < 0 Then Return 1
-        Return GetConversionFactor(Family, Units, UnitFamily(Family).BaseUnit)
+        Return GetConversionFactor(Family, UnitName, UnitFamily(Family).BaseUnit)
     End Function
 
     Public Sub AdjustXYSolver(ByVal Index As Integer, ByVal NewX As Single, ByVal NewY As Single, ByVal YGroup As Integer)
