@@ -350,7 +350,7 @@ Friend MustInherit Class CJctTypeBase
         Index = IIf(PrevLineNumber < 0, 1, PrevLineNumber + 1)
         DefinedString = ""
         If Index > mvarNumPropDefs Then
-            PrevLineNumber = IIf(PrevLineNumber < 0, 0, 0)
+            PrevLineNumber = 0
             Exit Sub
         End If
         For Num = Index To mvarNumPropDefs
