@@ -125,7 +125,11 @@ Module COMPDATA
         objtypePipeRangeSet = 37
         objtypeSlurryTransient = 38
         objtypeForceSet = 39
-        objtypeLast = 39 'always set to last type of object
+        objtypeCVTransient = 40
+        objtypePRVTransient = 41
+        objtypeFCVTransient = 42
+        objtypePSVTransient = 43
+        objtypeLast = 43 'always set to last type of object
     End Enum
     Friend Enum PipeDrawModeEnum
         Line = 0
@@ -2494,59 +2498,59 @@ Module COMPDATA
 
         Select Case GlobalMod.FORMMenus.MDIStyle
             Case C1.Win.C1Command.VisualStyle.Classic
-                Dim Renderer As New RENVEVIAToolstripRendererSystem
+                Dim Renderer As New AFTToolstripRendererSystem
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.Office2003Blue
-                Dim Renderer As New RENVEVIAToolstripRendererOffice2003Blue
+                Dim Renderer As New AFTToolstripRendererOffice2003Blue
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.Office2003Olive
-                Dim Renderer As New RENVEVIAToolstripRendererOffice2003Olive
+                Dim Renderer As New AFTToolstripRendererOffice2003Olive
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.Office2003Silver
-                Dim Renderer As New RENVEVIAToolstripRendererOffice2003Silver
+                Dim Renderer As New AFTToolstripRendererOffice2003Silver
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.Office2007Black
-                Dim Renderer As New RENVEVIAToolstripRendererOffice2007Black
+                Dim Renderer As New AFTToolstripRendererOffice2007Black
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.Office2007Blue
-                Dim Renderer As New RENVEVIAToolstripRendererOffice2007Blue
+                Dim Renderer As New AFTToolstripRendererOffice2007Blue
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.Office2007Silver
-                Dim Renderer As New RENVEVIAToolstripRendererOffice2007Silver
+                Dim Renderer As New AFTToolstripRendererOffice2007Silver
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.Office2010Black
-                Dim Renderer As New RENVEVIAToolstripRendererOffice2010Black
+                Dim Renderer As New AFTToolstripRendererOffice2010Black
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.Office2010Blue
-                Dim Renderer As New RENVEVIAToolstripRendererOffice2010Blue
+                Dim Renderer As New AFTToolstripRendererOffice2010Blue
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.Office2010Silver
-                Dim Renderer As New RENVEVIAToolstripRendererOffice2010Silver
+                Dim Renderer As New AFTToolstripRendererOffice2010Silver
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.OfficeXP
-                Dim Renderer As New RENVEVIAToolstripRendererXP
+                Dim Renderer As New AFTToolstripRendererXP
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.System
-                Dim Renderer As New RENVEVIAToolstripRendererSystem
+                Dim Renderer As New AFTToolstripRendererSystem
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case C1.Win.C1Command.VisualStyle.WindowsXP
-                Dim Renderer As New RENVEVIAToolstripRendererXP
+                Dim Renderer As New AFTToolstripRendererXP
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
             Case Else
-                Dim Renderer As New RENVEVIAToolstripRendererOffice2010Silver
+                Dim Renderer As New AFTToolstripRendererOffice2010Silver
                 HeaderColor = Renderer.ColorTable.ToolStripGradientBegin
                 FixedColor = Renderer.ColorTable.ToolStripGradientBegin
         End Select
@@ -3299,7 +3303,7 @@ Module COMPDATA
 
     End Sub
 
-    Public Sub SetListIndexToUnits(ByRef ListBox As RENVEVIAComboBox, ByRef InputUnits As String)
+    Public Sub SetListIndexToUnits(ByRef ListBox As AFTComboBox, ByRef InputUnits As String)
 
         ' Sets the list box index to the appropriate unit. This function is really to set the
         ' list box index to the appropriate unit when in SI or user unit system.  If in BE unit
@@ -3463,7 +3467,7 @@ Module COMPDATA
 
         If (JctObj(JctIndex) Is Nothing) Then Exit Sub
 
-        Dim GoJct As RENVEVIADiagramJunction = JctObj(JctIndex).GoJunction
+        Dim GoJct As AFTDiagramJunction = JctObj(JctIndex).GoJunction
 
         Dim PipeIndex As Integer, FromJctIndex As Integer, ToJctIndex As Integer, JctType As Integer,
             JctTypeIndex As Integer, NumberOfSuchType As Integer, JctIndx As Integer, JctPumpIndex As Integer, DelInputStat As Boolean
@@ -3475,11 +3479,11 @@ Module COMPDATA
 
             If RemoveGoJunction Then
 
-                For Each GoPipe As RENVEVIADiagramPipe In GoJct.DestinationLinks
+                For Each GoPipe As AFTDiagramPipe In GoJct.DestinationLinks
                     GoJct.Port.RemoveLink(GoPipe)
                     GoPipe.FromPort = Nothing
                 Next
-                For Each GoPipe As RENVEVIADiagramPipe In GoJct.SourceLinks
+                For Each GoPipe As AFTDiagramPipe In GoJct.SourceLinks
 
                     GoJct.Port.RemoveLink(GoPipe)
                     GoPipe.ToPort = Nothing
@@ -3487,7 +3491,7 @@ Module COMPDATA
                 Next
                 GoJct.RemoveHexLink()
                 If Not GoJct.Document Is Nothing Then
-                    GoJct.Document.Remove(GoJct.RENVEVIALabel)
+                    GoJct.Document.Remove(GoJct.AFTLabel)
                     GoJct.Document.Remove(GoJct)
                 End If
 
@@ -3888,7 +3892,7 @@ Module COMPDATA
             For JctIndex = 1 To GlobalMod.MaxJctIndex
                 If Not GlobalMod.JctObj(JctIndex).GoJunction Is Nothing Then
                     If Not GlobalMod.JctObj(JctIndex).GoJunction.Document Is Nothing Then
-                        GlobalMod.JctObj(JctIndex).GoJunction.Document.Remove(GlobalMod.JctObj(JctIndex).GoJunction.RENVEVIALabel)
+                        GlobalMod.JctObj(JctIndex).GoJunction.Document.Remove(GlobalMod.JctObj(JctIndex).GoJunction.AFTLabel)
                         GlobalMod.JctObj(JctIndex).GoJunction.Document.Remove(GlobalMod.JctObj(JctIndex).GoJunction)
                     End If
                 End If

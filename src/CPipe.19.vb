@@ -160,8 +160,8 @@ Partial Class CPipe
         Next i
         ' A new link object replaces the removed one. It is pointed back at this pipe before its
         ' points are added.
-        mGoPipe = New RENVEVIADiagramPipe("")
-        mGoPipe.RENVEVIAPipe = Me
+        mGoPipe = New AFTDiagramPipe("")
+        mGoPipe.AFTPipe = Me
         For i = 0 To ReversedPipes.Length - 1
             CType(mGoPipe.RealLink, Northwoods.Go.GoStroke).AddPoint(ReversedPipes(i))
         Next

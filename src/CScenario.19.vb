@@ -6,7 +6,6 @@ Imports RENVEVIADiagramControl
 
 Partial Friend Class CScenario
 
-	Public Property DisconnectedFlag As Boolean
 
 	Public Sub UpdateCurrentScenarioGSCCtrl(Optional ByRef ForceFullBuild As Boolean = False)
 
@@ -230,8 +229,8 @@ Partial Friend Class CScenario
 				JctObj(NewJctIndex).Number = NewJctNumber
 				LoadAndSetupJctIcon(NewJctIndex, FORMWorkspace.DiagramWS, True, 0)
 				SetupObjectLabel(JctObj(NewJctIndex).GoJunction)
-				JctObj(NewJctIndex).GoJunction.RENVEVIALabel.Text = JctObj(NewJctIndex).LabelText
-				JctObj(NewJctIndex).GoJunction.RENVEVIAAlignLabel(RENVEVIADiagramAlign.TopCenter)
+				JctObj(NewJctIndex).GoJunction.AFTLabel.Text = JctObj(NewJctIndex).LabelText
+				JctObj(NewJctIndex).GoJunction.AFTAlignLabel(AFTDiagramAlign.TopCenter)
 				JctObj(NewJctIndex).UpdateJctLabel(True)
 				FORMWorkspace.MorphJunction(JctObj(CurJctIndex), JctObj(NewJctIndex))
 				NewJctIndex = MaxJctIndex

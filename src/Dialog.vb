@@ -23,13 +23,13 @@ Module Dialog
     ''' </summary>
     Public Sub SaveOutputPDFFile(ByVal FileName As String)
         Dim LocalPrintForm As New PrinterForm
-        Dim LocalDiagram As New AFTDiagram
+        Dim LocalDiagram As New RENVEVIADiagram
         Dim LocalPrintFormat As PrintFormatProps = FORMOutput.PrintFormat
         Dim TopMargin As Single = 10 ' mm default first time page 1
         FORMOutput.SetupPrintFormatting()
 
-        LocalDiagram.AFTCustomPagePrinting = True
-        LocalDiagram.AFTCustomPrintSectionNewPage = LocalPrintFormat.PrintSectionNewPage
+        LocalDiagram.RENVEVIACustomPagePrinting = True
+        LocalDiagram.RENVEVIACustomPrintSectionNewPage = LocalPrintFormat.PrintSectionNewPage
 
         ' The model data sections come first and use the output window's font.
         If LocalPrintFormat.PrintModelDataExtra = True Then
@@ -45,11 +45,11 @@ Module Dialog
 
         LocalDiagram.Document.Add(New Northwoods.Go.GoText)
 
-        LocalDiagram.AFTPageConfiguration = PrintPageConfigs(3).Clone
-        LocalDiagram.AFTPageConfiguration.Filename = FileName
-        LocalDiagram.AFTPageConfiguration.ExportAs = ExportEnum.pdf
+        LocalDiagram.RENVEVIAPageConfiguration = PrintPageConfigs(3).Clone
+        LocalDiagram.RENVEVIAPageConfiguration.Filename = FileName
+        LocalDiagram.RENVEVIAPageConfiguration.ExportAs = ExportEnum.pdf
         LocalDiagram.Print()
-        PrintPageConfigs(3) = LocalDiagram.AFTPageConfiguration.Clone
+        PrintPageConfigs(3) = LocalDiagram.RENVEVIAPageConfiguration.Clone
     End Sub
 
     ''' <summary>
@@ -2395,7 +2395,7 @@ NextGeneralInfo:
         ' Set before reading so that a freshly opened model does not ask to be saved.
         ModelSavedFlag = True
         If Not ErrorTrap Then On Error GoTo 0
-        FORMWorkspace.DiagramWS.AFTClear()
+        FORMWorkspace.DiagramWS.RENVEVIAClear()
         OpenBuildFile(ErrorFlag)
         If EXE_Mode Then On Error Resume Next
         ' Only a successful read updates captions, labels and the recent-files list.

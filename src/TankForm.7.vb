@@ -25,7 +25,7 @@ Partial Friend Class TankForm
 		If R_D > 0.5 Then
 			SS = "r/D ratios above 0.5 are not physically possible."
 			SS = SS & " Please select an r/D ratio between 0 and 0.5."
-			MsgBox(Prompt:=SS, Buttons:=MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, Title:=RENVEVIAAppName)
+			MsgBox(Prompt:=SS, Buttons:=MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, Title:=AFTAppName)
 		End If
 
 		' An exact zero is a sharp edge and returns K = 0.5, the same value as the lower end
@@ -413,7 +413,7 @@ Partial Friend Class TankForm
 			Dim SS As String
 			SS = "Cannot change density because the current model is for a constant density."
 			SS = SS & " Variable density can be selected in the System Properties window."
-			MsgBox(Prompt:=SS, Buttons:=MsgBoxStyle.Information Or MsgBoxStyle.OkOnly, Title:=RENVEVIAAppName)
+			MsgBox(Prompt:=SS, Buttons:=MsgBoxStyle.Information Or MsgBoxStyle.OkOnly, Title:=AFTAppName)
 			KeyCode = 0
 		End If
 
@@ -425,7 +425,7 @@ Partial Friend Class TankForm
 			Dim SS As String
 			SS = "Cannot change density because the current model is for a constant density."
 			SS = SS & " Variable density can be selected in the System Properties window."
-			MsgBox(Prompt:=SS, Buttons:=MsgBoxStyle.Information Or MsgBoxStyle.OkOnly, Title:=RENVEVIAAppName)
+			MsgBox(Prompt:=SS, Buttons:=MsgBoxStyle.Information Or MsgBoxStyle.OkOnly, Title:=AFTAppName)
 			' Setting the character to 0 discards the typed key.
 			KeyAscii = 0
 		End If
@@ -600,8 +600,8 @@ Partial Friend Class TankForm
 		'--------------------------------------------------------------
 		With CMB_TransientModel
 			If Not .SelectedItem Is Nothing Then
-				PreviousOption = .RENVEVIAListSelectedValue
-				If .RENVEVIAListSelectedValue >= 0 Then
+				PreviousOption = .AFTListSelectedValue
+				If .AFTListSelectedValue >= 0 Then
 					PreviousSelection = .SelectedItem.Name
 				End If
 			End If
@@ -622,17 +622,17 @@ Partial Friend Class TankForm
 					'Set the value of options to invalid (select none)
 					With CMB_TransientModel
 						If Not .SelectedItem Is Nothing Then
-							PreviousOption = .RENVEVIAListSelectedValue
+							PreviousOption = .AFTListSelectedValue
 						End If
 						.BindStart()
-						.RENVEVIAListAdd("None", 0)
-						.RENVEVIAListAdd("Liquid Surface Elevation", 1)
-						.RENVEVIAListAdd("Surface Pressure", 2)
+						.AFTListAdd("None", 0)
+						.AFTListAdd("Liquid Surface Elevation", 1)
+						.AFTListAdd("Surface Pressure", 2)
 						.BindEnd()
 						If PreviousOption >= 0 Then
-							.SelectedItem = .RENVEVIAList(.RENVEVIAListGetIndex(PreviousOption))
+							.SelectedItem = .AFTList(.AFTListGetIndex(PreviousOption))
 						Else
-							.SelectedItem = .RENVEVIAList(0)
+							.SelectedItem = .AFTList(0)
 						End If
 					End With
 				End If
@@ -642,22 +642,22 @@ Partial Friend Class TankForm
 
 				With CMB_TransientModel
 					.BindStart()
-					.RENVEVIAListAdd("None", 0)
+					.AFTListAdd("None", 0)
 					' A surface-pressure transient is offered only when the surface pressure
 					' is known initially.
-					If CHK_KnownInitial_SurfacePressure.CheckState = CheckState.Checked Then .RENVEVIAListAdd("Surface Pressure", 2)
+					If CHK_KnownInitial_SurfacePressure.CheckState = CheckState.Checked Then .AFTListAdd("Surface Pressure", 2)
 					.BindEnd()
-					.SelectedItem = .RENVEVIAList(0)
+					.SelectedItem = .AFTList(0)
 				End With
 
 			Case 2
 
 				With CMB_TransientModel
 					.BindStart()
-					.RENVEVIAListAdd("None", 0)
-					.RENVEVIAListAdd("Relief Pressure", 3)
+					.AFTListAdd("None", 0)
+					.AFTListAdd("Relief Pressure", 3)
 					.BindEnd()
-					.SelectedItem = .RENVEVIAList(0)
+					.SelectedItem = .AFTList(0)
 				End With
 
 		End Select

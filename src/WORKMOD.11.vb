@@ -20,7 +20,7 @@ Imports C1.C1List
 
 Partial Module WORKMOD
 
-    Public Sub WorkspacePasteCut(wrkspace As AFTDiagram, offset As ProcessClipStrOffsetEnum, increment As Integer) ' Increment parameter not used here
+    Public Sub WorkspacePasteCut(wrkspace As RENVEVIADiagram, offset As ProcessClipStrOffsetEnum, increment As Integer) ' Increment parameter not used here
 
         Dim ClipStr As String
         Dim errorflag As Integer
@@ -139,7 +139,7 @@ Partial Module WORKMOD
 
 
 
-    Public Sub UpdateViewSettings(Settings As COMPDATA.WorkspaceInfo, Vw As AFTDiagram, Optional ByVal old_WorkPref As COMPDATA.WorkspaceInfo = Nothing, Optional ByVal UpdateImages As Boolean = True)
+    Public Sub UpdateViewSettings(Settings As COMPDATA.WorkspaceInfo, Vw As RENVEVIADiagram, Optional ByVal old_WorkPref As COMPDATA.WorkspaceInfo = Nothing, Optional ByVal UpdateImages As Boolean = True)
 
         Dim gridchanged As Boolean = False
         Dim i As Integer
@@ -196,7 +196,7 @@ Partial Module WORKMOD
 
 
 
-        Vw.AFTGridLineColor = Settings.GridColor()
+        Vw.RENVEVIAGridLineColor = Settings.GridColor()
 
         Vw.Font = Settings.Font
 
@@ -248,11 +248,11 @@ Partial Module WORKMOD
 
         ' Any draw mode other than Orthogonal or Isometric draws pipes as straight lines.
         If WorkspacePref.PipeDrawMode = PipeDrawModeEnum.Orthogonal Then
-            Vw.AFTPipeDrawStyle = AFTDiagram.AFTPipeDrawStyleEnum.Orthogonal
+            Vw.RENVEVIAPipeDrawStyle = RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Orthogonal
         ElseIf WorkspacePref.PipeDrawMode = PipeDrawModeEnum.Isometric Then
-            Vw.AFTPipeDrawStyle = AFTDiagram.AFTPipeDrawStyleEnum.Isometric
+            Vw.RENVEVIAPipeDrawStyle = RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Isometric
         Else
-            Vw.AFTPipeDrawStyle = AFTDiagram.AFTPipeDrawStyleEnum.Line
+            Vw.RENVEVIAPipeDrawStyle = RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Line
         End If
 
         ' UpdateImages can be passed as False to skip refreshing junction images.
@@ -264,7 +264,7 @@ Partial Module WORKMOD
     End Sub
 
 
-    Public Sub WorkspaceUndo(wrkspace As AFTDiagram)
+    Public Sub WorkspaceUndo(wrkspace As RENVEVIADiagram)
 
         Dim Cancel As Boolean
 
@@ -350,7 +350,7 @@ Partial Module WORKMOD
 
     End Sub
 
-    Private Sub WorkspaceUndoCut(wrkspace As AFTDiagram)
+    Private Sub WorkspaceUndoCut(wrkspace As RENVEVIADiagram)
         Dim ClipStr As String
         Dim ClipFormat, errorflag As Integer
         Dim errstr As String
@@ -439,7 +439,7 @@ Partial Module WORKMOD
 
     End Sub
 
-    Private Sub WorkspaceUndoDelete(wrkspace As AFTDiagram)
+    Private Sub WorkspaceUndoDelete(wrkspace As RENVEVIADiagram)
 
         Dim ClipStr As String
         Dim ClipFormat, errorflag As Integer
@@ -693,7 +693,7 @@ Partial Module WORKMOD
         Call Lock_Object(CInt((GetLockState() = 1)))
         ' Undo is cleared so no edit can be undone across a change of lock state.
         GlobalMod.FORMWorkspace.UndoFlag = editEnum.EditNone
-        GlobalMod.FORMWorkspace.DiagramWS.AFTReSelectPipes()
+        GlobalMod.FORMWorkspace.DiagramWS.RENVEVIAReSelectPipes()
 
     End Sub
 
