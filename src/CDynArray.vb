@@ -51,15 +51,9 @@ Friend Class CDynArray
         If Not Source Is Nothing Then mvarElements.AddRange(Source.mvarElements)
     End Sub
 
-    ' The elements joined by the separator (1 tab, 2 comma, else a space), led by their count
-    ' when WithCount is set.
+    ' The elements comma separated, led by their count when WithCount is set, as the scenario
+    ' lines read them back.
     Public Function BuildDataString(Optional ByVal SepType As Integer = 2, Optional ByVal WithCount As Boolean = True) As String
-        Dim Sep As String
-        Select Case SepType
-            Case 1 : Sep = vbTab
-            Case 2 : Sep = ","
-            Case Else : Sep = " "
-        End Select
         Dim Parts As New List(Of String)
         If WithCount Then Parts.Add(ToSTR(mvarElements.Count))
         For Each v As Object In mvarElements
@@ -69,7 +63,7 @@ Friend Class CDynArray
                 Parts.Add(CDecimalWrite(ToSTR(CDbl(v))))
             End If
         Next v
-        Return String.Join(Sep, Parts)
+        Return String.Join(",", Parts)
     End Function
 
 End Class
