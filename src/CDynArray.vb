@@ -59,6 +59,8 @@ Friend Class CDynArray
         For Each v As Object In mvarElements
             If TypeOf v Is String Then
                 Parts.Add(RemoveFluidComma(CStr(v), "", True))
+            ElseIf TypeOf v Is Integer Or TypeOf v Is Long Or TypeOf v Is Short Then
+                Parts.Add(ToSTR(CLng(v)))
             Else
                 Parts.Add(CDecimalWrite(ToSTR(CDbl(v))))
             End If
