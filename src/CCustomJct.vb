@@ -40,7 +40,7 @@ Friend Class CCustomJct
             Exit Sub
         End If
         If Len(CustomData) > 0 Then
-            Dim IPos As Integer = 1
+            Dim IPos As Integer = IIf(Left(CustomData, 1) = ",", 2, 1)
             Call InternalJctObj.ParseJctTypeData(CustomData, IPos, sepTypeEnum.SepTypeComma, True, DataVersion, ErrFlag)
             If ErrFlag <> 0 Then ErrString = "The data of " & CustomName & " could not be read."
         End If

@@ -323,8 +323,9 @@ Friend MustInherit Class CJctTypeBase
     Public Overridable Sub CopyJctTypeFrom(ByRef OtherJct As CJctCommon, Optional ByRef CopyLevel As Integer = 0)
         Dim Other As CJctTypeBase = TryCast(OtherJct.SpecificJunctionType, CJctTypeBase)
         If Other Is Nothing OrElse Not Other.GetType Is Me.GetType Then Exit Sub
+        ' The type data starts with a comma (it follows the common data in a model file line).
         Dim DataString As String = Other.BuildJctTypeData(False)
-        Dim IPos As Integer = 1, ErrFlag As Integer
+        Dim IPos As Integer = 2, ErrFlag As Integer
         ClearConstraints()
         Call ParseJctTypeData(DataString, IPos, sepTypeEnum.SepTypeComma, False, JctTypeVerNum, ErrFlag)
     End Sub
