@@ -403,7 +403,7 @@ Friend MustInherit Class CJctTypeBase
         Dim Names() As String = FieldNames
         Dim Lines(Names.Length) As String
         For i As Integer = 1 To Names.Length
-            Lines(i) = Names(i - 1) & " = " & GetField(i)
+            Lines(i) = Names(i - 1) & "= " & GetField(i)
         Next i
         NumJctTypePopUpLines = Names.Length
         Return Lines
