@@ -29,7 +29,7 @@ Friend Class CHTResistance
     End Sub
 
     ' The layer's thickness in feet, as entered or as the solver takes it from the database.
-    Public ReadOnly Property HTResistance(ByVal diaChangeType As diaChangeEnum) As Single
+    Default Public ReadOnly Property HTResistance(ByVal diaChangeType As diaChangeEnum) As Single
         Get
             Select Case diaChangeType
                 Case diaChangeEnum.diaSolver, diaChangeEnum.diaSolverReduced

@@ -56,7 +56,7 @@ Module AdditionalLossClass
             End Get
         End Property
 
-        Public ReadOnly Property AddLoss(ByVal Index As Integer) As CAddLoss.addlossCatEnum
+        Default Public ReadOnly Property AddLoss(ByVal Index As Integer) As CAddLoss.addlossCatEnum
             Get
                 Return Category(Index)
             End Get

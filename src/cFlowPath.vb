@@ -38,6 +38,14 @@ Friend Class cFlowPath
         End Get
     End Property
 
+    ' The pipe numbers, from 1.
+    Default Public ReadOnly Property PipeTag(ByVal Index As Integer) As Integer
+        Get
+            If Index < 1 Or Index > mvarPipeTags.Count Then Return 0
+            Return mvarPipeTags(Index - 1)
+        End Get
+    End Property
+
     ' Indexes in the current scenario, from 1.
     Public ReadOnly Property PipeIndex(ByVal Index As Integer) As Integer
         Get
