@@ -1,0 +1,31 @@
+Option Compare Text
+Option Strict Off
+Option Explicit On
+''' <summary>
+''' GlobalMod, the globals typed with the program's windows and helper objects that MDI_Form and
+''' StartForm create: the primary windows, the controls window, the dialogs shown during a run,
+''' the language, string and transient output objects.
+''' </summary>
+Partial Public Module GlobalMod
+
+    '--- The five primary windows (PRIMARY.GetPrimaryForm maps 1 to 5 onto them)
+    Public FORMWorkspace As WorkspaceForm
+    Public FORMInput As InputForm
+    Public FORMOutput As OutputForm
+    Public FormGraphTabber As GraphTabber
+    Public FORMVisual As VisualForm
+
+    '--- Other windows
+    Public FORMMDIControls As MDIControls
+    Public FORMGraphFormatting As GraphFormattingForm
+    Public FORMIterate As IterateForm
+    Public FormChecklist As CheckListForm
+    Public FormOverview As WrkspaceOV
+    Public FormGlobalMesssage As CancelForm
+
+    '--- Objects
+    Public LanguageObj As CLanguage
+    Public StringObj As clsString
+    Public TransOutFile As CTransientOutput
+
+End Module
