@@ -5,7 +5,7 @@ Option Explicit On
 ''' GlobalMod, the globals typed with the program's own classes: the model's junctions and pipes,
 ''' the per-type junction lists, the paths, the main window and the graph windows.
 ''' </summary>
-Partial Public Module GlobalMod
+Partial Module GlobalMod
 
     '--- The model (index 0 is a working object; 1 to MaxJctIndex / MaxPipeIndex are the model)
     Public JctObj() As CJctCommon

@@ -6,7 +6,7 @@ Option Explicit On
 ''' StartForm create: the primary windows, the controls window, the dialogs shown during a run,
 ''' the language, string and transient output objects.
 ''' </summary>
-Partial Public Module GlobalMod
+Partial Module GlobalMod
 
     '--- The five primary windows (PRIMARY.GetPrimaryForm maps 1 to 5 onto them)
     Public FORMWorkspace As WorkspaceForm

@@ -6,7 +6,7 @@ Option Explicit On
 ''' what needs no class of the program; GlobalMod.2.vb and GlobalMod.3.vb hold the globals typed
 ''' with the program's classes and windows.
 ''' </summary>
-Partial Public Module GlobalMod
+Partial Module GlobalMod
 
     '--- Run state
     ''' <summary>True when errors are trapped by the routines' own handlers (set by StartForm).</summary>
@@ -151,6 +151,7 @@ Partial Public Module GlobalMod
     Public geJctShowOnWorkspaceComboText As String = ""
     Public gePipeInitialFlowComboText As String = ""
     Public gePipeShowOnWorkspaceComboText As String = ""
+    Public gePipeLossesComboText As String = ""
 
     '--- Constants
     Public Const FLAG_OFF As Integer = 0
@@ -174,6 +175,10 @@ Partial Public Module GlobalMod
     Public Enum StagStaticTypeEnum
         [Static] = 0
         Stagnation = 1
+    End Enum
+
+    Public Enum AbsoluteTimeEnum
+        isAtBeginning = 0
     End Enum
 
     Public Enum AFTTypeEnum
@@ -262,11 +267,6 @@ Partial Public Module GlobalMod
         Chempakon = 1
     End Enum
 
-    Public Enum clsFormConst
-        BCTypes = 0
-        CalcStatus = 1
-    End Enum
-
     Public Enum CompDataEnum
         lastComp = 30
     End Enum
@@ -303,6 +303,10 @@ Partial Public Module GlobalMod
         TYPE_Pump = 3
     End Enum
 
+    Public Enum ConstantDensityEnum
+        [Constant] = 0
+    End Enum
+
     Public Enum ConstantDensitySettingEnum
         DetermineDensityEachIteration = 0
     End Enum
@@ -328,6 +332,22 @@ Partial Public Module GlobalMod
         ImpDiaLicense = 3
         ImpDiaFixed = 4
         pctonstantValue = 5
+    End Enum
+
+    Public Enum ControlValveControlsEnum
+        ControlPressure = 0
+        ControlFlow = 1
+    End Enum
+
+    Public Enum ControlValveLossEnum
+        ControlValveKv = 0
+    End Enum
+
+    Public Enum ControlValveTypeEnum
+        BallValve = 0
+        GateValve = 1
+        CntrlValveClosure = 2
+        CntrlValveFlow = 3
     End Enum
 
     Public Enum CopyObjectEnum
@@ -461,6 +481,13 @@ Partial Public Module GlobalMod
     Public Enum cvoverrideStateEnum
         cvoverrideStateNormal = 0
         cvoverrideStateOverrideActive = 1
+    End Enum
+
+    Public Enum cvtypeEnum
+        cvtypePRV_Old = 0
+        cvtypePRV_Mid = 1
+        cvtypeHeader = 2
+        cvtypeFlow_Old = 3
     End Enum
 
     Public Enum DatabaseLocationEnum
@@ -687,6 +714,10 @@ Partial Public Module GlobalMod
         msValveClosureAnalysis = 0
     End Enum
 
+    Public Enum eTransientSpecialConditions
+        TransientNoSpecialCondition = 0
+    End Enum
+
     Public Enum EUSERDX
         custtypeThreeWayValve = 0
         JctLossTypeCv = 1
@@ -727,6 +758,12 @@ Partial Public Module GlobalMod
         eventValvePercentOpen = 26
         eventValveCv = 27
         eventValveKv = 28
+    End Enum
+
+    Public Enum EventOnOffEnum
+        eventIsOff = 0
+        eventIsTrigger = 1
+        eventIsActiveOrAlarm = 2
     End Enum
 
     Public Enum EventOperatorEnum
@@ -812,6 +849,10 @@ Partial Public Module GlobalMod
         pressuretypePSI = 1
     End Enum
 
+    Public Enum FormulaCurveFitEnum
+        cftpolynomial = 0
+    End Enum
+
     Public Enum gendebugEnum
         gendebugNone = 0
         gendebugStatup = 1
@@ -861,6 +902,15 @@ Partial Public Module GlobalMod
         gscAccessUnavailable = 0
         gscAccessIgnore = 1
         gscAccessUse = 2
+    End Enum
+
+    Public Enum HEATTransferMethodEnum
+        heatMethodNone = 0
+        heatMethodAdiabatic = 1
+        heatMethodConstantFlux = 2
+        heatMethodConstantRate = 3
+        heatMethodConvection = 4
+        heatMethodConvectionFlux = 5
     End Enum
 
     Public Enum HeatTransferModelEnum
@@ -924,6 +974,14 @@ Partial Public Module GlobalMod
 
     Public Enum JctEnum
         jctThreeWayValve = 0
+    End Enum
+
+    Public Enum JctFlowKnowPositionEnum
+        jhead = 0
+    End Enum
+
+    Public Enum JctHeatExchSpecialConditionEnum
+        [Constant] = 0
     End Enum
 
     Public Enum JctLossTypes
@@ -1531,6 +1589,20 @@ Partial Public Module GlobalMod
         fmassflowrate = 0
     End Enum
 
+    Public Enum Pipe_Roughness_Type
+        Pipe_XX_Roughness = 0
+        Pipe_XX_Absolute_Roughness = 1
+        Pipe_XX_Relative = 2
+        Pipe_XX_Smooth = 3
+        Pipe_XX_Chezy_Coeff = 4
+        Pipe_XX_User_Friction = 5
+        Pipe_XX_Frictionless = 6
+        Pipe_XX_Material = 7
+        Pipe_XX_CIP_Formula = 8
+        Pipe_XX_Roughness_Coeff = 9
+        Pipe_XX_Panhandle_A = 10
+    End Enum
+
     Public Enum Pipe_Status
         pipeOK = 0
         pipeUserCLOSED = 1
@@ -1745,6 +1817,10 @@ Partial Public Module GlobalMod
         BHP = 0
     End Enum
 
+    Public Enum PumpSlurryDerateMethodEnum
+        UserLosses = 0
+    End Enum
+
     Public Enum pumpsumOutputEnum
         pumpsumIdealPower = 0
         pumpsumPumpEff = 1
@@ -1795,6 +1871,17 @@ Partial Public Module GlobalMod
 
     Public Enum PumpTransientModelEnum
         NO_MODEL = 0
+    End Enum
+
+    Public Enum PumpType
+        FixedFlow = 0
+        FixedMassFlow = 1
+        PumpTypeCurve = 2
+        PumpTypeFixedVol = 3
+        PumpTypeFixedMass = 4
+        PumpTypeFixedHead = 5
+        PumpTypeFixedPress = 6
+        PumpTypeFixedCompRatio = 7
     End Enum
 
     Public Enum PumpTypeEnum
@@ -1892,10 +1979,6 @@ Partial Public Module GlobalMod
     Public Enum scaletableEnum
         scaletablePower = 0
         scaletableCv = 1
-    End Enum
-
-    Public Enum ScenarioObjects
-        JctOrPipe = 0
     End Enum
 
     Public Enum SelectListRangeEnum
@@ -2210,10 +2293,6 @@ Partial Public Module GlobalMod
         valveK = 0
     End Enum
 
-    Public Enum Valves
-        ValveTypeEnum = 0
-    End Enum
-
     Public Enum valveSourceEnum
         valveSourceUser = 0
         valveSourceDarby3K = 1
@@ -2237,6 +2316,10 @@ Partial Public Module GlobalMod
         vpNeitherSpecifiesRhoVp = 2
         vpBothNodesSpecifyVp = 3
         VarPropsBulk = 4
+    End Enum
+
+    Public Enum VariablePropertiesTypeEnum
+        IncompressibleLiquid = 0
     End Enum
 
     Public Enum VariablePropertyState
