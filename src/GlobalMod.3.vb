@@ -28,4 +28,22 @@ Partial Module GlobalMod
     Public StringObj As clsString
     Public TransOutFile As CTransientOutput
 
+    ''' <summary>
+    ''' A pump station of the pump-versus-system graph: its pump, its inlet and outlet junctions and
+    ''' the heads at each flow point, 1 to NumFlowPoints, with the station piping loss curve.
+    ''' </summary>
+    Public Class PumpStationClass
+        Public PumpJctIndex As Integer
+        Public GroupIndex As Integer
+        Public InletJctIndex As Integer
+        Public OutletJctIndex As Integer
+        Public NumFlowPoints As Integer
+        Public FlowPoint() As Double
+        Public PipingdH() As Double
+        Public dEGL() As Double
+        Public PumpdH() As Double
+        Public SystemdH() As Double
+        Public PumpStationPipingdP As CRawDataSet
+    End Class
+
 End Module
