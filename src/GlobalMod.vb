@@ -524,8 +524,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum DisplayStatusEnum
+        alwaysHidden = -1
         userSelectable = 0
-        alwaysHidden = 1
     End Enum
 
     Public Enum DisplayTypeEnum
@@ -1874,44 +1874,44 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum PumpType
-        FixedFlow = 0
-        FixedMassFlow = 1
-        PumpTypeCurve = 2
-        PumpTypeFixedVol = 3
-        PumpTypeFixedMass = 4
-        PumpTypeFixedHead = 5
-        PumpTypeFixedPress = 6
-        PumpTypeFixedCompRatio = 7
+        PumpTypeCurve = 0
+        FixedFlow = 1
+        PumpTypeFixedVol = 1
+        FixedMassFlow = 2
+        PumpTypeFixedMass = 2
+        PumpTypeFixedHead = 3
+        PumpTypeFixedPress = 4
+        PumpTypeFixedCompRatio = 5
     End Enum
 
     Public Enum PumpTypeEnum
         ptnone = 0
-        ptConfigurationNumber = 1
-        JPPcompconst_PRESSURE_RISE = 2
-        JPPcompconst_HEAD_RISE = 3
-        JPPcompconst_VOL_FLOW = 4
-        JPPcompconst_MASS_FLOW = 5
-        JPPcompconst_MANUAL = 6
-        FIXED_FLOW = 7
-        FIXED_MASS_FLOW = 8
-        PumpTypeInterpolated = 9
-        PumpTypeFixed = 10
-        PumpTypeCurve = 11
-        PumpTypeVolFlow = 12
-        PumpTypeMassFlow = 13
-        PumpTypeFixedHeadRise = 14
-        PumpTypeFixedPressureRise = 15
-        PumpTypeFixedCompressionRatio = 16
-        TabularValues = 17
-        ArmaVarCNumbers = 18
-        KnownFlowVal = 19
-        KnownFlowHT = 20
-        CurveFit = 21
-        FlowPump = 22
-        WaterHammer = 23
-        FlowSquared = 24
-        ConstantPressure = 25
-        ConstantHead = 26
+        PumpTypeCurve = 0
+        PumpTypeVolFlow = 1
+        PumpTypeMassFlow = 2
+        PumpTypeFixedHeadRise = 3
+        PumpTypeFixedPressureRise = 4
+        PumpTypeFixedCompressionRatio = 5
+        ptConfigurationNumber = 6
+        JPPcompconst_PRESSURE_RISE = 7
+        JPPcompconst_HEAD_RISE = 8
+        JPPcompconst_VOL_FLOW = 9
+        JPPcompconst_MASS_FLOW = 10
+        JPPcompconst_MANUAL = 11
+        FIXED_FLOW = 12
+        FIXED_MASS_FLOW = 13
+        PumpTypeInterpolated = 14
+        PumpTypeFixed = 15
+        TabularValues = 16
+        ArmaVarCNumbers = 17
+        KnownFlowVal = 18
+        KnownFlowHT = 19
+        CurveFit = 20
+        FlowPump = 21
+        WaterHammer = 22
+        FlowSquared = 23
+        ConstantPressure = 24
+        ConstantHead = 25
     End Enum
 
     Public Enum pumptypesEnum
@@ -2336,12 +2336,12 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum VarOfInterestEnum
-        CFlow = 0
-        Mflow = 1
-        PPressure = 2
-        JHead = 3
-        HGLGrade = 4
-        EGLGrade = 5
+        PPressure = 6
+        EGLGrade = 9
+        HGLGrade = 10
+        JHead = 11
+        Mflow = 29
+        CFlow = 30
     End Enum
 
     Public Enum VersionNumbers
