@@ -161,6 +161,66 @@ Partial Module GlobalMod
     Public Const sepComma As sepTypeEnum = sepTypeEnum.SepTypeComma
     Public Const sepType_BackSlash As sepTypeEnum = sepTypeEnum.septypeBackSlash
 
+    '--- Pump model: pump types, control types, special conditions, transient timing, impeller
+    '--- variation (the pump types match PumpTypeEnum)
+    Public Const ptCurve As Integer = 0
+    Public Const ptAnalFlow As Integer = 1
+    Public Const ptAnalMassFlow As Integer = 2
+    Public Const ptAnalHeadRise As Integer = 3
+    Public Const ptAnalPress As Integer = 4
+    Public Const ptAnalPressRatio As Integer = 5
+    Public Const conNone As Integer = 0
+    Public Const conFlow As Integer = 1
+    Public Const conMassFlow As Integer = 2
+    Public Const conHead As Integer = 3
+    Public Const conPressure As Integer = 4
+    Public Const conSuctionHead As Integer = 5
+    Public Const conSuctionPressure As Integer = 6
+    Public Const ptpEGL As Integer = 1
+    ''' <summary>Index of the time units in ParameterData.PreferredUnits.</summary>
+    Public Const ptSeconds As Integer = 24
+    Public Const STNone As Integer = 0
+    Public Const STOutOfService As Integer = 1
+    Public Const STOutOfServiceNoThru As Integer = 2
+    Public Const transientAbsolute As Integer = 0
+    Public Const transientSingleEvent As Integer = 1
+    Public Const transientCyclicDoubleEvent As Integer = 2
+    Public Const transientSequentialDoubleEvent As Integer = 3
+    Public Const CONSTANT_IMPELLER_CONSTANT_SPEED As Integer = 0
+    Public Const IMPELLER_VARIATION_DIA_RATIO As Integer = 1
+    Public Const IMPELLER_VARIATION_SIZE As Integer = 2
+    Public Const NO As Integer = 0
+    Public Const YES As Integer = 1
+
+    '--- Junction settings: stagnation or static pressure, on/off, sizing level (-1 = none),
+    '--- property definition status (0 = undefined)
+    Public Const ConstStagnation As Integer = 0
+    Public Const ConstStatic As Integer = 1
+    Public Const ConstOff As Integer = 0
+    Public Const ConstOn As Integer = 1
+    Public Const ConstNone As Integer = -1
+    Public Const ConstCostRprt As Integer = 1
+    Public Const ConstCost As Integer = 2
+    Public Const ConstSized As Integer = 3
+    Public Const ConstUndefined As Integer = 0
+    Public Const ConstDefined As Integer = 1
+    Public Const InvalidObject As Integer = 0
+    Public Const ValidObject As Integer = 1
+
+    '--- Tolerance types of the solution and the raw data overwrite options
+    Public Const FTDEFAULT As Integer = 0
+    Public Const FTRELATIVE As Integer = 1
+    Public Const PTDEFAULT As Integer = 0
+    Public Const PTRELATIVE As Integer = 1
+    Public Const TEABSOLUTE As Integer = 0
+    Public Const TERELATIVE As Integer = 1
+    Public Const TEDEMAND As Integer = 2
+    Public Const RAW_DATA_NONE As Integer = 0
+    Public Const RAW_DATA_AS_IS As Integer = 1
+    Public Const RAW_DATA_REPLACE_ALL As Integer = 2
+    Public Const RAW_DATA_REPLACE_ONLY_CHILD_ONLY As Integer = 3
+    Public Const RAW_DATA_CANCELED As Integer = 4
+
     Public FormCancelGlobal As Form
 
     Public Enum customjctstatusEnum
