@@ -112,12 +112,12 @@ Partial Friend Class MDI_Form
             ' between leaves the layer hidden.
             Me.DockLayer.Visible = False
             Me.DockLayer.TabbedView1.BeginUpdate()
-            Me.DockLayer.GetDocument(PrimaryWindowEnum.WORKSPACE_WINDOW).Image = My.Resources.renvevia16_hammer
-            Me.DockLayer.GetDocument(PrimaryWindowEnum.MODEL_DATA_WINDOW).Image = My.Resources.renvevia16_Notebook_Blue_Details
-            Me.DockLayer.GetDocument(PrimaryWindowEnum.OUTPUT_WINDOW).Image = My.Resources.renvevia16_Datasheet_View
-            Me.DockLayer.GetDocument(PrimaryWindowEnum.GRAPH_RESULTS_WINDOW).Image = My.Resources.renvevia16_chart_curve
-            Me.DockLayer.GetDocument(PrimaryWindowEnum.VISUAL_REPORT_WINDOW).Image = My.Resources.renvevia16_eye
-            Me.DockLayer.GetDocument(PrimaryWindowEnum.FLOW_GRAPH_WINDOW).Image = My.Resources.renvevia16_Ruler
+            Me.DockLayer.GetDocument(PrimaryWindowEnum.WORKSPACE_WINDOW).Image = My.Resources.aft16_hammer
+            Me.DockLayer.GetDocument(PrimaryWindowEnum.MODEL_DATA_WINDOW).Image = My.Resources.aft16_Notebook_Blue_Details
+            Me.DockLayer.GetDocument(PrimaryWindowEnum.OUTPUT_WINDOW).Image = My.Resources.aft16_Datasheet_View
+            Me.DockLayer.GetDocument(PrimaryWindowEnum.GRAPH_RESULTS_WINDOW).Image = My.Resources.aft16_chart_curve
+            Me.DockLayer.GetDocument(PrimaryWindowEnum.VISUAL_REPORT_WINDOW).Image = My.Resources.aft16_eye
+            Me.DockLayer.GetDocument(PrimaryWindowEnum.FLOW_GRAPH_WINDOW).Image = My.Resources.aft16_Ruler
 
             '---- Initialize WORKSPACE_WINDOW
             FORMWorkspace = New WorkspaceForm
@@ -192,44 +192,44 @@ Partial Friend Class MDI_Form
             Graph.GraphIconsChanged = 24
 
             '---- Load checked/unchecked graph folder icons
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqGreenX)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqbrownX)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqRedX)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqblackX)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqpurpleX)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqOrangeX)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqdarkblueX)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqblueX)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqPinkX)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqOliveX)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqDarkOrangeX)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_graphfolderX)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqGreenX)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqbrownX)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqRedX)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqblackX)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqpurpleX)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqOrangeX)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqdarkblueX)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqblueX)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqPinkX)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqOliveX)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqDarkOrangeX)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_graphfolderX)
             '---- Load unchecked/unchecked graph folder icons
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqGreen)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqbrown)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqRed)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqblack)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqpurple)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqOrange)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqdarkblue)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqblue)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqPink)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqOlive)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqDarkOrange)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_graphfolder)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqGreen)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqbrown)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqRed)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqblack)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqpurple)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqOrange)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqdarkblue)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqblue)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqPink)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqOlive)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqDarkOrange)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_graphfolder)
             '---- load checked/unchecked graph folder icons with red checkmark
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqGreenedit)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqbrownedit)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqRededit)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqblackedit)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqpurpleedit)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqOrangeedit)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqdarkblueedit)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqblueedit)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqPinkedit)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqOliveedit)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_sqDarkOrangedit)
-            Graph.GraphIcons.Images.Add(My.Resources.renvevia16_graphfoldermulti)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqGreenedit)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqbrownedit)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqRededit)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqblackedit)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqpurpleedit)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqOrangeedit)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqdarkblueedit)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqblueedit)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqPinkedit)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqOliveedit)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_sqDarkOrangedit)
+            Graph.GraphIcons.Images.Add(My.Resources.aft16_graphfoldermulti)
 
             Me.GraphList = New GraphListUC
             Me.GraphList.Dock = DockStyle.Fill

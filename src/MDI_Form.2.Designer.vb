@@ -352,63 +352,63 @@ Partial Class MDI_Form
         '
         'tb_Workspace_Paste
         '
-        Me.tb_Workspace_Paste.Image = My.Resources.Resources.renvevia16_Paste
+        Me.tb_Workspace_Paste.Image = My.Resources.Resources.aft16_Paste
         Me.tb_Workspace_Paste.Name = "tb_Workspace_Paste"
         Me.tb_Workspace_Paste.ShortcutText = ""
         Me.tb_Workspace_Paste.Text = "&Paste"
         '
         'tb_GR_SelectGraphData
         '
-        Me.tb_GR_SelectGraphData.Image = My.Resources.Resources.renvevia16_table_edit
+        Me.tb_GR_SelectGraphData.Image = My.Resources.Resources.aft16_table_edit
         Me.tb_GR_SelectGraphData.Name = "tb_GR_SelectGraphData"
         Me.tb_GR_SelectGraphData.ShortcutText = ""
         Me.tb_GR_SelectGraphData.Text = "Select &Graph Parameters..."
         '
         'tb_gr_FormatQuick
         '
-        Me.tb_gr_FormatQuick.Image = My.Resources.Resources.renvevia16_chart_line_edit
+        Me.tb_gr_FormatQuick.Image = My.Resources.Resources.aft16_chart_line_edit
         Me.tb_gr_FormatQuick.Name = "tb_gr_FormatQuick"
         Me.tb_gr_FormatQuick.ShortcutText = ""
         Me.tb_gr_FormatQuick.Text = "&Quick Graph Formatting"
         '
         'tb_gr_Create
         '
-        Me.tb_gr_Create.Image = My.Resources.Resources.renvevia16_chart_bar_add
+        Me.tb_gr_Create.Image = My.Resources.Resources.aft16_chart_bar_add
         Me.tb_gr_Create.Name = "tb_gr_Create"
         Me.tb_gr_Create.ShortcutText = ""
         Me.tb_gr_Create.Text = "Add Graph To List"
         '
         'tb_gr_save
         '
-        Me.tb_gr_save.Image = My.Resources.Resources.renvevia16_Chart_Save
+        Me.tb_gr_save.Image = My.Resources.Resources.aft16_Chart_Save
         Me.tb_gr_save.Name = "tb_gr_save"
         Me.tb_gr_save.ShortcutText = ""
         Me.tb_gr_save.Text = "Update Graph"
         '
         'tb_gr_Load
         '
-        Me.tb_gr_Load.Image = My.Resources.Resources.renvevia16_GraphLoadTab
+        Me.tb_gr_Load.Image = My.Resources.Resources.aft16_GraphLoadTab
         Me.tb_gr_Load.Name = "tb_gr_Load"
         Me.tb_gr_Load.ShortcutText = ""
         Me.tb_gr_Load.Text = "Load Graph Item in Current Tab"
         '
         'tb_Gr_Rename
         '
-        Me.tb_Gr_Rename.Image = My.Resources.Resources.renvevia16_Label_Rename
+        Me.tb_Gr_Rename.Image = My.Resources.Resources.aft16_Label_Rename
         Me.tb_Gr_Rename.Name = "tb_Gr_Rename"
         Me.tb_Gr_Rename.ShortcutText = ""
         Me.tb_Gr_Rename.Text = "Rename Graph Item"
         '
         'tb_gr_delete
         '
-        Me.tb_gr_delete.Image = My.Resources.Resources.renvevia16_Delete
+        Me.tb_gr_delete.Image = My.Resources.Resources.aft16_Delete
         Me.tb_gr_delete.Name = "tb_gr_delete"
         Me.tb_gr_delete.ShortcutText = ""
         Me.tb_gr_delete.Text = "Delete Graph Item"
         '
         'tb_modelData
         '
-        Me.tb_modelData.Image = My.Resources.Resources.renvevia16_Notebook_Blue_Edit
+        Me.tb_modelData.Image = My.Resources.Resources.aft16_Notebook_Blue_Edit
         Me.tb_modelData.Name = "tb_modelData"
         Me.tb_modelData.ShortcutText = ""
         Me.tb_modelData.Text = "Model Data Control..."
@@ -419,7 +419,7 @@ Partial Class MDI_Form
         Me.ts_Edit_Global.CommandLinks.AddRange(New C1.Win.C1Command.C1CommandLink() {Me.tb_GE_GlobalPipeEditlink, Me.tb_GE_GlobalJunctionEditGEMlink})
         Me.ts_Edit_Global.DropDown = True
         Me.ts_Edit_Global.HideNonRecentLinks = False
-        Me.ts_Edit_Global.Image = My.Resources.Resources.renvevia16_globaledit
+        Me.ts_Edit_Global.Image = My.Resources.Resources.aft16_globaledit
         Me.ts_Edit_Global.Name = "ts_Edit_Global"
         Me.ts_Edit_Global.ShortcutText = ""
         Me.ts_Edit_Global.ShowToolTips = True
@@ -793,7 +793,7 @@ Partial Class MDI_Form
         '
         'tb_ModelDataPrint
         '
-        Me.tb_ModelDataPrint.Image = My.Resources.Resources.renvevia16_Print_Options
+        Me.tb_ModelDataPrint.Image = My.Resources.Resources.aft16_Print_Options
         Me.tb_ModelDataPrint.Name = "tb_ModelDataPrint"
         Me.tb_ModelDataPrint.ShortcutText = ""
         Me.tb_ModelDataPrint.Text = "Model Data Print Content..."
@@ -801,70 +801,70 @@ Partial Class MDI_Form
         '
         'tb_ModelDataCopy
         '
-        Me.tb_ModelDataCopy.Image = My.Resources.Resources.renvevia16_Copy
+        Me.tb_ModelDataCopy.Image = My.Resources.Resources.aft16_Copy
         Me.tb_ModelDataCopy.Name = "tb_ModelDataCopy"
         Me.tb_ModelDataCopy.ShortcutText = ""
         Me.tb_ModelDataCopy.Text = "Copy Data..."
         '
         'tb_ExpandAllInput
         '
-        Me.tb_ExpandAllInput.Image = My.Resources.Resources.renvevia16_Window_Tile_Horizontal
+        Me.tb_ExpandAllInput.Image = My.Resources.Resources.aft16_Window_Tile_Horizontal
         Me.tb_ExpandAllInput.Name = "tb_ExpandAllInput"
         Me.tb_ExpandAllInput.ShortcutText = ""
         Me.tb_ExpandAllInput.Text = "Expand All Tabs"
         '
         'tbWrkspaceHints
         '
-        Me.tbWrkspaceHints.Image = My.Resources.Resources.renvevia16_Help
+        Me.tbWrkspaceHints.Image = My.Resources.Resources.aft16_Help
         Me.tbWrkspaceHints.Name = "tbWrkspaceHints"
         Me.tbWrkspaceHints.ShortcutText = ""
         Me.tbWrkspaceHints.Text = "Hints"
         '
         'tb_Workspace_Undo
         '
-        Me.tb_Workspace_Undo.Image = My.Resources.Resources.renvevia16_Undo
+        Me.tb_Workspace_Undo.Image = My.Resources.Resources.aft16_Undo
         Me.tb_Workspace_Undo.Name = "tb_Workspace_Undo"
         Me.tb_Workspace_Undo.ShortcutText = ""
         Me.tb_Workspace_Undo.Text = "&Undo"
         '
         'tb_Workspace_Cut
         '
-        Me.tb_Workspace_Cut.Image = My.Resources.Resources.renvevia16_Cut
+        Me.tb_Workspace_Cut.Image = My.Resources.Resources.aft16_Cut
         Me.tb_Workspace_Cut.Name = "tb_Workspace_Cut"
         Me.tb_Workspace_Cut.ShortcutText = ""
         Me.tb_Workspace_Cut.Text = "Cu&t"
         '
         'tb_Workspace_Copy
         '
-        Me.tb_Workspace_Copy.Image = My.Resources.Resources.renvevia16_Copy
+        Me.tb_Workspace_Copy.Image = My.Resources.Resources.aft16_Copy
         Me.tb_Workspace_Copy.Name = "tb_Workspace_Copy"
         Me.tb_Workspace_Copy.ShortcutText = ""
         Me.tb_Workspace_Copy.Text = "&Copy"
         '
         'tb_Workspace_Duplicate
         '
-        Me.tb_Workspace_Duplicate.Image = My.Resources.Resources.renvevia16_dupe
+        Me.tb_Workspace_Duplicate.Image = My.Resources.Resources.aft16_dupe
         Me.tb_Workspace_Duplicate.Name = "tb_Workspace_Duplicate"
         Me.tb_Workspace_Duplicate.ShortcutText = ""
         Me.tb_Workspace_Duplicate.Text = "Dupl&icate"
         '
         'tb_Workspace_Delete
         '
-        Me.tb_Workspace_Delete.Image = My.Resources.Resources.renvevia16_Delete
+        Me.tb_Workspace_Delete.Image = My.Resources.Resources.aft16_Delete
         Me.tb_Workspace_Delete.Name = "tb_Workspace_Delete"
         Me.tb_Workspace_Delete.ShortcutText = ""
         Me.tb_Workspace_Delete.Text = "&Delete"
         '
         'tsbPoint
         '
-        Me.tsbPoint.Image = My.Resources.Resources.renvevia16_point
+        Me.tsbPoint.Image = My.Resources.Resources.aft16_point
         Me.tsbPoint.Name = "tsbPoint"
         Me.tsbPoint.ShortcutText = ""
         Me.tsbPoint.Text = "Pointer"
         '
         'tsbPan
         '
-        Me.tsbPan.Image = My.Resources.Resources.renvevia16_hand
+        Me.tsbPan.Image = My.Resources.Resources.aft16_hand
         Me.tsbPan.Name = "tsbPan"
         Me.tsbPan.ShortcutText = ""
         Me.tsbPan.Text = "Pan"
@@ -872,49 +872,49 @@ Partial Class MDI_Form
         '
         'tb_Workspace_Find
         '
-        Me.tb_Workspace_Find.Image = My.Resources.Resources.renvevia16_Search
+        Me.tb_Workspace_Find.Image = My.Resources.Resources.aft16_Search
         Me.tb_Workspace_Find.Name = "tb_Workspace_Find"
         Me.tb_Workspace_Find.ShortcutText = ""
         Me.tb_Workspace_Find.Text = "&Find..."
         '
         'tb_Workspace_Reverse
         '
-        Me.tb_Workspace_Reverse.Image = My.Resources.Resources.renvevia16_reverse
+        Me.tb_Workspace_Reverse.Image = My.Resources.Resources.aft16_reverse
         Me.tb_Workspace_Reverse.Name = "tb_Workspace_Reverse"
         Me.tb_Workspace_Reverse.ShortcutText = ""
         Me.tb_Workspace_Reverse.Text = "Reverse Pipe &Direction"
         '
         'tb_Workspace_RotateIconsLeft
         '
-        Me.tb_Workspace_RotateIconsLeft.Image = My.Resources.Resources.renvevia16_RotateIconsLeft
+        Me.tb_Workspace_RotateIconsLeft.Image = My.Resources.Resources.aft16_RotateIconsLeft
         Me.tb_Workspace_RotateIconsLeft.Name = "tb_Workspace_RotateIconsLeft"
         Me.tb_Workspace_RotateIconsLeft.ShortcutText = ""
         Me.tb_Workspace_RotateIconsLeft.Text = "Rotate Icons &Left"
         '
         'tb_Workspace_RotateIconsRight
         '
-        Me.tb_Workspace_RotateIconsRight.Image = My.Resources.Resources.renvevia16_RotateIconsRight
+        Me.tb_Workspace_RotateIconsRight.Image = My.Resources.Resources.aft16_RotateIconsRight
         Me.tb_Workspace_RotateIconsRight.Name = "tb_Workspace_RotateIconsRight"
         Me.tb_Workspace_RotateIconsRight.ShortcutText = ""
         Me.tb_Workspace_RotateIconsRight.Text = "Rotate Icons &Right"
         '
         'tb_Workspace_lock
         '
-        Me.tb_Workspace_lock.Image = My.Resources.Resources.renvevia16_lock
+        Me.tb_Workspace_lock.Image = My.Resources.Resources.aft16_lock
         Me.tb_Workspace_lock.Name = "tb_Workspace_lock"
         Me.tb_Workspace_lock.ShortcutText = ""
         Me.tb_Workspace_lock.Text = "Loc&k Object"
         '
         'tb_Workspace_SelectIcon
         '
-        Me.tb_Workspace_SelectIcon.Image = My.Resources.Resources.renvevia16_Activity_Go_To_Selected
+        Me.tb_Workspace_SelectIcon.Image = My.Resources.Resources.aft16_Activity_Go_To_Selected
         Me.tb_Workspace_SelectIcon.Name = "tb_Workspace_SelectIcon"
         Me.tb_Workspace_SelectIcon.ShortcutText = ""
         Me.tb_Workspace_SelectIcon.Text = "Select Icon"
         '
         'tb_Workspace_LastView
         '
-        Me.tb_Workspace_LastView.Image = My.Resources.Resources.renvevia16_Search_Previous
+        Me.tb_Workspace_LastView.Image = My.Resources.Resources.aft16_Search_Previous
         Me.tb_Workspace_LastView.Name = "tb_Workspace_LastView"
         Me.tb_Workspace_LastView.ShortcutText = ""
         Me.tb_Workspace_LastView.Text = "Last &View"

@@ -15,14 +15,14 @@ Partial Friend Class MDI_Form
         '
         'tb_Edit_CopyData
         '
-        Me.tb_Edit_CopyData.Image = Global.CodeBase.My.Resources.Resources.renvevia16_database_copy
+        Me.tb_Edit_CopyData.Image = Global.CodeBase.My.Resources.Resources.aft16_database_copy
         Me.tb_Edit_CopyData.Name = "tb_Edit_CopyData"
         Me.tb_Edit_CopyData.ShortcutText = ""
         Me.tb_Edit_CopyData.Text = "Copy &X-Y Data"
         '
         'tb_Edit_Duplicate
         '
-        Me.tb_Edit_Duplicate.Image = Global.CodeBase.My.Resources.Resources.renvevia16_dupe
+        Me.tb_Edit_Duplicate.Image = Global.CodeBase.My.Resources.Resources.aft16_dupe
         Me.tb_Edit_Duplicate.Name = "tb_Edit_Duplicate"
         Me.tb_Edit_Duplicate.Shortcut = System.Windows.Forms.Shortcut.CtrlD
         Me.tb_Edit_Duplicate.ShortcutText = ""
@@ -30,7 +30,7 @@ Partial Friend Class MDI_Form
         '
         'tb_Edit_Paste
         '
-        Me.tb_Edit_Paste.Image = Global.CodeBase.My.Resources.Resources.renvevia16_Paste
+        Me.tb_Edit_Paste.Image = Global.CodeBase.My.Resources.Resources.aft16_Paste
         Me.tb_Edit_Paste.Name = "tb_Edit_Paste"
         Me.tb_Edit_Paste.Shortcut = System.Windows.Forms.Shortcut.CtrlV
         Me.tb_Edit_Paste.ShortcutText = ""
@@ -38,14 +38,14 @@ Partial Friend Class MDI_Form
         '
         'tb_Edit_specialconditions
         '
-        Me.tb_Edit_specialconditions.Image = Global.CodeBase.My.Resources.Resources.renvevia16_cancel
+        Me.tb_Edit_specialconditions.Image = Global.CodeBase.My.Resources.Resources.aft16_cancel
         Me.tb_Edit_specialconditions.Name = "tb_Edit_specialconditions"
         Me.tb_Edit_specialconditions.ShortcutText = ""
         Me.tb_Edit_specialconditions.Text = "Specia&l Conditions"
         '
         'tb_Edit_Undo
         '
-        Me.tb_Edit_Undo.Image = Global.CodeBase.My.Resources.Resources.renvevia16_Undo
+        Me.tb_Edit_Undo.Image = Global.CodeBase.My.Resources.Resources.aft16_Undo
         Me.tb_Edit_Undo.Name = "tb_Edit_Undo"
         Me.tb_Edit_Undo.Shortcut = System.Windows.Forms.Shortcut.CtrlZ
         Me.tb_Edit_Undo.ShortcutText = ""
@@ -53,7 +53,7 @@ Partial Friend Class MDI_Form
         '
         'tb_Edit_CustomIcon
         '
-        Me.tb_Edit_CustomIcon.Image = Global.CodeBase.My.Resources.Resources.renvevia16_Activity_Go_To_Selected
+        Me.tb_Edit_CustomIcon.Image = Global.CodeBase.My.Resources.Resources.aft16_Activity_Go_To_Selected
         Me.tb_Edit_CustomIcon.Name = "tb_Edit_CustomIcon"
         Me.tb_Edit_CustomIcon.ShortcutText = ""
         Me.tb_Edit_CustomIcon.Text = "Customi&ze Icon..."
@@ -124,7 +124,7 @@ Partial Friend Class MDI_Form
         '
         'tb_Edit_CreateAnnotation
         '
-        Me.tb_Edit_CreateAnnotation.Image = Global.CodeBase.My.Resources.Resources.renvevia16_Text_Box
+        Me.tb_Edit_CreateAnnotation.Image = Global.CodeBase.My.Resources.Resources.aft16_Text_Box
         Me.tb_Edit_CreateAnnotation.Name = "tb_Edit_CreateAnnotation"
         Me.tb_Edit_CreateAnnotation.ShortcutText = ""
         Me.tb_Edit_CreateAnnotation.Text = "Create Ann&otation"
@@ -190,7 +190,7 @@ Partial Friend Class MDI_Form
         '
         Me.ts_sm_Edit_Groups.CommandLinks.AddRange(New C1.Win.C1Command.C1CommandLink() {Me.tb_Edit_GroupSelectlink, Me.tb_Edit_GroupCreatelink, Me.tb_Edit_GroupManagerlink, Me.tb_Edit_GroupFluidslink})
         Me.ts_sm_Edit_Groups.HideNonRecentLinks = False
-        Me.ts_sm_Edit_Groups.Image = Global.CodeBase.My.Resources.Resources.renvevia16_Group
+        Me.ts_sm_Edit_Groups.Image = Global.CodeBase.My.Resources.Resources.aft16_Group
         Me.ts_sm_Edit_Groups.Name = "ts_sm_Edit_Groups"
         Me.ts_sm_Edit_Groups.ShortcutText = ""
         Me.ts_sm_Edit_Groups.Text = "G&roups"
@@ -244,7 +244,7 @@ Partial Friend Class MDI_Form
         '
         Me.ts_sm_Renumber.CommandLinks.AddRange(New C1.Win.C1Command.C1CommandLink() {Me.tb_Edit_RenumberWizardlink, Me.tb_Edit_RenumberAutomaticlink, Me.tb_Edit_RenumberIncrementlink})
         Me.ts_sm_Renumber.HideNonRecentLinks = False
-        Me.ts_sm_Renumber.Image = Global.CodeBase.My.Resources.Resources.renvevia16_renumber
+        Me.ts_sm_Renumber.Image = Global.CodeBase.My.Resources.Resources.aft16_renumber
         Me.ts_sm_Renumber.Name = "ts_sm_Renumber"
         Me.ts_sm_Renumber.ShortcutText = ""
         Me.ts_sm_Renumber.Text = "Renum&ber"
@@ -476,7 +476,7 @@ Partial Friend Class MDI_Form
         '
         'tb_Window_Output
         '
-        Me.tb_Window_Output.Image = Global.CodeBase.My.Resources.Resources.renvevia16_Datasheet_View
+        Me.tb_Window_Output.Image = Global.CodeBase.My.Resources.Resources.aft16_Datasheet_View
         Me.tb_Window_Output.Name = "tb_Window_Output"
         Me.tb_Window_Output.Shortcut = System.Windows.Forms.Shortcut.CtrlU
         Me.tb_Window_Output.ShortcutText = ""
@@ -484,7 +484,7 @@ Partial Friend Class MDI_Form
         '
         'tb_Window_GraphResults
         '
-        Me.tb_Window_GraphResults.Image = Global.CodeBase.My.Resources.Resources.renvevia16_Chart
+        Me.tb_Window_GraphResults.Image = Global.CodeBase.My.Resources.Resources.aft16_Chart
         Me.tb_Window_GraphResults.Name = "tb_Window_GraphResults"
         Me.tb_Window_GraphResults.Shortcut = System.Windows.Forms.Shortcut.CtrlG
         Me.tb_Window_GraphResults.ShortcutText = ""
@@ -492,7 +492,7 @@ Partial Friend Class MDI_Form
         '
         'tb_Window_ModelData
         '
-        Me.tb_Window_ModelData.Image = Global.CodeBase.My.Resources.Resources.renvevia16_Notebook_Blue_Details
+        Me.tb_Window_ModelData.Image = Global.CodeBase.My.Resources.Resources.aft16_Notebook_Blue_Details
         Me.tb_Window_ModelData.Name = "tb_Window_ModelData"
         Me.tb_Window_ModelData.Shortcut = System.Windows.Forms.Shortcut.CtrlM
         Me.tb_Window_ModelData.ShortcutText = ""
@@ -500,14 +500,14 @@ Partial Friend Class MDI_Form
         '
         'tb_ChangeWorkspaceP
         '
-        Me.tb_ChangeWorkspaceP.Image = Global.CodeBase.My.Resources.Resources.renvevia16_hammer
+        Me.tb_ChangeWorkspaceP.Image = Global.CodeBase.My.Resources.Resources.aft16_hammer
         Me.tb_ChangeWorkspaceP.Name = "tb_ChangeWorkspaceP"
         Me.tb_ChangeWorkspaceP.ShortcutText = ""
         Me.tb_ChangeWorkspaceP.Text = "&Workspace"
         '
         'tb_Window_VisualReport
         '
-        Me.tb_Window_VisualReport.Image = Global.CodeBase.My.Resources.Resources.renvevia16_eye
+        Me.tb_Window_VisualReport.Image = Global.CodeBase.My.Resources.Resources.aft16_eye
         Me.tb_Window_VisualReport.Name = "tb_Window_VisualReport"
         Me.tb_Window_VisualReport.Shortcut = System.Windows.Forms.Shortcut.CtrlI
         Me.tb_Window_VisualReport.ShortcutText = ""
@@ -515,7 +515,7 @@ Partial Friend Class MDI_Form
         '
         'tb_Window_Workspace
         '
-        Me.tb_Window_Workspace.Image = Global.CodeBase.My.Resources.Resources.renvevia16_hammer
+        Me.tb_Window_Workspace.Image = Global.CodeBase.My.Resources.Resources.aft16_hammer
         Me.tb_Window_Workspace.Name = "tb_Window_Workspace"
         Me.tb_Window_Workspace.Shortcut = System.Windows.Forms.Shortcut.CtrlW
         Me.tb_Window_Workspace.ShortcutText = ""
@@ -525,7 +525,7 @@ Partial Friend Class MDI_Form
         '
         Me.ts_Primary.CommandLinks.AddRange(New C1.Win.C1Command.C1CommandLink() {Me.tb_ChangeWorkspacePlink, Me.tb_ChangeModelDataPlink, Me.tb_ChangeOutputPlink, Me.tb_ChangeGraphResultsPlink, Me.tb_ChangeVisualReportPlink})
         Me.ts_Primary.HideNonRecentLinks = False
-        Me.ts_Primary.Image = Global.CodeBase.My.Resources.Resources.renvevia16_hammer
+        Me.ts_Primary.Image = Global.CodeBase.My.Resources.Resources.aft16_hammer
         Me.ts_Primary.Name = "ts_Primary"
         Me.ts_Primary.ShortcutText = ""
         Me.ts_Primary.ShowToolTips = True
@@ -541,7 +541,7 @@ Partial Friend Class MDI_Form
         '
         'tb_ChangeModelDataP
         '
-        Me.tb_ChangeModelDataP.Image = Global.CodeBase.My.Resources.Resources.renvevia16_Notebook_Blue_Details
+        Me.tb_ChangeModelDataP.Image = Global.CodeBase.My.Resources.Resources.aft16_Notebook_Blue_Details
         Me.tb_ChangeModelDataP.Name = "tb_ChangeModelDataP"
         Me.tb_ChangeModelDataP.ShortcutText = ""
         Me.tb_ChangeModelDataP.Text = "&Model Data"
@@ -552,7 +552,7 @@ Partial Friend Class MDI_Form
         '
         'tb_ChangeOutputP
         '
-        Me.tb_ChangeOutputP.Image = Global.CodeBase.My.Resources.Resources.renvevia16_Database_Edit
+        Me.tb_ChangeOutputP.Image = Global.CodeBase.My.Resources.Resources.aft16_Database_Edit
         Me.tb_ChangeOutputP.Name = "tb_ChangeOutputP"
         Me.tb_ChangeOutputP.ShortcutText = ""
         Me.tb_ChangeOutputP.Text = "&Output"
@@ -563,7 +563,7 @@ Partial Friend Class MDI_Form
         '
         'tb_ChangeGraphResultsP
         '
-        Me.tb_ChangeGraphResultsP.Image = Global.CodeBase.My.Resources.Resources.renvevia16_Chart
+        Me.tb_ChangeGraphResultsP.Image = Global.CodeBase.My.Resources.Resources.aft16_Chart
         Me.tb_ChangeGraphResultsP.Name = "tb_ChangeGraphResultsP"
         Me.tb_ChangeGraphResultsP.ShortcutText = ""
         Me.tb_ChangeGraphResultsP.Text = "&Graph Results"
@@ -574,7 +574,7 @@ Partial Friend Class MDI_Form
         '
         'tb_ChangeVisualReportP
         '
-        Me.tb_ChangeVisualReportP.Image = Global.CodeBase.My.Resources.Resources.renvevia16_eye
+        Me.tb_ChangeVisualReportP.Image = Global.CodeBase.My.Resources.Resources.aft16_eye
         Me.tb_ChangeVisualReportP.Name = "tb_ChangeVisualReportP"
         Me.tb_ChangeVisualReportP.ShortcutText = ""
         Me.tb_ChangeVisualReportP.Text = "&Visual Report"
@@ -616,7 +616,7 @@ Partial Friend Class MDI_Form
         '
         'tb_File_save
         '
-        Me.tb_File_save.Image = Global.CodeBase.My.Resources.Resources.renvevia16_Save_Tick
+        Me.tb_File_save.Image = Global.CodeBase.My.Resources.Resources.aft16_Save_Tick
         Me.tb_File_save.Name = "tb_File_save"
         Me.tb_File_save.Shortcut = System.Windows.Forms.Shortcut.CtrlS
         Me.tb_File_save.ShortcutText = ""
@@ -624,7 +624,7 @@ Partial Friend Class MDI_Form
         '
         'tb_File_print
         '
-        Me.tb_File_print.Image = Global.CodeBase.My.Resources.Resources.renvevia16_Print
+        Me.tb_File_print.Image = Global.CodeBase.My.Resources.Resources.aft16_Print
         Me.tb_File_print.Name = "tb_File_print"
         Me.tb_File_print.Shortcut = System.Windows.Forms.Shortcut.CtrlP
         Me.tb_File_print.ShortcutText = ""
@@ -639,7 +639,7 @@ Partial Friend Class MDI_Form
         '
         'tb_File_Export_PDF
         '
-        Me.tb_File_Export_PDF.Image = Global.CodeBase.My.Resources.Resources.renvevia16_filetype_pdf
+        Me.tb_File_Export_PDF.Image = Global.CodeBase.My.Resources.Resources.aft16_filetype_pdf
         Me.tb_File_Export_PDF.Name = "tb_File_Export_PDF"
         Me.tb_File_Export_PDF.ShortcutText = ""
         Me.tb_File_Export_PDF.Text = "Create A&dobe PDF..."
@@ -653,7 +653,7 @@ Partial Friend Class MDI_Form
         '
         'tb_File_new
         '
-        Me.tb_File_new.Image = Global.CodeBase.My.Resources.Resources.renvevia16_Document_New
+        Me.tb_File_new.Image = Global.CodeBase.My.Resources.Resources.aft16_Document_New
         Me.tb_File_new.Name = "tb_File_new"
         Me.tb_File_new.ShortcutText = ""
         Me.tb_File_new.Text = "&New"
@@ -673,7 +673,7 @@ Partial Friend Class MDI_Form
         '
         'tb_Options_ToolbarCustomize
         '
-        Me.tb_Options_ToolbarCustomize.Image = Global.CodeBase.My.Resources.Resources.renvevia16_settingstoolbars
+        Me.tb_Options_ToolbarCustomize.Image = Global.CodeBase.My.Resources.Resources.aft16_settingstoolbars
         Me.tb_Options_ToolbarCustomize.Name = "tb_Options_ToolbarCustomize"
         Me.tb_Options_ToolbarCustomize.ShortcutText = ""
         Me.tb_Options_ToolbarCustomize.Text = "C&ustomize Toolbars..."
@@ -714,7 +714,7 @@ Partial Friend Class MDI_Form
         '
         'tb_View_Calculator
         '
-        Me.tb_View_Calculator.Image = Global.CodeBase.My.Resources.Resources.renvevia16_Calculator
+        Me.tb_View_Calculator.Image = Global.CodeBase.My.Resources.Resources.aft16_Calculator
         Me.tb_View_Calculator.Name = "tb_View_Calculator"
         Me.tb_View_Calculator.Shortcut = System.Windows.Forms.Shortcut.CtrlK
         Me.tb_View_Calculator.ShortcutText = ""
@@ -722,7 +722,7 @@ Partial Friend Class MDI_Form
         '
         'tb_Options_CustomizeGraph
         '
-        Me.tb_Options_CustomizeGraph.Image = Global.CodeBase.My.Resources.Resources.renvevia16_chart_bar_edit
+        Me.tb_Options_CustomizeGraph.Image = Global.CodeBase.My.Resources.Resources.aft16_chart_bar_edit
         Me.tb_Options_CustomizeGraph.Name = "tb_Options_CustomizeGraph"
         Me.tb_Options_CustomizeGraph.ShortcutText = ""
         Me.tb_Options_CustomizeGraph.Text = "Detail Gr&aph Format"
@@ -863,7 +863,7 @@ Partial Friend Class MDI_Form
         '
         'tb_File_Excel_Import
         '
-        Me.tb_File_Excel_Import.Image = Global.CodeBase.My.Resources.Resources.renvevia16_Import_Excel
+        Me.tb_File_Excel_Import.Image = Global.CodeBase.My.Resources.Resources.aft16_Import_Excel
         Me.tb_File_Excel_Import.Name = "tb_File_Excel_Import"
         Me.tb_File_Excel_Import.ShortcutText = ""
         Me.tb_File_Excel_Import.Text = "Import Excel C&hange Data..."
@@ -876,7 +876,7 @@ Partial Friend Class MDI_Form
         '
         'tb_File_saveas
         '
-        Me.tb_File_saveas.Image = Global.CodeBase.My.Resources.Resources.renvevia16_Save_As
+        Me.tb_File_saveas.Image = Global.CodeBase.My.Resources.Resources.aft16_Save_As
         Me.tb_File_saveas.Name = "tb_File_saveas"
         Me.tb_File_saveas.ShortcutText = ""
         Me.tb_File_saveas.Text = "Save &As..."
