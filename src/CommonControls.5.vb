@@ -446,7 +446,7 @@ err1:   Cursor.Current = Cursors.Default
             ' The range includes both ends. For example, 1 to 5 step 2 with LeadingText "Zone"
             ' adds "Zone 1", "Zone 3", "Zone 5".
             For i As Integer = StartNumber To EndNumber Step Increment
-                .AFTListAdd(s & ToSTR(i))
+                .AFTListAdd(s & ToSTR(i), i)
             Next
             .BindEnd()
             ' The first item becomes selected, including items already present when ClearList is

@@ -910,13 +910,14 @@ MessageError:
     '   Modification history:
     ' 02/22/99      Created
     '----------------------------------------------------------------------------
-    Public Function GetStringBeforeDelimiter(ByVal InString As String, Optional ByVal StartPos As Integer = 1) As String
+    Public Function GetStringBeforeDelimiter(ByVal InString As String, Optional ByVal StartPos As Integer = 1, Optional ByVal Delim As TextDelimEnum = TextDelimEnum.CRLFDelim) As String
         ' Only a space or the vbCrLf pair count as delimiters; a lone LF does not. With neither
         ' present, the word runs to the end of the string.
         Dim ILoc2, LastLoc As Integer
 
         ' Find position of the first delimeter after the starting position
         LastLoc = InStr(StartPos, InString, " ")
+        If Delim = TextDelimEnum.NullDelim Then Return Mid(InString, StartPos).Split(vbNullChar)(0)
 
         ' Find position of any linefeeds
         ILoc2 = InStr(StartPos, InString, vbCrLf)

@@ -19,6 +19,17 @@ Module Graph
 
     Private FormatIndex As Integer = 0 'temp variable to guarantee points are unique
 
+    ' the pump curve's flow and pressure kinds, as the pump stores them and the graph combos list them
+    Friend Enum FlowTypeEnum
+        CPMFlow = 0 'volumetric
+        MassFlow = 1
+    End Enum
+
+    Friend Enum PressureTypeEnum
+        Head = 0
+        Pressure = 1
+    End Enum
+
     'func
     Friend Function FormatIndexGetNext() As Integer
         FormatIndex += 1

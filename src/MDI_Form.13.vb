@@ -401,7 +401,7 @@ Partial Class MDI_Form
         Select Case PrimaryWindowActive
             Case PrimaryWindowEnum.WORKSPACE_WINDOW
                 'Copy Selected Icons to Global Clipboard
-                FORMWorkspace.DiagramWS.RENVEVIABoundsCompute()
+                FORMWorkspace.DiagramWS.RENVEVIABoundsCompute(True)
                 LastCopySelectionBounds = FORMWorkspace.DiagramWS.RENVEVIABoundsSelectedAll.Copy
                 Call WorkspaceCopy()
 

@@ -141,7 +141,7 @@ Partial Friend Class MDI_Form
             ' Retry opens the spec window, but only when exactly one diagram object is selected at
             ' that point.
             If ReturnVal = Windows.Forms.DialogResult.Retry Then
-                If FORMWorkspace.DiagramWS.Selection.Count = 1 Then OpenSpecWindow()
+                If FORMWorkspace.DiagramWS.Selection.Count = 1 Then OpenSpecWindow(0, 0)
             End If
 
             '*/ Close if this was the checklist
@@ -227,20 +227,20 @@ Partial Friend Class MDI_Form
             ' Nothing for the block below.
             Try
                 If TypeOf xy Is AFTDiagramPipe Then
-                    DATASET = ObjectData(CType(xy, AFTDiagramPipe).AFTPipe, PopUpConstants.popupAllData)
+                    DATASET = ObjectData(CType(xy, AFTDiagramPipe).AFTPipe, PopUpConstants.popupAllData, COMPDATA.OutputData.IsThereOutput)
                     p = CType(xy, AFTDiagramPipe).AFTPipe
                     NewLabel = p.NumberAndName(True)
                     newLabel2 = CType(xy, AFTDiagramPipe).AFTLabel.Text
                     SmallImg = FORMWorkspace.ToolboxPipe.Image
                 ElseIf TypeOf (xy) Is AFTDiagramImage Then
 
-                    DATASET = ObjectData(CType(CType(xy, AFTDiagramImage).Parent, AFTDiagramJunction).AFTJunction, PopUpConstants.popupAllData)
+                    DATASET = ObjectData(CType(CType(xy, AFTDiagramImage).Parent, AFTDiagramJunction).AFTJunction, PopUpConstants.popupAllData, COMPDATA.OutputData.IsThereOutput)
                     NewLabel = CType(CType(xy, AFTDiagramImage).Parent, AFTDiagramJunction).AFTJunction.NumberAndName(True)
                     newLabel2 = CType(CType(xy, AFTDiagramImage).Parent, AFTDiagramJunction).AFTLabel.Text
                     SmallImg = CType(CType(xy, AFTDiagramImage).Parent, AFTDiagramJunction).Image.Image
 
                 ElseIf TypeOf (xy) Is AFTDiagramJunction Then
-                    DATASET = ObjectData(CType(xy, AFTDiagramJunction).AFTJunction, PopUpConstants.popupAllData)
+                    DATASET = ObjectData(CType(xy, AFTDiagramJunction).AFTJunction, PopUpConstants.popupAllData, COMPDATA.OutputData.IsThereOutput)
                     NewLabel = CType(xy, AFTDiagramJunction).AFTJunction.NumberAndName(True)
                     newLabel2 = CType(xy, AFTDiagramJunction).AFTLabel.Text
                     SmallImg = CType(xy, AFTDiagramJunction).Image.Image
@@ -381,7 +381,7 @@ Partial Friend Class MDI_Form
             '*/ This will automatically update the labels for all elements on the workspace and
             '*/ set their modeldefinedstatuses
             UpdateWorkspaceLabels()
-            SetModelDefinedStatus()
+            SetModelDefinedStatus(0, True)
         End If
 
     End Sub

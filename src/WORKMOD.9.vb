@@ -363,7 +363,7 @@ ContinueDelete:
 
         FORMWorkspace.DiagramWS.Selection.Clear()
         NoItemsSelected()
-        If FORMMenus.tb_View_ShowObjectStatus.Pressed Then AutoConnectAll()
+        If FORMMenus.tb_View_ShowObjectStatus.Pressed Then AutoConnectAll(True)
 
         'set model status if objects deleted
         If deletecount Then SetModelStatus(False, False, True)

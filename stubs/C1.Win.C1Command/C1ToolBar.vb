@@ -121,6 +121,13 @@ Namespace C1.Win.C1Command
     Public Class C1ContextMenu
         Inherits C1CommandMenu
 
+        ''' <summary>Raised when an item of the menu is chosen.</summary>
+        Public Event SelectedIndexChanged As EventHandler
+
+        Public Sub New()
+            AddHandler Strip.ItemClicked, Sub(sender As Object, e As ToolStripItemClickedEventArgs) RaiseEvent SelectedIndexChanged(Me, EventArgs.Empty)
+        End Sub
+
         ''' <summary>Pops the menu up at a point of the control's client area.</summary>
         Public Sub ShowContextMenu(ByVal control As Control, ByVal pos As Point)
             Strip.Show(control, pos)

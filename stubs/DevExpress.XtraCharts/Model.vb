@@ -919,10 +919,6 @@ Namespace DevExpress.XtraCharts
 
     Public Class ScaleOptionsBase
         Inherits ChartElement
-    End Class
-
-    Public Class NumericScaleOptions
-        Inherits ScaleOptionsBase
 
         Private mGridSpacing As Double = 1
         Private mAutoGrid As Boolean = True
@@ -944,6 +940,10 @@ Namespace DevExpress.XtraCharts
                 Return mAutoGrid
             End Get
         End Property
+    End Class
+
+    Public Class NumericScaleOptions
+        Inherits ScaleOptionsBase
     End Class
 
     Public Class Tickmarks

@@ -80,6 +80,26 @@ Namespace DevExpress.XtraTab
 
         Public Event SelectedPageChanged As EventHandler
 
+        Private mShowTabHeader As DevExpress.Utils.DefaultBoolean = DevExpress.Utils.DefaultBoolean.Default
+
+        ''' <summary>False hides the page tabs (the pages are then switched from code only).</summary>
+        Public Property ShowTabHeader As DevExpress.Utils.DefaultBoolean
+            Get
+                Return mShowTabHeader
+            End Get
+            Set(ByVal value As DevExpress.Utils.DefaultBoolean)
+                mShowTabHeader = value
+                If value = DevExpress.Utils.DefaultBoolean.False Then
+                    Me.Appearance = TabAppearance.FlatButtons
+                    Me.ItemSize = New System.Drawing.Size(0, 1)
+                    Me.SizeMode = TabSizeMode.Fixed
+                Else
+                    Me.Appearance = TabAppearance.Normal
+                    Me.SizeMode = TabSizeMode.Normal
+                End If
+            End Set
+        End Property
+
         Public Sub New()
             mPages = New XtraTabPageCollection(Me)
             Me.ImageList = New ImageList With {.ColorDepth = ColorDepth.Depth32Bit}

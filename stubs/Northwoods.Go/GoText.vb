@@ -17,6 +17,8 @@ Namespace Northwoods.Go
         Private mTextColor As Color = Color.Black
 
         Public Property AutoResizes As Boolean = True
+        ''' <summary>True draws a rectangle round the text.</summary>
+        Public Property Bordered As Boolean
 
         Public Sub New()
             Resizable = False
@@ -84,6 +86,11 @@ Namespace Northwoods.Go
             Using b As New SolidBrush(mTextColor)
                 g.DrawString(mText, mFont, b, Bounds.Location)
             End Using
+            If Bordered Then
+                Using p As New Pen(mTextColor)
+                    g.DrawRectangle(p, Bounds.X, Bounds.Y, Bounds.Width, Bounds.Height)
+                End Using
+            End If
         End Sub
 
         Public Overrides Sub ChangeValue(ByVal e As GoChangedEventArgs, ByVal undo As Boolean)
