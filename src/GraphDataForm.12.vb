@@ -170,7 +170,7 @@ Partial Friend Class GraphDataForm
             Else
                 Select Case .FlowType
 
-                    Case FlowTypeEnum.flowrate
+                    Case GlobalMod.FlowTypeEnum.flowrate
                         'convert the pump's flow units to the units of the graph
                         Select Case FlowType
                             Case formFlowTypeEnum.flowtypeCFS
@@ -190,14 +190,14 @@ Partial Friend Class GraphDataForm
             End If
 
             Select Case .PressureType
-                Case PressureTypeEnum.PressurePSI
+                Case GlobalMod.PressureTypeEnum.PressurePSI
                     Select Case PressureType
                         Case formPressureTypeEnum.pressuretypeFeet
                             CurrentPressOrHead = Convert_To_Feet(.PressureUnits) * Convert_From_Feet(cmb_PvSYUnits.Text)
                         Case formPressureTypeEnum.pressuretypePSI
                             CurrentPressOrHead = Convert_To_Feet(.PressureUnits) * ConvFactor * ConvertPressure(1, "", cmb_PvSYUnits.Text, -1)
                     End Select
-                Case PressureTypeEnum.PressureHydraulicHead
+                Case GlobalMod.PressureTypeEnum.PressureHydraulicHead
                     Select Case PressureType
                         Case formPressureTypeEnum.pressuretypeFeet
                             CurrentPressOrHead = ConvertPressure(1, .PressureUnits, "", -1) / ConvFactor * Convert_From_Feet(cmb_PvSYUnits.Text)
