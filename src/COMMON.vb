@@ -27,24 +27,6 @@ Partial Module COMMON
     Public Const LAUNCHMODENORMAL As Integer = 1
 
     ''' <summary>
-    ''' Opens a file or web address with the program the system uses for it. Returns False when
-    ''' there is nothing to open or it cannot be opened; ShowError then tells the user.
-    ''' </summary>
-    Public Function LaunchApp(ByVal Target As String, Optional ByVal LaunchMode As Integer = LAUNCHMODENORMAL, Optional ByVal ShowError As Boolean = False, Optional ByVal Arguments As Object = Nothing) As Boolean
-        If Len(Trim(Target)) = 0 Then Return False
-        Try
-            Dim Info As New ProcessStartInfo(Trim(Target))
-            Info.UseShellExecute = True
-            If Arguments IsNot Nothing Then Info.Arguments = CStr(Arguments)
-            Process.Start(Info)
-            Return True
-        Catch ex As Exception
-            If ShowError Then ShowMessage("Could not open " & Target & vbNewLine & ex.Message, MsgBoxStyle.Exclamation)
-            Return False
-        End Try
-    End Function
-
-    ''' <summary>
     ''' Waits the given number of tenths of a second, keeping the windows painted.
     ''' </summary>
     Public Sub Delay(ByVal Tenths As Single)
