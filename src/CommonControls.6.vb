@@ -479,7 +479,7 @@ getout:
     '                Recursive calls, so it can do the whole form
     '
     '------------------------------------------------------------------------------
-    Public Sub SetFormStyles(ByVal SourceControl As Object, ByVal TabLevel As Integer)
+    Public Sub SetFormStyles(ByVal SourceControl As Object, Optional ByVal TabLevel As Integer = 0)
         Dim tc As Control
 
         Try

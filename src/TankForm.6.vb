@@ -490,7 +490,7 @@ Partial Friend Class TankForm
                 CMB_IconSize.Enabled = True
                 ' AFTListGetIndex maps the stored size enum back to its position in the list,
                 ' which runs from 200% down to 25%.
-                CMB_IconSize.SelectedIndex = CMB_IconSize.AFTListGetIndex(.ImageSize)
+                CMB_IconSize.SelectedIndex = CMB_IconSize.AFTListGetIndex(CInt(.ImageSize))
             End If
             ' The design factor is not loaded for junction types 11 and 19.
             If (.JctType <> 11) And (.JctType <> 19) Then

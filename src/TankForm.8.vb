@@ -519,11 +519,11 @@ Partial Friend Class TankForm
                         ' Each transient is cleared before its grid is copied in, so rows
                         ' deleted from the grid do not remain on the tank.
                         .ClearAllTransientData(I, False)
-                        .RDS(I).TransferDataFromGrid(GRD_TransientData_FirstTransient, 1, 1, 1, 0)
+                        .TransientData(I).TransferDataFromGrid(GRD_TransientData_FirstTransient, 1, 1, 1, 0)
                         .RepeatTransient(I) = CHK_RepeatTransient_FirstTransient.CheckState
                     Case 1
                         .ClearAllTransientData(I, False)
-                        .RDS(I).TransferDataFromGrid(GRD_TransientData_SecondTransient, 1, 1, 1, 0)
+                        .TransientData(I).TransferDataFromGrid(GRD_TransientData_SecondTransient, 1, 1, 1, 0)
                         .RepeatTransient(I) = CHK_RepeatTransient_SecondTransient.CheckState
                 End Select
             Next
@@ -552,12 +552,12 @@ Partial Friend Class TankForm
                         ElevationUnits = CMB_MaxPressureUnits.Text
                 End Select
 
-                .RDS(0).YUnits(1) = ElevationUnits
-                .RDS(1).YUnits(1) = ElevationUnits
+                .TransientData(0).YUnits(1) = ElevationUnits
+                .TransientData(1).YUnits(1) = ElevationUnits
 
             Else
-                .RDS(0).YUnits(1) = "Percent"
-                .RDS(1).YUnits(1) = "Percent"
+                .TransientData(0).YUnits(1) = "Percent"
+                .TransientData(1).YUnits(1) = "Percent"
 
             End If
 
@@ -641,14 +641,14 @@ Partial Friend Class TankForm
                     'Do nothing...
                 Case Else
                     If .TransientSpecialCondition > 0 Then
-                        If .RDS(0).NumDataPoints = 0 And .RDS(1).NumDataPoints = 0 Then
+                        If .TransientData(0).NumDataPoints = 0 And .TransientData(1).NumDataPoints = 0 Then
                             .TransientSpecialCondition = 0
                         End If
                     End If
             End Select
 
             ' With no data points in either transient, the model is always saved as 0.
-            If .RDS(0).NumDataPoints = 0 And .RDS(1).NumDataPoints = 0 Then
+            If .TransientData(0).NumDataPoints = 0 And .TransientData(1).NumDataPoints = 0 Then
                 .TransientModel = 0
 
             End If

@@ -152,13 +152,13 @@ Partial Friend Class ThreeWayForm
 
         'If TRANS and OPENAREA data varies with iniitial condit then set GraphicsChange to TRUE so the message
         'will be displayed.
-        If (FormJctObj.JThreeWayValve.TransientData(0).YDataVaries(1) <> JctObj.Item(CurrentJctIndex).JThreeWayValve.TransientData(0).YDataVaries(1)) Then GraphicsChange = True
+        If (FormJctObj.JThreeWayValve.TransientData(0).YDataVaries(1) <> JctObj(CurrentJctIndex).JThreeWayValve.TransientData(0).YDataVaries(1)) Then GraphicsChange = True
 
         ' This copy must follow the YDataVaries comparison above, because after it the form object
         ' and the stored junction hold the same transient data.
-        JctObj.Item(CurrentJctIndex).CopyMeFrom(FormJctObj, 0)
+        JctObj(CurrentJctIndex).CopyMeFrom(FormJctObj, 0)
         'If the custom junction icon was changed then set the graphics change variable to true.
-        If (FormJctObj.ImageSize <> JctObj.Item(CurrentJctIndex).ImageSize) And (JctObj.Item(CurrentJctIndex).Selected = True) Then GraphicsChange = True
+        If (FormJctObj.ImageSize <> JctObj(CurrentJctIndex).ImageSize) And (JctObj(CurrentJctIndex).Selected = True) Then GraphicsChange = True
 
 
         If (FormUsage = specwinUsageEnum.specwinUsageNormal) Then
@@ -167,7 +167,7 @@ Partial Friend Class ThreeWayForm
             Call DoFinalJctSpecXfer(CurrentJctIndex)
         End If
 
-        With JctObj.Item(CurrentJctIndex)
+        With JctObj(CurrentJctIndex)
             ' The last elevation is remembered only when elevation is specified. It is read from
             ' the stored junction after the copy.
             If (ParameterData.ElevationSpecified = eBooleanVariable.BooleanTrue) Then

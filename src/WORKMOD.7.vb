@@ -333,7 +333,7 @@ Partial Module WORKMOD
         Next
     End Sub
 
-    Sub globalToolTipShow(ByVal objectType As COMPDATA.objtypesEnum, ByVal ObjTag As Integer, ByVal ctl As Control, ByVal ShowDataType As GlobalMod.PopUpConstants, ByVal ShowOutput As Boolean)
+    Sub globalToolTipShow(ByVal objectType As COMPDATA.objtypesEnum, ByVal ObjTag As Integer, ByVal ctl As Control, Optional ByVal ShowDataType As GlobalMod.PopUpConstants = GlobalMod.PopUpConstants.popupSelectData, Optional ByVal ShowOutput As Boolean = False)
         Dim jct As Integer
         Dim Pipe As Integer
 

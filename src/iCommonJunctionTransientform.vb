@@ -15,21 +15,21 @@ Partial Module JUNCTION
         ReadOnly Property cBTN_ShowGraph_SecondTransient() As Button
         ReadOnly Property cCHK_RepeatTransient_FirstTransient() As CheckBox
         ReadOnly Property cCHK_RepeatTransient_SecondTransient() As CheckBox
-        ReadOnly Property cCMB_EventFirstLocation_FirstEvent() As RENVEVIAComboBox
-        ReadOnly Property cCMB_EventFirstLocation_SecondEvent() As RENVEVIAComboBox
-        ReadOnly Property cCMB_EventFirstObject_FirstEvent() As RENVEVIAComboBox
-        ReadOnly Property cCMB_EventFirstObject_SecondEvent() As RENVEVIAComboBox
-        ReadOnly Property cCMB_EventOperator_FirstEvent() As RENVEVIAComboBox
-        ReadOnly Property cCMB_EventOperator_SecondEvent() As RENVEVIAComboBox
-        ReadOnly Property cCMB_EventParameter_FirstEvent() As RENVEVIAComboBox
-        ReadOnly Property cCMB_EventParameter_SecondEvent() As RENVEVIAComboBox
-        ReadOnly Property cCMB_EventSecondLocation_FirstEvent() As RENVEVIAComboBox
-        ReadOnly Property cCMB_EventSecondLocation_SecondEvent() As RENVEVIAComboBox
-        ReadOnly Property cCMB_EventSecondObject_FirstEvent() As RENVEVIAComboBox
-        ReadOnly Property cCMB_EventSecondObject_SecondEvent() As RENVEVIAComboBox
-        ReadOnly Property cCMB_EventValueUnits_FirstEvent() As RENVEVIAComboBox
-        ReadOnly Property cCMB_EventValueUnits_SecondEvent() As RENVEVIAComboBox
-        ReadOnly Property cCMB_TransientModel() As RENVEVIAComboBox
+        ReadOnly Property cCMB_EventFirstLocation_FirstEvent() As AFTComboBox
+        ReadOnly Property cCMB_EventFirstLocation_SecondEvent() As AFTComboBox
+        ReadOnly Property cCMB_EventFirstObject_FirstEvent() As AFTComboBox
+        ReadOnly Property cCMB_EventFirstObject_SecondEvent() As AFTComboBox
+        ReadOnly Property cCMB_EventOperator_FirstEvent() As AFTComboBox
+        ReadOnly Property cCMB_EventOperator_SecondEvent() As AFTComboBox
+        ReadOnly Property cCMB_EventParameter_FirstEvent() As AFTComboBox
+        ReadOnly Property cCMB_EventParameter_SecondEvent() As AFTComboBox
+        ReadOnly Property cCMB_EventSecondLocation_FirstEvent() As AFTComboBox
+        ReadOnly Property cCMB_EventSecondLocation_SecondEvent() As AFTComboBox
+        ReadOnly Property cCMB_EventSecondObject_FirstEvent() As AFTComboBox
+        ReadOnly Property cCMB_EventSecondObject_SecondEvent() As AFTComboBox
+        ReadOnly Property cCMB_EventValueUnits_FirstEvent() As AFTComboBox
+        ReadOnly Property cCMB_EventValueUnits_SecondEvent() As AFTComboBox
+        ReadOnly Property cCMB_TransientModel() As AFTComboBox
         ReadOnly Property cFRM_EventTab_First() As Panel
         ReadOnly Property cFRM_EventTab_Second() As Panel
         ReadOnly Property cFRM_FailureTransientTab_ClosingTransient() As Panel
