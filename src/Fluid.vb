@@ -971,7 +971,7 @@ SubError:
                     ' independent variable. It goes into the fluid's own temperature units, not
                     ' Rankine.
                     If .TemperatureUnits <> .ProjectFluid(1).TemperatureUnits _
-                        And .ProjectFluid(1).IndependentVariableType = IndependentVariableTypeEnum.IndependentO2T2 _
+                        And .ProjectFluid(1).IndependentVariableType = CFluid.IndependentVariableTypeEnum.Temperature _
                         Then
                         If UnitsExist(.TemperatureUnits) And UnitsExist(.ProjectFluid(1).TemperatureUnits) Then
                             LocalTemperatureInRankine = UNITS.ConvertTemperature(.Temperature, .TemperatureUnits,
