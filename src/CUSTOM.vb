@@ -2,9 +2,49 @@ Option Compare Text
 Option Strict Off
 Option Explicit On
 
-' The fluid database of the model (COMPDATA.CustomFluidObj): setting a fluid up from it by name,
-' adding to it, and whether a fluid carries the data heat transfer needs.
+' The fluid database of the model (COMPDATA.CustomFluidObj): reading it from the connected
+' databases, setting a fluid up from it by name, adding to it, and whether a fluid carries the
+' data heat transfer needs.
 Module CUSTOM
+
+    ' The standard fluids shipped beside the program, the file of the program's own database.
+    Public Const StandardFluidsFile As String = "Fluids.dat"
+
+    ''' <summary>
+    ''' Reads the database fluids: the lines of the [FLUIDS] section of each connected database
+    ''' (its "Number= n" line, then one fluid a line as CCustomFluid.BuildData writes it).
+    ''' </summary>
+    Public Sub ReadCustomFluids()
+        Dim d, i, NumItems, FileNum, ErrFlag As Integer
+        Dim DataLine As String
+        Dim NewFluidObj As CFluid
+
+        COMPDATA.NumCustomFluids = 0
+        ReDim COMPDATA.CustomFluidObj(0)
+        If COMPDATA.DatabaseObj Is Nothing OrElse UBound(COMPDATA.DatabaseObj) < 1 OrElse COMPDATA.DatabaseObj(1) Is Nothing Then Exit Sub
+        If Len(COMPDATA.DatabaseObj(1).FileName) = 0 Then COMPDATA.DatabaseObj(1).FileName = BuildFilePath(StandardFluidsFile)
+
+        For d = 1 To UBound(COMPDATA.DatabaseObj)
+            If COMPDATA.DatabaseObj(d) Is Nothing OrElse Not FileExists(COMPDATA.DatabaseObj(d).FileName) Then Continue For
+            FileNum = FreeFile()
+            FileOpen(FileNum, COMPDATA.DatabaseObj(d).FileName, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
+            FindHeading(FileNum, COMPDATA.DatabaseObj(1).GetDBSectionHeader(1), ErrFlag)
+            If ErrFlag = 0 Then ReadNumberOfItems(FileNum, "Number", NumItems, ErrFlag)
+            If ErrFlag = 0 Then
+                For i = 1 To NumItems
+                    If EOF(FileNum) Then Exit For
+                    DataLine = LineInput(FileNum)
+                    NewFluidObj = New CFluid
+                    NewFluidObj.ParseData(DataLine)
+                    NewFluidObj.FluidType = 1
+                    NewFluidObj.FluidNameAlias = NewFluidObj.FluidName
+                    NewFluidObj.DBSourceNum = d
+                    AddCustomFluid(NewFluidObj)
+                Next i
+            End If
+            FileClose(FileNum)
+        Next d
+    End Sub
 
     ''' <summary>
     ''' Fills FluidObj with the database fluid FluidName, its curves read in; FoundAt is its index

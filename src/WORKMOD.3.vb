@@ -135,6 +135,7 @@ Partial Module WORKMOD
         '  and project preference defaults.
         SetStaticDatabases()
         SetPipeMaterialDBConnect(PipeConnect)
+        CUSTOM.ReadCustomFluids()
         LoadUnitPrefDefaults()
         LoadGraphPreferenceDefaults()
         If GlobalMod.GeneralDebugFlag = gendebugEnum.gendebugStatup Then WriteDebugLineToFile("Calling LoadParamPrefDefaults", 0, "", 1, 0, False)
