@@ -5,7 +5,7 @@ Option Explicit On
 ' The fluid database of the model (COMPDATA.CustomFluidObj): reading it from the connected
 ' databases, setting a fluid up from it by name, adding to it, and whether a fluid carries the
 ' data heat transfer needs.
-Module CUSTOM
+Partial Module CUSTOM
 
     ' The standard fluids shipped beside the program, the file of the program's own database.
     Public Const StandardFluidsFile As String = "Fluids.dat"
