@@ -202,7 +202,7 @@ Partial Friend Class CJctCommon
 
             If CopyLevel < 4 Then
                 For I = 1 To .NumDesignAlerts
-                    AddDesignAlert(.DesignAlert(I), .DesignAlertVersion(I), CType(.DesignAlertObjType(I), COMPDATA.objtypesEnum))
+                    AddDesignAlert(.DesignAlertSetID(I), .DesignAlertVersion(I), CType(.DesignAlertObjType(I), COMPDATA.objtypesEnum))
                 Next I
             End If
             If CopyLevel < 5 Then ImageIndex = .ImageIndex

@@ -233,14 +233,14 @@ Partial Friend Class CJctCommon
                                 ClearAllDesignAlerts()
                                 'then add in all of the new alerts
                                 For J = 1 To .NumDesignAlerts
-                                    AddDesignAlert(.DesignAlert(J), .DesignAlertVersion(J), objtypesEnum.objtypeJct)
+                                    AddDesignAlert(.DesignAlertSetID(J), .DesignAlertVersion(J), objtypesEnum.objtypeJct)
                                 Next J
                             ElseIf GetGEJctGridComboListEnum(geJctDesignLimitsComboText) = 2 Then
                                 For J = 1 To .NumDesignAlerts
                                     ' An index of 0 means this junction does not hold the alert
                                     ' yet, so mode 2 never adds a duplicate.
-                                    If GetDesignAlertIndexInObject(.DesignAlert(J)) = 0 Then
-                                        AddDesignAlert(.DesignAlert(J), .DesignAlertVersion(J), objtypesEnum.objtypeJct)
+                                    If GetDesignAlertIndexInObject(.DesignAlertSetID(J)) = 0 Then
+                                        AddDesignAlert(.DesignAlertSetID(J), .DesignAlertVersion(J), objtypesEnum.objtypeJct)
                                     Else
                                         'do nothing
                                     End If
@@ -250,9 +250,9 @@ Partial Friend Class CJctCommon
                             ElseIf GetGEJctGridComboListEnum(geJctDesignLimitsComboText) = 4 Then
                                 Dim DsnAlertIndex As Integer
                                 For J = 1 To .NumDesignAlerts
-                                    DsnAlertIndex = GetDesignAlertIndexInObject(.DesignAlert(J))
+                                    DsnAlertIndex = GetDesignAlertIndexInObject(.DesignAlertSetID(J))
                                     If DsnAlertIndex > 0 Then
-                                        RemoveDesignAlert(.DesignAlert(J))
+                                        RemoveDesignAlert(.DesignAlertSetID(J))
                                     End If
                                 Next J
                             Else

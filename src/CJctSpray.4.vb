@@ -441,6 +441,31 @@ ErrorHandler:
     Public Sub FillJctTypeMDGrid(ByRef ParentObj As CJctCommon, ByRef LocalGrid As C1FlexGridClassic, ByRef ParamNum As Integer, ByRef ClipString As String)
         Dim i As Integer
         Dim tempString As String
+        ' The Model Data parameter numbers (as LoadJctTypeMDHeader lays out the columns); they
+        ' stand before the like-named change parameter IDs here.
+        Const prmJctSprayType As Integer = 102
+        Const prmJctSprayLossType As Integer = 103
+        Const prmJctSprayLossValue As Integer = 104
+        Const prmJctSprayFlowType As Integer = 105
+        Const prmJctSprayCoefficients As Integer = 106
+        Const prmJctSprayExitPres As Integer = 107
+        Const prmJctSprayExitTemp As Integer = 108
+        Const prmJctSprayFlowArea As Integer = 109
+        Const prmJctSprayNumHoles As Integer = 112
+        Const prmJctSprayKIn As Integer = 113
+        Const prmJctSprayElevation As Integer = 114
+        Const prmPipeOptLevel As Integer = 115
+        Const prmConstraintNamesInObject As Integer = 116
+        Const prmTranDataVaries As Integer = 118
+        Const prmTranWeight As Integer = 119
+        Const prmTranPctDependent As Integer = 120
+        Const prmTranTransientCondition As Integer = 121
+        Const prmTranRepeated As Integer = 122
+        Const prmTranAbsoluteTime As Integer = 123
+        Const prmTranStartTimeEvent As Integer = 124
+        Const prmTranStopTimeEvent As Integer = 125
+        Const prmJctSprayRestrictedArea As Integer = 126
+        Const prmJctSprayRefDensityType As Integer = 127
 
         If EXE_Mode Then On Error GoTo ErrorHandler
 

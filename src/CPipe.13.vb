@@ -1,4 +1,3 @@
-#If PROJTYPE = "PSIM" Or PROJTYPE = "DS" Then
 
 Imports System
 Imports System.Runtime.Serialization.Formatters.Binary
@@ -8,6 +7,8 @@ Imports CodeBase.COMPDATA.Moc.MOC
 Imports CodeBase.GlobalMod
 
 Partial Friend Class CPipe
+
+#If PROJTYPE = "PSIM" Or PROJTYPE = "DS" Then
 
     Private mGoPipe As AFTDiagramPipe
     Private mvarNumber As Int32
@@ -115,6 +116,8 @@ Partial Friend Class CPipe
     Public KbaseComponentType As Int32
     Public ThisIsATempObj As Boolean
 
+#End If
+
     ''' <summary>
     ''' Builds the whole pipe as one comma-separated record. Field order is the format itself, so
     ''' any insert, removal or reorder here shifts every later field. Each variable-length list is
@@ -150,7 +153,7 @@ Partial Friend Class CPipe
         TempString = TempString & "," & CDecimalWrite(ToSTR(VertexType))
         ' The vertex count comes from the diagram link, not from the stored arrays, so
         ' mvarXactual, mvarYactual and mvarZactual must hold at least this many entries from index
-        ' 1 when VertexType is 1. RealLink must be a GoStroke, or the cast fails.
+        ' 0 (as ParseData fills them) when VertexType is 1. RealLink must be a GoStroke, or the cast fails.
         TempString = TempString & "," & CDecimalWrite(ToSTR(CType(mGoPipe.RealLink, Northwoods.Go.GoStroke).PointsCount))
         'LOOP THRU EACH VERTEX AND PULL OUT LINE DATA AND NODE DATA
         For Index = 1 To CType(mGoPipe.RealLink, Northwoods.Go.GoStroke).PointsCount
@@ -160,9 +163,9 @@ Partial Friend Class CPipe
             ' Each vertex writes 3 fields, or 6 when VertexType is 1. For example, 4 vertices with
             ' VertexType 1 give 24 fields after the count.
             If VertexType = 1 Then
-                TempString = TempString & "," & CDecimalWrite(mvarXactual(Index).ToString)
-                TempString = TempString & "," & CDecimalWrite(mvarYactual(Index).ToString)
-                TempString = TempString & "," & CDecimalWrite(mvarZactual(Index).ToString)
+                TempString = TempString & "," & CDecimalWrite(mvarXactual(Index - 1).ToString)
+                TempString = TempString & "," & CDecimalWrite(mvarYactual(Index - 1).ToString)
+                TempString = TempString & "," & CDecimalWrite(mvarZactual(Index - 1).ToString)
             End If
         Next Index 'Index
 
@@ -264,7 +267,7 @@ Partial Friend Class CPipe
         Next Index
         ' The character count of Notes is written ahead of the text itself.
         TempString = TempString & "," & CDecimalWrite(ToSTR(Len(Notes)))
-        TempString = TempString & "," & Trim(Notes)
+        TempString = TempString & "," & Notes
         TempString = TempString & "," & CDecimalWrite(ToSTR(DesignFactorHeatTransfer))
 
         TempString = TempString & "," & CBooleanWrite(WSLabelDefaultLocation)
@@ -326,7 +329,7 @@ Partial Friend Class CPipe
             TempString = TempString & "," & RemoveFluidComma(mvarCostDBDesc(Index))
         Next Index
         TempString = TempString & "," & ToSTR(mvarNumCostMults)
-        TempString = TempString & "," & mvarCostMultUnits
+        If mvarNumCostMults > 0 Then TempString = TempString & "," & mvarCostMultUnits
         ' Each cost multiplier writes a pair: its type as an integer, then its value.
         For Index = 1 To mvarNumCostMults
             TempString = TempString & "," & ToSTR(CInt(mvarCostMultType(Index)))
@@ -378,6 +381,10 @@ Partial Friend Class CPipe
         TempString = TempString & "," & CDecimalWrite(ReferencePressure)
         TempString = TempString & "," & Trim(ReferencePressureUnits)
         TempString = TempString & "," & CDecimalWrite(ReferencePressureLocation)
+        NumberOfEquivLengthTypes = 0
+        For Index = 0 To 7
+            If PipeEquivLengthTableQuantities(Index) > 0 Then NumberOfEquivLengthTypes = NumberOfEquivLengthTypes + 1
+        Next Index
         TempString = TempString & "," & CDecimalWrite(ToSTR(NumberOfEquivLengthTypes))
         ' Only slots 0 to 7 with a positive quantity are written, each as an index and quantity
         ' pair, so zero slots take no fields. For example, quantity 3 in slot 2 and quantity 1 in
@@ -394,4 +401,3 @@ Partial Friend Class CPipe
     End Function
 
 End Class
-#End If

@@ -143,8 +143,8 @@ Partial Module CommonControls
     End Sub
     Public Function AddGEGridSection(ByRef GEGrid As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic, _
                                     ByRef SectionLabel As String, _
-                                    ByRef ComboBoxType As Integer, _
-                                    ByRef GEDataType As Integer) As Boolean
+                                    Optional ByRef ComboBoxType As Integer = 0, _
+                                    Optional ByRef GEDataType As Integer = 0) As Boolean
         With GEGrid
             ' The label goes in column 0, and the four tabs leave columns 1 to 4 empty.
             .AddItem(SectionLabel & vbTab & vbTab & vbTab & vbTab)
@@ -169,8 +169,8 @@ Partial Module CommonControls
     Public Function AddGEGridRow(ByRef GEGrid As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic, _
                                    ByRef DataLabel As String, _
                                    ByRef DataValue As Object, _
-                                   ByRef ComboBoxType As Integer, _
-                                    ByRef GEDataType As Integer, _
+                                   Optional ByRef ComboBoxType As Integer = 0, _
+                                    Optional ByRef GEDataType As Integer = 0, _
                                    Optional ByRef ComboText As String = "") As Object
         With GEGrid
             ' The three leading tabs put the label in column 3 and the value in column 4.
