@@ -260,7 +260,7 @@ Partial Class CJctPump
                         For ConstantIndex = 0 To .NumNPSHCurveFitConsts - 1
                             ' Polynomial in flow, constant term first. Example: constants 10, 0,
                             ' 0.5 at flow 2 give 10 + 0 + 2 = 12.
-                            NPSHFt = NPSHFt + (.NPSHCurveFitConsts(ConstantIndex) * (Flowrate ^ ConstantIndex))
+                            NPSHFt = NPSHFt + (.NPSHCurveFitConstant(ConstantIndex) * (Flowrate ^ ConstantIndex))
                         Next
                         Exit Select
                     Case 2

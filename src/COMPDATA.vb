@@ -94,6 +94,15 @@ Module COMPDATA
     ''' objtypeLast must stay equal to the highest value in this list. The values are not
     ''' contiguous, so not every number up to objtypeLast is a member.
     ''' </summary>
+    ''' <summary>
+    ''' How a scenario calculates costs (its CostCalcMode setting, as the cost report reads it).
+    ''' </summary>
+    Public Enum CostCalcModeType
+        None = 0
+        LegacyModule = 1
+        BuiltInCalc = 2
+    End Enum
+
     Public Enum objtypesEnum
         objtypeBoth = 0
         objtypeJct = 1

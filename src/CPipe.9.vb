@@ -519,14 +519,14 @@ Friend Partial Class CPipe
                                 ' Model 1 shows constant 1 and constant 2 separated by a comma,
                                 ' with no space. A constant 2 of -1 shows as "Automatic", e.g.
                                 ' "0.5,Automatic".
-                                GridString = GridString & Chr(9) & .Constant(1) & ","
-                                If .Constant(2) = -1.0# Then
+                                GridString = GridString & Chr(9) & .ViscosityConstant(1) & ","
+                                If .ViscosityConstant(2) = -1.0# Then
                                     GridString = GridString & "Automatic"
                                 Else
-                                    GridString = GridString & CommonStrings.ToSTR(.Constant(2))
+                                    GridString = GridString & CommonStrings.ToSTR(.ViscosityConstant(2))
                                 End If
                             Case 2
-                                GridString = GridString & Chr(9) & .Constant(1)
+                                GridString = GridString & Chr(9) & .ViscosityConstant(1)
                             Case 3, 4
                                 GridString = GridString & Chr(9)
                                 ' Models 3 and 4 list every constant, separated by ", ". Each
@@ -536,7 +536,7 @@ Friend Partial Class CPipe
                                     If t2 > 1 Then
                                         GridString = GridString & ", "
                                     End If
-                                    GridString = GridString & CommonStrings.ToSTR(.Constant(t2))
+                                    GridString = GridString & CommonStrings.ToSTR(.ViscosityConstant(t2))
                                     If CommonStrings.UnitsExist(.ViscosityConstantUnits(t2)) Then
                                         GridString = GridString & " " & CommonStrings.AddParen(.ViscosityConstantUnits(t2), False)
                                     End If

@@ -623,9 +623,9 @@ Friend Class CPumpConfiguration
         ' 1/f^i. Example: with DeltaDensity * Convert_To_CFS = 0.5, a user C2 of 4 becomes 4 /
         ' 0.5^2 = 16, times the pressure factor.
         For i = 0 To NumCurveFitConsts - 1
-            Select Case JPump.PressureType()
+            Select Case JPump.PressureType
                 Case 0
-                    Select Case JPump.FlowType()
+                    Select Case JPump.FlowType
                         Case 0
                             'CURVE FIT IS IN TERMS OF HEAD HALL(FT)= A+BQ+CQ**2+...
                             'HALL(JPUMP.MAXGRAPHX(0,0) = A+B*(JPUMP.MAXGRAPHX(1,0))...
@@ -636,7 +636,7 @@ Friend Class CPumpConfiguration
                             mvarCurveFitConstantSolver(i) = JPump.GetHtoP * Convert_To_Feet(JPump.PressureUnits) * CurveFitConstant(i) / (JctObj(AbsIndex).RefDensityRatio(DeltaDensity) * Convert_To_lbm_s(JPump.FlowUnits)) ^ i
                     End Select 'JPump.FlowType
                 Case 1
-                    Select Case JPump.FlowType()
+                    Select Case JPump.FlowType
                         Case 0
                             'CURVE FIT IS IN TERMS OF HEAD HALL(FT)= A+BQ+CQ**2+...
                             'HALL(JPUMP.MAXGRAPHX(0,0) = A+B*(JPUMP.MAXGRAPHX(1,0))...
@@ -652,9 +652,9 @@ Friend Class CPumpConfiguration
         ' NPSH constants use the same Q^i scaling as head. For PressureType 1 the value is also
         ' divided by GetHtoP, which the head conversion does not do.
         For i = 0 To NumNPSHCurveFitConsts - 1
-            Select Case JPump.PressureType()
+            Select Case JPump.PressureType
                 Case 0
-                    Select Case JPump.FlowType()
+                    Select Case JPump.FlowType
                         Case 0
                             'CURVE FIT IS IN TERMS OF HEAD HALL(FT)= A+BQ+CQ**2+...
                             'HALL(JPUMP.MAXGRAPHX(0,0) = A+B*(JPUMP.MAXGRAPHX(1,0))...
@@ -665,7 +665,7 @@ Friend Class CPumpConfiguration
                             mvarNPSHCurveFitConstantSolver(i) = Convert_To_Feet(JPump.PressureUnits) * NPSHCurveFitConstant(i) / (JctObj(AbsIndex).RefDensityRatio(DeltaDensity) * Convert_To_lbm_s(JPump.FlowUnits)) ^ i
                     End Select 'JPump.FlowType
                 Case 1
-                    Select Case JPump.FlowType()
+                    Select Case JPump.FlowType
                         Case 0
                             'CURVE FIT IS IN TERMS OF HEAD HALL(FT)= A+BQ+CQ**2+...
                             'HALL(JPUMP.MAXGRAPHX(0,0) = A+B*(JPUMP.MAXGRAPHX(1,0))...
@@ -683,9 +683,9 @@ Friend Class CPumpConfiguration
         ' Efficiency conversion switches on PowerType, not PressureType. Type 1 scales by
         ' Convert_To_Btu_p_s and the density ratio, and type 0 by Convert_To_Decimal only.
         For i = 0 To NumEffCurveFitConsts - 1
-            Select Case JPump.PowerType()
+            Select Case JPump.PowerType
                 Case 1
-                    Select Case JPump.FlowType()
+                    Select Case JPump.FlowType
                         Case 0
                             'CURVE FIT IS IN TERMS OF EFF() = A + BQ+CQ**2+...
                             'EFF() = A + B*(JPUMP.MAXGRAPHX(1,0))...
@@ -696,7 +696,7 @@ Friend Class CPumpConfiguration
                             mvarEffCurveFitConstantSolver(i) = JctObj(AbsIndex).RefDensityRatio(DeltaDensity) * Convert_To_Btu_p_s(JPump.PowerUnits) * EffCurveFitConstant(i) / (JctObj(AbsIndex).RefDensityRatio(DeltaDensity) * Convert_To_lbm_s(JPump.FlowUnits)) ^ i
                     End Select 'JPump.FlowType
                 Case 0
-                    Select Case JPump.FlowType()
+                    Select Case JPump.FlowType
                         Case 0
                             If DeltaDensity > 0.0# Then
                                 mvarEffCurveFitConstantSolver(i) = Convert_To_Decimal(JPump.PowerUnits) * EffCurveFitConstant(i) / (DeltaDensity * Convert_To_CFS(JPump.FlowUnits)) ^ i

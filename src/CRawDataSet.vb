@@ -138,8 +138,8 @@ Friend Class CRawDataSet
     End Sub
 
     ' Puts Y into column YGroup at X. A point with the same X takes the value; otherwise a point is
-    ' inserted in X order, its other columns set to OtherYValue.
-    Public Sub AddXYData(ByVal X As Single, ByVal Y As Single, Optional ByVal YGroup As Integer = 1, Optional ByVal OtherYValue As Single = 0, Optional ByVal AllowDuplicateX As Boolean = False)
+    ' inserted in X order, its other columns set to OtherYValue. Returns the point's index.
+    Public Function AddXYData(ByVal X As Single, ByVal Y As Single, Optional ByVal YGroup As Integer = 1, Optional ByVal OtherYValue As Single = 0, Optional ByVal AllowDuplicateX As Boolean = False) As Integer
         Dim i As Integer, j As Integer, g As Integer
         If YGroup > mvarNumYGroups Then ResetNumYGroups(YGroup)
         If Not AllowDuplicateX Then
@@ -147,7 +147,7 @@ Friend Class CRawDataSet
                 If mvarXValue(i) = X Then
                     mvarYValue(i, YGroup) = Y
                     mvarYDataVaries(YGroup) = True
-                    Exit Sub
+                    Return i
                 End If
             Next i
         End If
@@ -182,7 +182,8 @@ Friend Class CRawDataSet
         Next g
         mvarYValue = NewY
         mvarYDataVaries(YGroup) = True
-    End Sub
+        Return Pos
+    End Function
 
     Public Sub CopyMeFrom(ByRef Source As CRawDataSet)
         If Source Is Nothing Then Exit Sub

@@ -692,7 +692,7 @@ Partial Friend Class CScenario
 		' a tag appears twice, the first match wins.
 		If ArrayType = 0 Then
             Select Case ObjType
-            Case COMPDATA.objtypesEnum.objtypeJunc
+            Case COMPDATA.objtypesEnum.objtypeJct
                 For i = 1 To NumScenarioJcts
                     If mvarScenarioJctTags(i) = ObjTag Then
                         FindScenarioArrayIndex = i
@@ -709,7 +709,7 @@ Partial Friend Class CScenario
             End Select
         ElseIf ArrayType = 1 Then
             Select Case ObjType
-            Case COMPDATA.objtypesEnum.objtypeJunc
+            Case COMPDATA.objtypesEnum.objtypeJct
                 For i = 1 To NumScenarioJctsTotal
                     If mvarScenarioJctTagsTotal(i) = ObjTag Then
                         FindScenarioArrayIndex = i
@@ -741,7 +741,7 @@ Partial Friend Class CScenario
 		ScenarioIndex = FindScenarioArrayIndex(ObjType, ObjTag)
 		If ScenarioIndex > 0 Then
             Select Case ObjType
-            Case COMPDATA.objtypesEnum.objtypeJunc
+            Case COMPDATA.objtypesEnum.objtypeJct
                 ' The last entry is copied into the freed slot and the count drops by one. Later
                 ' entries are not shifted, so the former last entry changes position. Tag, data
                 ' and done flag move together, which keeps the three arrays aligned by index.
@@ -778,7 +778,7 @@ Partial Friend Class CScenario
 		ScenarioIndex = FindScenarioArrayIndex(ObjType, ObjTag, 1)
 		If ScenarioIndex > 0 Then
             Select Case ObjType
-            Case COMPDATA.objtypesEnum.objtypeJunc
+            Case COMPDATA.objtypesEnum.objtypeJct
                 ' The total list is compacted by shifting every later entry down one place, so the
                 ' remaining entries keep their order. Junctions also shift their type, while pipes
                 ' have no type array.
@@ -822,7 +822,7 @@ Partial Friend Class CScenario
             'change the tag in the tag array
 
             Select Case ObjType
-            Case COMPDATA.objtypesEnum.objtypeJunc
+            Case COMPDATA.objtypesEnum.objtypeJct
                 mvarScenarioJctTags(ScenarioIndex) = NewTag
 
             Case COMPDATA.objtypesEnum.objtypePipe
@@ -842,7 +842,7 @@ Partial Friend Class CScenario
             'add the tag and name to the list -- change needs to be made for cases where OldTag=0 (and OldTag objectindex is zero)
             'this is an inserted pipe to be added to the scenario because of a (pipe donor-jct) split
             Select Case ObjType
-            Case COMPDATA.objtypesEnum.objtypeJunc
+            Case COMPDATA.objtypesEnum.objtypeJct
                 AddTagNameToList(ObjType, NewTag, ObjName, JctType)
 
             Case COMPDATA.objtypesEnum.objtypePipe
@@ -854,7 +854,7 @@ Partial Friend Class CScenario
         ElseIf ScenarioIndex > 0 Then
             'change the tag in the tag array
             Select Case ObjType
-            Case COMPDATA.objtypesEnum.objtypeJunc
+            Case COMPDATA.objtypesEnum.objtypeJct
                 mvarScenarioJctTagsTotal(ScenarioIndex) = NewTag
 
             Case COMPDATA.objtypesEnum.objtypePipe
@@ -878,7 +878,7 @@ Partial Friend Class CScenario
 
         Dim tDataString As String
         Select Case ObjType
-        Case COMPDATA.objtypesEnum.objtypeJunc
+        Case COMPDATA.objtypesEnum.objtypeJct
             tDataString = mvarScenarioJctData(ObjIndex)
         Case COMPDATA.objtypesEnum.objtypePipe
             tDataString = mvarScenarioPipeData(ObjIndex)
@@ -897,7 +897,7 @@ Partial Friend Class CScenario
         End If
         Pos1 = InStr(NumEntries, tDataString, ",", CompareMethod.Text)
         'Skip an extra data field for junctions
-        If ObjType = COMPDATA.objtypesEnum.objtypeJunc Then
+        If ObjType = COMPDATA.objtypesEnum.objtypeJct Then
             ' For junctions the first field is skipped. The start moves past the first comma, and
             ' Pos1 becomes the comma that ends the second field.
             NumEntries = Pos1 + 1
@@ -913,7 +913,7 @@ Partial Friend Class CScenario
 
 
         Select Case ObjType
-        Case COMPDATA.objtypesEnum.objtypeJunc
+        Case COMPDATA.objtypesEnum.objtypeJct
             mvarScenarioJctData(ObjIndex) = tempString
         Case COMPDATA.objtypesEnum.objtypePipe
             mvarScenarioPipeData(ObjIndex) = tempString

@@ -383,7 +383,7 @@ End Function
 	''' gives 4. Values outside the Integer range overflow, and the Err check below turns that into
 	''' 0.
 	''' </summary>
-	Public Function CInteger(ByVal InString As String, Optional ByRef IgnoreStringAfterComma As Boolean = False) As Integer
+	Public Function CInteger(ByVal InString As String, Optional ByRef IgnoreStringAfterComma As Boolean = False, Optional ByVal PresentError As Boolean = False) As Integer
 		'Converts a string to an integer.
 		'Handles thousands separators, and comma delimiters
 
@@ -438,7 +438,7 @@ End Function
 
     End Function
 
-    Public Function CSingle(ByVal InString As String, Optional ByRef SwitchDecimal As Boolean = False, Optional ByRef IgnoreStringAfterComma As Boolean = False) As Single
+    Public Function CSingle(ByVal InString As String, Optional ByRef SwitchDecimal As Boolean = False, Optional ByRef IgnoreStringAfterComma As Boolean = False, Optional ByVal PresentError As Boolean = False) As Single
         'Converts a string to a single. Even though this is single precision, the
         'Visual Basic parsing routines go all the way to 64-bit doubles.
         'This function handles thousands separators, and comma delimiters.

@@ -502,8 +502,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum CURVE_FIT_TYPES
-        EXPON_POLY_CF = 0
-        USER_DEFINED_TABLE_CF = 1
+        EXPON_POLY_CF = 1
+        USER_DEFINED_TABLE_CF = 2
     End Enum
 
     Public Enum curveEnum

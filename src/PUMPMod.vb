@@ -486,7 +486,7 @@ Module PUMPMod
                 ' The checks run in this order and the first match wins. A pump with no control
                 ' returns 1 even under a special condition, and a flow-controlling pump returns 4
                 ' whatever ControlIfExceeded holds.
-                If .ControlType = CJctPump.PumpControlTypeEnum.PumpCtrlNone Then
+                If .ControlType = GlobalMod.conNone Then
                     PumpCtrlState = 1
                     Exit Function
                 ElseIf GlobalMod.JctObj(JctIndex).SpecialCondition > 0 Then
@@ -558,13 +558,13 @@ Module PUMPMod
             With GlobalMod.JctObj(JctIndex).JPump
 
                 'next, see if its type 0 (pump curve)
-                If .PumpType > CJctPump.PumpTypeEnum.PumpTypeCurve Then
+                If .PumpType > GlobalMod.PumpTypeEnum.PumpTypeCurve Then
                     PumpCurveOK = True
                     Exit Function
                 End If
 
                 'next, see if it's polynomial (not raw data)
-                If .PumpConfig(.CurrentConfig).CurveFitType <> CPumpConfiguration.PumpCurveFitTypeEnum.PumpCurveFitPolynomial Then
+                If .PumpConfig(.CurrentConfig).CurveFitType <> CURVE_FIT_TYPES.EXPON_POLY_CF Then
                     PumpCurveOK = True
                     Exit Function
                 End If
@@ -1162,9 +1162,9 @@ Module PUMPMod
             ' A CurrentConfig outside 1..NumConfigs returns False.
             ElseIf .CurrentConfig > 0 And .CurrentConfig <= .NumConfigs Then
                 With .PumpConfig(.CurrentConfig)
-                    If .CurveFitType = CPumpConfiguration.PumpCurveFitTypeEnum.PumpCurveFitPolynomial Then
+                    If .CurveFitType = CURVE_FIT_TYPES.EXPON_POLY_CF Then
                         For CoeffIndex = 0 To .NumNPSHCurveFitConsts - 1
-                            If .Item(CoeffIndex) <> 0 Then
+                            If .NPSHCurveFitConstant(CoeffIndex) <> 0 Then
                                 NPSHDataExists = True
                                 Exit Function
                             End If
