@@ -1875,7 +1875,7 @@ Friend Class CGraphSet
 
         'Read Graph Sets
         j = 0
-        FORMMDI.Status.Text = "Reading Graph Sets."
+        FORMMDI.displayStatus("Reading Graph Sets.")
         ' Existing sets are discarded before reading, so the list holds only the sets from this
         ' file.
         CurrentGraphSets.Clear()

@@ -28,4 +28,13 @@ Partial Friend Class CJctCommon
     Private Const JctValveCritFlow As Integer = 10
     Private Const JctJTValveControlWValve As Integer = 21
 
+    ''' <summary>
+    ''' True for a branch junction.
+    ''' </summary>
+    Public ReadOnly Property ISBRANCH() As Boolean
+        Get
+            Return JctType = jctBranch
+        End Get
+    End Property
+
 End Class

@@ -1503,6 +1503,14 @@ Module COMPDATA
     ''' Returns the first comma-separated field as an integer, the junction type. "DELETED," is 8
     ''' characters, so a deleted line is parsed from position 9.
     ''' </summary>
+    ''' <summary>
+    ''' The junction type whose per-type list holds a junction of type JctType. Every junction
+    ''' type of this program has its own list (the one the adder fills), so it is JctType itself.
+    ''' </summary>
+    Public Function GetBlanketJctType(ByVal JctType As Integer) As Integer
+        Return JctType
+    End Function
+
     Public Function GetObjJctType(ByRef DataString As String) As Integer
 
         ' Get object tag from object definition data string

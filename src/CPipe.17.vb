@@ -402,7 +402,7 @@ Partial Friend Class CPipe
                                 ' If the pipe has units, the value is converted into them.
                                 ' Otherwise the pipe takes the tank's depth units.
                                 If UnitsExist(Me.mvarElevationUnits) Then
-                                    Me.mvarBeginElevation = Me.mvarBeginElevation * UNITS.GetConversionFactor(UnitType.Length, .DepthUnits, Me.mvarElevationUnits)
+                                    Me.mvarBeginElevation = Me.mvarBeginElevation * UNITS.GetConversionFactor(UnitTypeEnum.UnitType_Length, .DepthUnits, Me.mvarElevationUnits)
                                 Else
                                     Me.mvarElevationUnits = .DepthUnits
                                 End If
@@ -415,7 +415,7 @@ Partial Friend Class CPipe
                             ' while tanks use PipeIndex.
                             Me.mvarBeginElevation = .PipeElevationFeet(Me.mvarNumber) * Convert_From_Feet(.ElevationUnits)
                             If UnitsExist(Me.mvarElevationUnits) Then
-                                Me.mvarBeginElevation = Me.mvarBeginElevation * UNITS.GetConversionFactor(UnitType.Length, .ElevationUnits, Me.mvarElevationUnits)
+                                Me.mvarBeginElevation = Me.mvarBeginElevation * UNITS.GetConversionFactor(UnitTypeEnum.UnitType_Length, .ElevationUnits, Me.mvarElevationUnits)
                             Else
                                 Me.mvarElevationUnits = .ElevationUnits
                             End If

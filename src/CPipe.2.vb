@@ -941,7 +941,7 @@ Partial Friend Class CPipe
                 Case diaChangeEnum.diaInput
                     Area = mvarArea
                 Case diaChangeEnum.diaInputReduced
-                    If InternalInsulationExists() Then
+                    If InternalInsulationExists Then
                         Area = ReducedAreaForInternalInsulation(diaChangeEnum.diaInput, False)
                     ElseIf ScalingFactor(diaChangeEnum.diaInput) > 0.0# Then
                         Area = mvarArea * ((100.0# - ScalingFactor(diaChangeEnum.diaInput)) / 100.0#) ^ 2.0#
@@ -951,7 +951,7 @@ Partial Friend Class CPipe
                 Case diaChangeEnum.diaSolver
                     Area = mvarSolverAreaSqFt
                 Case diaChangeEnum.diaSolverReduced
-                    If InternalInsulationExists() Then
+                    If InternalInsulationExists Then
                         Area = mvarSolverAreaSqFtReduced
                     ElseIf ScalingFactor(diaChangeType) > 0.0# Then
                         Area = mvarSolverAreaSqFt * ((100.0# - ScalingFactor(diaChangeType)) / 100.0#) ^ 2.0#
@@ -979,7 +979,7 @@ Partial Friend Class CPipe
                 Case diaChangeEnum.diaInput
                     IDFeet = mvarIDFeet
                 Case diaChangeEnum.diaInputReduced
-                    If InternalInsulationExists() Then
+                    If InternalInsulationExists Then
                         IDFeet = ReducedHydraulicDiameterForInternalInsulation(diaChangeEnum.diaInput, False)
                     ElseIf ScalingFactor(diaChangeEnum.diaInput) > 0.0# Then
                         IDFeet = mvarIDFeet * ((100.0# - ScalingFactor(diaChangeEnum.diaInput)) / 100.0#)
@@ -989,7 +989,7 @@ Partial Friend Class CPipe
                 Case diaChangeEnum.diaSolver
                     IDFeet = mvarSolverIDFeet
                 Case diaChangeEnum.diaSolverReduced
-                    If InternalInsulationExists() Then
+                    If InternalInsulationExists Then
                         IDFeet = mvarSolverIDFeetReduced
                     ElseIf ScalingFactor(diaChangeType) > 0.0# Then
                         IDFeet = mvarSolverIDFeet * ((100.0# - ScalingFactor(diaChangeType)) / 100.0#)

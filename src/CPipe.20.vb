@@ -157,7 +157,7 @@ Partial Friend Class CPipe
 
                     ' Duct width and height are not archived. They are looked up again from the
                     ' material, size and type just read.
-                    If Geometry = GEOM_DUCT Then
+                    If Geometry = GeometryConstants.pipeDuct Then
                         mvarSolverDuctWidthFeet = GetMaterialDuctWidth_Feet(Material, SolverSize, SolverMaterialType)
                         mvarSolverDuctHeightFeet = GetMaterialDuctHeight_Feet(Material, SolverSize, SolverMaterialType)
                     End If
@@ -403,7 +403,7 @@ Partial Friend Class CPipe
                             GetIntegerData(ArchiveString, i, SEP_TAB, ThisDOF, ReadErrFlag)
                             ' Produced only for ducts. There is one more skip than for the
                             ' diameter, so the 12th field, the width discrete count, is read.
-                            If ThisDOF = GEOM_DUCT Then
+                            If ThisDOF = GeometryConstants.pipeDuct Then
                                 GetStringData(ArchiveString, i, SEP_TAB, DescString, ReadErrFlag, True)
                                 GetStringData(ArchiveString, i, SEP_TAB, DescString, ReadErrFlag, True)
                                 GetStringData(ArchiveString, i, SEP_TAB, DescString, ReadErrFlag, True)
@@ -436,7 +436,7 @@ Partial Friend Class CPipe
                             GetIntegerData(ArchiveString, i, SEP_TAB, ThisDOF, ReadErrFlag)
                             ' Produced only for ducts. There are two more skips than for the
                             ' diameter, so the 13th field, the height discrete count, is read.
-                            If ThisDOF = GEOM_DUCT Then
+                            If ThisDOF = GeometryConstants.pipeDuct Then
                                 GetStringData(ArchiveString, i, SEP_TAB, DescString, ReadErrFlag, True)
                                 GetStringData(ArchiveString, i, SEP_TAB, DescString, ReadErrFlag, True)
                                 GetStringData(ArchiveString, i, SEP_TAB, DescString, ReadErrFlag, True)

@@ -271,7 +271,7 @@ Partial Friend Class CPipe
                 Case 3
                     'insulation thickness for conduction heat transfer model
                     'transfer insulation thickness ot heat transfer object
-                    If IsHeatTransferModeled() And ((HeatTransferModel = 2) Or (HeatTransferModel = 5)) AndAlso HTResistance(3)(diaChangeEnum.diaSolver) > 0 Then
+                    If IsHeatTransferModeled() And ((HeatTransferModel = 2) Or (HeatTransferModel = 5)) AndAlso HTResistance(3).HTResistance(diaChangeEnum.diaSolver) > 0 Then
                         HTResistance(3).SolverThickness = ValueToSet
                     End If
             End Select

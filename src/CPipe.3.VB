@@ -122,8 +122,8 @@ PropErr:
                 End If
                 'If a scenario pipe doesn't exist, add one, or change an old one
                 Call PipeTagRegister.ChangeTag(mvarNumber, Value, ScenarioMgr.CurrentPathName, PipeIndex, 0)
-                Call ScenarioMgr.Scenario(ScenarioMgr.CurrentNumber).ChangeScenarioJctPipe(ScenarioObjects.JctOrPipe.Pipe, mvarNumber, Value, mvarName, 0)
-                Call ScenarioMgr.ChangeChildrenTags(ScenarioObjects.JctOrPipe.Pipe, ScenarioMgr.CurrentPathName, mvarNumber, Value, mvarName, 0)
+                Call ScenarioMgr.Scenario(ScenarioMgr.CurrentNumber).ChangeScenarioJctPipe(COMPDATA.objtypesEnum.objtypePipe, mvarNumber, Value, mvarName, 0)
+                Call ScenarioMgr.ChangeChildrenTags(COMPDATA.objtypesEnum.objtypePipe, ScenarioMgr.CurrentPathName, mvarNumber, Value, mvarName, 0)
             End If
             If mvarNumber <> 0 Then
                 Call Graph.GraphItemsUpdatePipeTags(mvarNumber, Value)

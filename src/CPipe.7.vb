@@ -425,7 +425,7 @@ Partial Friend Class CPipe
                 ' loss with ID 800 whose first entry is 0, or there is no loss string at all. Any
                 ' other set of fittings is a conflict.
                 If AddLossObj.NumAddLosses = 1 Then
-                    If AddLossObj(1) = 0 Then
+                    If AddLossObj.LossIndex(1) = 0 Then
                         If AddLossObj.LossID(1) = 800 Then
                             IsOkToChange = True
                             LossFormat = 1
@@ -544,7 +544,7 @@ Partial Friend Class CPipe
                     For n = 2 To 5
                         If HTResistance(HTResistanceOrder(n)).Applied <> 0 Then
                             accumulationLength = pipeDiameter
-                            pipeDiameter = pipeDiameter + HTResistance(HTResistanceOrder(n))(diaChangeEnum.diaSolver)
+                            pipeDiameter = pipeDiameter + HTResistance(HTResistanceOrder(n)).HTResistance(diaChangeEnum.diaSolver)
                         End If
                     Next n
                 Case 1
@@ -561,7 +561,7 @@ Partial Friend Class CPipe
 
                             'For these resistance, we ignored the resistance thickness and set it equal
                             'to the diamter of the duct
-                            pipeDiameter = pipeDiameter + HTResistance(HTResistanceOrder(n))(diaChangeEnum.diaSolver)
+                            pipeDiameter = pipeDiameter + HTResistance(HTResistanceOrder(n)).HTResistance(diaChangeEnum.diaSolver)
                         End If
                     Next n
             End Select

@@ -883,7 +883,7 @@ Friend Partial Class CPipe
                             If i > 1 Then
                                 StateText = StateText & ", "
                             End If
-                            StateText = StateText & Me.mvarConstraintName.Item(i)
+                            StateText = StateText & Me.mvarConstraintName(i)
                         Next i
                     End If
                     GridString = GridString & Chr(9) & StateText

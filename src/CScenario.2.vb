@@ -228,7 +228,7 @@ Partial Friend Class CScenario
         Dim n As Int32
         ' NumElements only sizes the message arrays. The count stored for the set is NumEvents,
         ' which may be 0.
-        NumEvents = NumberOfJctEventMessages()
+        NumEvents = NumEventMessagesAllJcts
         If NumEvents = 0 Then
             NumElements = 1 'always set aside one slot of storage for each recordset
         Else

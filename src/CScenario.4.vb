@@ -669,8 +669,8 @@ ErrHandler:
 
                 'process all junctions
                 For jctNum = 1 To mvarNumArchiveJcts
-                    ' Item(jctNum, setNum) is the source scenario's junction archive entry.
-                    mvarJctArchiveData(jctNum, setNum) = .Item(jctNum, setNum)
+                    ' JctArchiveData(jctNum, setNum) is the source scenario's junction archive entry.
+                    mvarJctArchiveData(jctNum, setNum) = .JctArchiveData(jctNum, setNum)
 
                 Next
 

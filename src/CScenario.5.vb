@@ -211,7 +211,7 @@ Partial Friend Class CScenario
         If EXE_Mode Then On Error Resume Next
         '-----------------------------------------------------------------------------------------------------------------------------------------
         '
-        If JctIndex < 1 Or JctIndex > Me.NumScenarioJctsTotal() Then
+        If JctIndex < 1 Or JctIndex > Me.NumScenarioJctsTotal Then
 
             GetJctTagAndName = Nothing
 
@@ -377,7 +377,7 @@ Partial Friend Class CScenario
         '
         tempMethodName = "Setting Output Control"
         FORMMDI.displayStatus("Loading Scenario -- Setting Visual Report Control")
-        VisualOutput.CopyMeFrom(Me.ScenarioVRData())
+        VisualOutput.CopyMeFrom(Me.ScenarioVRData)
         '
         '
         '
@@ -388,9 +388,9 @@ Partial Friend Class CScenario
             tempMethodName = "Setting Cost Settings"
             FORMMDI.displayStatus("Loading Scenario -- Setting Cost Settings")
         End If
-        OptimizationData.CopyMeFrom(Me.ScenarioOptCtrl())
+        OptimizationData.CopyMeFrom(Me.ScenarioOptCtrl)
         '
-        CostSettings.CopyMeFrom(Me.ScenarioCostSettings())
+        CostSettings.CopyMeFrom(Me.ScenarioCostSettings)
         XferOptCostInfo()
         '
         ResetEnergyCostInfo()

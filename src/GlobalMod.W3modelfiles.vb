@@ -42,4 +42,44 @@ Partial Module GlobalMod
         Remove = 4
     End Enum
 
+    '--- Pipe renumbering in progress (a pipe may then take the temporary number 100000)
+    Public RenumberFlag As Boolean
+    '--- The control valve override function is offered and checked
+    Public UseControlValveOverrides As Boolean = True
+    '--- A valve read from the model uses the Grove Flexflo data
+    Public GroveFlexFlo As Boolean
+
+    '--- Older model file formats. The tables of earlier versions' loss and material numbering are
+    '--- not part of this program, so entries keep the form they were read in.
+
+    ''' <summary>
+    ''' A material, size and type of a file from before the pipe material databases; kept as read.
+    ''' </summary>
+    Public Sub ConvertOldAFTMaterial(ByRef Material As String, ByRef Size As String, ByRef MaterialType As String)
+        Material = Trim(Material)
+        Size = Trim(Size)
+        MaterialType = Trim(MaterialType)
+    End Sub
+
+    ''' <summary>
+    ''' A version 4 (or earlier) add-loss string in the version 5 form; the entries are kept.
+    ''' </summary>
+    Public Function ConvertF4AddLossString(ByVal LossString As String) As String
+        Return Trim(LossString)
+    End Function
+
+    ''' <summary>
+    ''' A version 5 add-loss string in the current form; the entries are kept.
+    ''' </summary>
+    Public Function ConvertF5AddLossString(ByVal LossString As String) As String
+        Return Trim(LossString)
+    End Function
+
+    ''' <summary>
+    ''' The add-loss ID of a version 5 handbook loss number; the number is kept as the ID.
+    ''' </summary>
+    Public Function GetIDFromF5AddLossIndex(ByVal F5Index As Integer) As Integer
+        Return F5Index
+    End Function
+
 End Module

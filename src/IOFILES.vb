@@ -8,7 +8,7 @@ Option Explicit On
 ''' It keeps the general preferences, the recent files, the output language, the window layout and
 ''' the system data preferences. Also the model file backups.
 ''' </summary>
-Module IOFILES
+Partial Module IOFILES
 
     Private Const INI_GENERAL As String = "General"
     Private Const INI_LASTFILES As String = "Last Files"

@@ -10,7 +10,7 @@ Partial Module JUNCTION
     ''' <summary>
     ''' The name of a transient event parameter (eventEnum).
     ''' </summary>
-    Public Function GetEventText(ByVal EventParameter As Integer, ByVal ShortText As Boolean) As String
+    Public Function GetEventText(ByVal EventParameter As Integer, Optional ByVal ShortText As Boolean = False) As String
         Select Case EventParameter
             Case eventEnum.eventTime : Return "Time"
             Case eventEnum.eventTimeDiff : Return "Time Difference"
