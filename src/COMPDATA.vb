@@ -1500,10 +1500,6 @@ Module COMPDATA
     End Sub
 
     ''' <summary>
-    ''' Returns the first comma-separated field as an integer, the junction type. "DELETED," is 8
-    ''' characters, so a deleted line is parsed from position 9.
-    ''' </summary>
-    ''' <summary>
     ''' The junction type whose per-type list holds a junction of type JctType. Every junction
     ''' type of this program has its own list (the one the adder fills), so it is JctType itself.
     ''' </summary>
@@ -1511,6 +1507,10 @@ Module COMPDATA
         Return JctType
     End Function
 
+    ''' <summary>
+    ''' Returns the first comma-separated field as an integer, the junction type. "DELETED," is 8
+    ''' characters, so a deleted line is parsed from position 9.
+    ''' </summary>
     Public Function GetObjJctType(ByRef DataString As String) As Integer
 
         ' Get object tag from object definition data string

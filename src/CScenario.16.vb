@@ -100,7 +100,7 @@ Partial Friend Class CScenario
 						' alias is restored right after.
 						FluidTempAlias = SystemData.ProjectFluid(i).FluidNameAlias
 						' compare the fluid with the latest fluid in the databse
-						FluidIndex = CUSTOM.GetCustomFluidIndex(SystemData.ProjectFluid(i).FluidName)
+						FluidIndex = GetCustomFluidIndex(SystemData.ProjectFluid(i).FluidName)
 
 						If FluidIndex > 0 Then
 							CustomFluidObj(FluidIndex).SetUpCustomData(SetupErr)

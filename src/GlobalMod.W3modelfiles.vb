@@ -49,6 +49,24 @@ Partial Module GlobalMod
     '--- A valve read from the model uses the Grove Flexflo data
     Public GroveFlexFlo As Boolean
 
+    '--- Some pipe of the model allows partially full flow (CheckPipesSupportPartiallyFull)
+    Public PipesSupportPartiallyFull As Boolean
+
+    ''' <summary>
+    ''' Sets PipesSupportPartiallyFull from the model's pipes.
+    ''' </summary>
+    Public Sub CheckPipesSupportPartiallyFull()
+        Dim i As Integer
+        PipesSupportPartiallyFull = False
+        If PipeObj Is Nothing Then Exit Sub
+        For i = 1 To Math.Min(MaxPipeIndex, UBound(PipeObj))
+            If PipeObj(i) IsNot Nothing AndAlso PipeObj(i).SupportsPartiallyFull Then
+                PipesSupportPartiallyFull = True
+                Exit Sub
+            End If
+        Next i
+    End Sub
+
     '--- Older model file formats. The tables of earlier versions' loss and material numbering are
     '--- not part of this program, so entries keep the form they were read in.
 
