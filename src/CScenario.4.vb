@@ -216,6 +216,29 @@ Partial Class CScenario
             LocalSettingsUDT.RelTemperatureEnthalpy = CSingle(InputString, PresentError:=False)
         End If
 
+        lindex = "ConsTolType"
+        GetInputLine(lindex, NumValues, InputString, ErrLocation)
+        If ErrLocation <> "" And CheckFlags = FLAG_OFF Then Exit Sub
+        If NumValues > 0 Then
+            LocalSettingsUDT.ConcentrationType = CInteger(InputString, PresentError:=False)
+        End If
+
+        lindex = "ConsAbsTol"
+        GetInputLine(lindex, NumValues, InputString, ErrLocation)
+        If ErrLocation <> "" And CheckFlags = FLAG_OFF Then Exit Sub
+        If NumValues > 0 Then
+            ErrLocation = "Absolute Concentration Tolerance"
+            SplitValueAndUnits(InputString, LocalSettingsUDT.AbsConcentration, LocalSettingsUDT.ConcentrationUnits, ErrLocation)
+            If Len(ErrLocation) > 0 Then Exit Sub
+        End If
+
+        lindex = "ConsRelTol"
+        GetInputLine(lindex, NumValues, InputString, ErrLocation)
+        If ErrLocation <> "" And CheckFlags = FLAG_OFF Then Exit Sub
+        If NumValues > 0 Then
+            LocalSettingsUDT.RelConcentration = CSingle(InputString, PresentError:=False)
+        End If
+
         lindex = "FlowTolType"
         GetInputLine(lindex, NumValues, InputString, ErrLocation)
         If ErrLocation <> "" And CheckFlags = FLAG_OFF Then Exit Sub
