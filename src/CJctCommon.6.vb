@@ -182,7 +182,7 @@ Partial Friend Class CJctCommon
 
         'set the JctState property based on the jct type
         Select Case JctType
-            Case JctValveManual, JctValveControlWValve, JctValveCritFlow, JctJTValveControlWValve  '8, 9, 10, 21
+            Case JctValveManual, JctValveControlWValve, JctValveCritFlow, JctJTValveControlWValve  'the valve kinds with a ValveState
                 mvarInternalType.ValveState = StateValue
             Case JctPump ' 17
                 mvarInternalType.PumpState = StateValue

@@ -22,11 +22,13 @@ Partial Friend Class CJctCommon
     Private Const jctGenComp As Integer = JunctionTypeEnum.GENCOMP
     Private Const jctThreeWayValve As Integer = JunctionTypeEnum.THREEWAY_VALVE
 
-    '--- The valve kinds whose state GetJctState/PutJctState keep (8, 9, 10, 21)
-    Private Const JctValveManual As Integer = 8
-    Private Const JctValveControlWValve As Integer = 9
-    Private Const JctValveCritFlow As Integer = 10
-    Private Const JctJTValveControlWValve As Integer = 21
+    '--- The valve kinds whose state GetJctState/PutJctState keep: the valve and the control
+    '--- valve (the junction kinds with a ValveState); this program has no critical-flow or
+    '--- Joule-Thomson valve junction, so those two match no JctType.
+    Private Const JctValveManual As Integer = JunctionTypeEnum.VALVE
+    Private Const JctValveControlWValve As Integer = JunctionTypeEnum.CONTROL_VALVE
+    Private Const JctValveCritFlow As Integer = -1
+    Private Const JctJTValveControlWValve As Integer = -2
 
     ''' <summary>
     ''' True for a branch junction.
