@@ -221,15 +221,4 @@ Partial Module COMMON
         Return 0
     End Function
 
-    ''' <summary>
-    ''' The index of the database fluid with this name, 0 when there is none.
-    ''' </summary>
-    Public Function GetCustomFluidIndex(ByVal FluidName As String) As Integer
-        Dim i As Integer
-        For i = 1 To COMPDATA.NumCustomFluids
-            If COMPDATA.CustomFluidObj(i) IsNot Nothing AndAlso Trim(COMPDATA.CustomFluidObj(i).FluidName) = Trim(FluidName) Then Return i
-        Next i
-        Return 0
-    End Function
-
 End Module

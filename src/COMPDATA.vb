@@ -94,6 +94,15 @@ Module COMPDATA
     ''' objtypeLast must stay equal to the highest value in this list. The values are not
     ''' contiguous, so not every number up to objtypeLast is a member.
     ''' </summary>
+    ''' <summary>
+    ''' How a scenario calculates costs (its CostCalcMode setting, as the cost report reads it).
+    ''' </summary>
+    Public Enum CostCalcModeType
+        None = 0
+        LegacyModule = 1
+        BuiltInCalc = 2
+    End Enum
+
     Public Enum objtypesEnum
         objtypeBoth = 0
         objtypeJct = 1
@@ -1489,6 +1498,14 @@ Module COMPDATA
     Public Sub LoadPFAParameterDefaults(ByRef LocalUDT As PFAParamsStruct)
 
     End Sub
+
+    ''' <summary>
+    ''' The junction type whose per-type list holds a junction of type JctType. Every junction
+    ''' type of this program has its own list (the one the adder fills), so it is JctType itself.
+    ''' </summary>
+    Public Function GetBlanketJctType(ByVal JctType As Integer) As Integer
+        Return JctType
+    End Function
 
     ''' <summary>
     ''' Returns the first comma-separated field as an integer, the junction type. "DELETED," is 8

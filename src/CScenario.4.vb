@@ -216,6 +216,29 @@ Partial Class CScenario
             LocalSettingsUDT.RelTemperatureEnthalpy = CSingle(InputString, PresentError:=False)
         End If
 
+        lindex = "ConsTolType"
+        GetInputLine(lindex, NumValues, InputString, ErrLocation)
+        If ErrLocation <> "" And CheckFlags = FLAG_OFF Then Exit Sub
+        If NumValues > 0 Then
+            LocalSettingsUDT.ConcentrationType = CInteger(InputString, PresentError:=False)
+        End If
+
+        lindex = "ConsAbsTol"
+        GetInputLine(lindex, NumValues, InputString, ErrLocation)
+        If ErrLocation <> "" And CheckFlags = FLAG_OFF Then Exit Sub
+        If NumValues > 0 Then
+            ErrLocation = "Absolute Concentration Tolerance"
+            SplitValueAndUnits(InputString, LocalSettingsUDT.AbsConcentration, LocalSettingsUDT.ConcentrationUnits, ErrLocation)
+            If Len(ErrLocation) > 0 Then Exit Sub
+        End If
+
+        lindex = "ConsRelTol"
+        GetInputLine(lindex, NumValues, InputString, ErrLocation)
+        If ErrLocation <> "" And CheckFlags = FLAG_OFF Then Exit Sub
+        If NumValues > 0 Then
+            LocalSettingsUDT.RelConcentration = CSingle(InputString, PresentError:=False)
+        End If
+
         lindex = "FlowTolType"
         GetInputLine(lindex, NumValues, InputString, ErrLocation)
         If ErrLocation <> "" And CheckFlags = FLAG_OFF Then Exit Sub
@@ -669,8 +692,8 @@ ErrHandler:
 
                 'process all junctions
                 For jctNum = 1 To mvarNumArchiveJcts
-                    ' Item(jctNum, setNum) is the source scenario's junction archive entry.
-                    mvarJctArchiveData(jctNum, setNum) = .Item(jctNum, setNum)
+                    ' JctArchiveData(jctNum, setNum) is the source scenario's junction archive entry.
+                    mvarJctArchiveData(jctNum, setNum) = .JctArchiveData(jctNum, setNum)
 
                 Next
 
