@@ -1,0 +1,352 @@
+Option Compare Text
+Option Strict Off
+Option Explicit On
+
+Partial Module SolveMod
+
+    '--- Model status of pipes and junctions (ModelStatus), and the special conditions they are
+    '--- set from. 0 is open everywhere the solver tests "ModelStatus = 0"; 1 is the closed special
+    '--- condition of pipes and junctions; 5 the state a control valve closed by the solver keeps.
+    Public Const UNDEFINED As Integer = -1
+    Public Const NOT_CLOSED As Integer = 0
+    Public Const PIPE_CLOSED As Integer = 1
+    Public Const JCT_CLOSED As Integer = 1
+    Public Const JCT_OPEN As Integer = 2
+    Public Const JCT_DISABLED As Integer = 3
+    Public Const JCT_FILLED As Integer = 5
+    Public Const JCT_CHARGING As Integer = 6
+    Public Const JCT_ARRAY As Integer = 7
+
+    '--- Junction types (JctType) the network set-up tests, as numbered by JunctionTypeEnum
+    Public Const BOUNDARY_FLOW As Integer = JunctionTypeEnum.BRANCH
+    Public Const TANKJUNCTION As Integer = JunctionTypeEnum.TANK
+    Public Const DEADEND As Integer = JunctionTypeEnum.DEAD_END
+    Public Const PRESSUREFLOWKNOWN As Integer = JunctionTypeEnum.PRESSURE_KNOWN
+    Public Const FLOWKNOWN As Integer = JunctionTypeEnum.FLOW_KNOWN
+    Public Const CHARGINGJUNCTION As Integer = JunctionTypeEnum.GAS_ACCUMULATOR
+    Public Const DISCHARGE_CONTROL As Integer = JunctionTypeEnum.THREE_WAY_VALVE
+    Public Const JCT_COMPRESSOR As Integer = JunctionTypeEnum.FLOW_KNOWN
+    Public Const JCT_SOURCE As Integer = JunctionTypeEnum.PRESSURE_KNOWN
+    Public Const JCT_BOUNDARY As Integer = JunctionTypeEnum.VOLUME_BALANCE
+    Public Const JCT_TANK As Integer = JunctionTypeEnum.TANK
+    Public Const JCT_VALVE As Integer = JunctionTypeEnum.VALVE
+    Public Const JCT_ORIFICEMETER As Integer = JunctionTypeEnum.ORIFICE
+    Public Const JctTypePRV As Integer = JunctionTypeEnum.CONTROL_VALVE
+    Public Const JctTypeFCV As Integer = JunctionTypeEnum.CONTROL_VALVE
+    Public Const JctTypePSV As Integer = JunctionTypeEnum.RELIEF_VALVE
+    Public Const JctTypeTank As Integer = JunctionTypeEnum.TANK
+    Public Const JctTypeGPV As Integer = JunctionTypeEnum.VALVE
+    ' The pressure-controlled junction whose suction or discharge control the leg status reads.
+    Public Const JctTypePCV As Integer = JunctionTypeEnum.Pump
+    Public Const JctTypePipeCrossing As Integer = JctTypeEnum.jctTypePIPECrossing
+    Public Const JctType_FlowBoundary As Integer = JunctionTypeEnum.FLOW_KNOWN
+    Public Const JctType_valveJct As Integer = JunctionTypeEnum.VALVE
+    Public Const JctType_reverseValveJct As Integer = JunctionTypeEnum.CHECK_VALVE
+    Public Const JctType_Vessel_Flow_Datafit As Integer = JunctionTypeEnum.SURGE_TANK
+    Public Const JctType_SprayNozzle As Integer = JunctionTypeEnum.SPRAY
+
+    '--- Three-way valve (discharge control) special conditions: which branch is shut
+    Public Const DCFromPipe1 As Integer = 2
+    Public Const DCtoPipe3 As Integer = 3
+    Public Const DCtoPipe4 As Integer = 4
+
+    '--- Junction data the set-up compares
+    Public Const EXTERNAL_ENERGY_BALANCE As Integer = ConstOn
+    Public Const BOTTOMSIDE As Integer = 0
+    Public Const LiquidType As Integer = CFluid.FluidTypeENum.Liquid
+    Public Const CompressibleType As Integer = CFluid.FluidTypeENum.LiquidGas
+
+    '--- Loss models handed to SetupJctVarLoss (the component's LossType)
+    Public Const FIXED_FLOW As Integer = 2
+    Public Const LEVER_CONTROL As Integer = 3
+    Public Const DUMP_CONTROL As Integer = 4
+    Public Const VARIABLE_PRESSURE_REGULATOR As Integer = 5
+
+    '--- Flow and pressure types of curve fits and tolerances (0 volumetric, 1 mass; 0 head)
+    Public Const FLOWTYPESVCFS As Integer = 0
+    Public Const FLOWTYPESVLBM As Integer = 1
+    Public Const FLOWTYPESVFPS As Integer = 2
+    Public Const FLOWTYPESVMETRIC As Integer = 3
+    Public Const PRESTYPEHEAD As Integer = 0
+    Public Const PRESTYPEP As Integer = 1
+
+    ' Solution flow tolerance types, as SolutionData.FlowType holds them
+    Public Const FlowTypeStandardVolume As Integer = COMPDATA.FlowEnum.flowAbs
+    Public Const FlowTypeLiquid As Integer = COMPDATA.FlowEnum.flowRel
+    Public Const FlowTypeStandardMass As Integer = COMPDATA.FlowEnum.flowAbsRel
+    Public Const FlowTypeActualMass As Integer = COMPDATA.FlowEnum.flowAbsANDRel
+    ' NetFlowIntoJunction's flow type for the plain sum of the flows
+    Public Const SubtotalNet As Integer = 0
+
+    '--- Leg walking: done flags of legs and junctions
+    Public Const legdoneFALSE As Integer = 0
+    Public Const legdoneTRUE As Integer = 1
+
+    '--- Heat exchanger pipe ends: PipeIndex(hIn) is the inlet pipe, PipeIndex(hOut) the outlet
+    Public Const hIn As Integer = 1
+    Public Const hOut As Integer = 2
+
+    ' Heat exchanger summary outputs, numbered as HexSumOutputParams
+    Public Enum SHexOut
+        Mflow = 1
+        Mflow_Lbm_s = 2
+        DPdta = 3
+        Dpftdta = 4
+        DTemp = 5
+        DPress = 6
+        HeatRate = 7
+        Tempi = 9
+        Tempsi = 10
+        Tempo = 11
+        MassAcc = 12
+        HeatAcc = 13
+        Tempso = 14
+        FlVel = 15
+        dTLmtd = 17
+        T1 = 19
+        T2 = 20
+        VolAcc = 21
+        MassAccum_Lbm = 22
+    End Enum
+
+    ' Valve summary outputs, numbered as ValveSumOutputParams
+    Public Enum OutputTypeEnum
+        TotalFlow = 2
+        MassFlow = 3
+        DeltaP = 4
+        HeadLoss = 5
+        JctHGL1 = 6
+        ThreeWayValveFlowArea = 7
+        ThreeWayValveK = 8
+        ThreeWayValvePctOpen = 9
+        ThreeWayValveArea = 10
+        ThreeWayValveAreaKLoss = 13
+        ThreeWayValveAreaKLossInWallJunctionDiameter = 14
+        ThreeWayValveVolFlowL = 15
+        ThreeWayValveMassFlowL = 16
+        JctHGL2 = 17
+        JctA_Elevation = 18
+        JctB_Elevation = 19
+        ThreeWayValveKv = 23
+    End Enum
+
+    ' Heat exchanger thermal models (CJctHeatExch.HexType) as the summary output reads them
+    Public Enum HeatExchType
+        POHE_NoCalcs = 0
+        UserDefined = 1
+        UA_Only = 2
+        PipeSteam = 3
+        PipeUserHeatTrans = 4
+        DynPipeSteam = 5
+        POHE_Exact = 6
+        POHE_ConstUA = 7
+        POHE_BallouNTU = 8
+        POHE_UserFValue = 9
+        CondensingTubes = 10
+        CondenserTubeSide = 11
+        StaticCondenser = 12
+    End Enum
+
+    ' Heat exchanger thermal models (CJctHeatExch.HexType) as the solver set-up reads them
+    Public Enum JctHeatExchTypeEnum
+        EqualNTU = 0
+        Rating = 1
+        [Constant] = 2
+        Curvefit = 3
+        Electric = 4
+        Solar = 5
+        HXHotFluid = 6
+        HXColdFluid = 7
+        HXSlurry = 8
+    End Enum
+
+    ' CJctHeatExch.HeatRateCurveFitType: 0 polynomial constants, 1 raw data file
+    Public Enum HeatRateCurveFitTypeEnum
+        CFF_p_s_Coefficients = 0
+        RawData_DataFile = 1
+    End Enum
+
+    ' Special output flags of junction pressure drops (COMMON.GetSpecialOutputFlags numbers)
+    Friend Enum _OutputSpecialFlowVariable_
+        TagSPJct = 2
+        TagDeltaPressureClosed = 3
+        TagDPClosedKReverseFlow = 3
+    End Enum
+
+    ' The pipe positions of a tee or wye junction
+    Private Enum TypeCode
+        run = 1
+        branch = 2
+        trunk = 3
+    End Enum
+
+    ' Run time of the solver: DateAndTime.Timer at its start
+    Public StartTime As Double
+    ' Set when a batch run meets an error the user would otherwise be shown
+    Public BatchFileError As Boolean
+
+    ' VB's Timer (seconds since midnight); the project imports make the bare name the
+    ' Windows Forms class.
+    Private ReadOnly Property Timer() As Double
+        Get
+            Return DateAndTime.Timer
+        End Get
+    End Property
+
+    ' Fluid velocity of a pipe from its flow and solver flow area, used by the tee loss models.
+    Private ReadOnly Property U1(ByVal PipeIndex As Integer) As Double
+        Get
+            Dim Area As Double = PipeObj(PipeIndex).Area(diaChangeEnum.diaSolverReduced)
+            If Area = 0 Then Return 0
+            Return PipeObj(PipeIndex).OutputFlowPipe / Area
+        End Get
+    End Property
+
+    Public Function TimeElapsedDisplay(ByVal Seconds As Double) As String
+        Return TimeDisplay(Seconds, False, False, 2, -1)
+    End Function
+
+    Public Function HeatExchTypeText(ByVal HexType As Integer) As String
+        Select Case HexType
+            Case JctHeatExchTypeEnum.EqualNTU : Return "Equal NTU"
+            Case JctHeatExchTypeEnum.Rating : Return "Rating"
+            Case JctHeatExchTypeEnum.Constant : Return "Constant Heat Rate"
+            Case JctHeatExchTypeEnum.Curvefit : Return "Heat Rate Curve Fit"
+            Case JctHeatExchTypeEnum.Electric : Return "Electric"
+            Case JctHeatExchTypeEnum.Solar : Return "Solar"
+            Case JctHeatExchTypeEnum.HXHotFluid : Return "Hot Fluid"
+            Case JctHeatExchTypeEnum.HXColdFluid : Return "Cold Fluid"
+            Case JctHeatExchTypeEnum.HXSlurry : Return "Slurry"
+            Case Else : Return ""
+        End Select
+    End Function
+
+    ''' <summary>
+    ''' Prepares the model for the solver: the tolerances of the solution control, then the legs
+    ''' built from the junctions and pipes, the closed status of every pipe, junction and leg
+    ''' (SetModelStatus), and the type of every leg (DetermineLegStatus). An error is left in
+    ''' SolverError.
+    ''' </summary>
+    Public Sub SetupModelToRun(ByVal RunningSolver As Boolean, ByVal ShowFormIterateMessages As Boolean, ByVal ResetLegs As Boolean)
+        Call SetupSolutionControl()
+        If SolverError <> SolverErrorEnum.NO_ERRORS Then Exit Sub
+
+        Call SetModelStatus(RunningSolver, ShowFormIterateMessages, ResetLegs)
+        ' A model with pipes must give at least one leg.
+        If MaxPipeIndex > 0 And NumSolverLegObjs = 0 Then
+            SolverError = SolverErrorEnum.DETERMINE_LEG_ERROR
+            Exit Sub
+        End If
+
+        Call DetermineLegStatus(ShowFormIterateMessages)
+        Call SetUpFluidSource()
+    End Sub
+
+    ''' <summary>
+    ''' Finds the isolated parts of the network: each set of open legs joined through their
+    ''' junctions is walked (CheckForBoundaries), and a set that reaches no boundary junction is an
+    ''' isolated loop. It is kept in SolverLoopObj and its legs are closed, since no flow or
+    ''' pressure can be set in it.
+    ''' </summary>
+    Public Sub DetermineIsolatedLoops()
+        Dim LegIndex, L, JctIndex As Integer
+        Dim NumBound, NumPress As Integer
+        Dim WasDone() As Integer
+        Dim Loop1 As CLoopObj
+
+        Call ClearSolverLoopObjs()
+        If NumSolverLegObjs = 0 Then Exit Sub
+
+        For LegIndex = 1 To NumSolverLegObjs
+            SolverLegObj(LegIndex).LegDoneStatus = legdoneFALSE
+        Next LegIndex
+        For JctIndex = 1 To MaxJctIndex
+            JctObj(JctIndex).JctDoneStatus = legdoneFALSE
+        Next JctIndex
+
+        ' A leg with an open end (an unconnected pipe) is left to ChkConfig to report.
+        For LegIndex = 1 To NumSolverLegObjs
+            If SolverLegObj(LegIndex).FirstJctIndex <= 0 Or SolverLegObj(LegIndex).LastJctIndex <= 0 Then Exit Sub
+        Next LegIndex
+
+        ReDim WasDone(NumSolverLegObjs)
+        For LegIndex = 1 To NumSolverLegObjs
+            With SolverLegObj(LegIndex)
+                If .LegType <> CLegObject.legtypeEnum.legtypeClosed And .LegDoneStatus = legdoneFALSE And .FirstJctIndex > 0 And .LastJctIndex > 0 Then
+                    ' The walk starts at the leg's first junction and goes out through the leg.
+                    NumBound = 0
+                    NumPress = 0
+                    If JctObj(.FirstJctIndex).JctDoneStatus = legdoneFALSE Then
+                        JctObj(.FirstJctIndex).JctDoneStatus = legdoneTRUE
+                        If IsJctABoundary(.FirstJctIndex) Then NumBound = NumBound + 1
+                        If IsJctAPressTypeBoundary(.FirstJctIndex) Then NumPress = NumPress + 1
+                    End If
+                    Call CheckForBoundaries(.FirstJctIndex, LegIndex, NumBound, NumPress)
+
+                    If NumBound = 0 Then
+                        Loop1 = New CLoopObj
+                        For L = 1 To NumSolverLegObjs
+                            If SolverLegObj(L).LegDoneStatus = legdoneTRUE And WasDone(L) = 0 Then
+                                Loop1.AddLeg(L)
+                                With SolverLegObj(L)
+                                    If .LegType <> CLegObject.legtypeEnum.legtypeClosed Then
+                                        .LegType = CLegObject.legtypeEnum.legtypeClosed
+                                        JctObj(.FirstJctIndex).NumClosedLegsAtJct = JctObj(.FirstJctIndex).NumClosedLegsAtJct + 1
+                                        JctObj(.LastJctIndex).NumClosedLegsAtJct = JctObj(.LastJctIndex).NumClosedLegsAtJct + 1
+                                    End If
+                                End With
+                            End If
+                        Next L
+                        NumSolverLoopObjs = NumSolverLoopObjs + 1
+                        ReDim Preserve SolverLoopObj(NumSolverLoopObjs)
+                        SolverLoopObj(NumSolverLoopObjs) = Loop1
+                    End If
+                    For L = 1 To NumSolverLegObjs
+                        If SolverLegObj(L).LegDoneStatus = legdoneTRUE Then WasDone(L) = 1
+                    Next L
+                End If
+            End With
+        Next LegIndex
+    End Sub
+
+    ''' <summary>
+    ''' True when the junction fixes a flow or a pressure of the network from outside: a
+    ''' pressure-type boundary, an assigned flow, a branch with boundary flow, a fixed-flow system
+    ''' curve, or a junction that discharges out of the system.
+    ''' </summary>
+    Public Function IsJctABoundary(ByVal JctIndex As Integer) As Boolean
+        If JctIndex <= 0 Then Return False
+        If IsJctAPressTypeBoundary(JctIndex) Then Return True
+        With JctObj(JctIndex)
+            If .SystemCurveIsFixedFlow Then Return True
+            Select Case .JctType
+                Case FLOWKNOWN
+                    Return True
+                Case BOUNDARY_FLOW
+                    Return .JBranch.IsThereBoundaryFlow
+            End Select
+        End With
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' True when the junction sets the pressure of the network: a tank or pressure known junction,
+    ''' a flow known junction on a reference pressure, or a one-pipe valve, orifice or spray
+    ''' discharging to a known exit pressure.
+    ''' </summary>
+    Public Function IsJctAPressTypeBoundary(ByVal JctIndex As Integer) As Boolean
+        If JctIndex <= 0 Then Return False
+        With JctObj(JctIndex)
+            Select Case .JctType
+                Case TANKJUNCTION, PRESSUREFLOWKNOWN
+                    Return Not .SystemCurveIsFixedFlow
+                Case FLOWKNOWN
+                    Return .JFlowKnown.UseReferencePressure
+                Case JCT_VALVE, JCT_ORIFICEMETER, JunctionTypeEnum.SPRAY
+                    Return .NumberOfPipes = 1
+            End Select
+        End With
+        Return False
+    End Function
+
+End Module
