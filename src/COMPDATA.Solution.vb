@@ -25,20 +25,12 @@ Partial Module COMPDATA
         RelaxAutomatic = 1
     End Enum
 
-    ' JctType and SpecialCondition of a junction as the output checks read them
-    Public Enum jcttypeEnum
-        jctPump = JunctionTypeEnum.Pump
-    End Enum
-
+    ' SpecialCondition of a junction as the output checks read it
     Public Enum jctspecialconditionEnum
         jctnormal = 0
     End Enum
 
-    ' CJctPump.ControlType and PressureType
-    Public Enum pumpcontroltypeEnum
-        pumpcontolDefault = 0
-    End Enum
-
+    ' CJctPump.PressureType
     Public Enum pumppressuretypeEnum
         pumppressuretypeDischarge = 0
         pumppressuretypeSuction = 1

@@ -105,31 +105,31 @@ Partial Module OUTPUT
         ' An ObjType not listed here leaves TmpOutputParam as Nothing.
         Select Case ObjType
             Case COMPDATA.objtypesEnum.objtypePipe
-                TmpOutputParam = PipeOutputParams.Item(Index)
+                TmpOutputParam = PipeOutputParams(Index)
             Case COMPDATA.objtypesEnum.objtypePipeTransient
-                TmpOutputParam = PipeTransOutputParams.Item(Index)
+                TmpOutputParam = PipeTransOutputParams(Index)
             Case COMPDATA.objtypesEnum.objtypeJct
-                TmpOutputParam = JctOutputParams.Item(Index)
+                TmpOutputParam = JctOutputParams(Index)
             Case COMPDATA.objtypesEnum.objtypeJctTransient
-                TmpOutputParam = JctTransOutputParams.Item(Index)
+                TmpOutputParam = JctTransOutputParams(Index)
             Case COMPDATA.objtypesEnum.objtypePumpSummary
-                TmpOutputParam = PumpSumOutputParams.Item(Index)
+                TmpOutputParam = PumpSumOutputParams(Index)
             Case COMPDATA.objtypesEnum.objtypePumpTransient
-                TmpOutputParam = PumpTransSumOutputParams.Item(Index)
+                TmpOutputParam = PumpTransSumOutputParams(Index)
             Case COMPDATA.objtypesEnum.objtypeValveSummary
-                TmpOutputParam = ValveSumOutputParams.Item(Index)
+                TmpOutputParam = ValveSumOutputParams(Index)
             Case COMPDATA.objtypesEnum.objtypeValveTransient
-                TmpOutputParam = ValveTransSumOutputParams.Item(Index)
+                TmpOutputParam = ValveTransSumOutputParams(Index)
             Case COMPDATA.objtypesEnum.objtypeHexSummary
-                TmpOutputParam = HexSumOutputParams.Item(Index)
+                TmpOutputParam = HexSumOutputParams(Index)
             Case COMPDATA.objtypesEnum.objtypeHexTransient
-                TmpOutputParam = HexTransSumOutputParams.Item(Index)
+                TmpOutputParam = HexTransSumOutputParams(Index)
             Case COMPDATA.objtypesEnum.objtypeTankSummary
-                TmpOutputParam = TankSumOutputParams.Item(Index)
+                TmpOutputParam = TankSumOutputParams(Index)
             Case COMPDATA.objtypesEnum.objtypeTankTransient
-                TmpOutputParam = TankTransSumOutputParams.Item(Index)
+                TmpOutputParam = TankTransSumOutputParams(Index)
             Case COMPDATA.objtypesEnum.objtypeForceSet
-                TmpOutputParam = ForceSumOutputParams.Item(Index)
+                TmpOutputParam = ForceSumOutputParams(Index)
         End Select
         With TmpOutputParam
             ' A UnitType of -1 returns before any units are loaded, so Units is not applied.

@@ -183,28 +183,28 @@ Public Sub GeneralFluidInfo_FathomImpulse(ByRef List1 As ListBox)
                 List1.Items.Add(LanguageObj.GetLangString(LangGroupEnum.langgroupSYSTEM_PROPERTIES, "Pulp Type", "", "", "", "") & "= " & .StockTextDuffy(.PulpType))           'Pulp Type
                 ' ViscosityConstants is read from index 1. Which slot holds which quantity depends
                 ' on the model selected in this Select.
-                List1.Items.Add(LanguageObj.GetLangString(LangGroupEnum.langgroupSYSTEM_PROPERTIES, "Pulp Consistency (% oven dried)", "", "", "", "") & "= " & ToSTR(.ViscosityConstants(1)))         'Pulp Consistency (% oven dried)
+                List1.Items.Add(LanguageObj.GetLangString(LangGroupEnum.langgroupSYSTEM_PROPERTIES, "Pulp Consistency (% oven dried)", "", "", "", "") & "= " & ToSTR(.ViscosityConstant(1)))         'Pulp Consistency (% oven dried)
                 ' A negative second constant is the marker for an automatic, temperature-based
                 ' safety factor, so no number is printed in that case. Zero or above is printed as
                 ' the factor itself.
-                If .ViscosityConstants(2) < 0 Then
+                If .ViscosityConstant(2) < 0 Then
                     List1.Items.Add(LanguageObj.GetLangString(LangGroupEnum.langgroupSYSTEM_PROPERTIES, "Correction Saftey Factor", "", "", "", "") & "= " & LanguageObj.GetLangString(LangGroupEnum.langgroupSYSTEM_PROPERTIES, "Automatic based on temperature", "", "", "", ""))     'Correction Saftey Factor / Automatic based on temperature
                 Else
-                    List1.Items.Add(LanguageObj.GetLangString(LangGroupEnum.langgroupSYSTEM_PROPERTIES, "Correction Saftey Factor", "", "", "", "") & "= " & ToSTR(.ViscosityConstants(2)))          'Correction Saftey Factor
+                    List1.Items.Add(LanguageObj.GetLangString(LangGroupEnum.langgroupSYSTEM_PROPERTIES, "Correction Saftey Factor", "", "", "", "") & "= " & ToSTR(.ViscosityConstant(2)))          'Correction Saftey Factor
                 End If
             Case ViscosityModelEnum.brecher_hayashi
                 List1.Items.Add(LanguageObj.GetLangString(LangGroupEnum.langgroupSYSTEM_PROPERTIES, "Viscosity Model", "", "", "", "") & "= " & .GetViscText(ViscosityModelEnum.brecher_hayashi))            'Viscosity Model
                 List1.Items.Add(LanguageObj.GetLangString(LangGroupEnum.langgroupSYSTEM_PROPERTIES, "Pulp Type", "", "", "", "") & "= " & .StockTextBH(.PulpType))           'Pulp Type
-                List1.Items.Add(LanguageObj.GetLangString(LangGroupEnum.langgroupSYSTEM_PROPERTIES, "Pulp Consistency (% oven dried)", "", "", "", "") & "= " & ToSTR(.ViscosityConstants(1)))          'Pulp Consistency (% oven dried)
+                List1.Items.Add(LanguageObj.GetLangString(LangGroupEnum.langgroupSYSTEM_PROPERTIES, "Pulp Consistency (% oven dried)", "", "", "", "") & "= " & ToSTR(.ViscosityConstant(1)))          'Pulp Consistency (% oven dried)
             Case ViscosityModelEnum.power_law             'Viscosity Model
                 List1.Items.Add(LanguageObj.GetLangString(LangGroupEnum.langgroupSYSTEM_PROPERTIES, "Viscosity Model", "", "", "", "") & "= " & .GetViscText(ViscosityModelEnum.power_law))
-                List1.Items.Add("K= " & ToSTR(.ViscosityConstants(1)) & " " & .ViscosityConstantUnits(1))
+                List1.Items.Add("K= " & ToSTR(.ViscosityConstant(1)) & " " & .ViscosityConstantUnits(1))
                 ' The power-law index n is printed without units, unlike K.
-                List1.Items.Add("n= " & ToSTR(.ViscosityConstants(2)))
+                List1.Items.Add("n= " & ToSTR(.ViscosityConstant(2)))
             Case ViscosityModelEnum.bingham          'Viscosity Model
                 List1.Items.Add(LanguageObj.GetLangString(LangGroupEnum.langgroupSYSTEM_PROPERTIES, "Viscosity Model", "", "", "", "") & "= " & .GetViscText(ViscosityModelEnum.bingham))
-                List1.Items.Add(LanguageObj.GetLangString(LangGroupEnum.langgroupSYSTEM_PROPERTIES, "Coefficient of Rigidity (Rc)", "", "", "", "") & "= " & ToSTR(.ViscosityConstants(1)) & " " & .ViscosityConstantUnits(1))           'Coefficient of Rigidity (Rc)
-                List1.Items.Add(LanguageObj.GetLangString(LangGroupEnum.langgroupSYSTEM_PROPERTIES, "Yield Stress (Sy)", "", "", "", "") & "= " & ToSTR(.ViscosityConstants(2)) & " " & .ViscosityConstantUnits(2))           'Yield Stress (Sy)
+                List1.Items.Add(LanguageObj.GetLangString(LangGroupEnum.langgroupSYSTEM_PROPERTIES, "Coefficient of Rigidity (Rc)", "", "", "", "") & "= " & ToSTR(.ViscosityConstant(1)) & " " & .ViscosityConstantUnits(1))           'Coefficient of Rigidity (Rc)
+                List1.Items.Add(LanguageObj.GetLangString(LangGroupEnum.langgroupSYSTEM_PROPERTIES, "Yield Stress (Sy)", "", "", "", "") & "= " & ToSTR(.ViscosityConstant(2)) & " " & .ViscosityConstantUnits(2))           'Yield Stress (Sy)
             Case ViscosityModelEnum.turton_levenspiel             'Viscosity Model
                 List1.Items.Add(LanguageObj.GetLangString(LangGroupEnum.langgroupSYSTEM_PROPERTIES, "Viscosity Model", "", "", "", "") & "= " & .GetViscText(ViscosityModelEnum.turton_levenspiel))
             Case ViscosityModelEnum.suspension_slurry

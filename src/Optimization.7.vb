@@ -623,7 +623,7 @@ Partial Module Optimization
         If InString = "NA" Then
             GetCostPerFromText = costperEnum.costperItem
         Else
-            For CostPer = costperEnum.costperItem To costperEnum.costperLabor
+            For CostPer = costperEnum.costperItem To costperEnum.costperMax
                 If GetCostPerText(CostPer) = InString Then
                     GetCostPerFromText = CostPer
                     Exit For

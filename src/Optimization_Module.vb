@@ -936,6 +936,7 @@ Partial Module Optimization
         optDifferenceMax = 0
     End Enum
     Public Enum optMethodEnum As Integer
+        optOFF = 0
         optMethodMMFD = 1
         optMethodSLP = 2
         optMethodSQP = 3
@@ -950,6 +951,9 @@ Partial Module Optimization
         ''' </summary>
         optMethodMin = 1
         optMethodMax = 9
+        ' The gradient methods (1 to 4) run through DOC, the genetic ones through ALLDOT.
+        optDOC = 4
+        optAll = 5
     End Enum
     Public Enum optobjCategoryEnum As Integer
         optobjCatMonetary = 10

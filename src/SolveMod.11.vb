@@ -86,8 +86,8 @@ Partial Module SolveMod
 		For nJct = 1 To MaxJctIndex
 			' A compressor junction with one pipe starts a leg at that pipe. It is skipped when it
 			' is closed and closed items are excluded, or when it uses a reference pressure.
-			If JctObj(nJct).JctType() = JCT_COMPRESSOR Then
-				If JctObj(nJct).JFlowKnown.Position() = False And JctObj(nJct).NumberOfPipes() = 1 Then
+			If JctObj(nJct).JctType = JCT_COMPRESSOR Then
+				If JctObj(nJct).JFlowKnown.Position = False And JctObj(nJct).NumberOfPipes() = 1 Then
 					If (Len(JctObj(nJct).JctClosedBy) = 0 Or IncludeClosed) And Not JctObj(nJct).JFlowKnown.UseReferencePressure Then
 						pi = JctObj(nJct).PipeIndex(1)
 						If PipeDone(pi) = False Then Call CreateLegsRecursive(nJct, pi, PipeDone, JctDone, IncludeClosed, JctBoolean)
@@ -108,18 +108,18 @@ Partial Module SolveMod
 				Case JCT_SOURCE, JCT_BOUNDARY
 					IsOKLeg = True
 				Case JCT_TANK
-					If JctObj(nJct).JTank.IsReferencePressure() Then IsOKLeg = True
+					If JctObj(nJct).JTank.IsReferencePressure Then IsOKLeg = True
 				Case JCT_VALVE
 					If JctObj(nJct).JValve.ExitType() Then IsOKLeg = True
 				Case JCT_ORIFICEMETER
-					If JctObj(nJct).JOrifice.ExitType() Then IsOKLeg = True
+					If JctObj(nJct).JOrifice.ExitType Then IsOKLeg = True
 				Case Else
 					IsOKLeg = False
 			End Select
 
 			' Fixed-flow system-curve junctions were already used to start legs in the first pass,
 			' so they never start pressure legs.
-			If JctObj(nJct).SystemCurveIsFixedFlow() Then IsOKLeg = False
+			If JctObj(nJct).SystemCurveIsFixedFlow Then IsOKLeg = False
 
 			If IsOKLeg Then
 
@@ -416,7 +416,7 @@ Partial Module SolveMod
 						If .GetJctState() <> jctstatusEnum.jctstatusInadequate Then .JControlValve.ValveState = 0 'This controls the default state
 						' SpecialConditionSolver 1 takes priority: it forces valve state 1 and
 						' sets ModelStatus to 1 unless it is already 5.
-						If .SpecialConditionSolver() = 1 Then
+						If .SpecialConditionSolver = 1 Then
 							If .ModelStatus <> 5 Then .ModelStatus = 1
 							.JControlValve.ValveState = 1
 						ElseIf .ModelStatus = 5 Then
@@ -424,12 +424,12 @@ Partial Module SolveMod
 						ElseIf .JControlValve.ValveState = 1 Then
 							.ModelStatus = 5
 							.JControlValve.ValveState = 1
-						ElseIf .SpecialConditionSolver() = 2 Then
+						ElseIf .SpecialConditionSolver = 2 Then
 							.JControlValve.ValveState = 2
 						End If
 
 					Case 17
-						If .SpecialConditionSolver() = 1 Then
+						If .SpecialConditionSolver = 1 Then
 							.ModelStatus = 1
 							.JPump.PumpState = 1
 						Else
@@ -444,7 +444,7 @@ Partial Module SolveMod
 							End If
 						End If
 					Case 8
-						If .SpecialConditionSolver() = 1 Then
+						If .SpecialConditionSolver = 1 Then
 							.ModelStatus = 1
 							.JValve.ValveState = 1
 						Else

@@ -42,13 +42,13 @@ Partial Module SolveMod
         For RowIndex = 1 To GlobalMod.MaxJctIndex
             i = JctIndexFromRow(RowIndex)
             ' Pumps with any special condition other than normal are skipped entirely.
-            If GlobalMod.JctObj(i).JctType = CodeBase.COMPDATA.jcttypeEnum.jctPump And GlobalMod.JctObj(i).SpecialCondition = CodeBase.COMPDATA.jctspecialconditionEnum.jctnormal Then
+            If GlobalMod.JctObj(i).JctType = JctTypeEnum.jctPump And GlobalMod.JctObj(i).SpecialCondition = CodeBase.COMPDATA.jctspecialconditionEnum.jctnormal Then
                 With GlobalMod.JctObj(i).JPump
                     ' Skip the speed check if the pump doesn't have an active control device
                     Select Case .ControlType
                         ' A pump on default control has no speed target, so it gets no speed
                         ' check.
-                        Case CodeBase.COMPDATA.pumpcontroltypeEnum.pumpcontolDefault
+                        Case ControlTypeEnum.None
                             ' Do nothing in this case.
                         Case Else
                             ' Check the pump speed - warn if the speed is too low/high

@@ -104,6 +104,7 @@ Partial Module SolveMod
         DGCM_FOURQUAD_ITERATION_ERROR = -84
         DGCM_RELIEFVALVE_ITERATION_ERROR = -85
         CHKVLV_DECELERATION_OUTOFRANGE = -86 'check valve deceleration too large
+        TSTEP_TOO_BIG = -87
         PROTECTION_ERROR = -99
         CONTINUOUS_ERROR = -100
         CONTINUOUS_ERROR_WK = -101

@@ -310,13 +310,13 @@ Partial Module SolveMod
         For i = 1 To NEQNS
             LineSpace = ""
             For j = 1 To NEQNS
-                LineSpace = LineSpace & Format(DF(i, j), "0.00000e+000") & "  "
+                LineSpace = LineSpace & Strings.Format(DF(i, j), "0.00000e+000") & "  "
                 ' The tab goes before every column except the first, so no line starts with an
                 ' empty cell.
                 If j > 1 Then ColSpace = ColSpace & vbTab
                 ColSpace = ColSpace & ToSTR(DF(i, j))
             Next
-            LineSpace = LineSpace & " | " & Format(FVctr(i), "0.00000e+000")
+            LineSpace = LineSpace & " | " & Strings.Format(FVctr(i), "0.00000e+000")
             ColSpace = ColSpace & vbTab & ToSTR(FVctr(i)) & vbCrLf
         Next i
         My.Computer.Clipboard.SetText(ColSpace)
@@ -669,7 +669,7 @@ Partial Module SolveMod
         'This makes sure the cost data setup confiruation is consistent with the
         'level MONETARY cost is set to.
         If ShowFullCostInfo() Then Exit Sub
-        If CostSettings.CostLevel = Optimization.optobjCostLevelEnum.optobjCostLevelNone Then Exit Sub
+        If CostSettings.CostLevel = CostLevelEnum.opt_CostNone Then Exit Sub
 
         ' Monetary cost is present.  If so, make sure there is only one monetary type, the design costs
         ' are showing up.  Otherwise reset it so there is and the cost data´s correct
