@@ -9,7 +9,7 @@ Friend Class CPipeWallHT
     Public NumSections As Integer
     Private mvarTemp(NUM_LAYERS, 0) As Single
 
-    Public Property Temp(ByVal Layer As Integer, ByVal Section As Integer) As Single
+    Default Public Property Temp(ByVal Layer As Integer, ByVal Section As Integer) As Single
         Get
             If Layer < 0 Or Layer > NUM_LAYERS Or Section < 0 Or Section > UBound(mvarTemp, 2) Then Return -1
             Return mvarTemp(Layer, Section)

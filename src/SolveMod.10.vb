@@ -126,9 +126,9 @@ Partial Module SolveMod
 					If .PipeIndexSigned(JctIndex, j) > 0 Then
 						' Both signs add the same magnitude, so every pipe with a nonzero signed
 						' index adds its velocity, mass flow over rho times area.
-						SumVel = SumVel + Abs(.OutputFlowPipe) / (.rho * .Area(diaSolverReduced))
+						SumVel = SumVel + Abs(.OutputFlowPipe) / (.rho * .Area(diaChangeEnum.diaSolverReduced))
 					ElseIf .PipeIndexSigned(JctIndex, j) < 0 Then
-						SumVel = SumVel + Abs(.OutputFlowPipe) / (.rho * .Area(diaSolverReduced))
+						SumVel = SumVel + Abs(.OutputFlowPipe) / (.rho * .Area(diaChangeEnum.diaSolverReduced))
 					End If
 					' Density is summed over every pipe, including ones skipped above, and divided
 					' by the full pipe count.

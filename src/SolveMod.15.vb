@@ -216,7 +216,7 @@ Partial Module SolveMod
         PipeIndex2 = JctObj(JctIndex).PipeIndex(1)
         ' Values below the special-output flag are markers rather than pressures. They are
         ' returned unchanged, as is a value equal to the flag.
-        If press < COMMON.GetSpecialOutputFlags Then
+        If press < COMMON.GetSpecialOutputFlags(0, True) Then
             Elevation = press
         Else
             ' For type 2 junctions without fixed flow, the selected pressure is discarded. The
@@ -225,7 +225,7 @@ Partial Module SolveMod
            And Not JctObj(JctIndex).SystemCurveIsFixedFlow Then
                 press = CSng(JctObj(JctIndex).OutputPressureStag - GetPAmbientAt(PressureAmbientLocationEnum.UseElevation, ,, JctObj(JctIndex).JTank.LiquidElevationFt(LiqLevelEnum.LiqLevelInitial)))
                 Elevation = press * PToH(PipeIndex2, GravAccel) + JctObj(JctIndex).JTank.LiquidElevationFt(LiqLevelEnum.LiqLevelInitial)
-            ElseIf press > COMMON.GetSpecialOutputFlags Then
+            ElseIf press > COMMON.GetSpecialOutputFlags(0, True) Then
                 ' Converts to pressure above ambient at that side's elevation. For example, 10
                 ' above ambient with a factor of 2.31 at elevation 100 gives 123.1.
                 press -= GetPAmbientAt(PressureAmbientLocationEnum.UseElevation, ,, JctObj(JctIndex).JctElevation(TrackCrvNum))

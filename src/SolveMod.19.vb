@@ -60,7 +60,7 @@ Partial Module SolveMod
     ''' <param name="UseOutputFromScenario">UseOutputFromScenario: Not active.It is
     ''' used to get the ambient pressure form the scenario. Not active at the moment.</param>
     ''' <returns>The function return a Single type variable and is expressed in PSIA units.</returns>
-    Public Function GetPAmbientAt(ByVal RefLocation As PressureAmbientLocationEnum, ByVal PipeIndex As Integer, ByVal UpOrDown As Integer, ByVal ElevationFT As Single, Optional ByVal UseOutputFromScenario As Integer = 0) As Single
+    Public Function GetPAmbientAt(ByVal RefLocation As PressureAmbientLocationEnum, Optional ByVal PipeIndex As Integer = 0, Optional ByVal UpOrDown As Integer = 0, Optional ByVal ElevationFT As Single = 0, Optional ByVal UseOutputFromScenario As Integer = 0) As Single
 
         Dim ElevationFeet As Single
         Dim PAmbientNonConst As Single

@@ -641,7 +641,7 @@ Partial Module SolveMod
                 ' alongside P1, with the phase hint always liquid.
                 OutPressure = LocalEnthalpy
                 OutPropName = PropertyNameEnum.propname_Temperature
-                OutLastPhase = PhaseEnum.phaseLiquid
+                OutLastPhase = PhaseEnum.phaseSubcooled
                 'ChempakPropertyFromP_Any okay to use because the Enthalpy input is not in the pipe, it is set equal to the 
                 'enthalpy of the junction
 

@@ -40,7 +40,7 @@ Partial Module SolveMod
 
         ' Unless all data is shown together, rows are grouped by scenario with an outline bar and
         ' a top border at each scenario change.
-        If COMPDATA.OutputData.MultiScenDisplay = CompiledOutputData.MultiScenDisplayOptions.DisplayAllData Then
+        If COMPDATA.OutputData.MultiScenDisplay = MultiScenDisplayEnum.MultiScenDisplayAlongOneRow Then
             ShowMultiScenZones = False
             MultiScenUnitsMixed = False   'control status of multi-scen unit consistency bar in the column headers
         Else

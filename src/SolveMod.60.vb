@@ -180,6 +180,76 @@ Partial Module SolveMod
         trunk = 3
     End Enum
 
+    '--- Closed states of a junction the initial guess gives zero flow: closed by the network,
+    '--- by its own (pump) special condition, or by the solver closing a control valve
+    Public Const modelstatusCLOSED As Integer = ModelStatusEnum.modelstatusCLOSED
+    Public Const modelstatusCLOSEDBYPUMP As Integer = JCT_CLOSED
+    Public Const modelstatusCLOSEDBYValve As Integer = JCT_FILLED
+
+    Public Const jcttypeBRANCH_NODE As Integer = JunctionTypeEnum.BRANCH
+
+    ' Pressure of one inch of water (psi) and the gravitational constant (lbm-ft/lbf-s2)
+    Public Const PSIperINCHH2O As Double = 0.036127292
+    Private Const gc As Double = 32.17404
+
+    ' CPipe.InitialFlowType
+    Public Enum PipeFlowTypeEnum
+        VolumetricFlow = 0
+        MassFlow = 1
+        Velocity = 2
+    End Enum
+
+    ' Leg types past the solver's own (CLegObject.legtypeEnum)
+    Private Enum LegTypeEnum
+        LegTypeOrificePlate = CLegObject.legtypeEnum.legtypeTopping + 1
+    End Enum
+
+    ' Fluid property asked of the property routines
+    Private Enum PropertyNameEnum
+        propname_Temperature = FLUID.stmcalcPropEnum.stmcalcTemperature
+    End Enum
+
+    ' CJctControlValve.ValveType
+    Private Class Valves
+        Public Enum ValveTypeEnum
+            PRV = 0
+            PSV = 1
+            FCV = 2
+        End Enum
+    End Class
+
+    ' Pipe heat transfer output columns
+    Private Class CPipeHT
+        Public Enum OutputTypeEnum
+            outtypePipeHLORing = 1
+        End Enum
+    End Class
+
+    ''' <summary>
+    ''' The value of a junction's boundary flow at time TimeSec of a transient run, in lbm/s: its
+    ''' transient data (ValueType 0 volumetric, 1 mass, or a percent of SteadyValue) interpolated at
+    ''' that time, or SteadyValue when the junction has none.
+    ''' </summary>
+    Public Function GetControlParameterValue(ByVal JctIndex As Integer, ByVal TimeSec As Single, ByVal SteadyValue As Single, ByVal ValueType As Integer, _
+        Optional ByVal DataIndex As Integer = -1, Optional ByVal Unused1 As Boolean = False, Optional ByVal Unused2 As Boolean = False, _
+        Optional ByVal Unused3 As Boolean = False, Optional ByVal YGroup As Integer = 1, Optional ByVal Unused4 As Integer = 0) As Single
+        Dim Data As CRawDataSet
+        Dim Value As Single
+
+        If DataIndex < 0 Then DataIndex = 0
+        Data = JctObj(JctIndex).JBranch.TransientData(DataIndex)
+        If Data Is Nothing OrElse Data.NumDataPoints = 0 Then Return SteadyValue
+
+        Value = Data.GetInterpolatedValue(TimeSec, YGroup)
+        If Data.YUnits(YGroup) = "Percent" Then Return SteadyValue * Value / 100
+        Select Case ValueType
+            Case 0
+                Return Value * Convert_To_CFS(Data.YUnits(YGroup)) * JctObj(JctIndex).rho
+            Case Else
+                Return Value * Convert_To_lbm_s(Data.YUnits(YGroup))
+        End Select
+    End Function
+
     ' Run time of the solver: DateAndTime.Timer at its start
     Public StartTime As Double
     ' Set when a batch run meets an error the user would otherwise be shown
