@@ -847,9 +847,9 @@ Partial Module Optimization
 
         ' Only one of the two menus is updated per call. The other keeps its earlier state.
         If IsAutomatedSizingUsedAny() Then
-            FORMMDI.menuCostingOptimize.enabled = OptControlStatus
+            FORMMDI.tb_Analysis_OptimizationControl.enabled = OptControlStatus
         Else
-            FORMMDI.menuCostingSetup.enabled = OptControlStatus
+            FORMMDI.tb_Analysis_CostSettings.enabled = OptControlStatus
         End If
 
     End Sub

@@ -23,11 +23,12 @@ Partial Module SolveMod
     Public Const DEADEND As Integer = JunctionTypeEnum.DEAD_END
     Public Const PRESSUREFLOWKNOWN As Integer = JunctionTypeEnum.PRESSURE_KNOWN
     Public Const FLOWKNOWN As Integer = JunctionTypeEnum.FLOW_KNOWN
-    Public Const CHARGINGJUNCTION As Integer = JunctionTypeEnum.GAS_ACCUMULATOR
+    ' 22 the gas accumulator, 24 the surge tank (COMPDATA.JunctionTypeText)
+    Public Const CHARGINGJUNCTION As Integer = 22
     Public Const DISCHARGE_CONTROL As Integer = JunctionTypeEnum.THREE_WAY_VALVE
     Public Const JCT_COMPRESSOR As Integer = JunctionTypeEnum.FLOW_KNOWN
     Public Const JCT_SOURCE As Integer = JunctionTypeEnum.PRESSURE_KNOWN
-    Public Const JCT_BOUNDARY As Integer = JunctionTypeEnum.VOLUME_BALANCE
+    Public Const JCT_BOUNDARY As Integer = JctTypeEnum.SurgeTank
     Public Const JCT_TANK As Integer = JunctionTypeEnum.TANK
     Public Const JCT_VALVE As Integer = JunctionTypeEnum.VALVE
     Public Const JCT_ORIFICEMETER As Integer = JunctionTypeEnum.ORIFICE
@@ -42,7 +43,7 @@ Partial Module SolveMod
     Public Const JctType_FlowBoundary As Integer = JunctionTypeEnum.FLOW_KNOWN
     Public Const JctType_valveJct As Integer = JunctionTypeEnum.VALVE
     Public Const JctType_reverseValveJct As Integer = JunctionTypeEnum.CHECK_VALVE
-    Public Const JctType_Vessel_Flow_Datafit As Integer = JunctionTypeEnum.SURGE_TANK
+    Public Const JctType_Vessel_Flow_Datafit As Integer = JctTypeEnum.SurgeTank
     Public Const JctType_SprayNozzle As Integer = JunctionTypeEnum.SPRAY
 
     '--- Three-way valve (discharge control) special conditions: which branch is shut
