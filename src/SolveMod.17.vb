@@ -128,7 +128,7 @@ Partial Module SolveMod
         ' Output: restricted area
         GetJctRestrictedArea = 0
         Select Case JctObj(jct).JctType
-            Case JunctionTypeEnum.VALVE
+            Case JCTType.VALVE
                 Dim Valve As CJctValve = JctObj(jct).JValve
                 ' `And` evaluates both sides, so RestrictedArea is read even when the units are
                 ' missing.
@@ -136,7 +136,7 @@ Partial Module SolveMod
                     GetJctRestrictedArea = Valve.RestrictedArea * Convert_To_Feet_Squared(Valve.RestrictedAreaUnits)
                 End If
 
-            Case JunctionTypeEnum.ORIFICE
+            Case JCTType.ORIFICE
                 Dim Orifice As CJctOrifice = JctObj(jct).JOrifice
                 If UnitsExist(Orifice.RestrictedAreaUnits) And Orifice.RestrictedArea > 0 Then
                     GetJctRestrictedArea = Orifice.RestrictedArea * Convert_To_Feet_Squared(Orifice.RestrictedAreaUnits)

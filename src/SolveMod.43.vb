@@ -185,7 +185,7 @@ Partial Module SolveMod
 		' pumps with PumpCtrlState of 5 or more mark only the one side chosen below; other
 		' junctions that can set leg pressure mark all their legs.
 		For JctI = 1 To MaxJctIndex ', which jcts can set leg press?
-			If (JctObj(JctI).JctType = JunctionTypeEnum.jctCONTROL_VALVE) Then
+			If (JctObj(JctI).JctType = CJunctionDll.JunctionTypeEnum.jctCONTROL_VALVE) Then
 				If (JctIsPRV(JctI)) Then
 					'The leg that is downstream of a PRV is the leg that may
 					'  not necessarily have its leg press defined
@@ -233,7 +233,7 @@ Partial Module SolveMod
 						PressJct = False
 						'This loop determines whether or not an adjacent to leg jct
 						' can mark a leg's pressure
-						If ((JctObj(JctI).JctType = JunctionTypeEnum.jctCONTROL_VALVE) And (JctIsPDCV(JctI) = False) And (JctObj(JctI).GetJctState <> jctstatusEnum.jctstatusInadequate)) Then
+						If ((JctObj(JctI).JctType = CJunctionDll.JunctionTypeEnum.jctCONTROL_VALVE) And (JctIsPDCV(JctI) = False) And (JctObj(JctI).GetJctState <> jctstatusEnum.jctstatusInadequate)) Then
 							PressJct = True
 						ElseIf (JctIsFlowPump(JctI) = True) Or (PumpCtrlState(JctI) >= 4) Then
 							'A flow pump by definition has opp legs that can define leg press
@@ -241,7 +241,7 @@ Partial Module SolveMod
 						ElseIf (Is_Exit_Type(JctI) = True) Then
 							'Considers all types of exits
 							PressJct = True
-						ElseIf (JctObj(JctI).JctType = JunctionTypeEnum.jctCURVEFIT) Then
+						ElseIf (JctObj(JctI).JctType = CJunctionDll.JunctionTypeEnum.jctCURVEFIT) Then
 						End If
 
 						If (PressJct = False) Then
@@ -309,7 +309,7 @@ Partial Module SolveMod
 						End If
 						' Blames the junction on the side of the unmarked leg that the junction
 						' type leaves undefined. IsPipeInFlow tells which side the pipe is on.
-						If (JctObj(JctI).JctType = JunctionTypeEnum.jctASSIGNED_FLOW) And (Not JctObj(JctI).IsReferencePressure()) Then
+						If (JctObj(JctI).JctType = CJunctionDll.JunctionTypeEnum.jctASSIGNED_FLOW) And (Not JctObj(JctI).IsReferencePressure()) Then
 							ReasonForError = -1
 							' Position 0 reports Downstream; any other position reports Upstream.
 							If (JctObj(JctI).JFlowKnown.Position = 0) Then
@@ -317,7 +317,7 @@ Partial Module SolveMod
 							Else
 								PressJct = 1
 							End If
-						ElseIf (JctObj(JctI).JctType = JunctionTypeEnum.jctCONTROL_VALVE) Then
+						ElseIf (JctObj(JctI).JctType = CJunctionDll.JunctionTypeEnum.jctCONTROL_VALVE) Then
 							If (JctIsPRV(JctI) And IsPipeInFlow(JctI, PipeI) = True) Then
 								ReasonForError = -1
 								PressJct = 1
@@ -333,7 +333,7 @@ Partial Module SolveMod
 									PressJct = 2
 								End If
 							End If
-						ElseIf (JctObj(JctI).JctType = JunctionTypeEnum.jctPUMP) Then
+						ElseIf (JctObj(JctI).JctType = CJunctionDll.JunctionTypeEnum.jctPUMP) Then
 							If (JctIsFlowPump(JctI)) Then
 								If (IsPipeInFlow(JctI, PipeI) = True) Then
 									ReasonForError = -1

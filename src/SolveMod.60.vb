@@ -17,34 +17,51 @@ Partial Module SolveMod
     Public Const JCT_CHARGING As Integer = 6
     Public Const JCT_ARRAY As Integer = 7
 
-    '--- Junction types (JctType) the network set-up tests, as numbered by JunctionTypeEnum
-    Public Const BOUNDARY_FLOW As Integer = JunctionTypeEnum.BRANCH
-    Public Const TANKJUNCTION As Integer = JunctionTypeEnum.TANK
-    Public Const DEADEND As Integer = JunctionTypeEnum.DEAD_END
-    Public Const PRESSUREFLOWKNOWN As Integer = JunctionTypeEnum.PRESSURE_KNOWN
-    Public Const FLOWKNOWN As Integer = JunctionTypeEnum.FLOW_KNOWN
-    ' 22 the gas accumulator, 24 the surge tank (COMPDATA.JunctionTypeText)
+    '--- Junction types (JctType) the network set-up tests, numbered as the solver and
+    '--- CJctCommon.InitializeJctType number them: 1 branch, 2 tank, 3 assigned flow, 4 assigned
+    '--- pressure, 8 valve, 9 control valve, 10 check valve, 11 dead end, 12 orifice, 16 spray,
+    '--- 17 pump, 21 relief valve, 22 gas accumulator, 24 surge tank, 27 three-way valve.
+    Public Const BOUNDARY_FLOW As Integer = 1
+    Public Const TANKJUNCTION As Integer = 2
+    Public Const FLOWKNOWN As Integer = 3
+    Public Const PRESSUREFLOWKNOWN As Integer = 4
+    Public Const DEADEND As Integer = 11
     Public Const CHARGINGJUNCTION As Integer = 22
-    Public Const DISCHARGE_CONTROL As Integer = JunctionTypeEnum.THREE_WAY_VALVE
-    Public Const JCT_COMPRESSOR As Integer = JunctionTypeEnum.FLOW_KNOWN
-    Public Const JCT_SOURCE As Integer = JunctionTypeEnum.PRESSURE_KNOWN
-    Public Const JCT_BOUNDARY As Integer = JctTypeEnum.SurgeTank
-    Public Const JCT_TANK As Integer = JunctionTypeEnum.TANK
-    Public Const JCT_VALVE As Integer = JunctionTypeEnum.VALVE
-    Public Const JCT_ORIFICEMETER As Integer = JunctionTypeEnum.ORIFICE
-    Public Const JctTypePRV As Integer = JunctionTypeEnum.CONTROL_VALVE
-    Public Const JctTypeFCV As Integer = JunctionTypeEnum.CONTROL_VALVE
-    Public Const JctTypePSV As Integer = JunctionTypeEnum.RELIEF_VALVE
-    Public Const JctTypeTank As Integer = JunctionTypeEnum.TANK
-    Public Const JctTypeGPV As Integer = JunctionTypeEnum.VALVE
+    Public Const DISCHARGE_CONTROL As Integer = 27
+    Public Const JCT_COMPRESSOR As Integer = 3
+    Public Const JCT_SOURCE As Integer = 4
+    Public Const JCT_BOUNDARY As Integer = 24
+    Public Const JCT_TANK As Integer = 2
+    Public Const JCT_VALVE As Integer = 8
+    Public Const JCT_ORIFICEMETER As Integer = 12
+    Public Const JctTypePRV As Integer = 9
+    Public Const JctTypeFCV As Integer = 9
+    Public Const JctTypePSV As Integer = 21
+    Public Const JctTypeTank As Integer = 2
+    Public Const JctTypeGPV As Integer = 8
     ' The pressure-controlled junction whose suction or discharge control the leg status reads.
-    Public Const JctTypePCV As Integer = JunctionTypeEnum.Pump
+    Public Const JctTypePCV As Integer = 17
     Public Const JctTypePipeCrossing As Integer = JctTypeEnum.jctTypePIPECrossing
-    Public Const JctType_FlowBoundary As Integer = JunctionTypeEnum.FLOW_KNOWN
-    Public Const JctType_valveJct As Integer = JunctionTypeEnum.VALVE
-    Public Const JctType_reverseValveJct As Integer = JunctionTypeEnum.CHECK_VALVE
-    Public Const JctType_Vessel_Flow_Datafit As Integer = JctTypeEnum.SurgeTank
-    Public Const JctType_SprayNozzle As Integer = JunctionTypeEnum.SPRAY
+    Public Const JctType_FlowBoundary As Integer = 3
+    Public Const JctType_valveJct As Integer = 8
+    Public Const JctType_reverseValveJct As Integer = 10
+    Public Const JctType_Vessel_Flow_Datafit As Integer = 24
+    Public Const JctType_SprayNozzle As Integer = 16
+
+    ' Junction types as the solver numbers them, under the names some of its routines use
+    Private Enum JCTType
+        VALVE = JCT_VALVE
+        ORIFICE = JCT_ORIFICEMETER
+    End Enum
+
+    Private Class CJunctionDll
+        Public Enum JunctionTypeEnum
+            jctASSIGNED_FLOW = FLOWKNOWN
+            jctCONTROL_VALVE = 9
+            jctPUMP = 17
+            jctCURVEFIT = 20
+        End Enum
+    End Class
 
     '--- Three-way valve (discharge control) special conditions: which branch is shut
     Public Const DCFromPipe1 As Integer = 2
@@ -187,7 +204,7 @@ Partial Module SolveMod
     Public Const modelstatusCLOSEDBYPUMP As Integer = JCT_CLOSED
     Public Const modelstatusCLOSEDBYValve As Integer = JCT_FILLED
 
-    Public Const jcttypeBRANCH_NODE As Integer = JunctionTypeEnum.BRANCH
+    Public Const jcttypeBRANCH_NODE As Integer = BOUNDARY_FLOW
 
     ' Pressure of one inch of water (psi) and the gravitational constant (lbm-ft/lbf-s2)
     Public Const PSIperINCHH2O As Double = 0.036127292
@@ -293,13 +310,17 @@ Partial Module SolveMod
     End Function
 
     ''' <summary>
-    ''' Prepares the model for the solver: the tolerances of the solution control, then the legs
-    ''' built from the junctions and pipes, the closed status of every pipe, junction and leg
+    ''' Prepares the model for the solver: the tolerances of the solution control, the solver-only
+    ''' arrays of the pipes and junctions (with the fluid sources), then the legs built from the
+    ''' junctions and pipes with the closed status of every pipe, junction and leg
     ''' (SetModelStatus), and the type of every leg (DetermineLegStatus). An error is left in
     ''' SolverError.
     ''' </summary>
     Public Sub SetupModelToRun(ByVal RunningSolver As Boolean, ByVal ShowFormIterateMessages As Boolean, ByVal ResetLegs As Boolean)
         Call SetupSolutionControl()
+        If SolverError <> SolverErrorEnum.NO_ERRORS Then Exit Sub
+
+        Call SetupSolverOnlyArrays_Fathom(ShowFormIterateMessages)
         If SolverError <> SolverErrorEnum.NO_ERRORS Then Exit Sub
 
         Call SetModelStatus(RunningSolver, ShowFormIterateMessages, ResetLegs)
@@ -310,7 +331,6 @@ Partial Module SolveMod
         End If
 
         Call DetermineLegStatus(ShowFormIterateMessages)
-        Call SetUpFluidSource()
     End Sub
 
     ''' <summary>
@@ -328,31 +348,44 @@ Partial Module SolveMod
         Call ClearSolverLoopObjs()
         If NumSolverLegObjs = 0 Then Exit Sub
 
-        For LegIndex = 1 To NumSolverLegObjs
-            SolverLegObj(LegIndex).LegDoneStatus = legdoneFALSE
-        Next LegIndex
-        For JctIndex = 1 To MaxJctIndex
-            JctObj(JctIndex).JctDoneStatus = legdoneFALSE
-        Next JctIndex
-
         ' A leg with an open end (an unconnected pipe) is left to ChkConfig to report.
         For LegIndex = 1 To NumSolverLegObjs
             If SolverLegObj(LegIndex).FirstJctIndex <= 0 Or SolverLegObj(LegIndex).LastJctIndex <= 0 Then Exit Sub
         Next LegIndex
 
+        ' Closed legs join nothing: they count as walked already.
         ReDim WasDone(NumSolverLegObjs)
         For LegIndex = 1 To NumSolverLegObjs
+            If SolverLegObj(LegIndex).LegType = CLegObject.legtypeEnum.legtypeClosed Then
+                SolverLegObj(LegIndex).LegDoneStatus = legdoneTRUE
+                WasDone(LegIndex) = 1
+            Else
+                SolverLegObj(LegIndex).LegDoneStatus = legdoneFALSE
+            End If
+        Next LegIndex
+        For JctIndex = 1 To MaxJctIndex
+            JctObj(JctIndex).JctDoneStatus = legdoneFALSE
+        Next JctIndex
+
+        For LegIndex = 1 To NumSolverLegObjs
             With SolverLegObj(LegIndex)
-                If .LegType <> CLegObject.legtypeEnum.legtypeClosed And .LegDoneStatus = legdoneFALSE And .FirstJctIndex > 0 And .LastJctIndex > 0 Then
-                    ' The walk starts at the leg's first junction and goes out through the leg.
+                If .LegDoneStatus = legdoneFALSE Then
+                    ' The walk goes through the leg to its first junction and on from there;
+                    ' then the legs at its last junction are walked the same way.
                     NumBound = 0
                     NumPress = 0
-                    If JctObj(.FirstJctIndex).JctDoneStatus = legdoneFALSE Then
-                        JctObj(.FirstJctIndex).JctDoneStatus = legdoneTRUE
-                        If IsJctABoundary(.FirstJctIndex) Then NumBound = NumBound + 1
-                        If IsJctAPressTypeBoundary(.FirstJctIndex) Then NumPress = NumPress + 1
+                    Call CheckForBoundaries(.LastJctIndex, LegIndex, NumBound, NumPress)
+                    JctIndex = .LastJctIndex
+                    If JctObj(JctIndex).JctDoneStatus = legdoneFALSE Then
+                        JctObj(JctIndex).JctDoneStatus = legdoneTRUE
+                        If IsJctABoundary(JctIndex) Then NumBound = NumBound + 1
+                        If IsJctAPressTypeBoundary(JctIndex) Then NumPress = NumPress + 1
+                        For L = 1 To JctObj(JctIndex).NumLegsAtJct
+                            If SolverLegObj(JctObj(JctIndex).LegsAtJct(L)).LegDoneStatus = legdoneFALSE Then
+                                Call CheckForBoundaries(JctIndex, JctObj(JctIndex).LegsAtJct(L), NumBound, NumPress)
+                            End If
+                        Next L
                     End If
-                    Call CheckForBoundaries(.FirstJctIndex, LegIndex, NumBound, NumPress)
 
                     If NumBound = 0 Then
                         Loop1 = New CLoopObj
@@ -381,9 +414,8 @@ Partial Module SolveMod
     End Sub
 
     ''' <summary>
-    ''' True when the junction fixes a flow or a pressure of the network from outside: a
-    ''' pressure-type boundary, an assigned flow, a branch with boundary flow, a fixed-flow system
-    ''' curve, or a junction that discharges out of the system.
+    ''' True when the junction fixes a flow or a pressure of the network from outside: a known
+    ''' pressure, an assigned flow, a branch with boundary flow or a fixed-flow system curve.
     ''' </summary>
     Public Function IsJctABoundary(ByVal JctIndex As Integer) As Boolean
         If JctIndex <= 0 Then Return False
@@ -401,23 +433,11 @@ Partial Module SolveMod
     End Function
 
     ''' <summary>
-    ''' True when the junction sets the pressure of the network: a tank or pressure known junction,
-    ''' a flow known junction on a reference pressure, or a one-pipe valve, orifice or spray
-    ''' discharging to a known exit pressure.
+    ''' True when the solver takes the junction's pressure as known (IsKnownPressure).
     ''' </summary>
     Public Function IsJctAPressTypeBoundary(ByVal JctIndex As Integer) As Boolean
         If JctIndex <= 0 Then Return False
-        With JctObj(JctIndex)
-            Select Case .JctType
-                Case TANKJUNCTION, PRESSUREFLOWKNOWN
-                    Return Not .SystemCurveIsFixedFlow
-                Case FLOWKNOWN
-                    Return .JFlowKnown.UseReferencePressure
-                Case JCT_VALVE, JCT_ORIFICEMETER, JunctionTypeEnum.SPRAY
-                    Return .NumberOfPipes = 1
-            End Select
-        End With
-        Return False
+        Return IsKnownPressure(JctIndex)
     End Function
 
 End Module

@@ -4,8 +4,9 @@ Option Compare Text
 ' flags of the legs and junctions they visit (the same values as legdoneFALSE/legdoneTRUE).
 Friend Class clsFormConst
 
+    ' Junction types, numbered as the solver numbers them
     Public Enum BCTypes
-        PUMP = JunctionTypeEnum.Pump
+        PUMP = 17
     End Enum
 
     Public Enum CalcStatus
