@@ -1041,7 +1041,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum JctHeatExchSpecialConditionEnum
-        [Constant] = 0
+        [Constant] = 2
     End Enum
 
     Public Enum JctLossTypes
@@ -1373,7 +1373,7 @@ Partial Module GlobalMod
     Public Enum ModelStatusEnum
         ModelStatusPlus = 0
         ModelStatusMinus = 1
-        modelstatusOPEN = 2
+        modelstatusOPEN = 0
         modelstatusINVALID = 3
         modelstatusCLOSED = 4
         PRVCloseJct = 5
