@@ -7,46 +7,46 @@ Partial Module SolveMod
     '--- Model status of pipes and junctions (ModelStatus), and the special conditions they are
     '--- set from. 0 is open everywhere the solver tests "ModelStatus = 0"; 1 is the closed special
     '--- condition of pipes and junctions; 5 the state a control valve closed by the solver keeps.
-    Public Const UNDEFINED As Integer = -1
-    Public Const NOT_CLOSED As Integer = 0
-    Public Const PIPE_CLOSED As Integer = 1
-    Public Const JCT_CLOSED As Integer = 1
-    Public Const JCT_OPEN As Integer = 2
-    Public Const JCT_DISABLED As Integer = 3
-    Public Const JCT_FILLED As Integer = 5
-    Public Const JCT_CHARGING As Integer = 6
-    Public Const JCT_ARRAY As Integer = 7
+    Private Const UNDEFINED As Integer = -1
+    Private Const NOT_CLOSED As Integer = 0
+    Private Const PIPE_CLOSED As Integer = 1
+    Private Const JCT_CLOSED As Integer = 1
+    Private Const JCT_OPEN As Integer = 2
+    Private Const JCT_DISABLED As Integer = 3
+    Private Const JCT_FILLED As Integer = 5
+    Private Const JCT_CHARGING As Integer = 6
+    Private Const JCT_ARRAY As Integer = 7
 
     '--- Junction types (JctType) the network set-up tests, numbered as the solver and
     '--- CJctCommon.InitializeJctType number them: 1 branch, 2 tank, 3 assigned flow, 4 assigned
     '--- pressure, 8 valve, 9 control valve, 10 check valve, 11 dead end, 12 orifice, 16 spray,
     '--- 17 pump, 21 relief valve, 22 gas accumulator, 24 surge tank, 27 three-way valve.
-    Public Const BOUNDARY_FLOW As Integer = 1
-    Public Const TANKJUNCTION As Integer = 2
-    Public Const FLOWKNOWN As Integer = 3
-    Public Const PRESSUREFLOWKNOWN As Integer = 4
-    Public Const DEADEND As Integer = 11
-    Public Const CHARGINGJUNCTION As Integer = 22
-    Public Const DISCHARGE_CONTROL As Integer = 27
-    Public Const JCT_COMPRESSOR As Integer = 3
-    Public Const JCT_SOURCE As Integer = 4
-    Public Const JCT_BOUNDARY As Integer = 24
-    Public Const JCT_TANK As Integer = 2
-    Public Const JCT_VALVE As Integer = 8
-    Public Const JCT_ORIFICEMETER As Integer = 12
-    Public Const JctTypePRV As Integer = 9
-    Public Const JctTypeFCV As Integer = 9
-    Public Const JctTypePSV As Integer = 21
-    Public Const JctTypeTank As Integer = 2
-    Public Const JctTypeGPV As Integer = 8
+    Private Const BOUNDARY_FLOW As Integer = 1
+    Private Const TANKJUNCTION As Integer = 2
+    Private Const FLOWKNOWN As Integer = 3
+    Private Const PRESSUREFLOWKNOWN As Integer = 4
+    Private Const DEADEND As Integer = 11
+    Private Const CHARGINGJUNCTION As Integer = 22
+    Private Const DISCHARGE_CONTROL As Integer = 27
+    Private Const JCT_COMPRESSOR As Integer = 3
+    Private Const JCT_SOURCE As Integer = 4
+    Private Const JCT_BOUNDARY As Integer = 24
+    Private Const JCT_TANK As Integer = 2
+    Private Const JCT_VALVE As Integer = 8
+    Private Const JCT_ORIFICEMETER As Integer = 12
+    Private Const JctTypePRV As Integer = 9
+    Private Const JctTypeFCV As Integer = 9
+    Private Const JctTypePSV As Integer = 21
+    Private Const JctTypeTank As Integer = 2
+    Private Const JctTypeGPV As Integer = 8
     ' The pressure-controlled junction whose suction or discharge control the leg status reads.
-    Public Const JctTypePCV As Integer = 17
-    Public Const JctTypePipeCrossing As Integer = JctTypeEnum.jctTypePIPECrossing
-    Public Const JctType_FlowBoundary As Integer = 3
-    Public Const JctType_valveJct As Integer = 8
-    Public Const JctType_reverseValveJct As Integer = 10
-    Public Const JctType_Vessel_Flow_Datafit As Integer = 24
-    Public Const JctType_SprayNozzle As Integer = 16
+    Private Const JctTypePCV As Integer = 17
+    Private Const JctTypePipeCrossing As Integer = JctTypeEnum.jctTypePIPECrossing
+    Private Const JctType_FlowBoundary As Integer = 3
+    Private Const JctType_valveJct As Integer = 8
+    Private Const JctType_reverseValveJct As Integer = 10
+    Private Const JctType_Vessel_Flow_Datafit As Integer = 24
+    Private Const JctType_SprayNozzle As Integer = 16
 
     ' Junction types as the solver numbers them, under the names some of its routines use
     Private Enum JCTType
@@ -64,48 +64,48 @@ Partial Module SolveMod
     End Class
 
     '--- Three-way valve (discharge control) special conditions: which branch is shut
-    Public Const DCFromPipe1 As Integer = 2
-    Public Const DCtoPipe3 As Integer = 3
-    Public Const DCtoPipe4 As Integer = 4
+    Private Const DCFromPipe1 As Integer = 2
+    Private Const DCtoPipe3 As Integer = 3
+    Private Const DCtoPipe4 As Integer = 4
 
     '--- Junction data the set-up compares
-    Public Const EXTERNAL_ENERGY_BALANCE As Integer = ConstOn
-    Public Const BOTTOMSIDE As Integer = 0
-    Public Const LiquidType As Integer = CFluid.FluidTypeENum.Liquid
-    Public Const CompressibleType As Integer = CFluid.FluidTypeENum.LiquidGas
+    Private Const EXTERNAL_ENERGY_BALANCE As Integer = ConstOn
+    Private Const BOTTOMSIDE As Integer = 0
+    Private Const LiquidType As Integer = CFluid.FluidTypeENum.Liquid
+    Private Const CompressibleType As Integer = CFluid.FluidTypeENum.LiquidGas
 
     '--- Loss models handed to SetupJctVarLoss (the component's LossType)
-    Public Const FIXED_FLOW As Integer = 2
-    Public Const LEVER_CONTROL As Integer = 3
-    Public Const DUMP_CONTROL As Integer = 4
-    Public Const VARIABLE_PRESSURE_REGULATOR As Integer = 5
+    Private Const FIXED_FLOW As Integer = 2
+    Private Const LEVER_CONTROL As Integer = 3
+    Private Const DUMP_CONTROL As Integer = 4
+    Private Const VARIABLE_PRESSURE_REGULATOR As Integer = 5
 
     '--- Flow and pressure types of curve fits and tolerances (0 volumetric, 1 mass; 0 head)
-    Public Const FLOWTYPESVCFS As Integer = 0
-    Public Const FLOWTYPESVLBM As Integer = 1
-    Public Const FLOWTYPESVFPS As Integer = 2
-    Public Const FLOWTYPESVMETRIC As Integer = 3
-    Public Const PRESTYPEHEAD As Integer = 0
-    Public Const PRESTYPEP As Integer = 1
+    Private Const FLOWTYPESVCFS As Integer = 0
+    Private Const FLOWTYPESVLBM As Integer = 1
+    Private Const FLOWTYPESVFPS As Integer = 2
+    Private Const FLOWTYPESVMETRIC As Integer = 3
+    Private Const PRESTYPEHEAD As Integer = 0
+    Private Const PRESTYPEP As Integer = 1
 
     ' Solution flow tolerance types, as SolutionData.FlowType holds them
-    Public Const FlowTypeStandardVolume As Integer = COMPDATA.FlowEnum.flowAbs
-    Public Const FlowTypeLiquid As Integer = COMPDATA.FlowEnum.flowRel
-    Public Const FlowTypeStandardMass As Integer = COMPDATA.FlowEnum.flowAbsRel
-    Public Const FlowTypeActualMass As Integer = COMPDATA.FlowEnum.flowAbsANDRel
+    Private Const FlowTypeStandardVolume As Integer = COMPDATA.FlowEnum.flowAbs
+    Private Const FlowTypeLiquid As Integer = COMPDATA.FlowEnum.flowRel
+    Private Const FlowTypeStandardMass As Integer = COMPDATA.FlowEnum.flowAbsRel
+    Private Const FlowTypeActualMass As Integer = COMPDATA.FlowEnum.flowAbsANDRel
     ' NetFlowIntoJunction's flow type for the plain sum of the flows
-    Public Const SubtotalNet As Integer = 0
+    Private Const SubtotalNet As Integer = 0
 
     '--- Leg walking: done flags of legs and junctions
-    Public Const legdoneFALSE As Integer = 0
-    Public Const legdoneTRUE As Integer = 1
+    Private Const legdoneFALSE As Integer = 0
+    Private Const legdoneTRUE As Integer = 1
 
     '--- Heat exchanger pipe ends: PipeIndex(hIn) is the inlet pipe, PipeIndex(hOut) the outlet
-    Public Const hIn As Integer = 1
-    Public Const hOut As Integer = 2
+    Private Const hIn As Integer = 1
+    Private Const hOut As Integer = 2
 
     ' Heat exchanger summary outputs, numbered as HexSumOutputParams
-    Public Enum SHexOut
+    Private Enum SHexOut
         Mflow = 1
         Mflow_Lbm_s = 2
         DPdta = 3
@@ -128,7 +128,7 @@ Partial Module SolveMod
     End Enum
 
     ' Valve summary outputs, numbered as ValveSumOutputParams
-    Public Enum OutputTypeEnum
+    Private Enum OutputTypeEnum
         TotalFlow = 2
         MassFlow = 3
         DeltaP = 4
@@ -149,7 +149,7 @@ Partial Module SolveMod
     End Enum
 
     ' Heat exchanger thermal models (CJctHeatExch.HexType) as the summary output reads them
-    Public Enum HeatExchType
+    Private Enum HeatExchType
         POHE_NoCalcs = 0
         UserDefined = 1
         UA_Only = 2
@@ -166,7 +166,7 @@ Partial Module SolveMod
     End Enum
 
     ' Heat exchanger thermal models (CJctHeatExch.HexType) as the solver set-up reads them
-    Public Enum JctHeatExchTypeEnum
+    Private Enum JctHeatExchTypeEnum
         EqualNTU = 0
         Rating = 1
         [Constant] = 2
@@ -179,13 +179,13 @@ Partial Module SolveMod
     End Enum
 
     ' CJctHeatExch.HeatRateCurveFitType: 0 polynomial constants, 1 raw data file
-    Public Enum HeatRateCurveFitTypeEnum
+    Private Enum HeatRateCurveFitTypeEnum
         CFF_p_s_Coefficients = 0
         RawData_DataFile = 1
     End Enum
 
     ' Special output flags of junction pressure drops (COMMON.GetSpecialOutputFlags numbers)
-    Friend Enum _OutputSpecialFlowVariable_
+    Private Enum _OutputSpecialFlowVariable_
         TagSPJct = 2
         TagDeltaPressureClosed = 3
         TagDPClosedKReverseFlow = 3
@@ -200,18 +200,18 @@ Partial Module SolveMod
 
     '--- Closed states of a junction the initial guess gives zero flow: closed by the network,
     '--- by its own (pump) special condition, or by the solver closing a control valve
-    Public Const modelstatusCLOSED As Integer = ModelStatusEnum.modelstatusCLOSED
-    Public Const modelstatusCLOSEDBYPUMP As Integer = JCT_CLOSED
-    Public Const modelstatusCLOSEDBYValve As Integer = JCT_FILLED
+    Private Const modelstatusCLOSED As Integer = ModelStatusEnum.modelstatusCLOSED
+    Private Const modelstatusCLOSEDBYPUMP As Integer = JCT_CLOSED
+    Private Const modelstatusCLOSEDBYValve As Integer = JCT_FILLED
 
-    Public Const jcttypeBRANCH_NODE As Integer = BOUNDARY_FLOW
+    Private Const jcttypeBRANCH_NODE As Integer = BOUNDARY_FLOW
 
     ' Pressure of one inch of water (psi) and the gravitational constant (lbm-ft/lbf-s2)
-    Public Const PSIperINCHH2O As Double = 0.036127292
+    Private Const PSIperINCHH2O As Double = 0.036127292
     Private Const gc As Double = 32.17404
 
     ' CPipe.InitialFlowType
-    Public Enum PipeFlowTypeEnum
+    Private Enum PipeFlowTypeEnum
         VolumetricFlow = 0
         MassFlow = 1
         Velocity = 2
@@ -269,7 +269,7 @@ Partial Module SolveMod
     End Function
 
     ' Run time of the solver: DateAndTime.Timer at its start
-    Public StartTime As Double
+    Private StartTime As Double
     ' Set when a batch run meets an error the user would otherwise be shown
     Public BatchFileError As Boolean
 
