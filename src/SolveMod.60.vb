@@ -93,8 +93,8 @@ Partial Module SolveMod
     Private Const FlowTypeLiquid As Integer = COMPDATA.FlowEnum.flowRel
     Private Const FlowTypeStandardMass As Integer = COMPDATA.FlowEnum.flowAbsRel
     Private Const FlowTypeActualMass As Integer = COMPDATA.FlowEnum.flowAbsANDRel
-    ' NetFlowIntoJunction's flow type for the plain sum of the flows
-    Private Const SubtotalNet As Integer = 0
+    ' NetFlowIntoJunction's flow type for the net mass flow (0 would be volume flow)
+    Private Const SubtotalNet As Integer = 1
 
     '--- Leg walking: done flags of legs and junctions
     Private Const legdoneFALSE As Integer = 0
