@@ -5,21 +5,6 @@ Option Compare Text
 ''' </summary>
 Friend Module AFTDiagramGlobal
 
-    ''' <summary>
-    ''' Where a junction's label goes by default (WorkspacePref.JctLabelLoc), clockwise from above;
-    ''' the same order as AFTDiagramAlign.
-    ''' </summary>
-    Friend Enum labelLocationEnum
-        labelAbove
-        labelAboveRight
-        labelRight
-        labelBelowRight
-        labelBelow
-        labelBelowLeft
-        labelLeft
-        labelAboveLeft
-    End Enum
-
     ''' <summary>The center of a bounds record.</summary>
     Friend Function Centerf(ByVal b As WORKMOD.AFTBounds) As PointF
         Return New PointF((b.Left + b.Right) / 2, (b.Top + b.bottom) / 2)

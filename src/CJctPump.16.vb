@@ -524,7 +524,7 @@ Partial Class CJctPump
                 ' written at the same rescaled X, so they stay aligned with the head curve.
                 Head2 = .XValueSolverUnits(Row)
                 '2009.06.16 - Changed from adding in density during viscosity correction
-                If (FlowType = FlowTypeEnum.ftVolumetric) Then
+                If (FlowType = GlobalMod.FlowTypeEnum.ftVolumetric) Then
                     '2007.11.13 - ".XValueSolverUnits(Row) * TempDen" ?????? shouldn't this be Head2, not .XValueSolverUnits(Row)
                     Head2 *= TempDen
                     TempFlo = .XValueSolverUnits(Row) / 0.0022280100000000003
@@ -547,7 +547,7 @@ Partial Class CJctPump
                     Head2 = Head2 * NewSpeed * NewImpellerRatio
                     If .YValueSolverUnits(Row, Col) > GetSpecialOutputFlags(0, False) Then
                         '2009.06.16 - Changed from adding in density during viscosity correction
-                        If (PressureType = PressureTypeEnum.ptHeadHt) Then
+                        If (PressureType = GlobalMod.PressureTypeEnum.ptHeadHt) Then
                             '2007.11.13 - Should this be ".YValueSolverUnits(Row, Col) * HtoP" or ".YValueSolverUnits(Row, Col)"???
                             HeadTemp = (.YValueSolverUnits(Row, Col)) * HtoP
                         ElseIf (PressureType = 1) Then
@@ -560,7 +560,7 @@ Partial Class CJctPump
                     'No Slurry or viscosity correction
                     If .YValueSolverUnits(Row, Col) > GetSpecialOutputFlags(0, False) Then
                         HeadTemp = .YValueSolverUnits(Row, Col)
-                        If (Me.PressureType = PressureTypeEnum.ptHeadHt) Then
+                        If (Me.PressureType = GlobalMod.PressureTypeEnum.ptHeadHt) Then
                             tempx = HeadTemp
                             HeadTemp = tempx * HtoP
                         Else
@@ -572,7 +572,7 @@ Partial Class CJctPump
                     Else
                         'Just adjust the HeadTemp by the affinity laws
                         HeadTemp = .GetInterpolatedValueSolverUnits(.XValueSolverUnits(Row), Col, True, 0, False, False, False)
-                        If (Me.PressureType = PressureTypeEnum.ptHeadHt) Then
+                        If (Me.PressureType = GlobalMod.PressureTypeEnum.ptHeadHt) Then
                             tempx = HeadTemp
                             HeadTemp = tempx * HtoP
                         Else

@@ -378,10 +378,10 @@ Partial Module SolveMod
                 Select Case OutType
                     Case 28
                         If ConvertUnits = True Then FlowConversion = Convert_From_CFS(Units)
-                        G2 = CInt(FlowTypeEnum.Volume)
+                        G2 = CInt(GlobalMod.FlowTypeEnum.Volume)
                     Case 27
                         If ConvertUnits = True Then FlowConversion = Convert_from_lbm_s(Units)
-                        G2 = CInt(FlowTypeEnum.Mass)
+                        G2 = CInt(GlobalMod.FlowTypeEnum.Mass)
                 End Select
                 For I = StartIndex To MaxIndex
                     GetJctIndexOrValueFromOutFile(Index, I, OutType, TimeStep, LocalUseOutputFile, JctNum, FileValue)
@@ -403,14 +403,14 @@ Partial Module SolveMod
                     If ConvertUnits Then
                         FlowConversion = Convert_From_CFS(Units)
                     End If
-                    G2 = CInt(FlowTypeEnum.Volume)
+                    G2 = CInt(GlobalMod.FlowTypeEnum.Volume)
                 Else
                     'This might be changed to allow conversions
                     'to weight flows in the future
                     If ConvertUnits Then
                         FlowConversion = Convert_from_lbm_s(Units)
                     End If
-                    G2 = CInt(FlowTypeEnum.Mass)
+                    G2 = CInt(GlobalMod.FlowTypeEnum.Mass)
                 End If
                 For I = StartIndex To MaxIndex
                     GetJctIndexOrValueFromOutFile(Index, I, OutType, TimeStep, LocalUseOutputFile, JctNum, FileValue)
@@ -433,7 +433,7 @@ Partial Module SolveMod
                                     TempArray(I) = GetSpecialOutputFlags(3, False)
                                 Else
                                     MO = JctObj(JctNum).PipeIndex(1)
-                                    If G2 = CInt(FlowTypeEnum.Volume) Then
+                                    If G2 = CInt(GlobalMod.FlowTypeEnum.Volume) Then
                                         ' Volume flow is mass flow over density. For example, 10
                                         ' lbm/s at rho 62.4 lbm/ft^3 gives about 0.160 ft^3/s
                                         ' before Convert_From_CFS.

@@ -358,7 +358,7 @@ NoSpecialOngoing:
                         .SubmergedPressureSolver = 0.0#
                         .SubmergedTemperatureSolver = 0.0#
                         If .SubmergedPump Then
-                            If .SubmergedPumpPressureType = PressureTypeEnum.HeadType Then
+                            If .SubmergedPumpPressureType = GlobalMod.PressureTypeEnum.HeadType Then
                                 'Carefully convert head to pressure
                                 Index = JctObj(k).PipeIndex(1)
                                 ' The head is first held in feet. It becomes pressure only when
@@ -455,7 +455,7 @@ NoSpecialOngoing:
                     With JctObj(k).JSpray
                         If UnitsExist(.ExitPressureUnits) Then
                             Select Case .ExitPressureType
-                                Case PressureTypeEnum.HeadType
+                                Case GlobalMod.PressureTypeEnum.HeadType
                                     'Add Elevation and Ambient Pressure
                                     Dim rho As Single
                                     ' Same head-to-pressure rule as the control valve set point:
@@ -464,7 +464,7 @@ NoSpecialOngoing:
                                     rho = GetPAmbientAt(PressureAmbientLocationEnum.UseElevation, 0, 0, JctObj(k).JctElevation(1), 0)
                                     P_Exit(k) = (HToP(JctObj(k).PipeIndex(1), G, True, False) * _
                                             (Convert_To_Feet(.ExitPressureUnits) * .ExitPressure - JctObj(k).JctElevation(1))) + rho
-                                Case PressureTypeEnum.PressureType
+                                Case GlobalMod.PressureTypeEnum.PressureType
                                     P_Exit(k) = ConvertPressure(.ExitPressure, .ExitPressureUnits, "", -1)
                             End Select
                         Else
