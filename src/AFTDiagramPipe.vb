@@ -260,7 +260,7 @@ Imports Northwoods.Go
     End Sub
 
     ''' <summary>The workspace pipe takes its colors as it is drawn, so a change of color mode shows at once.</summary>
-    Public Overrides Sub Paint(ByVal g As Graphics, ByVal view As GoView)
+    Public Overrides Sub Paint(ByVal g As Drawing.Graphics, ByVal view As GoView)
         If mPipe IsNot Nothing AndAlso mPipe.GoPipe Is Me Then SetPipeProperties(view)
         MyBase.Paint(g, view)
     End Sub

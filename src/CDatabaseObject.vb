@@ -51,7 +51,7 @@ Friend Class CDatabaseObject
     End Function
 
     ' Whether the database supplies section Index (its number in the database, 0 when not).
-    Default Public Property DBField(ByVal Index As Integer) As Integer
+    Public Property DBField(ByVal Index As Integer) As Integer
         Get
             If Index > 0 And Index <= NUM_DB_FIELDS Then Return mvarDBField(Index)
             Return 0

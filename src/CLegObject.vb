@@ -102,17 +102,6 @@ Friend Class CLegObject
         End Get
     End Property
 
-    ' 1 when the leg's flow runs along pipe SignedPipeIndex's own direction, -1 against it.
-    Default Public ReadOnly Property PipeFlowDirection(ByVal SignedPipeIndex As Integer) As Integer
-        Get
-            Dim FlowSign As Integer = IIf(FlowLeg < 0, -1, 1)
-            For Each p As Integer In mvarPipes
-                If Math.Abs(p) = Math.Abs(SignedPipeIndex) Then Return IIf(p < 0, -FlowSign, FlowSign)
-            Next p
-            Return 1
-        End Get
-    End Property
-
     Public Function GetOtherJctIndex(ByVal Jct As Integer) As Integer
         If Jct = FirstJctIndex Then Return LastJctIndex
         If Jct = LastJctIndex Then Return FirstJctIndex

@@ -34,16 +34,38 @@ Namespace C1.Win.C1Command
     End Enum
 
     ''' <summary>A tab control hosting C1DockingTabPage pages; a hidden page keeps its place.</summary>
+    Public Class C1DockingTabPages
+        Inherits TabControl.TabPageCollection
+
+        Public Sub New(ByVal owner As TabControl)
+            MyBase.New(owner)
+        End Sub
+
+        Public Shadows Function Add(ByVal page As TabPage) As Integer
+            MyBase.Add(page)
+            Return IndexOf(page)
+        End Function
+    End Class
+
     Public Class C1DockingTab
         Inherits TabControl
         Implements ISupportInitialize
 
         Private ReadOnly mAllPages As New List(Of TabPage)
+        Private mPages As C1DockingTabPages
         Private mTabStyle As TabStyleEnum = TabStyleEnum.Classic
         Private mTabsSpacing As Integer
         Private mVisualStyle As VisualStyle = VisualStyle.Custom
         Private mVisualStyleBase As VisualStyle = VisualStyle.Custom
         Private mCanMoveTabs As Boolean
+
+        ' The pages, whose Add gives the new page's index.
+        Public Shadows ReadOnly Property TabPages() As C1DockingTabPages
+            Get
+                If mPages Is Nothing Then mPages = New C1DockingTabPages(Me)
+                Return mPages
+            End Get
+        End Property
 
         Public Property TabStyle() As TabStyleEnum
             Get
