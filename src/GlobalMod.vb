@@ -469,28 +469,28 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum CT_JUNCTION_TYPE
-        CTJct_FlowKnown = 0
-        CTJct_AreaChg = 1
-        CTJct_Branch = 2
-        CTJct_CV = 3
-        CTJct_Elbow = 4
-        CTJct_GenComp = 5
-        CTJct_HXMulti = 6
-        CTJct_Orifice = 7
-        CTJct_PresKnown = 8
-        CTJct_Pump = 9
-        CTJct_Tank = 10
-        CTJct_Spray = 11
-        CTJct_TeeWye = 12
-        CTJct_3WayValve = 13
-        CTJct_Valve = 14
+        CTJct_FlowKnown = 16
+        CTJct_AreaChg = 6
+        CTJct_Branch = 1
+        CTJct_CV = 10
+        CTJct_Elbow = 5
+        CTJct_GenComp = 19
+        CTJct_HXMulti = 15
+        CTJct_Orifice = 8
+        CTJct_PresKnown = 4
+        CTJct_Pump = 17
+        CTJct_Tank = 2
+        CTJct_Spray = 12
+        CTJct_TeeWye = 7
+        CTJct_3WayValve = 27
+        CTJct_Valve = 11
     End Enum
 
     Public Enum CTFlowControlType
-        FCT_V3WV = 0
-        FCT_PMP = 1
-        FCT_PV = 2
-        FCT_HX = 3
+        FCT_V3WV = 27
+        FCT_PMP = 17
+        FCT_PV = 9
+        FCT_HX = 15
     End Enum
 
     Public Enum CTOpenClosed
@@ -651,7 +651,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum eJunctionType
-        PumpNode = 0
+        PumpNode = 17
     End Enum
 
     Public Enum eKCorrectForNonnewtonianMethod
@@ -1003,11 +1003,11 @@ Partial Module GlobalMod
 
     Public Enum ImpellerVariationTypeEnum
         IMPELLER_VARY_NONE = 0
-        impellernone = 1
-        IMPELLER_VARY_BYRATIO = 2
-        IMPELLER_VARY_BYSIZE = 3
-        impellertrim = 4
-        impellervariabledia = 5
+        impellernone = 0
+        IMPELLER_VARY_BYRATIO = 1
+        impellertrim = 1
+        IMPELLER_VARY_BYSIZE = 2
+        impellervariabledia = 2
     End Enum
 
     Public Enum InitialPressureTypeEnum
@@ -1123,7 +1123,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum jctypeEnum
-        jctypeTeeBranch = 0
+        jctypeTeeBranch = 7
     End Enum
 
     Public Enum JuncSpecialConditionEnum
@@ -1790,8 +1790,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum PressureJunctionType
-        Pump = 0
-        CtrlValve = 1
+        Pump = 17
+        CtrlValve = 9
     End Enum
 
     Public Enum PressureTypeEnum
