@@ -96,7 +96,7 @@ Partial Friend Class GraphDataForm
 
         ' Make a temp copy of the pump and temp copies of the control valves
         Dim temppump As New CJctCommon
-        temppump.InitializeJctType(Node.JunctionTypeEnum.Pump)
+        temppump.InitializeJctType(JunctionTypeEnum.Pump)
         temppump.ThisIsATempObj = True
         ' The copy is taken before the pump is switched to fixed flow below, so copying it back
         ' restores the original pump type, design flow and units.
@@ -110,7 +110,7 @@ Partial Friend Class GraphDataForm
                 'make a copy of the current control valve as we will be changing its setting during graph generation
                 PointIndex = JctIndexFromTag(chklst_PvSControlValves.AFTList.Item(ValveIndex - 1).Value)
                 ControlValveObjects(ValveIndex) = New CJctCommon
-                ControlValveObjects(ValveIndex).InitializeJctType(Node.JunctionTypeEnum.ControlValve)
+                ControlValveObjects(ValveIndex).InitializeJctType(JunctionTypeEnum.ControlValve)
                 ControlValveObjects(ValveIndex).ThisIsATempObj = True
                 ControlValveObjects(ValveIndex).CopyMeFrom(JctObj(PointIndex), CopyObjectEnum.COPY_OBJECT_SPECIFIC_ONLY)
             End With

@@ -288,14 +288,14 @@ Partial Friend Class GraphDataForm
             With JctObj(JunctionNumbers(CountOfPointsGraphed)).JPump
                 'Translate pump data flow rate
                 Select Case .FlowType
-                    Case Pump.pumpflowtypeenum.volume
+                    Case Graph.FlowTypeEnum.CPMFlow
                         Select Case XGraphType
                             Case 0 'volume
                                 Q(CountOfPointsGraphed) = Convert_From_CFS(.FlowUnits) * Convert_To_CFS(cmb_PvSXUnits.Text) 'convert from pump XXX to Q XXX
                             Case 1 'mass
                                 Q(CountOfPointsGraphed) = Convert_From_CFS(.FlowUnits) * (Convert_To_lbm_s(cmb_PvSXUnits.Text) / Density) 'convert from pump units to graph units
                         End Select
-                    Case Pump.pumpflowtypeenum.mass
+                    Case Graph.FlowTypeEnum.MassFlow
                         Select Case XGraphType
                             Case 0 'Volume
                                 Q(CountOfPointsGraphed) = Convert_from_lbm_s(.FlowUnits) * (Convert_To_CFS(cmb_PvSXUnits.Text) * Density) 'convert from pump xxx to Q lbmps
@@ -318,14 +318,14 @@ Partial Friend Class GraphDataForm
 
                 'Translate pump data pressure rate
                 Select Case .PressureType
-                    Case Pump.pumpPressuretypeenum.headft
+                    Case Graph.PressureTypeEnum.Head
                         Select Case YGraphType
                             Case 0 'Head -ft
                                 H(CountOfPointsGraphed) = Convert_To_Feet(.PressureUnits) * Convert_From_Feet(cmb_PvSYUnits.Text) 'convert pump xxx to Q xxx
                             Case 1 'Pressure psig
                                 H(CountOfPointsGraphed) = Convert_To_Feet(.PressureUnits) * SpeedFactorRatio(CountOfPointsGraphed) * ConvertPressure(1.0F, "", cmb_PvSYUnits.Text, -1.0F) ' convert pump units to graph units
                         End Select
-                    Case Pump.pumpPressuretypeenum.psi
+                    Case Graph.PressureTypeEnum.Pressure
                         Select Case YGraphType
                             Case 0 'Head -ft
                                 H(CountOfPointsGraphed) = ConvertPressure(1.0F, .PressureUnits, "", -1.0F) / SpeedFactorRatio(CountOfPointsGraphed) * Convert_From_Feet(cmb_PvSYUnits.Text)

@@ -731,8 +731,8 @@ DrawSystemError_Handler:
             With JctObj(JctIndex)
                 If .NumberOfPipes = 1 Then
                     Select Case .JctType
-                        Case JctType.Tank, JctType.Flowknown,
-                                JctType.PressureKnown, JctType.Spray
+                        Case JunctionTypeEnum.TANK, JunctionTypeEnum.FLOW_KNOWN,
+                                JunctionTypeEnum.PRESSURE_KNOWN, JunctionTypeEnum.SPRAY
                             'Not closed.  Have Only one pipe attached.
                             If Len(.JctClosedBy) = 0 Then
                                 NumSystemJcts = NumSystemJcts + 1

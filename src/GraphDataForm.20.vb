@@ -612,9 +612,9 @@ Partial Friend Class GraphDataForm
                             If FORMGraph.GraphGrTransObj.ProfileGroups(TitleIndex) > 0 Then
                                 GroupCount = FORMGraph.GraphGrTransObj.ProfileGroups(TitleIndex)
                                 If NumSetTitles(Y1IterationEnd).Contains(Chr(9)) Then
-                                    NumSetTitles(Y1IterationEnd) = NumSetTitles(Y1IterationEnd).Replace(Chr(9), " - " & FORMGraph.GraphGrTransObj.Item(GroupCount).GroupName & Chr(9))
+                                    NumSetTitles(Y1IterationEnd) = NumSetTitles(Y1IterationEnd).Replace(Chr(9), " - " & FORMGraph.GraphGrTransObj(GroupCount).GroupName & Chr(9))
                                 Else
-                                    NumSetTitles(Y1IterationEnd) = NumSetTitles(Y1IterationEnd) & " - " & FORMGraph.GraphGrTransObj.Item(GroupCount).GroupName
+                                    NumSetTitles(Y1IterationEnd) = NumSetTitles(Y1IterationEnd) & " - " & FORMGraph.GraphGrTransObj(GroupCount).GroupName
                                 End If
                             End If
                             Y1IterationEnd = Y1IterationEnd + 1

@@ -121,7 +121,7 @@ Partial Friend Class GraphDataForm
 
         ' The computed speed is used when the caller forces it or the pump is controlling.
         If (ForceActualSpeed = True Or JctObj(JctIndex).JPump.IsPumpControlling) Then
-            GetPumpSpeedLocal = GetPumpSpeed(JctIndex, IgnoreUnder:=False)
+            GetPumpSpeedLocal = GetPumpSpeed(JctIndex, IgnoreSpecialCondition:=False)
         ElseIf (JctObj(JctIndex).JPump.PumpType = PumpTypeEnum.PumpTypeFixed) And (JctObj(JctIndex).JPump.ControlType = PumpControlTypeEnum.PumpControlTypeSpeed) Then
             GetPumpSpeedLocal = JctObj(JctIndex).JPump.Speed
         Else

@@ -217,7 +217,7 @@ Partial Friend Class GraphDataForm
 
             ' When ShowGraph returns False, no formatting is restored, the dialog stays open and
             ' Generate returns False.
-            If Me.ShowGraph() Then
+            If Me.ShowGraph(GraphName) Then
 
                 Application.DoEvents()
 

@@ -348,7 +348,7 @@ Partial Friend Class GraphForm
                     End If
                     ' Only output-file animation closes the file here; the play and pause branch
                     ' opens it again on the next step.
-                    If AnimationType = paramValAnimateOutfile Then
+                    If AnimationType = paramValEnum.paramValAnimateOutfile Then
                         TransOutFile.CloseFile(False)
                     End If
                     'Only record when video is stopped
@@ -546,12 +546,12 @@ Partial Friend Class GraphForm
         Dim CurTime As Single
 
         With Me.sld_AnimateTime
-            If AnimationType = paramValAnimateOutfile Then
+            If AnimationType = paramValEnum.paramValAnimateOutfile Then
                 ' For output-file animation, one slider position is one stored frame, which is
                 ' Frequency solver steps; position 5 at frequency 10 is step 50. Any other
                 ' animation type leaves the step at 0, so the label shows StartTime.
                 StepNum = .Value * COMPDATA.TransientControl.Frequency
-            ElseIf AnimationType = paramValAnimateSolver Then
+            ElseIf AnimationType = paramValEnum.paramValAnimateSolver Then
                 StepNum = .Value
             End If
             CurTime = StepNum * COMPDATA.SectioningData.TimeStep * TimeFactor + COMPDATA.TransientControl.StartTime
@@ -566,7 +566,7 @@ Partial Friend Class GraphForm
         If EXE_Mode Then On Error Resume Next
 
         ' Stepping back works only for output-file animation; stepping forward has no such check.
-        If AnimationType = paramValAnimateOutfile Then
+        If AnimationType = paramValEnum.paramValAnimateOutfile Then
             Me.StepAnimation(False)
             RaiseEvent AnimationStepped(Me, AnimationMode)
             For Each otherGraph As GraphForm In GraphsToAnimate

@@ -111,12 +111,11 @@ Partial Friend Class GraphForm
     End Sub
 
     ''' <summary>
-    ''' A new swift-plot series, added to the chart.
+    ''' A new swift-plot series; the caller adds it to the chart.
     ''' </summary>
     Public Function GraphSeriesSwiftNew() As Series
         Dim S As New Series()
         S.ChangeView(ViewType.SwiftPlot)
-        GRA_Data.Series.Add(S)
         Return S
     End Function
 

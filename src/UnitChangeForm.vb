@@ -155,7 +155,7 @@ Friend Class UnitChangeForm
                                  .HeaderText3Lines(ChangeUnits)
                 Else
                     .Text = COMPDATA.SlurryOutputParams(OutputParameter) _
-                             .Item(ChangeUnits)
+                             .HeaderText2LineFeeds(ChangeUnits)
                 End If
             End If
 
@@ -376,7 +376,7 @@ Friend Class UnitChangeForm
                                  .HeaderText3Lines(ChangeUnits)
                 Else
                     .Text = COMPDATA.PipeOutputParams(OutputParameter) _
-                             .Item(ChangeUnits)
+                             .HeaderText2LineFeeds(ChangeUnits)
                 End If
             End If
 
@@ -606,7 +606,7 @@ Friend Class UnitChangeForm
                     If (wd2L > wd1L) Then
                         .Text = GrpParam.HeaderText3Lines(ChangeUnits)
                     Else
-                        .Text = GrpParam.Item(ChangeUnits)
+                        .Text = GrpParam.HeaderText2LineFeeds(ChangeUnits)
                     End If
                 End If
 
@@ -918,7 +918,7 @@ Friend Class UnitChangeForm
                                  .HeaderText3Lines(ChangeUnits)
                 Else
                     .Text = COMPDATA.PipeTransOutputParams(OutputParameter) _
-                             .Item(ChangeUnits)
+                             .HeaderText2LineFeeds(ChangeUnits)
                 End If
             End If
 
@@ -1037,7 +1037,7 @@ Friend Class UnitChangeForm
                                  .HeaderText3Lines(ChangeUnits)
                 Else
                     .Text = COMPDATA.JctTransOutputParams(OutputParameter) _
-                             .Item(ChangeUnits)
+                             .HeaderText2LineFeeds(ChangeUnits)
                 End If
             End If
             .AutoSizeCol(ChangeColumnIndex)
@@ -1147,7 +1147,7 @@ Friend Class UnitChangeForm
 			If (wd2L > lastCol) Then
                 optGrid.Text = COMPDATA.PipeOptOutputParams(OutputParameter).HeaderText3Lines(ChangeUnits)
 			Else
-                optGrid.Text = COMPDATA.PipeOptOutputParams(OutputParameter).Item(ChangeUnits)
+                optGrid.Text = COMPDATA.PipeOptOutputParams(OutputParameter).HeaderText2LineFeeds(ChangeUnits)
 			End If
 		End If
         optGrid.AutoSizeCols()
@@ -1240,7 +1240,7 @@ Friend Class UnitChangeForm
 			If (wd2L > lastCol) Then
                 htGrd.Text = COMPDATA.PipeHTOutputParams(OutputParameter).HeaderText3Lines(ChangeUnits)
 			Else
-                htGrd.Text = COMPDATA.PipeHTOutputParams(OutputParameter).Item(ChangeUnits)
+                htGrd.Text = COMPDATA.PipeHTOutputParams(OutputParameter).HeaderText2LineFeeds(ChangeUnits)
 			End If
 		End If
         htGrd.AutoSizeCols()
