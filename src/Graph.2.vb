@@ -13,7 +13,7 @@ Partial Module Graph
         If NumPipeProfileParameters = 0 Then LoadPipeProfileParameters()
         For i As Integer = 0 To NumPipeProfileParameters - 1
             Dim Parameter As Integer = i
-            AddGraphLink(FORMMenus.tb_gr_GFWProfile, LanguageObj.GetLangString(LangGroupEnum.langgroupGRAPH_INFO, PipeProfileParameters(i).Description, "", "", "", ""), Sub(Text) GraphProfileLinkClick(Parameter, Text))
+            AddGraphLink(FORMMenus.tb_gr_GFWProfile, LanguageObj.GetLangString(LangGroupEnum.langgroupGRAPH_INFO, PipeProfileParameters(i).Description, "", "", "", ""), Sub() GraphProfileLinkClick(Parameter))
         Next
     End Sub
 
@@ -25,7 +25,7 @@ Partial Module Graph
         For i As Integer = 0 To COMPDATA.JctTransGraphOutputParams.Length - 1
             If COMPDATA.JctTransGraphOutputParams(i) Is Nothing Then Continue For
             Dim Parameter As Integer = i
-            AddGraphLink(FORMMenus.tb_gr_GFWTransientJunction, COMPDATA.JctTransGraphOutputParams(i).OutputCtrlName, Sub(Text) GraphTransientJunctionLinkClick(Parameter, Text))
+            AddGraphLink(FORMMenus.tb_gr_GFWTransientJunction, COMPDATA.JctTransGraphOutputParams(i).OutputCtrlName, Sub() GraphTransientJunctionLinkClick(Parameter))
         Next
     End Sub
 
@@ -49,15 +49,15 @@ Partial Module Graph
         For i As Integer = 0 To COMPDATA.PipeTransOutputParams.Length - 1
             If COMPDATA.PipeTransOutputParams(i) Is Nothing Then Continue For
             Dim Parameter As Integer = i
-            AddGraphLink(FORMMenus.tb_gr_GFWTransientPipe, COMPDATA.PipeTransOutputParams(i).OutputCtrlName, Sub(Text) GraphTransientPipeLinkClick(Parameter, BothEnds, Text))
+            AddGraphLink(FORMMenus.tb_gr_GFWTransientPipe, COMPDATA.PipeTransOutputParams(i).OutputCtrlName, Sub() GraphTransientPipeLinkClick(Parameter, BothEnds))
         Next
     End Sub
 
-    ' Adds a link whose command runs Clicked with the command's text.
-    Private Sub AddGraphLink(ByVal Menu As C1.Win.C1Command.C1CommandMenu, ByVal Text As String, ByVal Clicked As Action(Of String))
+    ' Adds a link whose command runs Clicked.
+    Private Sub AddGraphLink(ByVal Menu As C1.Win.C1Command.C1CommandMenu, ByVal Text As String, ByVal Clicked As Action)
         Dim cmd As New C1.Win.C1Command.C1Command
         cmd.Text = Text
-        AddHandler cmd.Click, Sub(sender As Object, e As C1.Win.C1Command.ClickEventArgs) Clicked(Text)
+        AddHandler cmd.Click, Sub(sender As Object, e As C1.Win.C1Command.ClickEventArgs) Clicked()
         Dim link As New C1.Win.C1Command.C1CommandLink
         link.Command = cmd
         Menu.CommandLinks.Add(link)
@@ -73,27 +73,33 @@ Partial Module Graph
         Return L
     End Function
 
-    Private Sub GraphProfileLinkClick(ByVal Parameter As Integer, ByVal Name As String)
+    Private Sub GraphProfileLinkClick(ByVal Parameter As Integer)
         Dim gs As New CGraphSet
         gs.GraphType = GraphDataForm.formusageEnum.formusageGraphProfile
         gs.PathType = 0
         gs.List1 = TagList(SelectedWSPipeInletTags)
         gs.Parameters.Add(Parameter)
+        ' The axes in the preferred units, as the graph data form picks them.
+        If ParameterData.PreferredUnits IsNot Nothing Then
+            gs.XUnits = ParameterData.PreferredUnits(UnitTypeEnum.UnitType_Length)
+            Dim UnitType As Integer = COMPDATA.PipeOutputParams(PipeProfileParameters(Parameter).InletPipeOutputType).UnitType
+            If UnitType >= 0 Then gs.YUnits = ParameterData.PreferredUnits(UnitType)
+        End If
         gs.ShowSteadyState = True
         If FORMMDI.AnalysisType = analysisTypeEnum.analysisTypeTransientWH Or FORMMDI.AnalysisType = analysisTypeEnum.analysisTypeTransientXTS Then gs.ShowMaxMin = 1
-        ShowGraphLink(gs, Name)
+        ShowGraphLink(gs)
     End Sub
 
-    Private Sub GraphTransientJunctionLinkClick(ByVal Parameter As Integer, ByVal Name As String)
+    Private Sub GraphTransientJunctionLinkClick(ByVal Parameter As Integer)
         Dim gs As New CGraphSet
         gs.GraphType = GraphDataForm.formusageEnum.formusageTransientWHJctData
         gs.List1 = TagList(SelectedWSJunctionTags)
         gs.FlowRateAuto = True
         gs.Parameters.Add(Parameter)
-        ShowGraphLink(gs, Name)
+        ShowGraphLink(gs)
     End Sub
 
-    Private Sub GraphTransientPipeLinkClick(ByVal Parameter As Integer, ByVal BothEnds As Boolean, ByVal Name As String)
+    Private Sub GraphTransientPipeLinkClick(ByVal Parameter As Integer, ByVal BothEnds As Boolean)
         Dim gs As New CGraphSet
         gs.GraphType = GraphDataForm.formusageEnum.formusageTransientWHPipeData
         ' "pi" is a pipe's inlet and "pe" its outlet, then the six-digit pipe number.
@@ -108,15 +114,15 @@ Partial Module Graph
         End If
         gs.FlowRateAuto = True
         gs.Parameters.Add(Parameter)
-        ShowGraphLink(gs, Name)
+        ShowGraphLink(gs)
     End Sub
 
-    ' Draws the graph set in the current graph tab and brings the Graph Results window up.
-    Private Sub ShowGraphLink(ByVal gs As CGraphSet, ByVal Name As String)
+    ' Draws the graph set, unsaved, in the current graph tab and brings the Graph Results window up.
+    Private Sub ShowGraphLink(ByVal gs As CGraphSet)
         FORMMDI.GraphList.GraphProcessStart()
         Try
             FORMGraphData.GraphParamsLoad(gs.GetProperties())
-            FORMGraphData.ShowGraph(Name)
+            FORMGraphData.ShowGraph("")
         Finally
             FORMMDI.GraphList.GraphProcessEnd(False, True)
         End Try
