@@ -16,7 +16,7 @@ Partial Module GlobalMod
     Public FORMVisual As VisualForm
 
     '--- Other windows
-    Public FORMMDIControls As MDIControls
+    Public FORMMDIControls As New MDIControls
     Public FORMGraphFormatting As GraphFormattingForm
     Public FORMIterate As IterateForm
     Public FormChecklist As CheckListForm

@@ -10,6 +10,8 @@ Namespace C1.Win.C1FlexGrid
     Public Class C1FlexGridBase
         Inherits Control
 
+        Implements System.ComponentModel.ISupportInitialize
+
         Friend mRowList As New List(Of Row)
         Friend mColList As New List(Of Column)
         Private mFixedRows As Integer = 1
@@ -1602,6 +1604,12 @@ Namespace C1.Win.C1FlexGrid
 
 #End Region
 
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
     End Class
 
 End Namespace

@@ -100,6 +100,7 @@ Namespace DevExpress.XtraCharts
     ''' redraw from their model when they see a new version.
     ''' </summary>
     Public Class ChartElement
+        Implements System.ComponentModel.ISupportInitialize
         Private Shared mVersion As Integer
         Private mTag As Object
 
@@ -121,6 +122,12 @@ Namespace DevExpress.XtraCharts
                 mTag = value
             End Set
         End Property
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
     End Class
 
     ''' <summary>A list of chart parts; every change marks the model changed.</summary>

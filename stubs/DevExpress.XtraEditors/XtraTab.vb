@@ -75,6 +75,8 @@ Namespace DevExpress.XtraTab
     Public Class XtraTabControl
         Inherits TabControl
 
+        Implements System.ComponentModel.ISupportInitialize
+
         Private ReadOnly mPages As XtraTabPageCollection
         Private mSyncing As Boolean
 
@@ -176,6 +178,12 @@ Namespace DevExpress.XtraTab
         Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
             MyBase.OnSelectedIndexChanged(e)
             If Not mSyncing Then RaiseEvent SelectedPageChanged(Me, EventArgs.Empty)
+        End Sub
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
         End Sub
     End Class
 
