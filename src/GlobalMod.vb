@@ -1869,10 +1869,6 @@ Partial Module GlobalMod
         ctrlSuctionPressAndFlow = 6
     End Enum
 
-    Public Enum PumpControlTypeEnum
-        PumpControlTypeSpeed = 0
-    End Enum
-
     Public Enum PumpPowerTypeEnum
         BHP = 0
     End Enum
