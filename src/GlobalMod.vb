@@ -1844,7 +1844,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum protectmodeEnum
-        protectmodeUSBKey = 0
+        protectmodeUSBKey = 1
     End Enum
 
     Public Enum PRVSimulationEnum
@@ -1997,7 +1997,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum ReleaseTypeEnum
-        ReleaseDemo = 0
+        ReleaseDemo = 1
     End Enum
 
     Public Enum ReliefValveFlowEnum
