@@ -233,8 +233,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum StagStaticTypeEnum
-        [Static] = 0
-        Stagnation = 1
+        Stagnation = ConstStagnation
+        [Static] = ConstStatic
     End Enum
 
     Public Enum AbsoluteTimeEnum
@@ -323,7 +323,6 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum ChempakStatusEnum
-        Chempakoff = 0
         Chempakon = 1
     End Enum
 
@@ -417,7 +416,6 @@ Partial Module GlobalMod
     Public Enum copyproStateEnum
         copyproStateUnknown = 0
         copyproStateNotValid = 1
-        copyproStateValid = 2
     End Enum
 
     Public Enum CopyTypeEnum
