@@ -1191,8 +1191,6 @@ Partial Module GlobalMod
         TEE_AND_WYE = 7
         ORIFICE = 8
         CONTROL_VALVE = 9
-        jctCONTROL_VALVE = 9
-        ControlValve = 9
         CHECK_VALVE = 10
         VALVE = 11
         VALVEJUNCTION = 11
@@ -1204,13 +1202,10 @@ Partial Module GlobalMod
         HEAT_EXCH = 15
         HXSJunction = 15
         FLOW_KNOWN = 16
-        jctASSIGNED_FLOW = 16
         Pump = 17
-        jctPUMP = 17
         JET_PUMP = 18
         GENERAL_COMPONENT = 19
         GENCOMP = 19
-        jctCURVEFIT = 19
         SURGE_TANK = 20
         RELIEF_VALVE = 21
         LIQUID_ACCUMULATOR = 22
