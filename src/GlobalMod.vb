@@ -233,8 +233,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum StagStaticTypeEnum
-        [Static] = 0
-        Stagnation = 1
+        Stagnation = ConstStagnation
+        [Static] = ConstStatic
     End Enum
 
     Public Enum AbsoluteTimeEnum
@@ -323,7 +323,6 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum ChempakStatusEnum
-        Chempakoff = 0
         Chempakon = 1
     End Enum
 
@@ -417,7 +416,6 @@ Partial Module GlobalMod
     Public Enum copyproStateEnum
         copyproStateUnknown = 0
         copyproStateNotValid = 1
-        copyproStateValid = 2
     End Enum
 
     Public Enum CopyTypeEnum
@@ -1193,8 +1191,6 @@ Partial Module GlobalMod
         TEE_AND_WYE = 7
         ORIFICE = 8
         CONTROL_VALVE = 9
-        jctCONTROL_VALVE = 9
-        ControlValve = 9
         CHECK_VALVE = 10
         VALVE = 11
         VALVEJUNCTION = 11
@@ -1206,13 +1202,10 @@ Partial Module GlobalMod
         HEAT_EXCH = 15
         HXSJunction = 15
         FLOW_KNOWN = 16
-        jctASSIGNED_FLOW = 16
         Pump = 17
-        jctPUMP = 17
         JET_PUMP = 18
         GENERAL_COMPONENT = 19
         GENCOMP = 19
-        jctCURVEFIT = 19
         SURGE_TANK = 20
         RELIEF_VALVE = 21
         LIQUID_ACCUMULATOR = 22
@@ -1844,7 +1837,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum protectmodeEnum
-        protectmodeUSBKey = 0
+        protectmodeUSBKey = 1
     End Enum
 
     Public Enum PRVSimulationEnum
@@ -1867,10 +1860,6 @@ Partial Module GlobalMod
         ctrlFlowAndDischargePress = 4
         ctrlSuctionPress = 5
         ctrlSuctionPressAndFlow = 6
-    End Enum
-
-    Public Enum PumpControlTypeEnum
-        PumpControlTypeSpeed = 0
     End Enum
 
     Public Enum PumpPowerTypeEnum
@@ -2001,7 +1990,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum ReleaseTypeEnum
-        ReleaseDemo = 0
+        ReleaseDemo = 1
     End Enum
 
     Public Enum ReliefValveFlowEnum
