@@ -343,7 +343,7 @@ Partial Module GlobalMod
 
     Public Enum ComponentType
         eJctTypePump = 17
-        eJctTypeValve = 11
+        eJctTypeValve = 8
         eJctTypeControlValve = 9
         eJctTypeRelief = 21
         eJctTypeCheckValve = 10
@@ -1177,47 +1177,52 @@ Partial Module GlobalMod
         JctThreeWayValve = 4
     End Enum
 
+    ''' <summary>
+    ''' The junction kinds by the numbers CJctCommon.InitializeJctType creates them with, which the
+    ''' solver and the model file use too; COMPDATA.JunctionTypeText gives 22, 23, 24, 26 and 29.
+    ''' </summary>
     Public Enum JunctionTypeEnum
         NotUsed = 0
         PSIMJunction = 0
         BRANCH = 1
         RESERVOIR = 2
         TANK = 2
-        DEAD_END = 3
+        FLOW_KNOWN = 3
         PRESSURE_KNOWN = 4
-        ELBOW = 5
-        AREA_CHANGE = 6
+        AREA_CHANGE = 5
+        ELBOW = 6
         TEE_WYE = 7
         TEE_AND_WYE = 7
-        ORIFICE = 8
+        VALVE = 8
+        VALVEJUNCTION = 8
         CONTROL_VALVE = 9
+        ControlValve = 9
         CHECK_VALVE = 10
-        VALVE = 11
-        VALVEJUNCTION = 11
-        SPRAY = 12
+        DEAD_END = 11
+        ORIFICE = 12
         SCREEN = 13
         SCREEN_LOSS = 13
         VENTURI = 14
         HEAT_EXCHANGER = 15
         HEAT_EXCH = 15
         HXSJunction = 15
-        FLOW_KNOWN = 16
+        SPRAY = 16
         Pump = 17
         JET_PUMP = 18
-        GENERAL_COMPONENT = 19
-        GENCOMP = 19
-        SURGE_TANK = 20
+        VOLUME_BALANCE = 19
+        GENERAL_COMPONENT = 20
+        GENCOMP = 20
         RELIEF_VALVE = 21
-        LIQUID_ACCUMULATOR = 22
-        GAS_ACCUMULATOR = 23
-        VOLUME_BALANCE = 24
+        GAS_ACCUMULATOR = 22
+        LIQUID_ACCUMULATOR = 23
+        SURGE_TANK = 24
         WEIR = 25
-        TURBINE = 26
+        SEPARATOR_JCT = 26
         THREE_WAY_VALVE = 27
         THREEWAY_VALVE = 27
-        SEPARATOR_JCT = 28
-        VACUUM_BREAKER_VALVE = 29
-        VACUUM_VALVE = 29
+        VACUUM_BREAKER_VALVE = 28
+        VACUUM_VALVE = 28
+        TURBINE = 29
         PSCADValve1 = 30
         PSCADValve2 = 31
         ClosurePointJct = 32
@@ -1446,7 +1451,7 @@ Partial Module GlobalMod
     Public Enum objJunction
         jcttypethreewayvalve = 27
         JctTypeControlValve = 9
-        JctTypeValve = 11
+        JctTypeValve = 8
     End Enum
 
     Public Enum ObjSelectEnum
@@ -1850,6 +1855,11 @@ Partial Module GlobalMod
 
     Public Enum pumpconfigsEnum
         compositeconfig = 0
+    End Enum
+
+    ' A pump whose speed is set (ControlTypeEnum.SpeedFixed).
+    Public Enum PumpControlTypeEnum
+        PumpControlTypeSpeed = ControlTypeEnum.SpeedFixed
     End Enum
 
     Public Enum PumpControlType
