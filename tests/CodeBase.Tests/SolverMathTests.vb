@@ -72,4 +72,35 @@ Public Class SolverMathTests
         Assert.Equal(0.0!, CodeBase.JUNCTION.CalcBend_K(0, 0, 90, 1.5, 1))
     End Sub
 
+    <Fact>
+    Public Sub OrificeAreaFromKGivesThatKBack()
+        Dim PipeArea As Double = 0.2, Cd As Double = 0.61, K As Double = 12.5
+        Dim Area As Single = CodeBase.JUNCTION.Orifice_Area_From_K(K, PipeArea, Cd)
+        Assert.True(Area > 0 And Area < PipeArea)
+        Assert.Equal(K, CodeBase.JUNCTION.K_Orifice_From_Cd(Cd, Area / PipeArea), 3)
+    End Sub
+
+    <Fact>
+    Public Sub CurveFitsFindThePolynomialThroughTheData()
+        ' Pump-like curve y = 100 - 2x - 0.5x^2, points from index 1.
+        Dim X() As Single = {0, 0, 1, 2, 3, 4}
+        Dim Y(5) As Single
+        For i As Integer = 1 To 5
+            Y(i) = 100 - 2 * X(i) - 0.5! * X(i) ^ 2
+        Next
+        Dim C(2) As Single
+        CodeBase.CommonNumbers.PolyCurveFit(X, Y, 5, 2, C)
+        Assert.Equal(100.0!, C(0), 3)
+        Assert.Equal(-2.0!, C(1), 3)
+        Assert.Equal(-0.5!, C(2), 3)
+
+        ' Two points can only give a line: the order comes down to 1.
+        Dim Order As Integer = 2
+        Dim C2(2) As Single
+        CodeBase.CommonNumbers.PolyCurveFit(New Single() {0, 1, 3}, New Single() {0, 5, 9}, 2, Order, C2)
+        Assert.Equal(1, Order)
+        Assert.Equal(3.0!, C2(0), 3)
+        Assert.Equal(2.0!, C2(1), 3)
+    End Sub
+
 End Class
