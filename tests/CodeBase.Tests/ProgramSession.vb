@@ -80,12 +80,22 @@ Public Class ProgramSession
         For Each F As Form In Forms
             If F.Modal AndAlso F.IsHandleCreated Then
                 SyncLock DialogsShown
-                    DialogsShown.Add(F.Text & ": " & String.Join(" ", AllTexts(F)))
+                    DialogsShown.Add(DialogText(F))
                 End SyncLock
                 F.BeginInvoke(New MethodInvoker(AddressOf F.Close))
             End If
         Next
     End Sub
+
+    ' The caption, the message (Mono's message box draws it and keeps it in msgbox_text) and the
+    ' texts of the controls.
+    Private Shared Function DialogText(ByVal F As Form) As String
+        Dim Texts As New List(Of String)
+        Dim Message As Reflection.FieldInfo = F.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If Message IsNot Nothing Then Texts.Add(CStr(Message.GetValue(F)))
+        Texts.AddRange(AllTexts(F))
+        Return F.Text & ": " & String.Join(" ", Texts)
+    End Function
 
     Private Shared Function AllTexts(ByVal Parent As Control) As List(Of String)
         Dim Texts As New List(Of String)
