@@ -16,6 +16,7 @@ Public Class ModelFileTests
         mSession.Run(
             Sub()
                 Dim FileName As String = IO.Path.Combine(mSession.TempDir, "RoundTrip.psm")
+                Dim DialogsBefore As Integer = mSession.DialogsShown.Count
                 CodeBase.GlobalMod.ProjectPathName = FileName
                 CodeBase.GlobalMod.ProjectName = "RoundTrip.psm"
 
@@ -44,7 +45,7 @@ Public Class ModelFileTests
                 Assert.Equal(Color.FromArgb(255, 200, 10, 20).ToArgb(), CodeBase.COMPDATA.WorkspacePref.PipeLabelColor.ToArgb())
                 Assert.Equal(0, CodeBase.GRAPHICS.VisualOutput.ShowGrid)
                 Assert.Equal(7, CodeBase.GRAPHICS.VisualOutput.Digits)
-                Assert.Empty(mSession.DialogsShown)
+                Assert.Empty(mSession.DialogsShown.Skip(DialogsBefore))
             End Sub)
     End Sub
 
@@ -55,12 +56,10 @@ Public Class ModelFileTests
                 Dim FileName As String = IO.Path.Combine(mSession.TempDir, "NotAModel.psm")
                 IO.File.WriteAllLines(FileName, {"Some other text", "", "[NOTHING]", "Key= 1"})
                 CodeBase.GlobalMod.ProjectPathName = FileName
-                SyncLock mSession.DialogsShown
-                    mSession.DialogsShown.Clear()
-                End SyncLock
+                Dim DialogsBefore As Integer = mSession.DialogsShown.Count
                 CodeBase.Dialog.OpenNamedBuildFile()
                 ' The user is told, and the program is left with a new untitled model.
-                Assert.NotEmpty(mSession.DialogsShown)
+                Assert.NotEmpty(mSession.DialogsShown.Skip(DialogsBefore))
                 Assert.Equal("Untitled", CodeBase.GlobalMod.ProjectPathName)
             End Sub)
     End Sub

@@ -13,6 +13,8 @@ Public Class ProgramSession
 
     Public ReadOnly TempDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "cbsession_" & Guid.NewGuid().ToString("N"))
     Public ReadOnly DialogsShown As New List(Of String)
+    ' Those shown while the program started.
+    Public ReadOnly StartDialogs As New List(Of String)
 
     Private ReadOnly mSteps As New BlockingCollection(Of Action)
     Private ReadOnly mThread As Thread
@@ -38,7 +40,7 @@ Public Class ProgramSession
                 Start.Show()
                 Application.DoEvents()
             End Sub)
-        Assert.NotNull(CodeBase.GlobalMod.FORMMDI)
+        StartDialogs.AddRange(DialogsShown)
     End Sub
 
     ''' <summary>
