@@ -103,4 +103,22 @@ Public Class SolverMathTests
         Assert.Equal(2.0!, C2(1), 3)
     End Sub
 
+    <Fact>
+    Public Sub ACurvesRootIsTheOneOfTheSignAsked()
+        ' Pump head 100 - 0.5 Q^2 reaches zero at Q = +-14.14; the runout is the positive one.
+        Dim Head() As Single = {100, 0, -0.5}
+        Dim Root As Single = -1
+        Assert.Equal(CodeBase.COMMON.rootEnum.RootUnique, CodeBase.CommonNumbers.FindRoot(Head, 2, Root, 0, True, False))
+        Assert.Equal(CSng(Math.Sqrt(200)), Root, 3)
+
+        ' A curve that never reaches zero has no real root; Root is left as it was.
+        Dim Never() As Single = {100, 0, 0.5}
+        Root = -1
+        Assert.Equal(CodeBase.COMMON.rootEnum.RootImaginary, CodeBase.CommonNumbers.FindRoot(Never, 2, Root))
+        Assert.Equal(-1.0!, Root)
+
+        ' Asking for only positive and only negative roots at once is an error.
+        Assert.Equal(CodeBase.COMMON.rootEnum.RootError, CodeBase.CommonNumbers.FindRoot(Head, 2, Root, 0, True, True))
+    End Sub
+
 End Class
