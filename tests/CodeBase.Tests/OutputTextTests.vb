@@ -21,7 +21,7 @@ Public Class OutputTextTests
         For Index As Integer = 0 To 4
             Assert.True(CodeBase.COMMON.GetSpecialOutputFlags(Index) < Threshold)
         Next
-        Assert.Equal(CodeBase.CommonStrings.ToSTR(-12.5), CodeBase.COMMON.GetSpecialOutputText(-12.5))
+        Assert.Equal("-12.5", CodeBase.COMMON.GetSpecialOutputText(-12.5))
     End Sub
 
     <Fact>
