@@ -31,10 +31,9 @@ Public Class ProgramSession
         mGuard = New System.Threading.Timer(AddressOf CloseDialogs, Nothing, 500, 500)
 
         Run(Sub()
-                ' Where the program keeps its settings file, by its own paths.
+                ' Where the program keeps its settings file, by its own paths (the folder is made).
                 CodeBase.CommonFiles.SetupGlobalPaths()
                 Dim IniFile As String = CodeBase.GlobalMod.PathObj(CodeBase.CommonFiles.PathTypeEnum.PSIMIniObj).FileNameAndPath
-                IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(IniFile))
                 CodeBase.IOFILES.WritePrivateProfileString("General", "ShowStartUpWindow", "0", IniFile)
                 Dim Start As New CodeBase.StartForm
                 Start.Show()
