@@ -456,6 +456,7 @@ Partial Friend Class MDI_Form
         Call LoadImages()
 
         Call InitializeMainForms()
+        Call InitializeGraphForms()
 
         ' The iterate form is created after the main panels are in place.
         FORMIterate = New IterateForm
