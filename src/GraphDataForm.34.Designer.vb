@@ -410,6 +410,7 @@ Partial Friend Class GraphDataForm
         Me.lbl_ForcesYUnits = New System.Windows.Forms.Label()
         Me.tab_Forces = New DevExpress.XtraTab.XtraTabPage()
         Me.tab_Specs = New DevExpress.XtraTab.XtraTabControl()
+        CType(Me.tab_Specs, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         Dim Flow As New System.Windows.Forms.FlowLayoutPanel()
         Flow.Dock = System.Windows.Forms.DockStyle.Fill
@@ -1219,6 +1220,7 @@ Partial Friend Class GraphDataForm
         Me.tab_Specs.TabPages.Add(Me.tab_Forces)
         Me.tab_TransientJct.Controls.Add(Flow)
         Me.Controls.Add(Me.tab_Specs)
+        CType(Me.tab_Specs, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ClientSize = New System.Drawing.Size(900, 600)
         Me.Name = "GraphDataForm"
         Me.Text = "Graph Data"

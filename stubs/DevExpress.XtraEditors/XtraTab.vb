@@ -79,6 +79,8 @@ Namespace DevExpress.XtraTab
 
         Private ReadOnly mPages As XtraTabPageCollection
         Private mSyncing As Boolean
+        ' Between BeginInit and EndInit the designer builds the pages: no page change is raised.
+        Private mInitializing As Boolean
 
         Public Event SelectedPageChanged As EventHandler
 
@@ -165,7 +167,7 @@ Namespace DevExpress.XtraTab
             Finally
                 mSyncing = False
             End Try
-            If MyBase.SelectedTab IsNot selected Then RaiseEvent SelectedPageChanged(Me, EventArgs.Empty)
+            If MyBase.SelectedTab IsNot selected AndAlso Not mInitializing Then RaiseEvent SelectedPageChanged(Me, EventArgs.Empty)
         End Sub
 
         Protected Overrides Sub OnControlAdded(ByVal e As ControlEventArgs)
@@ -177,13 +179,15 @@ Namespace DevExpress.XtraTab
 
         Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
             MyBase.OnSelectedIndexChanged(e)
-            If Not mSyncing Then RaiseEvent SelectedPageChanged(Me, EventArgs.Empty)
+            If Not mSyncing AndAlso Not mInitializing Then RaiseEvent SelectedPageChanged(Me, EventArgs.Empty)
         End Sub
 
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            mInitializing = True
         End Sub
 
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            mInitializing = False
         End Sub
     End Class
 
