@@ -426,7 +426,8 @@ Partial Module IOFILES
     ''' </summary>
     Public Sub WorkspacePrefRead(ByRef LastAppNum As Integer, ByRef ErrStr As String)
         If EXE_Mode Then On Error Resume Next
-        Dim Boxed As Object = COMPDATA.WorkspacePref
+        ' Held as ValueType: an Object variable would hand SetValue a copy of the box.
+        Dim Boxed As ValueType = COMPDATA.WorkspacePref
         Dim NumFound As Integer
         Dim AnyFound As Boolean = False
         Dim Value As String = ""

@@ -172,6 +172,7 @@ Partial Module WORKMOD
         ScenarioMgr = New CScenarioManager
         If GlobalMod.GeneralDebugFlag = gendebugEnum.gendebugStatup Then WriteDebugLineToFile("Calling Set RawDataManager", 0, "", 1, 0, False)
         RawDataManager = New CRawDataManager
+        AddLossMgr = New CAddLossMgr
         If GlobalMod.GeneralDebugFlag = gendebugEnum.gendebugStatup Then WriteDebugLineToFile("Calling Set GraphSetObj", 0, "", 1, 0, False)
         GraphSetObj = New CGraphSet
         'Move from the Edit_Data_Input_Open_Workspace to InitializeProjImgWin

@@ -9,7 +9,7 @@ dotnet build tests/CodeBase.Tests/CodeBase.Tests.vbproj -nologo -v:q -clp:Errors
 runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 out="$(mktemp -d)"
 MONO_IOMAP=all xvfb-run -a -s "-screen 0 1600x1000x24" mono "$runner" \
-  tests/CodeBase.Tests/bin/Debug/net48/CodeBase.Tests.dll -noshadow -xml "$out/results.xml" || true
+  tests/CodeBase.Tests/bin/Debug/net48/CodeBase.Tests.dll -noshadow -noappdomain -xml "$out/results.xml" || true
 python3 - "$out/results.xml" <<'P'
 import sys, xml.etree.ElementTree as ET
 a = ET.parse(sys.argv[1]).getroot().find('assembly')
