@@ -125,6 +125,73 @@ Friend Class CScenarioManager
         Next s
         Return 0
     End Function
+
+    ' A new scenario below scenario ParentIndex, with the parent's settings and none of its own
+    ' junction or pipe changes (CScenario.CopyMeFrom); returns its index, or 0 when the parent
+    ' already has a child of that name.
+    Public Function CreateChildScenario(ByVal ParentIndex As Integer, ByVal Name As String) As Integer
+        Dim ParentScenario As CScenario = Scenario(ParentIndex)
+        If ParentScenario Is Nothing Or Len(Name) = 0 Then Return 0
+        If GetScenarioIndex(ParentScenario.FullPath & ScenarioPathSeparator & Name) > 0 Then Return 0
+        UpdateCurrentScenario(True)
+        Dim Child As New CScenario
+        Child.Name = Name
+        Child.Parent = ParentScenario.FullPath
+        Child.FullPath = Child.Parent & ScenarioPathSeparator & Name
+        Child.CopyMeFrom(ParentScenario, False)
+        mvarScenarios.Add(Child)
+        Return mvarScenarios.Count
+    End Function
+
+    ' A sibling of scenario Index under Name, with its junction and pipe changes, and with copies
+    ' of its descendants when WithChildren; returns the copy's index, or 0.
+    Public Function CloneScenario(ByVal Index As Integer, ByVal Name As String, ByVal WithChildren As Boolean) As Integer
+        Dim Original As CScenario = Scenario(Index)
+        If Original Is Nothing OrElse Len(Original.Parent) = 0 Or Len(Name) = 0 Then Return 0
+        Dim NewPath As String = Original.Parent & ScenarioPathSeparator & Name
+        If GetScenarioIndex(NewPath) > 0 Then Return 0
+        UpdateCurrentScenario(True)
+        Dim Copies As New List(Of CScenario)
+        For Each s As CScenario In mvarScenarios
+            If s Is Original Or (WithChildren And IsScenarioADescendantOf(s.FullPath, Original.FullPath)) Then Copies.Add(s)
+        Next s
+        Dim First As Integer = mvarScenarios.Count + 1
+        For Each s As CScenario In Copies
+            Dim Copy As New CScenario
+            Copy.FullPath = NewPath & Mid(s.FullPath, Len(Original.FullPath) + 1)
+            Copy.Name = IIf(s Is Original, Name, s.Name)
+            Copy.Parent = IIf(s Is Original, Original.Parent, NewPath & Mid(s.Parent, Len(Original.FullPath) + 1))
+            Copy.CopyMeFrom(s, True)
+            mvarScenarios.Add(Copy)
+        Next s
+        Return First
+    End Function
+
+    ' Removes scenario Index, which is not the base, with its descendants (or only its
+    ' descendants when ChildrenOnly) and their tags; the base becomes current when the current
+    ' scenario goes.
+    Public Sub DeleteScenario(ByVal Index As Integer, Optional ByVal ChildrenOnly As Boolean = False)
+        Dim Target As CScenario = Scenario(Index)
+        If Target Is Nothing OrElse (Index = 1 And Not ChildrenOnly) Then Exit Sub
+        Dim Current As CScenario = ActiveScenario
+        For i As Integer = mvarScenarios.Count To 2 Step -1
+            Dim s As CScenario = mvarScenarios(i - 1)
+            If IsScenarioADescendantOf(s.FullPath, Target.FullPath) And Not (ChildrenOnly And s Is Target) Then
+                For t As Integer = 1 To JctTagRegister.NumTagsUsed
+                    JctTagRegister(t).RemoveScenario(s.FullPath)
+                Next t
+                For t As Integer = 1 To PipeTagRegister.NumTagsUsed
+                    PipeTagRegister(t).RemoveScenario(s.FullPath)
+                Next t
+                mvarScenarios.RemoveAt(i - 1)
+            End If
+        Next i
+        mvarCurrentNumber = mvarScenarios.IndexOf(Current) + 1
+        If mvarCurrentNumber = 0 Then
+            mvarCurrentNumber = 1
+            SetScenario(Scenario(1).FullPath)
+        End If
+    End Sub
 #End Region
 
 #Region "Loading and saving the current scenario"

@@ -1470,8 +1470,9 @@ Partial Module GlobalMod
         objTypeTank = 0
     End Enum
 
+    ' The pipe type code of the tag and scenario records (COMPDATA.objtypesEnum.objtypePipe).
     Public Enum Objtypes
-        Pipe = 0
+        Pipe = 2
     End Enum
 
     Public Enum OPGroupEnum

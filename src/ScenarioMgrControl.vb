@@ -53,9 +53,11 @@ Friend Class ScenarioMgrControl
         Return Nothing
     End Function
 
-    ''' <summary>Selects the base scenario, the root of the tree.</summary>
+    ''' <summary>Selects the base scenario, the root of the tree, and loads it.</summary>
     Public Sub SetScenarioTreeToBase()
-        If TVW_Scenarios.Nodes.Count > 0 Then TVW_Scenarios.SelectedNode = TVW_Scenarios.Nodes(0)
+        If TVW_Scenarios.Nodes.Count = 0 Then Exit Sub
+        TVW_Scenarios.SelectedNode = TVW_Scenarios.Nodes(0)
+        LoadSelected()
     End Sub
 
     Private Function SelectedIndex() As Integer
@@ -63,12 +65,13 @@ Friend Class ScenarioMgrControl
         Return COMPDATA.ScenarioMgr.GetScenarioIndex(CStr(TVW_Scenarios.SelectedNode.Tag))
     End Function
 
-    ''' <summary>Loads the selected scenario into the model.</summary>
+    ''' <summary>Keeps the model's changes in the current scenario and loads the selected one.</summary>
     Private Sub LoadSelected()
         If TVW_Scenarios.SelectedNode Is Nothing Then Exit Sub
         Dim FullPath As String = CStr(TVW_Scenarios.SelectedNode.Tag)
         If FullPath = COMPDATA.ScenarioMgr.CurrentPathName Then Exit Sub
         Cursor.Current = Cursors.WaitCursor
+        COMPDATA.ScenarioMgr.UpdateCurrentScenario(True)
         Dim ErrStr As String = COMPDATA.ScenarioMgr.SetScenario(FullPath)
         Cursor.Current = Cursors.Default
         If Len(ErrStr) > 0 Then MsgBox(ErrStr, MsgBoxStyle.Exclamation, AFTAppName)
@@ -102,6 +105,46 @@ Friend Class ScenarioMgrControl
         Dim NewName As String = Trim(InputBox("New scenario name:", AFTAppName, TVW_Scenarios.SelectedNode.Text))
         If NewName = "" Or NewName = TVW_Scenarios.SelectedNode.Text Then Exit Sub
         COMPDATA.ScenarioMgr.RenameScenario(Index, NewName, False, True, True)
+        initialize()
+    End Sub
+
+    ''' <summary>A child of the selected scenario, named by the user, made current.</summary>
+    Private Sub tsb_CreateChild_Click(ByVal sender As Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles tsb_CreateChild.Click, tsb_CreateChildNoOutput.Click
+        Dim Index As Integer = SelectedIndex()
+        If Index <= 0 Then Exit Sub
+        CreateChild(Index, Trim(InputBox("Child scenario name:", AFTAppName, "Child " & ToSTR(COMPDATA.ScenarioMgr.NumScenarios))))
+    End Sub
+
+    Private Sub CreateChild(ByVal ParentIndex As Integer, ByVal NewName As String)
+        If NewName = "" Then Exit Sub
+        Dim NewIndex As Integer = COMPDATA.ScenarioMgr.CreateChildScenario(ParentIndex, NewName)
+        If NewIndex = 0 Then
+            MsgBox("The scenario already has a child named " & NewName & ".", MsgBoxStyle.Exclamation, AFTAppName)
+            Exit Sub
+        End If
+        initialize()
+        FindScenarioNode(COMPDATA.ScenarioMgr.Scenario(NewIndex).FullPath, True)
+        LoadSelected()
+    End Sub
+
+    Private Sub mClone_Click(ByVal sender As Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles mCloneWithoutChildren.Click, mCloneWithChildren.Click
+        Dim Index As Integer = SelectedIndex()
+        If Index <= 1 Then Exit Sub
+        Dim NewName As String = Trim(InputBox("Name of the copy:", AFTAppName, TVW_Scenarios.SelectedNode.Text & " Copy"))
+        If NewName = "" Then Exit Sub
+        If COMPDATA.ScenarioMgr.CloneScenario(Index, NewName, sender Is mCloneWithChildren) = 0 Then
+            MsgBox("A scenario named " & NewName & " is already there.", MsgBoxStyle.Exclamation, AFTAppName)
+        End If
+        ' CopyMeFrom loaded the original's settings: the current scenario is loaded again.
+        COMPDATA.ScenarioMgr.SetScenario(COMPDATA.ScenarioMgr.CurrentPathName)
+        initialize()
+    End Sub
+
+    Private Sub mDelete_Click(ByVal sender As Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles mDelete.Click, mDeleteAllChildren.Click
+        Dim Index As Integer = SelectedIndex()
+        If Index <= 0 Or (Index = 1 And sender Is mDelete) Then Exit Sub
+        If MsgBox("Delete " & IIf(sender Is mDelete, "scenario " & TVW_Scenarios.SelectedNode.Text & " and its children", "the children of " & TVW_Scenarios.SelectedNode.Text) & "?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, AFTAppName) <> MsgBoxResult.Yes Then Exit Sub
+        COMPDATA.ScenarioMgr.DeleteScenario(Index, sender Is mDeleteAllChildren)
         initialize()
     End Sub
 
