@@ -2158,8 +2158,7 @@ Module COMPDATA
         GetStringData(DataString, CurrentIndex, sepType, tempString, EndIndex, True)
 
         If ObjType = objtypesEnum.objtypeJct Then
-            GetStringData(DataString, CurrentIndex, sepType, tempString, EndIndex, True) ' ignore first data field for
-            GetStringData(DataString, CurrentIndex, sepType, tempString, EndIndex, True) ' junctions, where second
+            GetStringData(DataString, CurrentIndex, sepType, tempString, EndIndex, True) ' ignore first data field for junctions, where second is the tag
         End If
 
         ' convert tag string to a numeric tag

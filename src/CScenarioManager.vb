@@ -248,7 +248,7 @@ Friend Class CScenarioManager
                 Data.RemoveAt(i)
             End If
         ElseIf i >= 0 Then
-            Data(i) = MergeDataLines(1, Data(i), Record)
+            Data(i) = MergeDataLines(1, Data(i), Record, 0)
         Else
             Tags.Add(Tag)
             Data.Add(Record)
@@ -290,16 +290,17 @@ Friend Class CScenarioManager
 #Region "Scenario data lines"
     ' ActionType 1 fills a scenario's record from the parent line (empty fields take the parent's
     ' value); 2 and 3 give the scenario's differences from the parent, empty when there is none.
-    ' Lines of different length (a list grew or shrank) are kept whole.
+    ' Lines of different length (a list grew or shrank) are kept whole. A difference keeps the
+    ' fields that name its object (GetObjTag): a junction's type and number, a pipe's number.
     Public Function BuildJctScenarioData(ByVal ActionType As Integer, ByVal ParentData As String, ByVal ScenarioData As String, ByVal ScenarioName As String) As String
-        Return MergeDataLines(ActionType, ParentData, ScenarioData)
+        Return MergeDataLines(ActionType, ParentData, ScenarioData, 2)
     End Function
 
     Public Function BuildPipeScenarioData(ByVal ActionType As Integer, ByVal ParentData As String, ByVal ScenarioData As String, ByVal ScenarioName As String, Optional ByVal ConvertingData As Boolean = False, Optional ByVal OrigFileAppNum As appNumbers = appNumbers.appNumberCurrent, Optional ByVal OrigFileVer As Single = 0) As String
-        Return MergeDataLines(ActionType, ParentData, ScenarioData)
+        Return MergeDataLines(ActionType, ParentData, ScenarioData, 1)
     End Function
 
-    Private Function MergeDataLines(ByVal ActionType As Integer, ByVal ParentData As String, ByVal ScenarioData As String) As String
+    Private Function MergeDataLines(ByVal ActionType As Integer, ByVal ParentData As String, ByVal ScenarioData As String, ByVal KeyFields As Integer) As String
         Dim Sep As Integer = sepTypeEnum.SepTypeComma
         Dim SepChar As String = GetSepTypeCharacter(Sep)
         If Len(ParentData) = 0 Then Return ScenarioData
@@ -315,17 +316,24 @@ Friend Class CScenarioManager
         Dim ScenarioErr As Integer, ParentErr As Integer
         Dim Used As datasourceEnum
         Dim Source As datasourceEnum = datasourceEnum.datasourceScenario
+        Dim Field As Integer = 0, KeyLength As Integer = 1
         Do While ScenarioPos <= Len(ScenarioData) Or ParentPos <= Len(ParentData)
             Dim OldPos As Integer = ScenarioPos + ParentPos
             Call GetStringData(ScenarioData, ScenarioPos, Sep, ScenarioStr, ScenarioErr, True)
             Call GetStringData(ParentData, ParentPos, Sep, ParentStr, ParentErr, True)
             If ScenarioPos + ParentPos <= OldPos Then Exit Do
             If ActionType = 1 And Len(Trim(ScenarioStr)) = 0 Then ScenarioErr = -1
-            Call CompareDataString(ActionType, SRet, ScenarioStr, ParentStr, Used, Source, ScenarioErr, ParentErr, 0)
+            Field = Field + 1
+            If Field <= KeyFields And (ActionType = 2 Or ActionType = 3) Then
+                SRet = SRet & "," & ScenarioStr
+                KeyLength = Len(SRet)
+            Else
+                Call CompareDataString(ActionType, SRet, ScenarioStr, ParentStr, Used, Source, ScenarioErr, ParentErr, 0)
+            End If
         Loop
         ' CompareDataString leads every field with a comma.
         If Left(SRet, 1) = "," Then SRet = Mid(SRet, 2)
-        If (ActionType = 2 Or ActionType = 3) And AreAllFieldsNull(SRet, 1) Then Return ""
+        If (ActionType = 2 Or ActionType = 3) And AreAllFieldsNull(SRet, KeyLength) Then Return ""
         Return SRet
     End Function
 
