@@ -32,6 +32,7 @@ Public Class ScenarioTests
                 GetType(CodeBase.WorkspaceForm).GetMethod("AddPipeFromToolbox", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Ws, New Object() {New PointF(100, 100), New PointF(300, 100)})
                 Dim PipeIndex As Integer = CodeBase.GlobalMod.MaxPipeIndex
                 CodeBase.GlobalMod.PipeObj(PipeIndex).ID = 6
+                CodeBase.GlobalMod.PipeObj(PipeIndex).OptimizeFlag = CodeBase.GlobalMod.optlevelEnum.optlevelDiscrete
                 Dim PipeNumber As Integer = CodeBase.GlobalMod.PipeObj(PipeIndex).Number
 
                 ' A child of the base scenario, loaded, and the pipe made larger there.
@@ -48,6 +49,9 @@ Public Class ScenarioTests
                 PanelStep(Panel, "LoadSelected")
                 Assert.Equal(10.0!, PipeByNumber(PipeNumber).ID)
 
+                ' The child's own sizing goal (Optimization Control).
+                CodeBase.Optimization.OptimizationData.MinMaxFlag = 1
+
                 CodeBase.GlobalMod.ProjectPathName = FileName
                 CodeBase.GlobalMod.ProjectName = "Scenarios.psm"
                 CodeBase.Dialog.SaveBuildFile(0, 0, True)
@@ -58,9 +62,11 @@ Public Class ScenarioTests
                 Assert.Equal(ChildPath, Mgr.Scenario(2).FullPath)
                 Assert.Equal(1, Mgr.CurrentNumber)
                 Assert.Equal(6.0!, PipeByNumber(PipeNumber).ID)
+                Assert.Equal(0, CodeBase.Optimization.OptimizationData.MinMaxFlag)
                 Panel.FindScenarioNode(ChildPath, True)
                 PanelStep(Panel, "LoadSelected")
                 Assert.Equal(10.0!, PipeByNumber(PipeNumber).ID)
+                Assert.Equal(1, CodeBase.Optimization.OptimizationData.MinMaxFlag)
                 Assert.Empty(mSession.DialogsShown.Skip(DialogsBefore))
             End Sub)
     End Sub
