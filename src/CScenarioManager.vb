@@ -202,6 +202,17 @@ Friend Class CScenarioManager
         If Index = 0 Then Return "Scenario " & PathName & " not found."
         mvarCurrentNumber = Index
         BuildParentData(Index, True)
+        ' The junctions and pipes on the workspace go before the scenario's own are drawn.
+        For n As Integer = 1 To MaxPipeIndex
+            If PipeObj(n).GoPipe IsNot Nothing AndAlso PipeObj(n).GoPipe.Document IsNot Nothing Then PipeObj(n).GoPipe.Document.Remove(PipeObj(n).GoPipe)
+        Next n
+        For n As Integer = 1 To MaxJctIndex
+            Dim GoJct As AFTDiagramJunction = JctObj(n).GoJunction
+            If GoJct IsNot Nothing AndAlso GoJct.Document IsNot Nothing Then
+                GoJct.Document.Remove(GoJct.AFTLabel)
+                GoJct.Document.Remove(GoJct)
+            End If
+        Next n
         Return Scenario(Index).LoadScenario(True)
     End Function
 

@@ -26,10 +26,10 @@ Public Class ScenarioTests
                 ' Two reservoirs from the toolbox and a pipe drawn between them.
                 Dim FirstJct As Integer = CodeBase.GlobalMod.MaxJctIndex + 1
                 Ws.IMG_Toolbox(CodeBase.GlobalMod.JunctionTypeEnum.RESERVOIR).PerformClick()
-                CodeBase.GlobalMod.JctObj(FirstJct).GoJunction.Center = New PointF(100, 100)
+                CodeBase.GlobalMod.JctObj(FirstJct).GoJunction.Center = New PointF(96, 96)
                 Ws.IMG_Toolbox(CodeBase.GlobalMod.JunctionTypeEnum.RESERVOIR).PerformClick()
-                CodeBase.GlobalMod.JctObj(FirstJct + 1).GoJunction.Center = New PointF(300, 100)
-                GetType(CodeBase.WorkspaceForm).GetMethod("AddPipeFromToolbox", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Ws, New Object() {New PointF(100, 100), New PointF(300, 100)})
+                CodeBase.GlobalMod.JctObj(FirstJct + 1).GoJunction.Center = New PointF(288, 96)
+                GetType(CodeBase.WorkspaceForm).GetMethod("AddPipeFromToolbox", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Ws, New Object() {New PointF(96, 96), New PointF(288, 96)})
                 Dim PipeIndex As Integer = CodeBase.GlobalMod.MaxPipeIndex
                 CodeBase.GlobalMod.PipeObj(PipeIndex).ID = 6
                 CodeBase.GlobalMod.PipeObj(PipeIndex).OptimizeFlag = CodeBase.GlobalMod.optlevelEnum.optlevelDiscrete
@@ -43,8 +43,18 @@ Public Class ScenarioTests
                 Assert.Equal(ChildPath, Mgr.CurrentPathName)
                 CodeBase.GlobalMod.PipeObj(PipeIndex).ID = 10
 
+                Dim JctNumber As Integer = CodeBase.GlobalMod.JctObj(FirstJct).Number
                 Panel.SetScenarioTreeToBase()
                 Assert.Equal(6.0!, PipeByNumber(PipeNumber).ID)
+                ' The workspace shows the loaded scenario's junctions alone, where they were.
+                Dim OnWorkspace As Integer = 0
+                For Each Obj As Object In Ws.DiagramWS.Document
+                    If TypeOf Obj Is CodeBase.AFTDiagramJunction Then OnWorkspace = OnWorkspace + 1
+                Next
+                Assert.Equal(CodeBase.GlobalMod.MaxJctIndex, OnWorkspace)
+                For i As Integer = 1 To CodeBase.GlobalMod.MaxJctIndex
+                    If CodeBase.GlobalMod.JctObj(i).Number = JctNumber Then Assert.Equal(New PointF(96, 96), CodeBase.GlobalMod.JctObj(i).GoJunction.Center)
+                Next i
                 Panel.FindScenarioNode(ChildPath, True)
                 PanelStep(Panel, "LoadSelected")
                 Assert.Equal(10.0!, PipeByNumber(PipeNumber).ID)
