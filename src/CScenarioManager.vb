@@ -140,6 +140,8 @@ Friend Class CScenarioManager
         Child.FullPath = Child.Parent & ScenarioPathSeparator & Name
         Child.CopyMeFrom(ParentScenario, False)
         mvarScenarios.Add(Child)
+        ' CopyMeFrom left the parent's settings in the model: the current scenario's come back.
+        ActiveScenario.LoadScenario(False)
         Return mvarScenarios.Count
     End Function
 
@@ -164,6 +166,7 @@ Friend Class CScenarioManager
             Copy.CopyMeFrom(s, True)
             mvarScenarios.Add(Copy)
         Next s
+        ActiveScenario.LoadScenario(False)
         Return First
     End Function
 

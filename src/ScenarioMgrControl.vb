@@ -135,8 +135,6 @@ Friend Class ScenarioMgrControl
         If COMPDATA.ScenarioMgr.CloneScenario(Index, NewName, sender Is mCloneWithChildren) = 0 Then
             MsgBox("A scenario named " & NewName & " is already there.", MsgBoxStyle.Exclamation, AFTAppName)
         End If
-        ' CopyMeFrom loaded the original's settings: the current scenario is loaded again.
-        COMPDATA.ScenarioMgr.SetScenario(COMPDATA.ScenarioMgr.CurrentPathName)
         initialize()
     End Sub
 
