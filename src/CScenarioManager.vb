@@ -125,6 +125,76 @@ Friend Class CScenarioManager
         Next s
         Return 0
     End Function
+
+    ' A new scenario below scenario ParentIndex, with the parent's settings and none of its own
+    ' junction or pipe changes (CScenario.CopyMeFrom); returns its index, or 0 when the parent
+    ' already has a child of that name.
+    Public Function CreateChildScenario(ByVal ParentIndex As Integer, ByVal Name As String) As Integer
+        Dim ParentScenario As CScenario = Scenario(ParentIndex)
+        If ParentScenario Is Nothing Or Len(Name) = 0 Then Return 0
+        If GetScenarioIndex(ParentScenario.FullPath & ScenarioPathSeparator & Name) > 0 Then Return 0
+        UpdateCurrentScenario(True)
+        Dim Child As New CScenario
+        Child.Name = Name
+        Child.Parent = ParentScenario.FullPath
+        Child.FullPath = Child.Parent & ScenarioPathSeparator & Name
+        Child.CopyMeFrom(ParentScenario, False)
+        mvarScenarios.Add(Child)
+        ' CopyMeFrom left the parent's settings in the model: the current scenario's come back.
+        ActiveScenario.LoadScenario(False)
+        Return mvarScenarios.Count
+    End Function
+
+    ' A sibling of scenario Index under Name, with its junction and pipe changes, and with copies
+    ' of its descendants when WithChildren; returns the copy's index, or 0.
+    Public Function CloneScenario(ByVal Index As Integer, ByVal Name As String, ByVal WithChildren As Boolean) As Integer
+        Dim Original As CScenario = Scenario(Index)
+        If Original Is Nothing OrElse Len(Original.Parent) = 0 Or Len(Name) = 0 Then Return 0
+        Dim NewPath As String = Original.Parent & ScenarioPathSeparator & Name
+        If GetScenarioIndex(NewPath) > 0 Then Return 0
+        UpdateCurrentScenario(True)
+        Dim Copies As New List(Of CScenario)
+        For Each s As CScenario In mvarScenarios
+            If s Is Original Or (WithChildren And IsScenarioADescendantOf(s.FullPath, Original.FullPath)) Then Copies.Add(s)
+        Next s
+        Dim First As Integer = mvarScenarios.Count + 1
+        For Each s As CScenario In Copies
+            Dim Copy As New CScenario
+            Copy.FullPath = NewPath & Mid(s.FullPath, Len(Original.FullPath) + 1)
+            Copy.Name = IIf(s Is Original, Name, s.Name)
+            Copy.Parent = IIf(s Is Original, Original.Parent, NewPath & Mid(s.Parent, Len(Original.FullPath) + 1))
+            Copy.CopyMeFrom(s, True)
+            mvarScenarios.Add(Copy)
+        Next s
+        ActiveScenario.LoadScenario(False)
+        Return First
+    End Function
+
+    ' Removes scenario Index, which is not the base, with its descendants (or only its
+    ' descendants when ChildrenOnly) and their tags; the base becomes current when the current
+    ' scenario goes.
+    Public Sub DeleteScenario(ByVal Index As Integer, Optional ByVal ChildrenOnly As Boolean = False)
+        Dim Target As CScenario = Scenario(Index)
+        If Target Is Nothing OrElse (Index = 1 And Not ChildrenOnly) Then Exit Sub
+        Dim Current As CScenario = ActiveScenario
+        For i As Integer = mvarScenarios.Count To 2 Step -1
+            Dim s As CScenario = mvarScenarios(i - 1)
+            If IsScenarioADescendantOf(s.FullPath, Target.FullPath) And Not (ChildrenOnly And s Is Target) Then
+                For t As Integer = 1 To JctTagRegister.NumTagsUsed
+                    JctTagRegister(t).RemoveScenario(s.FullPath)
+                Next t
+                For t As Integer = 1 To PipeTagRegister.NumTagsUsed
+                    PipeTagRegister(t).RemoveScenario(s.FullPath)
+                Next t
+                mvarScenarios.RemoveAt(i - 1)
+            End If
+        Next i
+        mvarCurrentNumber = mvarScenarios.IndexOf(Current) + 1
+        If mvarCurrentNumber = 0 Then
+            mvarCurrentNumber = 1
+            SetScenario(Scenario(1).FullPath)
+        End If
+    End Sub
 #End Region
 
 #Region "Loading and saving the current scenario"
@@ -135,6 +205,17 @@ Friend Class CScenarioManager
         If Index = 0 Then Return "Scenario " & PathName & " not found."
         mvarCurrentNumber = Index
         BuildParentData(Index, True)
+        ' The junctions and pipes on the workspace go before the scenario's own are drawn.
+        For n As Integer = 1 To MaxPipeIndex
+            If PipeObj(n).GoPipe IsNot Nothing AndAlso PipeObj(n).GoPipe.Document IsNot Nothing Then PipeObj(n).GoPipe.Document.Remove(PipeObj(n).GoPipe)
+        Next n
+        For n As Integer = 1 To MaxJctIndex
+            Dim GoJct As AFTDiagramJunction = JctObj(n).GoJunction
+            If GoJct IsNot Nothing AndAlso GoJct.Document IsNot Nothing Then
+                GoJct.Document.Remove(GoJct.AFTLabel)
+                GoJct.Document.Remove(GoJct)
+            End If
+        Next n
         Return Scenario(Index).LoadScenario(True)
     End Function
 
@@ -181,7 +262,7 @@ Friend Class CScenarioManager
                 Data.RemoveAt(i)
             End If
         ElseIf i >= 0 Then
-            Data(i) = MergeDataLines(1, Data(i), Record)
+            Data(i) = MergeDataLines(1, Data(i), Record, 0)
         Else
             Tags.Add(Tag)
             Data.Add(Record)
@@ -223,16 +304,17 @@ Friend Class CScenarioManager
 #Region "Scenario data lines"
     ' ActionType 1 fills a scenario's record from the parent line (empty fields take the parent's
     ' value); 2 and 3 give the scenario's differences from the parent, empty when there is none.
-    ' Lines of different length (a list grew or shrank) are kept whole.
+    ' Lines of different length (a list grew or shrank) are kept whole. A difference keeps the
+    ' fields that name its object (GetObjTag): a junction's type and number, a pipe's number.
     Public Function BuildJctScenarioData(ByVal ActionType As Integer, ByVal ParentData As String, ByVal ScenarioData As String, ByVal ScenarioName As String) As String
-        Return MergeDataLines(ActionType, ParentData, ScenarioData)
+        Return MergeDataLines(ActionType, ParentData, ScenarioData, 2)
     End Function
 
     Public Function BuildPipeScenarioData(ByVal ActionType As Integer, ByVal ParentData As String, ByVal ScenarioData As String, ByVal ScenarioName As String, Optional ByVal ConvertingData As Boolean = False, Optional ByVal OrigFileAppNum As appNumbers = appNumbers.appNumberCurrent, Optional ByVal OrigFileVer As Single = 0) As String
-        Return MergeDataLines(ActionType, ParentData, ScenarioData)
+        Return MergeDataLines(ActionType, ParentData, ScenarioData, 1)
     End Function
 
-    Private Function MergeDataLines(ByVal ActionType As Integer, ByVal ParentData As String, ByVal ScenarioData As String) As String
+    Private Function MergeDataLines(ByVal ActionType As Integer, ByVal ParentData As String, ByVal ScenarioData As String, ByVal KeyFields As Integer) As String
         Dim Sep As Integer = sepTypeEnum.SepTypeComma
         Dim SepChar As String = GetSepTypeCharacter(Sep)
         If Len(ParentData) = 0 Then Return ScenarioData
@@ -248,17 +330,24 @@ Friend Class CScenarioManager
         Dim ScenarioErr As Integer, ParentErr As Integer
         Dim Used As datasourceEnum
         Dim Source As datasourceEnum = datasourceEnum.datasourceScenario
+        Dim Field As Integer = 0, KeyLength As Integer = 1
         Do While ScenarioPos <= Len(ScenarioData) Or ParentPos <= Len(ParentData)
             Dim OldPos As Integer = ScenarioPos + ParentPos
             Call GetStringData(ScenarioData, ScenarioPos, Sep, ScenarioStr, ScenarioErr, True)
             Call GetStringData(ParentData, ParentPos, Sep, ParentStr, ParentErr, True)
             If ScenarioPos + ParentPos <= OldPos Then Exit Do
             If ActionType = 1 And Len(Trim(ScenarioStr)) = 0 Then ScenarioErr = -1
-            Call CompareDataString(ActionType, SRet, ScenarioStr, ParentStr, Used, Source, ScenarioErr, ParentErr, 0)
+            Field = Field + 1
+            If Field <= KeyFields And (ActionType = 2 Or ActionType = 3) Then
+                SRet = SRet & "," & ScenarioStr
+                KeyLength = Len(SRet)
+            Else
+                Call CompareDataString(ActionType, SRet, ScenarioStr, ParentStr, Used, Source, ScenarioErr, ParentErr, 0)
+            End If
         Loop
         ' CompareDataString leads every field with a comma.
         If Left(SRet, 1) = "," Then SRet = Mid(SRet, 2)
-        If (ActionType = 2 Or ActionType = 3) And AreAllFieldsNull(SRet, 1) Then Return ""
+        If (ActionType = 2 Or ActionType = 3) And AreAllFieldsNull(SRet, KeyLength) Then Return ""
         Return SRet
     End Function
 
