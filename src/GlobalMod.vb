@@ -1130,7 +1130,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum Junction_Types
-        Jct_Tank = 0
+        Jct_Tank = JunctionTypeEnum.TANK
     End Enum
 
     Public Enum JunctionEnum
@@ -2403,8 +2403,9 @@ Partial Module GlobalMod
         CFlow = 30
     End Enum
 
+    ' The data version a junction type writes (0 is the old layout that carried a component type).
     Public Enum VersionNumbers
-        jctTank = 0
+        jctTank = 8
     End Enum
 
     Public Enum verticalselectionType

@@ -127,7 +127,8 @@ Partial Module JUNCTION
     Public Function GetNthPipeIndex(ByVal JctIndex As Integer, ByVal N As Integer, Optional ByRef Found As Boolean = False) As Integer
         Dim PipeIndex As Integer = 0
         If JctIndex > 0 And N > 0 Then
-            If N <= JctObj(JctIndex).NumberOfPipes Then PipeIndex = JctObj(JctIndex).PipeIndex(N)
+            ' From the pipe's tag, since the cached index may not be set yet (or may be stale).
+            If N <= JctObj(JctIndex).NumberOfPipes Then PipeIndex = PipeIndexFromTag(JctObj(JctIndex).PipeNumber(N))
         End If
         Found = PipeIndex > 0
         Return PipeIndex

@@ -311,7 +311,8 @@ Partial Module SolveMod
 
     ''' <summary>
     ''' Prepares the model for the solver: the tolerances of the solution control, the solver-only
-    ''' arrays of the pipes and junctions (with the fluid sources), then the legs built from the
+    ''' arrays of the pipes and junctions (with the fluid sources) and the pipes' fluid
+    ''' properties and the indexes of their connections, then the legs built from the
     ''' junctions and pipes with the closed status of every pipe, junction and leg
     ''' (SetModelStatus), and the type of every leg (DetermineLegStatus). An error is left in
     ''' SolverError.
@@ -322,6 +323,10 @@ Partial Module SolveMod
 
         Call SetupSolverOnlyArrays_Fathom(ShowFormIterateMessages)
         If SolverError <> SolverErrorEnum.NO_ERRORS Then Exit Sub
+        ' The fluid properties of the pipes at the temperatures set there.
+        Call ChangeProperties()
+        ' The pipe and junction indexes of the connections, which the legs and the solver read.
+        Call SetSolverObjConnectionIndexes(COMPDATA.objtypesEnum.objtypeBoth, 0)
 
         Call SetModelStatus(RunningSolver, ShowFormIterateMessages, ResetLegs)
         ' A model with pipes must give at least one leg.
