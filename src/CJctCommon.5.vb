@@ -405,7 +405,7 @@ Partial Friend Class CJctCommon
         Try
             mvarInternalType.SetupInitialSolverData(SolverType)
         Catch ex As Exception
-            WriteLog(ex) : Console.Error.WriteLine("DBG2 " & ex.ToString())
+            WriteLog(ex)
         End Try
 
         ' TransientExists is refreshed only for XTS or WH runs on junctions with events. A

@@ -61,6 +61,10 @@ Friend Class IterateForm
             Exit Sub
         End If
 
+        ' The solver enables View Output when the run has results to show; they are then set up
+        ' in the output window, which marks the model as having output.
+        If BTN_ViewOutput.Enabled Then Call SolveMod.ViewResults(False, True)
+
         BTN_Pause.Enabled = False
         BTN_Cancel.Text = "&Close"
         If Me.Text <> "Error" And Me.Text <> "Convergence Failed" And Me.Text <> "Protection Not Found" Then

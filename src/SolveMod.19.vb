@@ -408,7 +408,6 @@ Partial Module SolveMod
                             ' A reference tank contributes its initial liquid surface elevation
                             ' plus its surface gauge pressure expressed as head.
                             dSumOfHeightAverage = dSumOfHeightAverage + JctObj(JctIndex).JTank.LiquidElevationFt(LiqLevelEnum.LiqLevelInitial) + (JctObj(JctIndex).OutputPressureStag - PresAtm) * PToH(PipeIndex, G)
-            Console.Error.WriteLine("DBG tank le=" & JctObj(JctIndex).JTank.LiquidElevation & JctObj(JctIndex).JTank.LiquidElevationUnits & " tt=" & JctObj(JctIndex).JTank.TankType & " dm=" & TransientControl.DifferenceMethod & " pipe=" & PipeIndex & " liq=" & JctObj(JctIndex).JTank.LiquidElevationFt(LiqLevelEnum.LiqLevelInitial) & " P=" & JctObj(JctIndex).OutputPressureStag & " Patm=" & PresAtm & " ptoh=" & PToH(PipeIndex, G))
 
                         End If
                     End With
@@ -424,7 +423,6 @@ Partial Module SolveMod
                     PipeIndex = JctObj(JctIndex).PipeIndex(1)
                     PresAtm = GetPAmbientAt(PressureAmbientLocationEnum.UseElevation, 0, 0, JctObj(JctIndex).JctElevation(1), 0)
                     dSumOfHeightAverage = dSumOfHeightAverage + (JctObj(JctIndex).OutputPressureStag - PresAtm) * PToH(PipeIndex, G) + JctObj(JctIndex).JctElevation(1)
-            Console.Error.WriteLine("DBG kp pipe=" & PipeIndex & " el=" & JctObj(JctIndex).JctElevation(1) & " P=" & JctObj(JctIndex).OutputPressureStag & " Patm=" & PresAtm & " ptoh=" & PToH(PipeIndex, G))
                     NumPressureSolverJcts = NumPressureSolverJcts + 1
 
                 Case JctTypeEnum.jcttypeValve
@@ -578,7 +576,6 @@ Partial Module SolveMod
             ' (OutputPressureStag minus local ambient) turned into head by PToH. For example,
             ' heads of 100 and 140 average to 120.
             PresOutputStat = dSumOfHeightAverage / NumPressureSolverJcts
-            Console.Error.WriteLine("DBG sum=" & dSumOfHeightAverage & " n=" & NumPressureSolverJcts & " tank=" & JctTypeEnum.jcttypeTank & " kp=" & JctTypeEnum.jcttypeKnownPressure & " G=" & G)
         Else
             ' Reaching L2 through this jump leaves SolverError as GENERAL_ERROR and skips all
             ' remaining initialization.

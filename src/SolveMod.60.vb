@@ -311,10 +311,10 @@ Partial Module SolveMod
 
     ''' <summary>
     ''' Prepares the model for the solver: the tolerances of the solution control, the solver-only
-    ''' arrays of the pipes and junctions (with the fluid sources) and the pipes' fluid
-    ''' properties and the indexes of their connections, then the legs built from the
-    ''' junctions and pipes with the closed status of every pipe, junction and leg
-    ''' (SetModelStatus), and the type of every leg (DetermineLegStatus). An error is left in
+    ''' arrays of the pipes and junctions (with the fluid sources) and the indexes of their
+    ''' connections, then the legs built from the junctions and pipes with the closed status of
+    ''' every pipe, junction and leg (SetModelStatus), the fluid of each and the pipes' fluid
+    ''' properties, and the type of every leg (DetermineLegStatus). An error is left in
     ''' SolverError.
     ''' </summary>
     Public Sub SetupModelToRun(ByVal RunningSolver As Boolean, ByVal ShowFormIterateMessages As Boolean, ByVal ResetLegs As Boolean)
@@ -323,8 +323,6 @@ Partial Module SolveMod
 
         Call SetupSolverOnlyArrays_Fathom(ShowFormIterateMessages)
         If SolverError <> SolverErrorEnum.NO_ERRORS Then Exit Sub
-        ' The fluid properties of the pipes at the temperatures set there.
-        Call ChangeProperties()
         ' The pipe and junction indexes of the connections, which the legs and the solver read.
         Call SetSolverObjConnectionIndexes(COMPDATA.objtypesEnum.objtypeBoth, 0)
 
@@ -334,6 +332,10 @@ Partial Module SolveMod
             SolverError = SolverErrorEnum.DETERMINE_LEG_ERROR
             Exit Sub
         End If
+        ' The fluid of every pipe, junction and leg, then the pipes' fluid properties.
+        Call AssignMultiFluidIndices(ShowFormIterateMessages)
+        If SolverError <> SolverErrorEnum.NO_ERRORS Then Exit Sub
+        Call ChangeProperties()
 
         Call DetermineLegStatus(ShowFormIterateMessages)
     End Sub
