@@ -1,0 +1,91 @@
+Option Compare Text
+
+Imports System.Windows.Forms
+
+' The steady-state solve of a small model opened from its file (SimpleNetwork.psm, saved by the
+' program): a reservoir, 50 ft of water at 0 psig above the pipe, feeds a branch and an
+' assigned pressure of 10 psig, all at elevation 0, through two pipes of 100 ft, 2 in inside
+' diameter and 0.0018 in roughness; water at 70 deg. F (62.30 lbm/ft3, 0.9817 cP).
+<Collection("Program")>
+Public Class SolveTests
+
+    Private ReadOnly mSession As ProgramSession
+
+    Public Sub New(ByVal Session As ProgramSession)
+        mSession = Session
+    End Sub
+
+    Private Sub OpenSimpleNetwork()
+        Dim FileName As String = IO.Path.Combine(mSession.TempDir, "SimpleNetwork.psm")
+        IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(SolveTests).Assembly.Location), "SimpleNetwork.psm"), FileName, True)
+        CodeBase.GlobalMod.ProjectPathName = FileName
+        CodeBase.GlobalMod.ProjectName = "SimpleNetwork.psm"
+        CodeBase.Dialog.OpenNamedBuildFile()
+    End Sub
+
+    Private Shared Function Cell(ByVal Grid As CodeBase.AFTGrid, ByVal Row As Integer, ByVal Header As String) As Double
+        For Col As Integer = 0 To Grid.Cols - 1
+            If Grid.TextMatrix(0, Col).StartsWith(Header) Then Return CDbl(Grid.TextMatrix(Row, Col))
+        Next
+        Throw New Exception("No column " & Header)
+    End Function
+
+    ' By hand: 50 ft of water gives 62.3016 * 50 / 144 = 21.632 psi, so 11.632 psi drives the
+    ' flow through 200 ft of pipe. Darcy-Weisbach, dP = f (L/D) rho V^2 / (2 gc), with Colebrook's
+    ' f: V = 8.224 ft/s, Re = 129,450, eps/D = 0.0009, f = 0.02131, so 11.179 lbm/s (80.53
+    ' gal/min). Each pipe loses half: the branch stagnation pressure is 36.328 - 5.816 = 30.512
+    ' psia, its static pressure 0.455 psi (rho V^2 / 2 gc) lower.
+    <Fact>
+    Public Sub TheNetworkSolvesToTheDarcyWeisbachFlowAndItsOutputTablesShowIt()
+        mSession.Run(
+            Sub()
+                OpenSimpleNetwork()
+                Dim DialogsBefore As Integer = mSession.DialogsShown.Count
+                ' As Analysis > Run Model does: the progress form runs the solver when shown
+                ' (not modally here, so the session leaves it open), and the output window is
+                ' arranged once the form is closed with View Output.
+                CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
+                CodeBase.GlobalMod.FORMIterate.Show()
+                Application.DoEvents()
+                Assert.Equal("Solution Progress - Complete", CodeBase.GlobalMod.FORMIterate.Text)
+                Assert.True(CodeBase.GlobalMod.FORMIterate.BTN_ViewOutput.Enabled)
+                CodeBase.GlobalMod.FORMIterate.BTN_ViewOutput.PerformClick()
+                CodeBase.GlobalMod.FORMIterate.Close()
+                CodeBase.OUTPUT.ArrangeFormOutput()
+                Assert.Empty(mSession.DialogsShown.Skip(DialogsBefore))
+
+                Assert.Equal(11.179, CodeBase.GlobalMod.PipeObj(1).OutputFlowPipe, 0.03)
+                Assert.Equal(11.179, CodeBase.GlobalMod.PipeObj(2).OutputFlowPipe, 0.03)
+                Assert.Equal(36.328, CodeBase.GlobalMod.PipeObj(1).OutputPressureStag(1), 0.02)
+                Assert.Equal(30.512, CodeBase.GlobalMod.JctObj(2).OutputPressureStag, 0.05)
+
+                Dim Jcts As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRDLST_JunctionOutput(0)
+                Assert.Equal(4, Jcts.Rows)
+                Assert.Equal(80.53, Cell(Jcts, 2, "Vol. Flow"), 0.2)
+                Assert.Equal(30.51, Cell(Jcts, 2, "P Stag." & vbCrLf & "In"), 0.05)
+                Assert.Equal(30.06, Cell(Jcts, 2, "P Static" & vbCrLf & "In"), 0.05)
+                Dim Pipes As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRD_PipeOutput
+                Assert.Equal(3, Pipes.Rows)
+                Assert.Equal(5.816, Cell(Pipes, 1, "dP Stag."), 0.02)
+                Assert.Equal(24.7, Cell(Pipes, 2, "P Stag." & vbCrLf & "Out"), 0.02)
+            End Sub)
+    End Sub
+
+    ' Read back from the file: the reservoir's level (its data version says which fields the
+    ' line holds) and each junction's pipes, found from their tags before any run has cached
+    ' their indexes.
+    <Fact>
+    Public Sub AnOpenedModelKeepsItsReservoirLevelAndFindsEachJunctionsPipes()
+        mSession.Run(
+            Sub()
+                OpenSimpleNetwork()
+                Assert.Equal(50.0F, CodeBase.GlobalMod.JctObj(1).JTank.LiquidElevation)
+                Assert.Equal("feet", CodeBase.GlobalMod.JctObj(1).JTank.LiquidElevationUnits)
+                Assert.Equal(1, CodeBase.JUNCTION.GetNthPipeIndex(1, 1))
+                Assert.Equal(1, CodeBase.JUNCTION.GetNthPipeIndex(2, 1))
+                Assert.Equal(2, CodeBase.JUNCTION.GetNthPipeIndex(2, 2))
+                Assert.Equal(2, CodeBase.JUNCTION.GetNthPipeIndex(3, 1))
+            End Sub)
+    End Sub
+
+End Class
