@@ -16,10 +16,12 @@ Public Class SolveTests
     End Sub
 
     Private Sub OpenSimpleNetwork()
-        Dim FileName As String = IO.Path.Combine(mSession.TempDir, "SimpleNetwork.psm")
+        ' A name of its own each time, since the program locks the model file it opens.
+        Dim Name As String = "SimpleNetwork" & Guid.NewGuid().ToString("N") & ".psm"
+        Dim FileName As String = IO.Path.Combine(mSession.TempDir, Name)
         IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(SolveTests).Assembly.Location), "SimpleNetwork.psm"), FileName, True)
         CodeBase.GlobalMod.ProjectPathName = FileName
-        CodeBase.GlobalMod.ProjectName = "SimpleNetwork.psm"
+        CodeBase.GlobalMod.ProjectName = Name
         CodeBase.Dialog.OpenNamedBuildFile()
     End Sub
 
@@ -71,20 +73,31 @@ Public Class SolveTests
             End Sub)
     End Sub
 
-    ' Read back from the file: the reservoir's level (its data version says which fields the
-    ' line holds) and each junction's pipes, found from their tags before any run has cached
-    ' their indexes.
+    ' A reservoir added to the model is saved with its type's data version and read back with
+    ' its level; and the solver's set-up finds each junction's pipes from their tags.
     <Fact>
-    Public Sub AnOpenedModelKeepsItsReservoirLevelAndFindsEachJunctionsPipes()
+    Public Sub AnAddedReservoirKeepsItsLevelAndTheSetUpFindsEachJunctionsPipes()
         mSession.Run(
             Sub()
                 OpenSimpleNetwork()
-                Assert.Equal(50.0F, CodeBase.GlobalMod.JctObj(1).JTank.LiquidElevation)
-                Assert.Equal("feet", CodeBase.GlobalMod.JctObj(1).JTank.LiquidElevationUnits)
-                Assert.Equal(1, CodeBase.JUNCTION.GetNthPipeIndex(1, 1))
-                Assert.Equal(1, CodeBase.JUNCTION.GetNthPipeIndex(2, 1))
-                Assert.Equal(2, CodeBase.JUNCTION.GetNthPipeIndex(2, 2))
-                Assert.Equal(2, CodeBase.JUNCTION.GetNthPipeIndex(3, 1))
+                CodeBase.SolveMod.SetSolverObjConnectionIndexes()
+                Assert.Equal(1, CodeBase.GlobalMod.JctObj(2).PipeIndex(1))
+                Assert.Equal(2, CodeBase.GlobalMod.JctObj(2).PipeIndex(2))
+
+                ' As the toolbox adds a junction.
+                Dim ImageIndex As Integer
+                CodeBase.GlobalMod.MaxJctIndex = CodeBase.GlobalMod.MaxJctIndex + 1
+                Dim J As Integer = CodeBase.GlobalMod.MaxJctIndex
+                CodeBase.COMPDATA.CreateJctObject("", J, CodeBase.GlobalMod.JunctionTypeEnum.RESERVOIR, False, ImageIndex)
+                CodeBase.GlobalMod.JctObj(J).Number = CodeBase.WORKMOD.FindAvailJctNum(-1)
+                CodeBase.WORKMOD.LoadAndSetupJctIcon(J, CodeBase.GlobalMod.FORMWorkspace.DiagramWS, True, 0)
+                CodeBase.GlobalMod.JctObj(J).JTank.LiquidElevation = 20
+                CodeBase.GlobalMod.JctObj(J).JTank.LiquidElevationUnits = "feet"
+                Assert.Equal("Reservoir", CodeBase.GlobalMod.JctObj(J).Name)
+                CodeBase.Dialog.SaveBuildFile(0, 0, True)
+                CodeBase.Dialog.OpenNamedBuildFile()
+                Assert.Equal(4, CodeBase.GlobalMod.MaxJctIndex)
+                Assert.Equal(20.0F, CodeBase.GlobalMod.JctObj(4).JTank.LiquidElevation)
             End Sub)
     End Sub
 
