@@ -911,6 +911,11 @@ Partial Friend Class MDI_Form
                 Case GlobalMod.PrimaryWindowEnum.MODEL_DATA_WINDOW
                     FORMMenus.tb_Window_ModelData.Pressed = True
                     FORMMenus.tb_ChangeModelDataP.Pressed = True
+                    ' The tables are filled again when the workspace changed since they were.
+                    If GlobalMod.WorkspaceChangeFlag Then
+                        INPUTMOD.FormInputFillData()
+                        GlobalMod.WorkspaceChangeFlag = False
+                    End If
                     FORMInput.RefreshForm()
                     PrimaryWindowActive = GlobalMod.PrimaryWindowEnum.MODEL_DATA_WINDOW
                     Me.Text = GlobalMod.AFTAppName & " - " & GlobalMod.ProjectName & " (Model Data)"
