@@ -1,4 +1,4 @@
-Option Compare Text
+﻿Option Compare Text
 Option Strict Off
 Option Explicit On
 
@@ -47,15 +47,17 @@ Partial Module CUSTOM
     End Sub
 
     ''' <summary>
-    ''' Fills FluidObj with the database fluid FluidName, its curves read in; FoundAt is its index
-    ''' in the database, 0 when there is none (FluidObj is then left as it was). KeepAlias other
-    ''' than 0 keeps FluidObj's own alias.
+    ''' Fills FluidObj with the database fluid FluidName, its curves read in; NotFound is 0 when it
+    ''' is set up, 2 when the database has no such fluid (FluidObj is then left as it was).
+    ''' KeepAlias other than 0 keeps FluidObj's own alias.
     ''' </summary>
-    Public Sub SetUpCustomFluidData(ByVal FluidName As String, ByRef FluidObj As CFluid, ByVal KeepAlias As Integer, ByRef FoundAt As Integer)
+    Public Sub SetUpCustomFluidData(ByVal FluidName As String, ByRef FluidObj As CFluid, ByVal KeepAlias As Integer, ByRef NotFound As Integer)
         Dim ErrFlag As Integer
+        Dim FoundAt As Integer = GetCustomFluidIndex(FluidName)
 
-        FoundAt = GetCustomFluidIndex(FluidName)
+        NotFound = 2
         If FoundAt = 0 Or FluidObj Is Nothing Then Exit Sub
+        NotFound = 0
         Try
             COMPDATA.CustomFluidObj(FoundAt).SetUpCustomData(ErrFlag)
         Catch ex As Exception

@@ -1,4 +1,4 @@
-Option Compare Text
+﻿Option Compare Text
 Option Strict Off
 Option Explicit On
 
@@ -148,7 +148,12 @@ Module PIPEMod
             List.AFTListAdd(Models(i), i)
         Next i
         List.BindEnd()
-        If Selected >= 0 And Selected < List.Items.Count Then List.SelectedIndex = Selected Else List.SelectedIndex = 0
+        ' A list not yet on a shown form has no items bound: it keeps no selection.
+        If Selected >= 0 And Selected < List.Items.Count Then
+            List.SelectedIndex = Selected
+        ElseIf List.Items.Count > 0 Then
+            List.SelectedIndex = 0
+        End If
     End Sub
 
     ''' <summary>

@@ -1,4 +1,4 @@
-Option Compare Text
+﻿Option Compare Text
 Option Strict Off
 Option Explicit On
 
@@ -576,6 +576,8 @@ Partial Friend Class SystemPropertiesForm_Fathom
 		' At least one project fluid is guaranteed before Load_SystemData runs.
 		If SystemData.NumberOfProjectFluids = 0 Then SystemData.NumberOfProjectFluids = 1
 
+		' Mono's list view keeps the selection Load_SystemData makes only once its window exists.
+		LVW_AvailableFluids.Handle.ToInt64()
 		Call Load_SystemData()
 
 		HelpContextID = 551
