@@ -1328,14 +1328,16 @@ Partial Module GlobalMod
         lossModelKConstant = 6
     End Enum
 
+    ' The callers that pass numbers check a minimum with 1 (not below) or 0 (above only), and a
+    ' maximum with 2 for none: valueCheckGE and valueCheckNone stand for the same checks.
     Public Enum magnitudeValueTypeEnum
-        valueCheckNone = 0
+        magnitudeGreaterThan = 0
         magnitudeGreaterThanOrEqualTo = 1
-        magnitudeGreaterThan = 2
+        valueCheckGE = 1
+        valueCheckNone = 2
         valueGreaterThanOrEqualto = 3
         valueLessThan = 4
         valueLessThanOrEqualTo = 5
-        valueCheckGE = 6
         MV_NotSpecified = 7
         magnitudeOneDecNonblank = 8
     End Enum

@@ -1,6 +1,7 @@
 Option Compare Text
 
-' The settings windows of the Analysis menu, opened as the menu opens them.
+' The System Properties window of the Analysis menu, opened as the menu opens it: a temperature
+' changed and accepted is kept in the model and shown again; one cancelled is not.
 <Collection("Program")>
 Public Class SystemPropertiesTests
 
@@ -10,16 +11,90 @@ Public Class SystemPropertiesTests
         mSession = Session
     End Sub
 
+    ' Runs MNU_AnalysisFluid; once its window is up, Answer works it (handed to the window's
+    ' thread, as the session's guard hands it its Close).
+    Private Sub OpenSystemProperties(ByVal Answer As Action(Of CodeBase.SystemPropertiesForm_Fathom))
+        Dim Failure As Exception = Nothing
+        Dim Answered As Integer = 0
+        Dim Watch As New System.Threading.Timer(
+            Sub(State)
+                Dim Forms As New List(Of System.Windows.Forms.Form)
+                Try
+                    For Each F As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
+                        Forms.Add(F)
+                    Next
+                Catch ex As InvalidOperationException
+                    Exit Sub
+                End Try
+                For Each F As System.Windows.Forms.Form In Forms
+                    If TypeOf F Is CodeBase.SystemPropertiesForm_Fathom AndAlso F.Visible AndAlso F.IsHandleCreated _
+                        AndAlso Threading.Interlocked.Exchange(Answered, 1) = 0 Then
+                        F.BeginInvoke(New Action(
+                            Sub()
+                                Try
+                                    Answer(CType(F, CodeBase.SystemPropertiesForm_Fathom))
+                                Catch ex As Exception
+                                    Failure = ex
+                                    F.Close()
+                                End Try
+                            End Sub))
+                    End If
+                Next
+            End Sub, Nothing, 5, 5)
+        CodeBase.GlobalMod.FORMMDI.MNU_AnalysisFluid()
+        Watch.Dispose()
+        If Failure IsNot Nothing Then Throw New Exception("In the window", Failure)
+    End Sub
+
     <Fact>
-    Public Sub SystemPropertiesOpensWithTheModelsFluid()
+    Public Sub ATemperatureAcceptedIsKeptAndACancelledOneIsNot()
         mSession.Run(
             Sub()
-                Dim DialogsBefore As Integer = mSession.DialogsShown.Count
                 ' The standard fluids beside the program (the runner is the process here).
                 CodeBase.COMPDATA.DatabaseObj(1).FileName = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(CodeBase.StartForm).Assembly.Location), "Fluids.dat")
                 CodeBase.CUSTOM.ReadCustomFluids()
-                CodeBase.GlobalMod.FORMMDI.MNU_AnalysisFluid()
-                Assert.Equal(1, mSession.DialogsShown.Skip(DialogsBefore).Count())
+                Dim DialogsBefore As Integer = mSession.DialogsShown.Count
+                Dim Shown As String = ""
+
+                OpenSystemProperties(Sub(F)
+                                         Assert.Equal("Water at 1 atm", F.TVW_ProjectFluids.Nodes(0).Text)
+                                         F.TXT_Temperature.Text = "85"
+                                         F.BTN_OK.PerformClick()
+                                     End Sub)
+                Assert.Equal(85.0!, CodeBase.COMPDATA.SystemData.Temperature)
+                Assert.Equal("Water at 1 atm", CodeBase.COMPDATA.SystemData.ProjectFluid(1).FluidName)
+
+                OpenSystemProperties(Sub(F)
+                                         Shown = F.TXT_Temperature.Text
+                                         F.TXT_Temperature.Text = "40"
+                                         F.BTN_Cancel.PerformClick()
+                                     End Sub)
+                Assert.Equal(85.0!, CInt(Shown))
+                Assert.Equal(85.0!, CodeBase.COMPDATA.SystemData.Temperature)
+                ' No message on the way (the window itself may be seen by the session's guard).
+                Assert.DoesNotContain(mSession.DialogsShown.Skip(DialogsBefore), Function(D) D.StartsWith(CodeBase.GlobalMod.AFTAppName & ":"))
+            End Sub)
+    End Sub
+
+    ' The number checks as the settings windows call them: a minimum kept with 1 (0 allowed) or
+    ' 0 (0 refused), no maximum with 2.
+    <Fact>
+    Public Sub TheNumberChecksTakeTheKindsTheWindowsPass()
+        mSession.Run(
+            Sub()
+                Dim Box As New System.Windows.Forms.TextBox
+                Dim Check = Function(Text As String, MinKind As Integer, Max As Single, MaxKind As Integer) As Boolean
+                                Dim Failed As Boolean = False
+                                Box.Text = Text
+                                CodeBase.CommonControls.CheckParameterMagnitude(Box, "Value", 0, MinKind, Max, MaxKind, Failed)
+                                Return Failed
+                            End Function
+                Assert.False(Check("4000", 1, 1, 2))
+                Assert.False(Check("0", 1, 0, 2))
+                Assert.True(Check("-1", 1, 0, 2))
+                Assert.True(Check("0", 0, 0, 2))
+                Assert.False(Check("2300", 1, 4000, 1))
+                Assert.True(Check("5000", 1, 4000, 1))
             End Sub)
     End Sub
 
