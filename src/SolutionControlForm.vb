@@ -49,10 +49,11 @@ Friend Class SolutionControlForm
     Private Sub BTN_OK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTN_OK.Click
         Dim UserCancel As Boolean
 
-        If Not PositiveEntry(TXT_RelFlow, "The relative flow tolerance") Then Exit Sub
-        If Not PositiveEntry(TXT_AbsFlow, "The absolute flow tolerance") Then Exit Sub
-        If Not PositiveEntry(TXT_RelPressure, "The relative pressure tolerance") Then Exit Sub
-        If Not PositiveEntry(TXT_AbsPressure, "The absolute pressure tolerance") Then Exit Sub
+        ' Only the tolerances the chosen type uses are checked (0 absolute, 1 relative, 2 and 3 both).
+        If CMB_FlowType.SelectedIndex <> 0 AndAlso Not PositiveEntry(TXT_RelFlow, "The relative flow tolerance") Then Exit Sub
+        If CMB_FlowType.SelectedIndex <> 1 AndAlso Not PositiveEntry(TXT_AbsFlow, "The absolute flow tolerance") Then Exit Sub
+        If CMB_PressureType.SelectedIndex <> 0 AndAlso Not PositiveEntry(TXT_RelPressure, "The relative pressure tolerance") Then Exit Sub
+        If CMB_PressureType.SelectedIndex <> 1 AndAlso Not PositiveEntry(TXT_AbsPressure, "The absolute pressure tolerance") Then Exit Sub
         If Not CHK_AutoRelax.Checked Then
             If Not PositiveEntry(TXT_FlowRelax, "The flow relaxation") Then Exit Sub
             If Not PositiveEntry(TXT_PressureRelax, "The pressure relaxation") Then Exit Sub

@@ -1,9 +1,9 @@
 Option Compare Text
 
-' The System Properties window of the Analysis menu, opened as the menu opens it: a temperature
+' The settings windows of the Analysis menu, opened as the menu opens them: a temperature
 ' changed and accepted is kept in the model and shown again; one cancelled is not.
 <Collection("Program")>
-Public Class SystemPropertiesTests
+Public Class SettingsWindowsTests
 
     Private ReadOnly mSession As ProgramSession
 
@@ -11,9 +11,9 @@ Public Class SystemPropertiesTests
         mSession = Session
     End Sub
 
-    ' Runs MNU_AnalysisFluid; once its window is up, Answer works it (handed to the window's
-    ' thread, as the session's guard hands it its Close).
-    Private Sub OpenSystemProperties(ByVal Answer As Action(Of CodeBase.SystemPropertiesForm_Fathom))
+    ' Runs the menu command Open; once its window of type T is up, Answer works it (handed to the
+    ' window's thread, as the session's guard hands it its Close).
+    Private Sub OpenWindow(Of T As System.Windows.Forms.Form)(ByVal Open As Action, ByVal Answer As Action(Of T))
         Dim Failure As Exception = Nothing
         Dim Answered As Integer = 0
         Dim Watch As New System.Threading.Timer(
@@ -27,12 +27,12 @@ Public Class SystemPropertiesTests
                     Exit Sub
                 End Try
                 For Each F As System.Windows.Forms.Form In Forms
-                    If TypeOf F Is CodeBase.SystemPropertiesForm_Fathom AndAlso F.Visible AndAlso F.IsHandleCreated _
+                    If TypeOf F Is T AndAlso F.Visible AndAlso F.IsHandleCreated _
                         AndAlso Threading.Interlocked.Exchange(Answered, 1) = 0 Then
                         F.BeginInvoke(New Action(
                             Sub()
                                 Try
-                                    Answer(CType(F, CodeBase.SystemPropertiesForm_Fathom))
+                                    Answer(CType(F, T))
                                 Catch ex As Exception
                                     Failure = ex
                                     F.Close()
@@ -41,7 +41,7 @@ Public Class SystemPropertiesTests
                     End If
                 Next
             End Sub, Nothing, 5, 5)
-        CodeBase.GlobalMod.FORMMDI.MNU_AnalysisFluid()
+        Open()
         Watch.Dispose()
         If Failure IsNot Nothing Then Throw New Exception("In the window", Failure)
     End Sub
@@ -56,7 +56,7 @@ Public Class SystemPropertiesTests
                 Dim DialogsBefore As Integer = mSession.DialogsShown.Count
                 Dim Shown As String = ""
 
-                OpenSystemProperties(Sub(F)
+                OpenWindow(Of CodeBase.SystemPropertiesForm_Fathom)(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_AnalysisFluid, Sub(F)
                                          Assert.Equal("Water at 1 atm", F.TVW_ProjectFluids.Nodes(0).Text)
                                          F.TXT_Temperature.Text = "85"
                                          F.BTN_OK.PerformClick()
@@ -64,7 +64,7 @@ Public Class SystemPropertiesTests
                 Assert.Equal(85.0!, CodeBase.COMPDATA.SystemData.Temperature)
                 Assert.Equal("Water at 1 atm", CodeBase.COMPDATA.SystemData.ProjectFluid(1).FluidName)
 
-                OpenSystemProperties(Sub(F)
+                OpenWindow(Of CodeBase.SystemPropertiesForm_Fathom)(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_AnalysisFluid, Sub(F)
                                          Shown = F.TXT_Temperature.Text
                                          F.TXT_Temperature.Text = "40"
                                          F.BTN_Cancel.PerformClick()
@@ -72,6 +72,31 @@ Public Class SystemPropertiesTests
                 Assert.Equal(85.0!, CInt(Shown))
                 Assert.Equal(85.0!, CodeBase.COMPDATA.SystemData.Temperature)
                 ' No message on the way (the window itself may be seen by the session's guard).
+                Assert.DoesNotContain(mSession.DialogsShown.Skip(DialogsBefore), Function(D) D.StartsWith(CodeBase.GlobalMod.AFTAppName & ":"))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ASolutionToleranceAcceptedIsKept()
+        mSession.Run(
+            Sub()
+                Dim DialogsBefore As Integer = mSession.DialogsShown.Count
+                Dim Shown As String = ""
+                ' The relative change is checked; the absolute tolerance, unused, stays 0.
+                OpenWindow(Of CodeBase.SolutionControlForm)(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_AnalysisSolution,
+                                                            Sub(F)
+                                                                F.CMB_FlowType.SelectedIndex = 1
+                                                                F.TXT_AbsFlow.Text = "0"
+                                                                F.TXT_RelFlow.Text = "0.0002"
+                                                                F.BTN_OK.PerformClick()
+                                                            End Sub)
+                OpenWindow(Of CodeBase.SolutionControlForm)(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_AnalysisSolution,
+                                                            Sub(F)
+                                                                Shown = F.TXT_RelFlow.Text
+                                                                F.BTN_Cancel.PerformClick()
+                                                            End Sub)
+                Assert.Equal(0.0002!, CodeBase.COMPDATA.SolutionData.RelFlow)
+                Assert.Equal(0.0002!, CSng(Shown))
                 Assert.DoesNotContain(mSession.DialogsShown.Skip(DialogsBefore), Function(D) D.StartsWith(CodeBase.GlobalMod.AFTAppName & ":"))
             End Sub)
     End Sub
