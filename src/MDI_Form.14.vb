@@ -1071,6 +1071,8 @@ Partial Friend Class MDI_Form
                 End Select
             End If
         Next Field
+        ' The check list docked in the main window shows the new status.
+        If GlobalMod.FormChecklist IsNot Nothing AndAlso GlobalMod.FORMMDI Is Me Then GlobalMod.FormChecklist.CheckListUC_OnForm.SetupUCBeforeLoad()
     End Sub
 
     Public Sub SetToolComboIndex(ByRef Tool As ToolStripComboBox, ByRef Index As Integer)

@@ -1,7 +1,8 @@
 Option Compare Text
 
 ' The settings windows of the Analysis menu, opened as the menu opens them: a temperature
-' changed and accepted is kept in the model and shown again; one cancelled is not.
+' changed and accepted is kept in the model, ticks the check list and is shown again; one
+' cancelled is not.
 <Collection("Program")>
 Public Class SettingsWindowsTests
 
@@ -55,6 +56,10 @@ Public Class SettingsWindowsTests
                 CodeBase.CUSTOM.ReadCustomFluids()
                 Dim DialogsBefore As Integer = mSession.DialogsShown.Count
                 Dim Shown As String = ""
+                ' The check list docked in the main window follows the fluid's status.
+                Dim CheckList As System.Windows.Forms.CheckedListBox = CodeBase.GlobalMod.FormChecklist.CheckListUC_OnForm.LST_CheckList
+                CodeBase.GlobalMod.FORMMDI(2) = False
+                Assert.False(CheckList.GetItemChecked(1))
 
                 OpenWindow(Of CodeBase.SystemPropertiesForm_Fathom)(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_AnalysisFluid, Sub(F)
                                          Assert.Equal("Water at 1 atm", F.TVW_ProjectFluids.Nodes(0).Text)
@@ -62,6 +67,7 @@ Public Class SettingsWindowsTests
                                          F.BTN_OK.PerformClick()
                                      End Sub)
                 Assert.Equal(85.0!, CodeBase.COMPDATA.SystemData.Temperature)
+                Assert.True(CheckList.GetItemChecked(1))
                 Assert.Equal("Water at 1 atm", CodeBase.COMPDATA.SystemData.ProjectFluid(1).FluidName)
 
                 OpenWindow(Of CodeBase.SystemPropertiesForm_Fathom)(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_AnalysisFluid, Sub(F)
