@@ -911,6 +911,11 @@ Partial Friend Class MDI_Form
                 Case GlobalMod.PrimaryWindowEnum.MODEL_DATA_WINDOW
                     FORMMenus.tb_Window_ModelData.Pressed = True
                     FORMMenus.tb_ChangeModelDataP.Pressed = True
+                    ' The tables are filled again when the workspace changed since they were.
+                    If GlobalMod.WorkspaceChangeFlag Then
+                        INPUTMOD.FormInputFillData()
+                        GlobalMod.WorkspaceChangeFlag = False
+                    End If
                     FORMInput.RefreshForm()
                     PrimaryWindowActive = GlobalMod.PrimaryWindowEnum.MODEL_DATA_WINDOW
                     Me.Text = GlobalMod.AFTAppName & " - " & GlobalMod.ProjectName & " (Model Data)"
@@ -1066,6 +1071,8 @@ Partial Friend Class MDI_Form
                 End Select
             End If
         Next Field
+        ' The check list docked in the main window shows the new status.
+        If GlobalMod.FormChecklist IsNot Nothing AndAlso GlobalMod.FORMMDI Is Me Then GlobalMod.FormChecklist.CheckListUC_OnForm.SetupUCBeforeLoad()
     End Sub
 
     Public Sub SetToolComboIndex(ByRef Tool As ToolStripComboBox, ByRef Index As Integer)

@@ -1,0 +1,132 @@
+Option Compare Text
+
+' The settings windows of the Analysis menu, opened as the menu opens them: a temperature
+' changed and accepted is kept in the model, ticks the check list and is shown again; one
+' cancelled is not.
+<Collection("Program")>
+Public Class SettingsWindowsTests
+
+    Private ReadOnly mSession As ProgramSession
+
+    Public Sub New(ByVal Session As ProgramSession)
+        mSession = Session
+    End Sub
+
+    ' Runs the menu command Open; once its window of type T is up, Answer works it (handed to the
+    ' window's thread, as the session's guard hands it its Close).
+    Private Sub OpenWindow(Of T As System.Windows.Forms.Form)(ByVal Open As Action, ByVal Answer As Action(Of T))
+        Dim Failure As Exception = Nothing
+        Dim Answered As Integer = 0
+        Dim Watch As New System.Threading.Timer(
+            Sub(State)
+                Dim Forms As New List(Of System.Windows.Forms.Form)
+                Try
+                    For Each F As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
+                        Forms.Add(F)
+                    Next
+                Catch ex As InvalidOperationException
+                    Exit Sub
+                End Try
+                For Each F As System.Windows.Forms.Form In Forms
+                    If TypeOf F Is T AndAlso F.Visible AndAlso F.IsHandleCreated _
+                        AndAlso Threading.Interlocked.Exchange(Answered, 1) = 0 Then
+                        F.BeginInvoke(New Action(
+                            Sub()
+                                Try
+                                    Answer(CType(F, T))
+                                Catch ex As Exception
+                                    Failure = ex
+                                    F.Close()
+                                End Try
+                            End Sub))
+                    End If
+                Next
+            End Sub, Nothing, 5, 5)
+        Open()
+        Watch.Dispose()
+        If Failure IsNot Nothing Then Throw New Exception("In the window", Failure)
+    End Sub
+
+    <Fact>
+    Public Sub ATemperatureAcceptedIsKeptAndACancelledOneIsNot()
+        mSession.Run(
+            Sub()
+                ' The standard fluids beside the program (the runner is the process here).
+                CodeBase.COMPDATA.DatabaseObj(1).FileName = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(CodeBase.StartForm).Assembly.Location), "Fluids.dat")
+                CodeBase.CUSTOM.ReadCustomFluids()
+                Dim DialogsBefore As Integer = mSession.DialogsShown.Count
+                Dim Shown As String = ""
+                ' The check list docked in the main window follows the fluid's status.
+                Dim CheckList As System.Windows.Forms.CheckedListBox = CodeBase.GlobalMod.FormChecklist.CheckListUC_OnForm.LST_CheckList
+                CodeBase.GlobalMod.FORMMDI(2) = False
+                Assert.False(CheckList.GetItemChecked(1))
+
+                OpenWindow(Of CodeBase.SystemPropertiesForm_Fathom)(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_AnalysisFluid, Sub(F)
+                                         Assert.Equal("Water at 1 atm", F.TVW_ProjectFluids.Nodes(0).Text)
+                                         F.TXT_Temperature.Text = "85"
+                                         F.BTN_OK.PerformClick()
+                                     End Sub)
+                Assert.Equal(85.0!, CodeBase.COMPDATA.SystemData.Temperature)
+                Assert.True(CheckList.GetItemChecked(1))
+                Assert.Equal("Water at 1 atm", CodeBase.COMPDATA.SystemData.ProjectFluid(1).FluidName)
+
+                OpenWindow(Of CodeBase.SystemPropertiesForm_Fathom)(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_AnalysisFluid, Sub(F)
+                                         Shown = F.TXT_Temperature.Text
+                                         F.TXT_Temperature.Text = "40"
+                                         F.BTN_Cancel.PerformClick()
+                                     End Sub)
+                Assert.Equal(85.0!, CInt(Shown))
+                Assert.Equal(85.0!, CodeBase.COMPDATA.SystemData.Temperature)
+                ' No message on the way (the window itself may be seen by the session's guard).
+                Assert.DoesNotContain(mSession.DialogsShown.Skip(DialogsBefore), Function(D) D.StartsWith(CodeBase.GlobalMod.AFTAppName & ":"))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ASolutionToleranceAcceptedIsKept()
+        mSession.Run(
+            Sub()
+                Dim DialogsBefore As Integer = mSession.DialogsShown.Count
+                Dim Shown As String = ""
+                ' The relative change is checked; the absolute tolerance, unused, stays 0.
+                OpenWindow(Of CodeBase.SolutionControlForm)(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_AnalysisSolution,
+                                                            Sub(F)
+                                                                F.CMB_FlowType.SelectedIndex = 1
+                                                                F.TXT_AbsFlow.Text = "0"
+                                                                F.TXT_RelFlow.Text = "0.0002"
+                                                                F.BTN_OK.PerformClick()
+                                                            End Sub)
+                OpenWindow(Of CodeBase.SolutionControlForm)(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_AnalysisSolution,
+                                                            Sub(F)
+                                                                Shown = F.TXT_RelFlow.Text
+                                                                F.BTN_Cancel.PerformClick()
+                                                            End Sub)
+                Assert.Equal(0.0002!, CodeBase.COMPDATA.SolutionData.RelFlow)
+                Assert.Equal(0.0002!, CSng(Shown))
+                Assert.DoesNotContain(mSession.DialogsShown.Skip(DialogsBefore), Function(D) D.StartsWith(CodeBase.GlobalMod.AFTAppName & ":"))
+            End Sub)
+    End Sub
+
+    ' The number checks as the settings windows call them: a minimum kept with 1 (0 allowed) or
+    ' 0 (0 refused), no maximum with 2.
+    <Fact>
+    Public Sub TheNumberChecksTakeTheKindsTheWindowsPass()
+        mSession.Run(
+            Sub()
+                Dim Box As New System.Windows.Forms.TextBox
+                Dim Check = Function(Text As String, MinKind As Integer, Max As Single, MaxKind As Integer) As Boolean
+                                Dim Failed As Boolean = False
+                                Box.Text = Text
+                                CodeBase.CommonControls.CheckParameterMagnitude(Box, "Value", 0, MinKind, Max, MaxKind, Failed)
+                                Return Failed
+                            End Function
+                Assert.False(Check("4000", 1, 1, 2))
+                Assert.False(Check("0", 1, 0, 2))
+                Assert.True(Check("-1", 1, 0, 2))
+                Assert.True(Check("0", 0, 0, 2))
+                Assert.False(Check("2300", 1, 4000, 1))
+                Assert.True(Check("5000", 1, 4000, 1))
+            End Sub)
+    End Sub
+
+End Class
