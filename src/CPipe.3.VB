@@ -236,7 +236,7 @@ PropErr:
             If Index < 0 Or Index > CType(mGoPipe.RealLink, GoStroke).PointsCount Then
                 Xwksp = 0
             Else
-                Xwksp = XActual(Index)
+                Xwksp = mvarX(Index)
             End If
             Exit Property
 PropErr:
@@ -245,7 +245,7 @@ PropErr:
         Set(ByVal Value As Single)
             If EXE_Mode Then On Error GoTo PropErr
             If Index > 0 And Index <= CType(mGoPipe.RealLink, GoStroke).PointsCount Then
-                XActual(Index) = Value
+                mvarX(Index) = Value
             End If
             Exit Property
 PropErr:

@@ -386,6 +386,7 @@ Friend Class WorkspaceForm
         ElseIf e.Button = MouseButtons.Left And ToolboxPipe.Checked Then
             mDrawingPipe = True
             mPipeStart = DiagramWS.ConvertViewToDoc(e.Location)
+            DiagramWS.Tool = New PipeDrawingTool(DiagramWS)
         ElseIf e.Button = MouseButtons.Right Then
             ToolTipPropertiesShown = False
             mRightDownPoint = e.Location
@@ -410,6 +411,19 @@ Friend Class WorkspaceForm
             If Math.Abs(PipeEnd.X - mPipeStart.X) + Math.Abs(PipeEnd.Y - mPipeStart.Y) > 8 Then AddPipeFromToolbox(mPipeStart, PipeEnd)
         End If
     End Sub
+
+    ' Holds the diagram's mouse while a pipe is drawn, so the junction under the mouse is not moved.
+    Private Class PipeDrawingTool
+        Inherits GoTool
+
+        Public Sub New(ByVal View As GoView)
+            MyBase.New(View)
+        End Sub
+
+        Public Overrides Sub DoMouseUp()
+            StopTool()
+        End Sub
+    End Class
 
     ''' <summary>Adds a straight pipe between two points; the automatic connection joins its ends to the junctions there.</summary>
     Private Sub AddPipeFromToolbox(ByVal FromPoint As PointF, ByVal ToPoint As PointF)
