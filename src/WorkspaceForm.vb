@@ -438,10 +438,11 @@ Friend Class WorkspaceForm
             .UpdateTagOnly(NewTag)
             CType(.GoPipe.RealLink, GoStroke).AddPoint(FromPoint)
             CType(.GoPipe.RealLink, GoStroke).AddPoint(ToPoint)
+            ' The label leaves its unset place far off before the pipe joins the document.
+            .UpdateLabel(True)
             DiagramWS.Document.Add(.GoPipe)
             .GoPipe.AFTPipe = PipeObj(MaxPipeIndex)
             DiagramWS.Document.LinksLayer.MoveBefore(Nothing, .GoPipe)
-            .UpdateLabel(True)
         End With
         Call COMPDATA.AutoConnectAll(True)
         Call WORKMOD.PipeChangeEffect(MaxPipeIndex)

@@ -1,0 +1,58 @@
+Option Compare Text
+
+Imports System.Reflection
+
+' The Workspace: junctions placed from the toolbox and a pipe drawn between them, in the running
+' program, as the toolbox buttons and the Pipe Drawing Tool call the program's routines.
+<Collection("Program")>
+Public Class WorkspaceTests
+
+    Private ReadOnly mSession As ProgramSession
+
+    Public Sub New(ByVal Session As ProgramSession)
+        mSession = Session
+    End Sub
+
+    <Fact>
+    Public Sub TwoJunctionsFromTheToolboxJoinedByAPipe()
+        mSession.Run(
+            Sub()
+                Dim Workspace As CodeBase.WorkspaceForm = CodeBase.GlobalMod.FORMWorkspace
+                Dim DialogsBefore As Integer = mSession.DialogsShown.Count
+                Dim FirstJct As Integer = CodeBase.GlobalMod.MaxJctIndex + 1
+                Dim FirstPipe As Integer = CodeBase.GlobalMod.MaxPipeIndex + 1
+
+                ' A reservoir, moved aside, then an assigned pressure (its icon carries a letter).
+                Workspace.IMG_Toolbox(CodeBase.GlobalMod.JunctionTypeEnum.RESERVOIR).PerformClick()
+                Dim Upstream As CodeBase.CJctCommon = CodeBase.GlobalMod.JctObj(FirstJct)
+                Upstream.GoJunction.Center = New PointF(Upstream.GoJunction.Center.X + 200, Upstream.GoJunction.Center.Y)
+                Workspace.IMG_Toolbox(CodeBase.GlobalMod.JunctionTypeEnum.PRESSURE_KNOWN).PerformClick()
+                Dim Downstream As CodeBase.CJctCommon = CodeBase.GlobalMod.JctObj(FirstJct + 1)
+
+                Assert.Equal(FirstJct + 1, CodeBase.GlobalMod.MaxJctIndex)
+                Assert.Equal(CInt(CodeBase.GlobalMod.JunctionTypeEnum.RESERVOIR), Upstream.JctType)
+                Assert.Equal(CInt(CodeBase.GlobalMod.JunctionTypeEnum.PRESSURE_KNOWN), Downstream.JctType)
+                Assert.NotEqual(Upstream.Number, Downstream.Number)
+
+                ' The Pipe Drawing Tool's stroke, from the reservoir to the assigned pressure.
+                Dim AddPipe As MethodInfo = GetType(CodeBase.WorkspaceForm).GetMethod("AddPipeFromToolbox", BindingFlags.NonPublic Or BindingFlags.Instance)
+                AddPipe.Invoke(Workspace, New Object() {Upstream.GoJunction.Center, Downstream.GoJunction.Center})
+
+                Assert.Equal(FirstPipe, CodeBase.GlobalMod.MaxPipeIndex)
+                Dim Pipe As CodeBase.CPipe = CodeBase.GlobalMod.PipeObj(FirstPipe)
+                Assert.Equal(Upstream.Number, Pipe.UpstreamJctLabel)
+                Assert.Equal(Downstream.Number, Pipe.DownstreamJctLabel)
+
+                ' The pipe window works on a copy and copies it back on OK: the pipe keeps its
+                ' place on the workspace.
+                Dim Copy As New CodeBase.CPipe
+                Copy.ThisIsATempObj = True
+                Copy.CopyMeFrom(Pipe, 1)
+                Pipe.CopyMeFrom(Copy, 2)
+                Assert.Equal(Upstream.GoJunction.Center, Pipe.PointStart)
+                Assert.Equal(Downstream.GoJunction.Center, Pipe.PointEnd)
+                Assert.Empty(mSession.DialogsShown.Skip(DialogsBefore))
+            End Sub)
+    End Sub
+
+End Class
