@@ -16,8 +16,10 @@ Partial Module WORKMOD
             .TS_Toolbox.SuspendLayout()
             For I = 1 To 29
                 Dim b As ToolStripButton = .IMG_Toolbox(I)
-                b.Visible = IsJctTypeValidForApp(I) AndAlso ToolboxData(I).Position > 0
-                If Not b.Visible Then Continue For
+                ' Read back, Visible is False while the toolbox is not on screen, so the set value is kept.
+                Dim InUse As Boolean = IsJctTypeValidForApp(I) AndAlso ToolboxData(I).Position > 0
+                b.Visible = InUse
+                If Not InUse Then Continue For
                 Try
                     b.Image = JUNCTION.GetJunctionIcon(CType(I, JunctionTypeEnum), ToolboxData(I).UserDefaultIcon, ToolboxData(I).UserDefaultRotation, ToolboxData(I).UserDefaultColor, False)
                 Catch ex As Exception

@@ -1,6 +1,7 @@
 Option Compare Text
 
 Imports System.Reflection
+Imports System.Windows.Forms
 
 ' The Workspace: junctions placed from the toolbox and a pipe drawn between them, in the running
 ' program, as the toolbox buttons and the Pipe Drawing Tool call the program's routines.
@@ -11,6 +12,26 @@ Public Class WorkspaceTests
 
     Public Sub New(ByVal Session As ProgramSession)
         mSession = Session
+    End Sub
+
+    <Fact>
+    Public Sub TheToolboxShowsTheProgramsJunctionKindsInTheirOrder()
+        mSession.Run(
+            Sub()
+                Dim Items As ToolStripItemCollection = CodeBase.GlobalMod.FORMWorkspace.TS_Toolbox.Items
+                Dim Buttons As List(Of ToolStripButton) = CodeBase.GlobalMod.FORMWorkspace.IMG_Toolbox
+                Dim I As Integer
+                Dim Shown As New SortedList(Of Integer, Integer)
+                For I = 1 To 29
+                    Assert.Equal(CodeBase.VERSION.IsJctTypeValidForApp(I), Buttons(I).Available)
+                    If Buttons(I).Available Then
+                        Assert.NotNull(Buttons(I).Image)
+                        Shown.Add(CodeBase.COMPDATA.ToolboxData(I).Position, Items.IndexOf(Buttons(I)))
+                    End If
+                Next I
+                ' By position: the three-way valve (12) comes before the orifice (14).
+                Assert.Equal(Shown.Values.OrderBy(Function(Index) Index), Shown.Values)
+            End Sub)
     End Sub
 
     <Fact>
