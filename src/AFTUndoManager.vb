@@ -95,6 +95,8 @@ Public Class AFTUndoManager
     Public Overrides Function EndTransaction(ByVal commit As Boolean, ByVal tname As String, ByVal pname As String) As Boolean
         If tname = "Relink" Or tname = "Move Selection" Or tname = "Resize" Then
             FORMWorkspace.UndoFlag = editEnum.EditGO
+            ' A new edit is undone next, not redone.
+            FORMWorkspace.RedoFlag = False
             FORMWorkspace.SelectionMoved = True
             Return MyBase.EndTransaction(commit, "Move Selection", "Move Selection")
 

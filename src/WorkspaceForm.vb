@@ -295,16 +295,16 @@ Friend Class WorkspaceForm
         Call FORMMDI.UpdateStatusBarObjectInfo(True)
     End Sub
 
+    ' A move is committed (and SelectionMoved set) when the dragging ends, after the diagram's
+    ' SelectionMoved event; the model takes it here, once the gesture is over.
     Private Sub DiagramWS_SelectionFinished(ByVal sender As Object, ByVal e As System.EventArgs) Handles DiagramWS.SelectionFinished
         SelectionArraysUpdate(DiagramWS, 0)
+        If SelectionMoved Then
+            SelectionMoved = False
+            Call WORKMOD.SelectionMoved(DiagramWS)
+        End If
         UpdateSelectionCount()
         Call WORKMOD.UpdateEditMenus()
-    End Sub
-
-    Private Sub DiagramWS_SelectionMoved(ByVal sender As Object, ByVal e As System.EventArgs) Handles DiagramWS.SelectionMoved
-        If Not SelectionMoved Then Exit Sub
-        SelectionMoved = False
-        Call WORKMOD.SelectionMoved(DiagramWS)
     End Sub
 
 #End Region

@@ -76,4 +76,23 @@ Public Class WorkspaceTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub AMoveAfterAnUndoIsUndoneNext()
+        mSession.Run(
+            Sub()
+                Dim Workspace As CodeBase.WorkspaceForm = CodeBase.GlobalMod.FORMWorkspace
+                Workspace.IMG_Toolbox(CodeBase.GlobalMod.JunctionTypeEnum.BRANCH).PerformClick()
+                Dim Jct As CodeBase.CJctCommon = CodeBase.GlobalMod.JctObj(CodeBase.GlobalMod.MaxJctIndex)
+                Dim Before As PointF = Jct.GoJunction.Center
+                ' As after Edit > Undo, then a move as the diagram's dragging commits it.
+                Workspace.RedoFlag = True
+                Workspace.DiagramWS.StartTransaction()
+                Jct.GoJunction.Center = New PointF(Before.X + 50, Before.Y + 30)
+                Workspace.DiagramWS.FinishTransaction("Move Selection")
+
+                CodeBase.WORKMOD.WorkspaceUndo(Workspace.DiagramWS)
+                Assert.Equal(Before, Jct.GoJunction.Center)
+            End Sub)
+    End Sub
+
 End Class
