@@ -305,6 +305,8 @@ Friend Class WorkspaceForm
         End If
         UpdateSelectionCount()
         Call WORKMOD.UpdateEditMenus()
+        ' Cut, Copy and Delete follow the selection.
+        Call WORKMOD.UpdateStaticEditMenus()
     End Sub
 
 #End Region
