@@ -295,16 +295,18 @@ Friend Class WorkspaceForm
         Call FORMMDI.UpdateStatusBarObjectInfo(True)
     End Sub
 
+    ' A move is committed (and SelectionMoved set) when the dragging ends, after the diagram's
+    ' SelectionMoved event; the model takes it here, once the gesture is over.
     Private Sub DiagramWS_SelectionFinished(ByVal sender As Object, ByVal e As System.EventArgs) Handles DiagramWS.SelectionFinished
         SelectionArraysUpdate(DiagramWS, 0)
+        If SelectionMoved Then
+            SelectionMoved = False
+            Call WORKMOD.SelectionMoved(DiagramWS)
+        End If
         UpdateSelectionCount()
         Call WORKMOD.UpdateEditMenus()
-    End Sub
-
-    Private Sub DiagramWS_SelectionMoved(ByVal sender As Object, ByVal e As System.EventArgs) Handles DiagramWS.SelectionMoved
-        If Not SelectionMoved Then Exit Sub
-        SelectionMoved = False
-        Call WORKMOD.SelectionMoved(DiagramWS)
+        ' Cut, Copy and Delete follow the selection.
+        Call WORKMOD.UpdateStaticEditMenus()
     End Sub
 
 #End Region
@@ -386,6 +388,7 @@ Friend Class WorkspaceForm
         ElseIf e.Button = MouseButtons.Left And ToolboxPipe.Checked Then
             mDrawingPipe = True
             mPipeStart = DiagramWS.ConvertViewToDoc(e.Location)
+            DiagramWS.Tool = New PipeDrawingTool(DiagramWS)
         ElseIf e.Button = MouseButtons.Right Then
             ToolTipPropertiesShown = False
             mRightDownPoint = e.Location
@@ -411,6 +414,19 @@ Friend Class WorkspaceForm
         End If
     End Sub
 
+    ' Holds the diagram's mouse while a pipe is drawn, so the junction under the mouse is not moved.
+    Private Class PipeDrawingTool
+        Inherits GoTool
+
+        Public Sub New(ByVal View As GoView)
+            MyBase.New(View)
+        End Sub
+
+        Public Overrides Sub DoMouseUp()
+            StopTool()
+        End Sub
+    End Class
+
     ''' <summary>Adds a straight pipe between two points; the automatic connection joins its ends to the junctions there.</summary>
     Private Sub AddPipeFromToolbox(ByVal FromPoint As PointF, ByVal ToPoint As PointF)
         If Not WORKMOD.OKToAddNewPipe() Then Exit Sub
@@ -424,10 +440,11 @@ Friend Class WorkspaceForm
             .UpdateTagOnly(NewTag)
             CType(.GoPipe.RealLink, GoStroke).AddPoint(FromPoint)
             CType(.GoPipe.RealLink, GoStroke).AddPoint(ToPoint)
+            ' The label leaves its unset place far off before the pipe joins the document.
+            .UpdateLabel(True)
             DiagramWS.Document.Add(.GoPipe)
             .GoPipe.AFTPipe = PipeObj(MaxPipeIndex)
             DiagramWS.Document.LinksLayer.MoveBefore(Nothing, .GoPipe)
-            .UpdateLabel(True)
         End With
         Call COMPDATA.AutoConnectAll(True)
         Call WORKMOD.PipeChangeEffect(MaxPipeIndex)

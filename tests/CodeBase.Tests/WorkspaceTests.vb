@@ -1,0 +1,98 @@
+Option Compare Text
+
+Imports System.Reflection
+Imports System.Windows.Forms
+
+' The Workspace: junctions placed from the toolbox and a pipe drawn between them, in the running
+' program, as the toolbox buttons and the Pipe Drawing Tool call the program's routines.
+<Collection("Program")>
+Public Class WorkspaceTests
+
+    Private ReadOnly mSession As ProgramSession
+
+    Public Sub New(ByVal Session As ProgramSession)
+        mSession = Session
+    End Sub
+
+    <Fact>
+    Public Sub TheToolboxShowsTheProgramsJunctionKindsInTheirOrder()
+        mSession.Run(
+            Sub()
+                Dim Items As ToolStripItemCollection = CodeBase.GlobalMod.FORMWorkspace.TS_Toolbox.Items
+                Dim Buttons As List(Of ToolStripButton) = CodeBase.GlobalMod.FORMWorkspace.IMG_Toolbox
+                Dim I As Integer
+                Dim Shown As New SortedList(Of Integer, Integer)
+                For I = 1 To 29
+                    Assert.Equal(CodeBase.VERSION.IsJctTypeValidForApp(I), Buttons(I).Available)
+                    If Buttons(I).Available Then
+                        Assert.NotNull(Buttons(I).Image)
+                        Shown.Add(CodeBase.COMPDATA.ToolboxData(I).Position, Items.IndexOf(Buttons(I)))
+                    End If
+                Next I
+                ' By position: the three-way valve (12) comes before the orifice (14).
+                Assert.Equal(Shown.Values.OrderBy(Function(Index) Index), Shown.Values)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TwoJunctionsFromTheToolboxJoinedByAPipe()
+        mSession.Run(
+            Sub()
+                Dim Workspace As CodeBase.WorkspaceForm = CodeBase.GlobalMod.FORMWorkspace
+                Dim DialogsBefore As Integer = mSession.DialogsShown.Count
+                Dim FirstJct As Integer = CodeBase.GlobalMod.MaxJctIndex + 1
+                Dim FirstPipe As Integer = CodeBase.GlobalMod.MaxPipeIndex + 1
+
+                ' A reservoir, moved aside, then an assigned pressure (its icon carries a letter).
+                Workspace.IMG_Toolbox(CodeBase.GlobalMod.JunctionTypeEnum.RESERVOIR).PerformClick()
+                Dim Upstream As CodeBase.CJctCommon = CodeBase.GlobalMod.JctObj(FirstJct)
+                Upstream.GoJunction.Center = New PointF(Upstream.GoJunction.Center.X + 200, Upstream.GoJunction.Center.Y)
+                Workspace.IMG_Toolbox(CodeBase.GlobalMod.JunctionTypeEnum.PRESSURE_KNOWN).PerformClick()
+                Dim Downstream As CodeBase.CJctCommon = CodeBase.GlobalMod.JctObj(FirstJct + 1)
+
+                Assert.Equal(FirstJct + 1, CodeBase.GlobalMod.MaxJctIndex)
+                Assert.Equal(CInt(CodeBase.GlobalMod.JunctionTypeEnum.RESERVOIR), Upstream.JctType)
+                Assert.Equal(CInt(CodeBase.GlobalMod.JunctionTypeEnum.PRESSURE_KNOWN), Downstream.JctType)
+                Assert.NotEqual(Upstream.Number, Downstream.Number)
+
+                ' The Pipe Drawing Tool's stroke, from the reservoir to the assigned pressure.
+                Dim AddPipe As MethodInfo = GetType(CodeBase.WorkspaceForm).GetMethod("AddPipeFromToolbox", BindingFlags.NonPublic Or BindingFlags.Instance)
+                AddPipe.Invoke(Workspace, New Object() {Upstream.GoJunction.Center, Downstream.GoJunction.Center})
+
+                Assert.Equal(FirstPipe, CodeBase.GlobalMod.MaxPipeIndex)
+                Dim Pipe As CodeBase.CPipe = CodeBase.GlobalMod.PipeObj(FirstPipe)
+                Assert.Equal(Upstream.Number, Pipe.UpstreamJctLabel)
+                Assert.Equal(Downstream.Number, Pipe.DownstreamJctLabel)
+
+                ' The pipe window works on a copy and copies it back on OK: the pipe keeps its
+                ' place on the workspace.
+                Dim Copy As New CodeBase.CPipe
+                Copy.ThisIsATempObj = True
+                Copy.CopyMeFrom(Pipe, 1)
+                Pipe.CopyMeFrom(Copy, 2)
+                Assert.Equal(Upstream.GoJunction.Center, Pipe.PointStart)
+                Assert.Equal(Downstream.GoJunction.Center, Pipe.PointEnd)
+                Assert.Empty(mSession.DialogsShown.Skip(DialogsBefore))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AMoveAfterAnUndoIsUndoneNext()
+        mSession.Run(
+            Sub()
+                Dim Workspace As CodeBase.WorkspaceForm = CodeBase.GlobalMod.FORMWorkspace
+                Workspace.IMG_Toolbox(CodeBase.GlobalMod.JunctionTypeEnum.BRANCH).PerformClick()
+                Dim Jct As CodeBase.CJctCommon = CodeBase.GlobalMod.JctObj(CodeBase.GlobalMod.MaxJctIndex)
+                Dim Before As PointF = Jct.GoJunction.Center
+                ' As after Edit > Undo, then a move as the diagram's dragging commits it.
+                Workspace.RedoFlag = True
+                Workspace.DiagramWS.StartTransaction()
+                Jct.GoJunction.Center = New PointF(Before.X + 50, Before.Y + 30)
+                Workspace.DiagramWS.FinishTransaction("Move Selection")
+
+                CodeBase.WORKMOD.WorkspaceUndo(Workspace.DiagramWS)
+                Assert.Equal(Before, Jct.GoJunction.Center)
+            End Sub)
+    End Sub
+
+End Class
