@@ -361,6 +361,8 @@ Partial Class MDI_Form
     '
     Public Sub MNU_Edit()
         If MenuIndex <> PrimaryWindowActive Then ChangeMenus(PrimaryWindowActive)
+        ' The clipboard and the selection may have changed since the menus were set.
+        UpdateStaticEditMenus()
 
         'Make sure the Master Draw Toolbar is disabled
         If (PrimaryWindowActive = PrimaryWindowEnum.WORKSPACE_WINDOW) Then Call SetDrawToolsToUp()

@@ -299,6 +299,7 @@ Friend Class WorkspaceForm
         SelectionArraysUpdate(DiagramWS, 0)
         UpdateSelectionCount()
         Call WORKMOD.UpdateEditMenus()
+        Call WORKMOD.UpdateStaticEditMenus()
     End Sub
 
     Private Sub DiagramWS_SelectionMoved(ByVal sender As Object, ByVal e As System.EventArgs) Handles DiagramWS.SelectionMoved

@@ -1,0 +1,66 @@
+Option Compare Text
+
+' The File menu's job: a new model, a junction from the toolbox and a pipe drawn to it, saved,
+' a new model again, and the saved file opened.
+<Collection("Program")>
+Public Class FileJobTests
+
+    Private ReadOnly mSession As ProgramSession
+
+    Public Sub New(ByVal Session As ProgramSession)
+        mSession = Session
+    End Sub
+
+    <Fact>
+    Public Sub NewSaveOpenKeepsTheJunctionAndThePipe()
+        mSession.Run(
+            Sub()
+                Dim FileName As String = IO.Path.Combine(mSession.TempDir, "FileJob.psm")
+                CodeBase.GlobalMod.ModelSavedFlag = True
+                CodeBase.GlobalMod.FORMMDI.MNU_FileNew()
+                Assert.Equal(0, CodeBase.GlobalMod.MaxJctIndex)
+
+                ' A bend from the toolbox, then a pipe drawn from the left to it, on grid points (an
+                ' opened junction is snapped to the grid).
+                CodeBase.GlobalMod.FORMWorkspace.IMG_Toolbox(6).PerformClick()
+                Assert.Equal(1, CodeBase.GlobalMod.MaxJctIndex)
+                With CodeBase.GlobalMod.JctObj(1)
+                    .Name = "Elbow A"
+                    .GoJunction.Center = New PointF(384, 288)
+                End With
+                Dim AddPipe As Reflection.MethodInfo = GetType(CodeBase.WorkspaceForm).GetMethod("AddPipeFromToolbox", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                AddPipe.Invoke(CodeBase.GlobalMod.FORMWorkspace, New Object() {New PointF(192, 288), New PointF(384, 288)})
+                Assert.Equal(1, CodeBase.GlobalMod.MaxPipeIndex)
+                CodeBase.GlobalMod.PipeObj(1).Name = "Line A"
+                Dim JctNumber As Integer = CodeBase.GlobalMod.JctObj(1).Number
+                Dim PipeNumber As Integer = CodeBase.GlobalMod.PipeObj(1).Number
+
+                CodeBase.GlobalMod.ProjectPathName = FileName
+                CodeBase.GlobalMod.ProjectName = "FileJob.psm"
+                CodeBase.Dialog.SaveProjectDialog(False)
+                CodeBase.GlobalMod.FORMMDI.MNU_FileNew()
+                Assert.Equal(0, CodeBase.GlobalMod.MaxJctIndex)
+                Assert.Equal(0, CodeBase.GlobalMod.MaxPipeIndex)
+
+                CodeBase.GlobalMod.ProjectPathName = FileName
+                Dim DialogsBefore As Integer = mSession.DialogsShown.Count
+                CodeBase.Dialog.OpenNamedBuildFile()
+                Assert.Empty(mSession.DialogsShown.Skip(DialogsBefore))
+                Assert.Equal(1, CodeBase.GlobalMod.MaxJctIndex)
+                Assert.Equal(1, CodeBase.GlobalMod.MaxPipeIndex)
+                With CodeBase.GlobalMod.JctObj(1)
+                    Assert.Equal(JctNumber, .Number)
+                    Assert.Equal("Elbow A", .Name)
+                    Assert.Equal(384.0F, .CenterX, 1)
+                    Assert.Equal(288.0F, .CenterY, 1)
+                End With
+                With CodeBase.GlobalMod.PipeObj(1)
+                    Assert.Equal(PipeNumber, .Number)
+                    Assert.Equal("Line A", .Name)
+                    Assert.Equal(New PointF(192, 288), .GoPipe.RealLink.GetPoint(0))
+                    Assert.Equal(New PointF(384, 288), .GoPipe.RealLink.GetPoint(1))
+                End With
+            End Sub)
+    End Sub
+
+End Class
