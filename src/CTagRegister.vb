@@ -101,10 +101,20 @@ Friend Class CTagRegister
         Return MaxTag + 1
     End Function
 
-    ' A tag no other scenario holds, or one the current scenario holds already.
+    ' A tag no other scenario holds, or one the current scenario holds already and no second
+    ' object there has.
     Public Function IsTagOKToUse(ByVal Tag As Integer) As Boolean
         Dim i As Integer = NodeIndex(Tag)
         If i = 0 Then Return True
+        Dim Holders As Integer = 0
+        For j As Integer = 1 To IIf(mvarObjType = 1, MaxJctIndex, MaxPipeIndex)
+            If mvarObjType = 1 Then
+                If JctObj(j).Number = Tag Then Holders = Holders + 1
+            ElseIf PipeObj(j).Number = Tag Then
+                Holders = Holders + 1
+            End If
+        Next j
+        If Holders > 1 Then Return False
         With mvarNodes(i - 1)
             Return .NumScenarios = .NumDeleted Or .IsTagInCurrentScenario
         End With

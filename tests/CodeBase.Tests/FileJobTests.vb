@@ -63,4 +63,23 @@ Public Class FileJobTests
             End Sub)
     End Sub
 
+    ' Edit > Copy and Paste of a junction: the copy gets a number of its own.
+    <Fact>
+    Public Sub APastedJunctionTakesANewNumber()
+        mSession.Run(
+            Sub()
+                CodeBase.GlobalMod.ModelSavedFlag = True
+                CodeBase.GlobalMod.FORMMDI.MNU_FileNew()
+                CodeBase.GlobalMod.FORMWorkspace.IMG_Toolbox(6).PerformClick()
+                With CodeBase.GlobalMod.FORMWorkspace
+                    .DiagramWS.Selection.Add(CodeBase.GlobalMod.JctObj(1).GoJunction.Image)
+                    .SelectionArraysUpdate(.DiagramWS, 0)
+                End With
+                CodeBase.GlobalMod.FORMMDI.MNU_EditCopy()
+                CodeBase.GlobalMod.FORMMDI.MNU_EditPaste(CodeBase.WORKMOD.ProcessClipStrOffsetEnum.AvailableSpace)
+                Assert.Equal(2, CodeBase.GlobalMod.MaxJctIndex)
+                Assert.NotEqual(CodeBase.GlobalMod.JctObj(1).Number, CodeBase.GlobalMod.JctObj(2).Number)
+            End Sub)
+    End Sub
+
 End Class
