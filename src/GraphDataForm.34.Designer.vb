@@ -10,6 +10,8 @@ Partial Friend Class GraphDataForm
     ' in a scrolling panel of the first page, in the order they are declared.
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
+        Me.mnuSeparator = New System.Windows.Forms.ToolStripSeparator()
+        Me.mnuGenerateToCSVFile = New System.Windows.Forms.ToolStripMenuItem()
         Me.txt_TransientJunctionsStartTime = New System.Windows.Forms.TextBox()
         Me.pnl_TransientJunctionsTimeFrame = New System.Windows.Forms.Panel()
         Me.btn_TransientJunctionsRemoveJunction = New System.Windows.Forms.Button()
