@@ -700,6 +700,8 @@ Partial Class MDI_Form
     '
     Public Sub MNU_File()
         If MenuIndex <> PrimaryWindowActive Then ChangeMenus(PrimaryWindowActive)
+        ' The recent files read at start-up are listed before any model is opened.
+        Call Update_LastFileOnMenus()
 
         'Make sure the Master Draw Toolbar is disabled
         If (PrimaryWindowActive = PrimaryWindowEnum.WORKSPACE_WINDOW) Then Call SetDrawToolsToUp()
