@@ -413,9 +413,9 @@ ErrorHandler:
     Dim LastSlashNum As Integer = 0
 
     ' Starts one before the end, so a trailing "\" or ":" is kept in the result, e.g. "C:\A\"
-    ' gives "A\". With no separator the whole string is returned.
+    ' gives "A\". With no separator the whole string is returned. A "/" separates as "\" does.
     For ptrReversed = FileStringLength - 1 To 1 Step -1
-      If Mid(FullPath, ptrReversed, 1) = "\" Or Mid(FullPath, ptrReversed, 1) = ":" Then
+      If Mid(FullPath, ptrReversed, 1) = "\" Or Mid(FullPath, ptrReversed, 1) = "/" Or Mid(FullPath, ptrReversed, 1) = ":" Then
         LastSlashNum = ptrReversed
         Exit For
       End If

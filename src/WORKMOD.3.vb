@@ -480,9 +480,9 @@ Partial Module WORKMOD
         GlobalMod.ProjectName = Trim(GlobalMod.ProjectName)
         'THIS LOGIC SHOULD BE COMMON WITH Create_Workspace_Names
         GlobalMod.ProjectName = StripQuotes(GlobalMod.ProjectName)
-        ' A drive-letter path like "C:\..." or a UNC path "\\..." is used as given; anything else
-        ' is resolved through BuildFilePath.
-        If Mid(GlobalMod.ProjectName, 2, 2) = ":\" Then
+        ' A drive-letter path like "C:\...", a UNC path "\\..." or a "/" path is used as given;
+        ' anything else is resolved through BuildFilePath.
+        If Mid(GlobalMod.ProjectName, 2, 2) = ":\" Or Left(GlobalMod.ProjectName, 1) = "/" Then
             GlobalMod.ProjectPathName = GlobalMod.ProjectName
         ElseIf Left(GlobalMod.ProjectName, 2) = "\\" Then
             GlobalMod.ProjectPathName = GlobalMod.ProjectName
@@ -491,7 +491,7 @@ Partial Module WORKMOD
         End If
         '  We don't need to uppercase them
         SlashIndex = Len(GlobalMod.ProjectPathName)
-        Do While Mid(GlobalMod.ProjectPathName, SlashIndex, 1) <> "\"
+        Do While Mid(GlobalMod.ProjectPathName, SlashIndex, 1) <> "\" And Mid(GlobalMod.ProjectPathName, SlashIndex, 1) <> "/"
             SlashIndex = SlashIndex - 1
         Loop
         GlobalMod.ProjectName = Right(GlobalMod.ProjectPathName, Len(GlobalMod.ProjectPathName) - SlashIndex)

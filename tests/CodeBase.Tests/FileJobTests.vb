@@ -82,4 +82,29 @@ Public Class FileJobTests
             End Sub)
     End Sub
 
+    ' File > recent file 1, a path as the file dialog gives it here (with "/").
+    <Fact>
+    Public Sub ARecentFileOpens()
+        Dim WorkDir As String = Environment.CurrentDirectory
+        Try
+            mSession.Run(
+                Sub()
+                    Dim FileName As String = IO.Path.Combine(mSession.TempDir, "Recent.psm")
+                    CodeBase.GlobalMod.ModelSavedFlag = True
+                    CodeBase.GlobalMod.FORMMDI.MNU_FileNew()
+                    CodeBase.GlobalMod.FORMWorkspace.IMG_Toolbox(6).PerformClick()
+                    CodeBase.GlobalMod.ProjectPathName = FileName
+                    CodeBase.GlobalMod.ProjectName = "Recent.psm"
+                    CodeBase.Dialog.SaveProjectDialog(False)
+                    CodeBase.GlobalMod.FORMMDI.MNU_FileNew()
+                    CodeBase.GlobalMod.LastFile(1) = FileName
+                    CodeBase.GlobalMod.FORMMDI.MNU_FilePrevious(1)
+                    Assert.Equal(FileName, CodeBase.GlobalMod.ProjectPathName)
+                    Assert.Equal(1, CodeBase.GlobalMod.MaxJctIndex)
+                End Sub)
+        Finally
+            Environment.CurrentDirectory = WorkDir
+        End Try
+    End Sub
+
 End Class
