@@ -664,6 +664,8 @@ Partial Friend Class GraphDataForm
         Me.lbl_ProfileDesignAlert.Name = "lbl_ProfileDesignAlert"
         Flow.Controls.Add(Me.lbl_ProfileDesignAlert)
         Me.cmb_ProfilePathType.Name = "cmb_ProfilePathType"
+        Me.cmb_ProfilePathType.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmb_ProfilePathType.Items.AddRange(New Object() {"Pipes", "Groups"})
         Flow.Controls.Add(Me.cmb_ProfilePathType)
         Me.cmb_ProfileMaxMin.Name = "cmb_ProfileMaxMin"
         Flow.Controls.Add(Me.cmb_ProfileMaxMin)
@@ -684,6 +686,8 @@ Partial Friend Class GraphDataForm
         Me.lbl_GradelineDesignAlert.Name = "lbl_GradelineDesignAlert"
         Flow.Controls.Add(Me.lbl_GradelineDesignAlert)
         Me.cmb_GradelinePathType.Name = "cmb_GradelinePathType"
+        Me.cmb_GradelinePathType.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmb_GradelinePathType.Items.AddRange(New Object() {"Pipes", "Groups"})
         Flow.Controls.Add(Me.cmb_GradelinePathType)
         Me.lbl_GradelineParametersDDLeft.Name = "lbl_GradelineParametersDDLeft"
         Flow.Controls.Add(Me.lbl_GradelineParametersDDLeft)
