@@ -668,6 +668,8 @@ Partial Friend Class GraphDataForm
         Me.cmb_ProfilePathType.Items.AddRange(New Object() {"Pipes", "Groups"})
         Flow.Controls.Add(Me.cmb_ProfilePathType)
         Me.cmb_ProfileMaxMin.Name = "cmb_ProfileMaxMin"
+        Me.cmb_ProfileMaxMin.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmb_ProfileMaxMin.Items.AddRange(New Object() {"None", "Maximum and Minimum", "Maximum", "Minimum"})
         Flow.Controls.Add(Me.cmb_ProfileMaxMin)
         Me.lbl_GradelinePathType.Name = "lbl_GradelinePathType"
         Flow.Controls.Add(Me.lbl_GradelinePathType)
