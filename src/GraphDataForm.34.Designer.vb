@@ -1191,6 +1191,16 @@ Partial Friend Class GraphDataForm
         Me.mnu_Generate.Items.Add(Me.mnuGenerate)
         Me.tab_Specs.Name = "tab_Specs"
         Me.tab_Specs.Dock = System.Windows.Forms.DockStyle.Fill
+        ' The pages stand in the order of formusageEnum, which the page index selects.
+        Me.tab_PvS.Name = "tab_PvS"
+        Me.tab_PvS.Text = "tab_PvS"
+        Me.tab_Specs.TabPages.Add(Me.tab_PvS)
+        Me.tab_SystemCurve.Name = "tab_SystemCurve"
+        Me.tab_SystemCurve.Text = "tab_SystemCurve"
+        Me.tab_Specs.TabPages.Add(Me.tab_SystemCurve)
+        Me.tab_TransientPipe.Name = "tab_TransientPipe"
+        Me.tab_TransientPipe.Text = "tab_TransientPipe"
+        Me.tab_Specs.TabPages.Add(Me.tab_TransientPipe)
         Me.tab_TransientJct.Name = "tab_TransientJct"
         Me.tab_TransientJct.Text = "tab_TransientJct"
         Me.tab_Specs.TabPages.Add(Me.tab_TransientJct)
@@ -1209,21 +1219,12 @@ Partial Friend Class GraphDataForm
         Me.tab_SlurrySystem.Name = "tab_SlurrySystem"
         Me.tab_SlurrySystem.Text = "tab_SlurrySystem"
         Me.tab_Specs.TabPages.Add(Me.tab_SlurrySystem)
-        Me.tab_PFA.Name = "tab_PFA"
-        Me.tab_PFA.Text = "tab_PFA"
-        Me.tab_Specs.TabPages.Add(Me.tab_PFA)
-        Me.tab_PvS.Name = "tab_PvS"
-        Me.tab_PvS.Text = "tab_PvS"
-        Me.tab_Specs.TabPages.Add(Me.tab_PvS)
-        Me.tab_SystemCurve.Name = "tab_SystemCurve"
-        Me.tab_SystemCurve.Text = "tab_SystemCurve"
-        Me.tab_Specs.TabPages.Add(Me.tab_SystemCurve)
-        Me.tab_TransientPipe.Name = "tab_TransientPipe"
-        Me.tab_TransientPipe.Text = "tab_TransientPipe"
-        Me.tab_Specs.TabPages.Add(Me.tab_TransientPipe)
         Me.tab_Forces.Name = "tab_Forces"
         Me.tab_Forces.Text = "tab_Forces"
         Me.tab_Specs.TabPages.Add(Me.tab_Forces)
+        Me.tab_PFA.Name = "tab_PFA"
+        Me.tab_PFA.Text = "tab_PFA"
+        Me.tab_Specs.TabPages.Add(Me.tab_PFA)
         Me.tab_TransientJct.Controls.Add(Flow)
         Me.Controls.Add(Me.tab_Specs)
         CType(Me.tab_Specs, System.ComponentModel.ISupportInitialize).EndInit()
