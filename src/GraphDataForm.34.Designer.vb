@@ -1189,6 +1189,68 @@ Partial Friend Class GraphDataForm
         Me.mnu_Generate.Items.Add(Me.mnuGenerateReset)
         Me.mnuGenerate.Name = "mnuGenerate"
         Me.mnu_Generate.Items.Add(Me.mnuGenerate)
+        Me.btn_PFAPipeStationSelectAdd = New System.Windows.Forms.Button()
+        Me.btn_PFAPipeStationSelectAdd.Name = "btn_PFAPipeStationSelectAdd"
+        Flow.Controls.Add(Me.btn_PFAPipeStationSelectAdd)
+        Me.btn_PFAPipeStationSelectAddAll = New System.Windows.Forms.Button()
+        Me.btn_PFAPipeStationSelectAddAll.Name = "btn_PFAPipeStationSelectAddAll"
+        Flow.Controls.Add(Me.btn_PFAPipeStationSelectAddAll)
+        Me.btn_PFAPipeStationSelectRemove = New System.Windows.Forms.Button()
+        Me.btn_PFAPipeStationSelectRemove.Name = "btn_PFAPipeStationSelectRemove"
+        Flow.Controls.Add(Me.btn_PFAPipeStationSelectRemove)
+        Me.btn_PFAPipeStationSelectRemoveAll = New System.Windows.Forms.Button()
+        Me.btn_PFAPipeStationSelectRemoveAll.Name = "btn_PFAPipeStationSelectRemoveAll"
+        Flow.Controls.Add(Me.btn_PFAPipeStationSelectRemoveAll)
+        Me.chk_PVSShowAOR = New System.Windows.Forms.CheckBox()
+        Me.chk_PVSShowAOR.Name = "chk_PVSShowAOR"
+        Flow.Controls.Add(Me.chk_PVSShowAOR)
+        Me.chk_PVSShowPOR = New System.Windows.Forms.CheckBox()
+        Me.chk_PVSShowPOR.Name = "chk_PVSShowPOR"
+        Flow.Controls.Add(Me.chk_PVSShowPOR)
+        Me.chk_PVSShowPumpCurveAtFullSpeed = New System.Windows.Forms.CheckBox()
+        Me.chk_PVSShowPumpCurveAtFullSpeed.Name = "chk_PVSShowPumpCurveAtFullSpeed"
+        Flow.Controls.Add(Me.chk_PVSShowPumpCurveAtFullSpeed)
+        Me.chk_PVSShowUnCorrectedCurves = New System.Windows.Forms.CheckBox()
+        Me.chk_PVSShowUnCorrectedCurves.Name = "chk_PVSShowUnCorrectedCurves"
+        Flow.Controls.Add(Me.chk_PVSShowUnCorrectedCurves)
+        Me.chk_PVSSowPumpPipingLosses = New System.Windows.Forms.CheckBox()
+        Me.chk_PVSSowPumpPipingLosses.Name = "chk_PVSSowPumpPipingLosses"
+        Flow.Controls.Add(Me.chk_PVSSowPumpPipingLosses)
+        Me.cmb_PFAFlowUnits = New AFTComboBox()
+        Me.cmb_PFAFlowUnits.Name = "cmb_PFAFlowUnits"
+        Flow.Controls.Add(Me.cmb_PFAFlowUnits)
+        Me.lbl_PVSPORAOR = New System.Windows.Forms.Label()
+        Me.lbl_PVSPORAOR.Name = "lbl_PVSPORAOR"
+        Flow.Controls.Add(Me.lbl_PVSPORAOR)
+        Me.lbl_PVSPumpPipingLosses = New System.Windows.Forms.Label()
+        Me.lbl_PVSPumpPipingLosses.Name = "lbl_PVSPumpPipingLosses"
+        Flow.Controls.Add(Me.lbl_PVSPumpPipingLosses)
+        Me.lbl_PVSShowPumpCurveAtFullSpeed = New System.Windows.Forms.Label()
+        Me.lbl_PVSShowPumpCurveAtFullSpeed.Name = "lbl_PVSShowPumpCurveAtFullSpeed"
+        Flow.Controls.Add(Me.lbl_PVSShowPumpCurveAtFullSpeed)
+        Me.lbl_PvSShowCompositePumpCurves = New System.Windows.Forms.Label()
+        Me.lbl_PvSShowCompositePumpCurves.Name = "lbl_PvSShowCompositePumpCurves"
+        Flow.Controls.Add(Me.lbl_PvSShowCompositePumpCurves)
+        Me.lst_PFAPipeStationSelected = New AFTListBox()
+        Me.lst_PFAPipeStationSelected.Name = "lst_PFAPipeStationSelected"
+        Flow.Controls.Add(Me.lst_PFAPipeStationSelected)
+        Me.pnl_PFAPipeStationSelectedList = New System.Windows.Forms.Panel()
+        Me.pnl_PFAPipeStationSelectedList.Name = "pnl_PFAPipeStationSelectedList"
+        Flow.Controls.Add(Me.pnl_PFAPipeStationSelectedList)
+        Me.pnl_PVSCorrected = New System.Windows.Forms.Panel()
+        Me.pnl_PVSCorrected.Name = "pnl_PVSCorrected"
+        Flow.Controls.Add(Me.pnl_PVSCorrected)
+        Me.pnl_PVSPORAOR = New System.Windows.Forms.Panel()
+        Me.pnl_PVSPORAOR.Name = "pnl_PVSPORAOR"
+        Flow.Controls.Add(Me.pnl_PVSPORAOR)
+        Me.tvw_PFAPipeStationSelect = New System.Windows.Forms.TreeView()
+        Me.tvw_PFAPipeStationSelect.Name = "tvw_PFAPipeStationSelect"
+        Flow.Controls.Add(Me.tvw_PFAPipeStationSelect)
+        Me.mnuSeparator = New System.Windows.Forms.ToolStripSeparator()
+        Me.mnu_Generate.Items.Add(Me.mnuSeparator)
+        Me.mnuGenerateToCSVFile = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuGenerateToCSVFile.Name = "mnuGenerateToCSVFile"
+        Me.mnu_Generate.Items.Add(Me.mnuGenerateToCSVFile)
         Me.tab_Specs.Name = "tab_Specs"
         Me.tab_Specs.Dock = System.Windows.Forms.DockStyle.Fill
         ' The pages stand in the order of formusageEnum, which the page index selects.
