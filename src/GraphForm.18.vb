@@ -28,26 +28,28 @@ Partial Friend Class GraphForm
     End Property
 
     ''' <summary>
-    ''' The right Y axis, or Nothing while the graph has none.
+    ''' The right Y axis, with an empty title and units until a Y2 parameter is drawn (the graph
+    ''' code reads its title tag to tell whether there is one); Nothing only without a diagram.
+    ''' It is drawn only when a series uses it.
     ''' </summary>
     Public ReadOnly Property GraphAxisY2() As SecondaryAxisY
         Get
             Dim D As XYDiagram2D = TryCast(GRA_Data.Diagram, XYDiagram2D)
-            If D Is Nothing OrElse D.SecondaryAxesY.Count = 0 Then Return Nothing
+            If D Is Nothing Then Return Nothing
+            If D.SecondaryAxesY.Count = 0 Then
+                Dim Y2 As New SecondaryAxisY("Secondary AxisY")
+                Y2.Tag = ""
+                Y2.Title.Tag = ""
+                D.SecondaryAxesY.Add(Y2)
+            End If
             Return D.SecondaryAxesY(0)
         End Get
     End Property
 
     ''' <summary>
-    ''' Gives the graph its right Y axis, when it has none yet, and returns it.
+    ''' The graph's right Y axis, for a series to use.
     ''' </summary>
     Public Function GraphAxisY2AddSwift() As SecondaryAxisY
-        If GraphAxisY2 Is Nothing Then
-            Dim Y2 As New SecondaryAxisY("Secondary AxisY")
-            Y2.Tag = ""
-            Y2.Title.Tag = ""
-            CType(GRA_Data.Diagram, XYDiagram2D).SecondaryAxesY.Add(Y2)
-        End If
         Return GraphAxisY2
     End Function
 
