@@ -65,8 +65,6 @@ Friend Class IterateForm
         BTN_Cancel.Text = "&Close"
         If Me.Text <> "Error" And Me.Text <> "Convergence Failed" And Me.Text <> "Protection Not Found" Then
             Me.Text = "Solution Progress - Complete"
-            ' The run's results go to the output windows (and the archive), which marks output.
-            Call SolveMod.ViewResults(False, True)
             BTN_ViewOutput.Enabled = OutputData.IsThereOutput
             BTN_ViewVisualResults.Enabled = OutputData.IsThereOutput
             BTN_ViewGraphs.Enabled = OutputData.IsThereOutput
