@@ -1,0 +1,59 @@
+Option Compare Text
+
+Imports System.Windows.Forms
+
+' Graph Results after a solve: the model of SolveTests (a reservoir, two pipes, an assigned
+' pressure) opened from its file and run, then a profile drawn from the graph data pane.
+<Collection("Program")>
+Public Class GraphResultsTests
+
+    Private ReadOnly mSession As ProgramSession
+
+    Public Sub New(ByVal Session As ProgramSession)
+        mSession = Session
+    End Sub
+
+    ' Opens SimpleNetwork.psm and runs it as Analysis > Run Model does, leaving by View Graphs.
+    Private Sub OpenAndRun()
+        Dim Name As String = "SimpleNetwork" & Guid.NewGuid().ToString("N") & ".psm"
+        Dim FileName As String = IO.Path.Combine(mSession.TempDir, Name)
+        IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(GraphResultsTests).Assembly.Location), "SimpleNetwork.psm"), FileName, True)
+        CodeBase.GlobalMod.ProjectPathName = FileName
+        CodeBase.GlobalMod.ProjectName = Name
+        CodeBase.Dialog.OpenNamedBuildFile()
+        CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
+        CodeBase.GlobalMod.FORMIterate.Show()
+        Application.DoEvents()
+        Assert.True(CodeBase.GlobalMod.FORMIterate.BTN_ViewGraphs.Enabled, CodeBase.GlobalMod.FORMIterate.Text)
+        CodeBase.GlobalMod.FORMIterate.BTN_ViewGraphs.PerformClick()
+        CodeBase.GlobalMod.FORMIterate.Close()
+        CodeBase.OUTPUT.ArrangeFormOutput()
+    End Sub
+
+    ' The first profile parameter along both pipes: one series, a point at each pipe end.
+    <Fact>
+    Public Sub AProfileAlongThePipesIsDrawnWithAPointAtEachPipeEnd()
+        mSession.Run(
+            Sub()
+                OpenAndRun()
+                Dim DialogsBefore As Integer = mSession.DialogsShown.Count
+                CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
+                Application.DoEvents()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_Profile
+                    .cmb_ProfilePathType.SelectedIndex = 0
+                    For i As Integer = 0 To .chklst_ProfilePipes.Items.Count - 1
+                        .chklst_ProfilePipes.SetItemChecked(i, True)
+                    Next
+                    .tvw_ProfileParameters.SetGraphs(New List(Of CodeBase.GraphMultiParms) From {New CodeBase.GraphMultiParms With {.Y1 = 0, .Y1Show = True}})
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                End With
+                Assert.Empty(mSession.DialogsShown.Skip(DialogsBefore))
+                Dim Drawn = CodeBase.GlobalMod.FORMGraph.GRA_Data.Series.Cast(Of DevExpress.XtraCharts.Series).Where(Function(S) S.Name <> "Junctions").ToList()
+                Assert.Single(Drawn)
+                Assert.Equal(4, Drawn(0).Points.Count)
+                Assert.Equal(200.0, Drawn(0).Points(3).NumericalArgument, 1)
+            End Sub)
+    End Sub
+
+End Class
