@@ -63,6 +63,7 @@ Public Class AFTFile
                     End If
                 End If
             End While
+            file.Close()
             mLines = listLineNumber.ToArray()
             mName = path
             mCurrentLine = 0
