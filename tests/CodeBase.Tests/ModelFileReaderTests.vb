@@ -99,4 +99,12 @@ Public Class ModelFileReaderTests
         End Try
     End Sub
 
+    ' The lines are read at once: the file is not held, so the model can be saved over it.
+    <Fact>
+    Public Sub AnOpenedFileCanBeWrittenOver()
+        OpenText("PSIM INPUT FILE", "[APPLICATION]")
+        Using Writer As New IO.FileStream(IO.Path.Combine(mDir, "model.txt"), IO.FileMode.Create, IO.FileAccess.Write, IO.FileShare.None)
+        End Using
+    End Sub
+
 End Class
