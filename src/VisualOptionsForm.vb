@@ -38,6 +38,8 @@ Friend Class VisualOptionsForm
             .Digits = CInt(NUM_Digits.Value)
         End With
         ModelSavedFlag = False
+        ' The report is drawn again with the settings chosen.
+        Call VRMOD.DisplayVisualReport(True, -1)
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 

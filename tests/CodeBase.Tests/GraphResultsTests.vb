@@ -56,4 +56,29 @@ Public Class GraphResultsTests
             End Sub)
     End Sub
 
+    ' The Visual Report, drawn from its control dialog, labels each pipe with the output values
+    ' chosen for it: here the stagnation pressure drop, as the pipe output table shows it.
+    <Fact>
+    Public Sub TheVisualReportLabelsThePipesWithTheChosenOutput()
+        mSession.Run(
+            Sub()
+                OpenAndRun()
+                Dim Grid As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRD_PipeOutput
+                Dim Col As Integer = Enumerable.Range(0, Grid.Cols).First(Function(C) Grid.TextMatrix(0, C).StartsWith("dP Stag."))
+                With CodeBase.COMPDATA.OutputData
+                    CodeBase.GRAPHICS.VisualOutput.NumPipeParams(1) = 1
+                    CodeBase.GRAPHICS.VisualOutput.PipeParameters(1, 1) = .DisplayOrderPipe(CodeBase.OUTPUT.GetDisplayIndexFromColumn(.NumPipeParamsUsed, .DisplayOrderPipe, Col)).ParamID
+                End With
+                Dim Options As New CodeBase.VisualOptionsForm
+                Options.Show()
+                Options.CHK_ShowUnits.Checked = True
+                Options.BTN_OK.PerformClick()
+                Dim Labels As List(Of String) = CodeBase.GlobalMod.FORMVisual.DiagramVR.Document.OfType(Of Northwoods.Go.GoText).Select(Function(T) T.Text).ToList()
+                For Each Row As Integer In {1, 2}
+                    Dim Expected As String = Grid.TextMatrix(Row, Col) & " psid"
+                    Assert.Contains(Labels, Function(L) L.StartsWith("P" & Row & " ") AndAlso L.EndsWith(vbCrLf & Expected))
+                Next
+            End Sub)
+    End Sub
+
 End Class
