@@ -666,8 +666,12 @@ Partial Friend Class GraphDataForm
         Me.lbl_ProfileDesignAlert.Name = "lbl_ProfileDesignAlert"
         Flow.Controls.Add(Me.lbl_ProfileDesignAlert)
         Me.cmb_ProfilePathType.Name = "cmb_ProfilePathType"
+        Me.cmb_ProfilePathType.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmb_ProfilePathType.Items.AddRange(New Object() {"Pipes", "Groups"})
         Flow.Controls.Add(Me.cmb_ProfilePathType)
         Me.cmb_ProfileMaxMin.Name = "cmb_ProfileMaxMin"
+        Me.cmb_ProfileMaxMin.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmb_ProfileMaxMin.Items.AddRange(New Object() {"None", "Maximum and Minimum", "Maximum", "Minimum"})
         Flow.Controls.Add(Me.cmb_ProfileMaxMin)
         Me.lbl_GradelinePathType.Name = "lbl_GradelinePathType"
         Flow.Controls.Add(Me.lbl_GradelinePathType)
@@ -686,6 +690,8 @@ Partial Friend Class GraphDataForm
         Me.lbl_GradelineDesignAlert.Name = "lbl_GradelineDesignAlert"
         Flow.Controls.Add(Me.lbl_GradelineDesignAlert)
         Me.cmb_GradelinePathType.Name = "cmb_GradelinePathType"
+        Me.cmb_GradelinePathType.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmb_GradelinePathType.Items.AddRange(New Object() {"Pipes", "Groups"})
         Flow.Controls.Add(Me.cmb_GradelinePathType)
         Me.lbl_GradelineParametersDDLeft.Name = "lbl_GradelineParametersDDLeft"
         Flow.Controls.Add(Me.lbl_GradelineParametersDDLeft)
@@ -1185,8 +1191,80 @@ Partial Friend Class GraphDataForm
         Me.mnu_Generate.Items.Add(Me.mnuGenerateReset)
         Me.mnuGenerate.Name = "mnuGenerate"
         Me.mnu_Generate.Items.Add(Me.mnuGenerate)
+        Me.btn_PFAPipeStationSelectAdd = New System.Windows.Forms.Button()
+        Me.btn_PFAPipeStationSelectAdd.Name = "btn_PFAPipeStationSelectAdd"
+        Flow.Controls.Add(Me.btn_PFAPipeStationSelectAdd)
+        Me.btn_PFAPipeStationSelectAddAll = New System.Windows.Forms.Button()
+        Me.btn_PFAPipeStationSelectAddAll.Name = "btn_PFAPipeStationSelectAddAll"
+        Flow.Controls.Add(Me.btn_PFAPipeStationSelectAddAll)
+        Me.btn_PFAPipeStationSelectRemove = New System.Windows.Forms.Button()
+        Me.btn_PFAPipeStationSelectRemove.Name = "btn_PFAPipeStationSelectRemove"
+        Flow.Controls.Add(Me.btn_PFAPipeStationSelectRemove)
+        Me.btn_PFAPipeStationSelectRemoveAll = New System.Windows.Forms.Button()
+        Me.btn_PFAPipeStationSelectRemoveAll.Name = "btn_PFAPipeStationSelectRemoveAll"
+        Flow.Controls.Add(Me.btn_PFAPipeStationSelectRemoveAll)
+        Me.chk_PVSShowAOR = New System.Windows.Forms.CheckBox()
+        Me.chk_PVSShowAOR.Name = "chk_PVSShowAOR"
+        Flow.Controls.Add(Me.chk_PVSShowAOR)
+        Me.chk_PVSShowPOR = New System.Windows.Forms.CheckBox()
+        Me.chk_PVSShowPOR.Name = "chk_PVSShowPOR"
+        Flow.Controls.Add(Me.chk_PVSShowPOR)
+        Me.chk_PVSShowPumpCurveAtFullSpeed = New System.Windows.Forms.CheckBox()
+        Me.chk_PVSShowPumpCurveAtFullSpeed.Name = "chk_PVSShowPumpCurveAtFullSpeed"
+        Flow.Controls.Add(Me.chk_PVSShowPumpCurveAtFullSpeed)
+        Me.chk_PVSShowUnCorrectedCurves = New System.Windows.Forms.CheckBox()
+        Me.chk_PVSShowUnCorrectedCurves.Name = "chk_PVSShowUnCorrectedCurves"
+        Flow.Controls.Add(Me.chk_PVSShowUnCorrectedCurves)
+        Me.chk_PVSSowPumpPipingLosses = New System.Windows.Forms.CheckBox()
+        Me.chk_PVSSowPumpPipingLosses.Name = "chk_PVSSowPumpPipingLosses"
+        Flow.Controls.Add(Me.chk_PVSSowPumpPipingLosses)
+        Me.cmb_PFAFlowUnits = New AFTComboBox()
+        Me.cmb_PFAFlowUnits.Name = "cmb_PFAFlowUnits"
+        Flow.Controls.Add(Me.cmb_PFAFlowUnits)
+        Me.lbl_PVSPORAOR = New System.Windows.Forms.Label()
+        Me.lbl_PVSPORAOR.Name = "lbl_PVSPORAOR"
+        Flow.Controls.Add(Me.lbl_PVSPORAOR)
+        Me.lbl_PVSPumpPipingLosses = New System.Windows.Forms.Label()
+        Me.lbl_PVSPumpPipingLosses.Name = "lbl_PVSPumpPipingLosses"
+        Flow.Controls.Add(Me.lbl_PVSPumpPipingLosses)
+        Me.lbl_PVSShowPumpCurveAtFullSpeed = New System.Windows.Forms.Label()
+        Me.lbl_PVSShowPumpCurveAtFullSpeed.Name = "lbl_PVSShowPumpCurveAtFullSpeed"
+        Flow.Controls.Add(Me.lbl_PVSShowPumpCurveAtFullSpeed)
+        Me.lbl_PvSShowCompositePumpCurves = New System.Windows.Forms.Label()
+        Me.lbl_PvSShowCompositePumpCurves.Name = "lbl_PvSShowCompositePumpCurves"
+        Flow.Controls.Add(Me.lbl_PvSShowCompositePumpCurves)
+        Me.lst_PFAPipeStationSelected = New AFTListBox()
+        Me.lst_PFAPipeStationSelected.Name = "lst_PFAPipeStationSelected"
+        Flow.Controls.Add(Me.lst_PFAPipeStationSelected)
+        Me.pnl_PFAPipeStationSelectedList = New System.Windows.Forms.Panel()
+        Me.pnl_PFAPipeStationSelectedList.Name = "pnl_PFAPipeStationSelectedList"
+        Flow.Controls.Add(Me.pnl_PFAPipeStationSelectedList)
+        Me.pnl_PVSCorrected = New System.Windows.Forms.Panel()
+        Me.pnl_PVSCorrected.Name = "pnl_PVSCorrected"
+        Flow.Controls.Add(Me.pnl_PVSCorrected)
+        Me.pnl_PVSPORAOR = New System.Windows.Forms.Panel()
+        Me.pnl_PVSPORAOR.Name = "pnl_PVSPORAOR"
+        Flow.Controls.Add(Me.pnl_PVSPORAOR)
+        Me.tvw_PFAPipeStationSelect = New System.Windows.Forms.TreeView()
+        Me.tvw_PFAPipeStationSelect.Name = "tvw_PFAPipeStationSelect"
+        Flow.Controls.Add(Me.tvw_PFAPipeStationSelect)
+        Me.mnuSeparator = New System.Windows.Forms.ToolStripSeparator()
+        Me.mnu_Generate.Items.Add(Me.mnuSeparator)
+        Me.mnuGenerateToCSVFile = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuGenerateToCSVFile.Name = "mnuGenerateToCSVFile"
+        Me.mnu_Generate.Items.Add(Me.mnuGenerateToCSVFile)
         Me.tab_Specs.Name = "tab_Specs"
         Me.tab_Specs.Dock = System.Windows.Forms.DockStyle.Fill
+        ' The pages stand in the order of formusageEnum, which the page index selects.
+        Me.tab_PvS.Name = "tab_PvS"
+        Me.tab_PvS.Text = "tab_PvS"
+        Me.tab_Specs.TabPages.Add(Me.tab_PvS)
+        Me.tab_SystemCurve.Name = "tab_SystemCurve"
+        Me.tab_SystemCurve.Text = "tab_SystemCurve"
+        Me.tab_Specs.TabPages.Add(Me.tab_SystemCurve)
+        Me.tab_TransientPipe.Name = "tab_TransientPipe"
+        Me.tab_TransientPipe.Text = "tab_TransientPipe"
+        Me.tab_Specs.TabPages.Add(Me.tab_TransientPipe)
         Me.tab_TransientJct.Name = "tab_TransientJct"
         Me.tab_TransientJct.Text = "tab_TransientJct"
         Me.tab_Specs.TabPages.Add(Me.tab_TransientJct)
@@ -1205,21 +1283,12 @@ Partial Friend Class GraphDataForm
         Me.tab_SlurrySystem.Name = "tab_SlurrySystem"
         Me.tab_SlurrySystem.Text = "tab_SlurrySystem"
         Me.tab_Specs.TabPages.Add(Me.tab_SlurrySystem)
-        Me.tab_PFA.Name = "tab_PFA"
-        Me.tab_PFA.Text = "tab_PFA"
-        Me.tab_Specs.TabPages.Add(Me.tab_PFA)
-        Me.tab_PvS.Name = "tab_PvS"
-        Me.tab_PvS.Text = "tab_PvS"
-        Me.tab_Specs.TabPages.Add(Me.tab_PvS)
-        Me.tab_SystemCurve.Name = "tab_SystemCurve"
-        Me.tab_SystemCurve.Text = "tab_SystemCurve"
-        Me.tab_Specs.TabPages.Add(Me.tab_SystemCurve)
-        Me.tab_TransientPipe.Name = "tab_TransientPipe"
-        Me.tab_TransientPipe.Text = "tab_TransientPipe"
-        Me.tab_Specs.TabPages.Add(Me.tab_TransientPipe)
         Me.tab_Forces.Name = "tab_Forces"
         Me.tab_Forces.Text = "tab_Forces"
         Me.tab_Specs.TabPages.Add(Me.tab_Forces)
+        Me.tab_PFA.Name = "tab_PFA"
+        Me.tab_PFA.Text = "tab_PFA"
+        Me.tab_Specs.TabPages.Add(Me.tab_PFA)
         Me.tab_TransientJct.Controls.Add(Flow)
         Me.Controls.Add(Me.tab_Specs)
         CType(Me.tab_Specs, System.ComponentModel.ISupportInitialize).EndInit()
