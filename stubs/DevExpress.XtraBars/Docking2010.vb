@@ -726,7 +726,8 @@ Namespace DevExpress.XtraBars.Docking2010.Views.Tabbed
             If d.Page Is Nothing OrElse Not d.Group.Tabs.TabPages.Contains(d.Page) Then RebuildTabs(d.Group)
             If d.Page Is Nothing Then Exit Sub
             If d.Group.Tabs.SelectedTab Is d.Page Then
-                OnActivated(d)
+                ' The document shown is activated once; it is not activated again while active.
+                If d IsNot ActiveDocument Then OnActivated(d)
             Else
                 d.Group.Tabs.SelectedTab = d.Page
             End If

@@ -154,6 +154,10 @@ Namespace DevExpress.XtraTab
                 For Each p As XtraTabPage In mPages
                     If p.PageVisible Then shown.Add(p)
                 Next
+                ' A page about to be hidden is first left for one that stays shown.
+                If MyBase.SelectedTab IsNot Nothing AndAlso Not shown.Contains(MyBase.SelectedTab) AndAlso shown.Count > 0 AndAlso MyBase.TabPages.Contains(shown(0)) Then
+                    MyBase.SelectedTab = shown(0)
+                End If
                 For Each p As TabPage In MyBase.TabPages.Cast(Of TabPage).ToArray()
                     If Not shown.Contains(p) Then MyBase.TabPages.Remove(p)
                 Next
