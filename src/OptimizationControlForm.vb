@@ -24,6 +24,8 @@ Friend Class OptimizationControlForm
     Private Sub OptimizationControlForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim i As Integer
         Call CommonControls.SetFonts(Me)
+        ' Sizing settings belong to the APS and ANS modules: without either only the cost settings are offered.
+        If Not (APSEnabled Or ANSEnabled) Then TAB_Control.TabPages.Remove(TAB_Optimization)
         For i = 1 To NumMethods
             CMB_Method.Items.Add(GetOptimizationMethodText(i, i = 1))
         Next i

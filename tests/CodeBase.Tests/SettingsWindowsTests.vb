@@ -107,6 +107,29 @@ Public Class SettingsWindowsTests
             End Sub)
     End Sub
 
+    ' Sizing is the APS and ANS modules' and neither is licensed here: the Sizing menu and
+    ' Automated Sizing stay hidden, and Cost Settings offers the cost settings alone.
+    <Fact>
+    Public Sub WithoutTheSizingModulesOnlyTheCostSettingsAreOffered()
+        mSession.Run(
+            Sub()
+                Dim Menus As CodeBase.MDI_Form = CodeBase.GlobalMod.FORMMenus
+                Dim Tabs As New List(Of String)
+                CodeBase.PRIMARY.ChangeMenus(CodeBase.GlobalMod.FORMMDI.PrimaryWindowActive)
+                Assert.False(Menus.ts_Optimization.Visible)
+                Assert.False(Menus.ts_sm_Analysis_AutoSize.Visible)
+                Assert.True(Menus.tb_Analysis_CostSettings.Visible)
+                OpenWindow(Of CodeBase.OptimizationControlForm)(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_AnalysisOptimization,
+                                                                Sub(F)
+                                                                    For Each Page As System.Windows.Forms.TabPage In F.TAB_Control.TabPages
+                                                                        Tabs.Add(Page.Text)
+                                                                    Next
+                                                                    F.BTN_Cancel.PerformClick()
+                                                                End Sub)
+                Assert.Equal(New String() {"Cost Settings"}, Tabs)
+            End Sub)
+    End Sub
+
     ' The number checks as the settings windows call them: a minimum kept with 1 (0 allowed) or
     ' 0 (0 refused), no maximum with 2.
     <Fact>
