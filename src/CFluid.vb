@@ -131,26 +131,26 @@ Friend Class CFluid
         CPNumFluidsInMixture = 0
     End Sub
 
-    ' The model file line: name, kind and independent variable, the alias when WithAlias, the
-    ' property data (CCustomFluid.BuildData and this class's own) when WithProperties.
+    ' The model file line: name, kind and independent variable, the alias, then the property
+    ' data (this class's own and CCustomFluid.BuildData), so a model keeps its fluid as chosen;
+    ' the flags are kept for the callers that pass them.
     Public Overloads Function BuildData(ByVal WithProperties As Boolean, ByVal WithAlias As Boolean) As String
         Dim Str As String = RemoveFluidComma(FluidName, "", True) & "," & CDecimalWrite(ToSTR(FluidType)) & "," & CDecimalWrite(ToSTR(IndependentVariableType))
         Str = Str & "," & CDecimalWrite(ToSTR(CPMixtureNumber)) & "," & CDecimalWrite(ToSTR(CPNumFluidsInMixture)) & "," & CDecimalWrite(ToSTR(NumSolidsAdded))
-        If WithAlias Then Str = Str & "," & RemoveFluidComma(FluidNameAlias, "", True)
-        If WithProperties Then
-            Str = Str & "," & CDecimalWrite(ToSTR(NSLScaleIDFeet)) & "," & CDecimalWrite(ToSTR(NSLScaleDataUsed)) & "," & NSLScaleData.BuildDataSetData(True)
-            For Each v As Single In {BayerTA, BayerTC, BayerA, BayerCl, BayerSO4, BayerTOC}
-                Str = Str & "," & CDecimalWrite(ToSTR(v))
-            Next v
-            Str = Str & "," & Trim(RigidityCoefUnits) & "," & Trim(YieldStressUnits)
-            For i As Integer = 0 To 4
-                Str = Str & "," & CDecimalWrite(ToSTR(mvarRigidityCoefConstant(i))) & "," & CDecimalWrite(ToSTR(mvarYieldStressConstant(i)))
-            Next i
-            Str = Str & "," & MyBase.BuildData()
-        End If
+        Str = Str & "," & RemoveFluidComma(FluidNameAlias, "", True)
+        Str = Str & "," & CDecimalWrite(ToSTR(NSLScaleIDFeet)) & "," & CDecimalWrite(ToSTR(NSLScaleDataUsed)) & "," & NSLScaleData.BuildDataSetData(True)
+        For Each v As Single In {BayerTA, BayerTC, BayerA, BayerCl, BayerSO4, BayerTOC}
+            Str = Str & "," & CDecimalWrite(ToSTR(v))
+        Next v
+        Str = Str & "," & Trim(RigidityCoefUnits) & "," & Trim(YieldStressUnits)
+        For i As Integer = 0 To 4
+            Str = Str & "," & CDecimalWrite(ToSTR(mvarRigidityCoefConstant(i))) & "," & CDecimalWrite(ToSTR(mvarYieldStressConstant(i)))
+        Next i
+        Str = Str & "," & MyBase.BuildData()
         Return Str
     End Function
 
+    ' Reads the line BuildData writes; a shorter line (name and kind only) leaves the rest as it is.
     Public Overloads Sub ParseData(ByRef DataString As String, ByVal WithProperties As Boolean, ByVal WithAlias As Boolean)
         Dim IPos As Integer = 1, ErrFlag As Integer
         Dim Str As String = ""
@@ -162,28 +162,25 @@ Friend Class CFluid
         Call GetIntegerData(DataString, IPos, Sep, CPMixtureNumber, ErrFlag)
         Call GetIntegerData(DataString, IPos, Sep, CPNumFluidsInMixture, ErrFlag)
         Call GetIntegerData(DataString, IPos, Sep, NumSolidsAdded, ErrFlag)
-        If WithAlias Then
-            Call GetStringData(DataString, IPos, Sep, Str, ErrFlag, True)
-            FluidNameAlias = AddFluidComma(Str, True)
-        End If
-        If WithProperties Then
-            Call GetSingleData(DataString, IPos, Sep, NSLScaleIDFeet, ErrFlag)
-            Call GetIntegerData(DataString, IPos, Sep, NSLScaleDataUsed, ErrFlag)
-            NSLScaleData.ParseDataSetData(DataString, IPos, True)
-            Call GetSingleData(DataString, IPos, Sep, BayerTA, ErrFlag)
-            Call GetSingleData(DataString, IPos, Sep, BayerTC, ErrFlag)
-            Call GetSingleData(DataString, IPos, Sep, BayerA, ErrFlag)
-            Call GetSingleData(DataString, IPos, Sep, BayerCl, ErrFlag)
-            Call GetSingleData(DataString, IPos, Sep, BayerSO4, ErrFlag)
-            Call GetSingleData(DataString, IPos, Sep, BayerTOC, ErrFlag)
-            Call GetStringData(DataString, IPos, Sep, RigidityCoefUnits, ErrFlag, True)
-            Call GetStringData(DataString, IPos, Sep, YieldStressUnits, ErrFlag, True)
-            For i As Integer = 0 To 4
-                Call GetSingleData(DataString, IPos, Sep, mvarRigidityCoefConstant(i), ErrFlag)
-                Call GetSingleData(DataString, IPos, Sep, mvarYieldStressConstant(i), ErrFlag)
-            Next i
-            If IPos <= Len(DataString) Then MyBase.ParseData(Mid(DataString, IPos))
-        End If
+        If IPos > Len(DataString) Then Exit Sub
+        Call GetStringData(DataString, IPos, Sep, Str, ErrFlag, True)
+        FluidNameAlias = AddFluidComma(Str, True)
+        Call GetSingleData(DataString, IPos, Sep, NSLScaleIDFeet, ErrFlag)
+        Call GetIntegerData(DataString, IPos, Sep, NSLScaleDataUsed, ErrFlag)
+        NSLScaleData.ParseDataSetData(DataString, IPos, True)
+        Call GetSingleData(DataString, IPos, Sep, BayerTA, ErrFlag)
+        Call GetSingleData(DataString, IPos, Sep, BayerTC, ErrFlag)
+        Call GetSingleData(DataString, IPos, Sep, BayerA, ErrFlag)
+        Call GetSingleData(DataString, IPos, Sep, BayerCl, ErrFlag)
+        Call GetSingleData(DataString, IPos, Sep, BayerSO4, ErrFlag)
+        Call GetSingleData(DataString, IPos, Sep, BayerTOC, ErrFlag)
+        Call GetStringData(DataString, IPos, Sep, RigidityCoefUnits, ErrFlag, True)
+        Call GetStringData(DataString, IPos, Sep, YieldStressUnits, ErrFlag, True)
+        For i As Integer = 0 To 4
+            Call GetSingleData(DataString, IPos, Sep, mvarRigidityCoefConstant(i), ErrFlag)
+            Call GetSingleData(DataString, IPos, Sep, mvarYieldStressConstant(i), ErrFlag)
+        Next i
+        If IPos <= Len(DataString) Then MyBase.ParseData(Mid(DataString, IPos))
     End Sub
 
     ' A full copy, through the file line with all data; the flags keep the source's alias or

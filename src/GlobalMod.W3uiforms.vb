@@ -17,13 +17,13 @@ Partial Module GlobalMod
         Return System.IO.File.ReadAllText(FilePath).Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
     End Function
 
-    ''' <summary>The program's own database (DatabaseObj(1)), which names the file sections, ahead of those the user connects.</summary>
+    ''' <summary>The program's own database (DatabaseObj(1)), which names the file sections, then those the user connects (a new project keeps no other model's).</summary>
     Public Sub SetStaticDatabases()
         COMPDATA.NumStaticDatabases = 1
-        If COMPDATA.NumDatabases < 1 Then COMPDATA.NumDatabases = 1
         If COMPDATA.DatabaseObj Is Nothing OrElse COMPDATA.DatabaseObj.GetUpperBound(0) < 1 Then ReDim Preserve COMPDATA.DatabaseObj(1)
         If COMPDATA.DatabaseObj(1) Is Nothing Then COMPDATA.DatabaseObj(1) = New CDatabaseObject
         COMPDATA.DatabaseObj(1).Description = "Standard"
+        Call IOFILES.Read_INI_Database()
     End Sub
 
     ''' <summary>Sets which database supplies the pipe materials (section 3) of the program's own database.</summary>
@@ -31,9 +31,9 @@ Partial Module GlobalMod
         COMPDATA.DatabaseObj(1).DBField(3) = PipeConnect
     End Sub
 
-    ''' <summary>Reads the list of connected databases again.</summary>
+    ''' <summary>Reads the connected databases' contents again: their fluids.</summary>
     Public Sub RebuildIndexes()
-        Call IOFILES.Read_INI_Database()
+        Call CUSTOM.ReadCustomFluids()
     End Sub
 
     ''' <summary>Lists the connected databases.</summary>
