@@ -223,6 +223,15 @@ Namespace C1.Win.C1Command
             Dim dd As ToolStripDropDownItem = TryCast(sender, ToolStripDropDownItem)
             ' an item that opens a menu of links is not a command of its own
             If dd IsNot Nothing AndAlso dd.HasDropDownItems Then Exit Sub
+            ' the menu is gone from the screen before its command runs (a command may capture the screen)
+            Dim menu As ToolStripDropDown = TryCast(CType(sender, ToolStripItem).Owner, ToolStripDropDown)
+            Do While menu IsNot Nothing AndAlso menu.OwnerItem IsNot Nothing AndAlso TypeOf menu.OwnerItem.Owner Is ToolStripDropDown
+                menu = CType(menu.OwnerItem.Owner, ToolStripDropDown)
+            Loop
+            If menu IsNot Nothing Then
+                menu.Close(ToolStripDropDownCloseReason.ItemClicked)
+                Application.DoEvents()
+            End If
             mCommand.Invoke(New ClickEventArgs(Me))
         End Sub
 
