@@ -1692,17 +1692,18 @@ Partial Module GlobalMod
         Duct = 0
     End Enum
 
+    ' The pipe output parameter numbers (PipeOutputParams) of the text-only columns.
     Public Enum PipeInputType
         userCorrFactor = 0
-        pipeRoughness = 1
-        pipeHeatTransferModel = 2
-        pipeFluidName = 3
-        pipeJctLabels = 4
-        pipeMaterial = 5
-        pipeSize = 6
-        pipeMaterialType = 7
-        pipeName = 8
-        pipeModelStatus = 9
+        pipeRoughness = 105
+        pipeHeatTransferModel = 108
+        pipeFluidName = 109
+        pipeJctLabels = 110
+        pipeMaterial = 111
+        pipeSize = 112
+        pipeMaterialType = 113
+        pipeName = 114
+        pipeModelStatus = 115
     End Enum
 
     Public Enum pipeIntConvectionEnum
@@ -1729,16 +1730,18 @@ Partial Module GlobalMod
         pipeorientationMixed = 3
     End Enum
 
+    ' Pipe output parameter numbers (PipeOutputParams, 1 to 167). The node labels and PTNF
+    ' velocities are not in this program's list, so they take numbers that no parameter has.
     Public Enum PipeOutputParamEnum
-        PipeFromNodeLabel = 0
-        PipeToNodeLabel = 1
-        PTNF_VelX = 2
-        PTNF_VelY_At_Outlet = 3
-        PTNF_VelZY_At_Outlet = 4
-        PTNF_VelYZ_At_Inlet = 5
-        PTNF_VelZZ_At_Inlet = 6
-        PTNF_VelZZ_At_Outlet = 7
-        PipeReynoldsNum = 8
+        PipeFromNodeLabel = -1
+        PipeToNodeLabel = -2
+        PTNF_VelX = -3
+        PTNF_VelY_At_Outlet = -4
+        PTNF_VelZY_At_Outlet = -5
+        PTNF_VelYZ_At_Inlet = -6
+        PTNF_VelZZ_At_Inlet = -7
+        PTNF_VelZZ_At_Outlet = -8
+        PipeReynoldsNum = 89
     End Enum
 
     Public Enum PipeOutputTabTagEnum
