@@ -25,11 +25,15 @@ Public Class SolveTests
         CodeBase.Dialog.OpenNamedBuildFile()
     End Sub
 
-    Private Shared Function Cell(ByVal Grid As CodeBase.AFTGrid, ByVal Row As Integer, ByVal Header As String) As Double
+    Private Shared Function CellText(ByVal Grid As CodeBase.AFTGrid, ByVal Row As Integer, ByVal Header As String) As String
         For Col As Integer = 0 To Grid.Cols - 1
-            If Grid.TextMatrix(0, Col).StartsWith(Header) Then Return CDbl(Grid.TextMatrix(Row, Col))
+            If Grid.TextMatrix(0, Col).StartsWith(Header) Then Return Grid.TextMatrix(Row, Col)
         Next
         Throw New Exception("No column " & Header)
+    End Function
+
+    Private Shared Function Cell(ByVal Grid As CodeBase.AFTGrid, ByVal Row As Integer, ByVal Header As String) As Double
+        Return CDbl(CellText(Grid, Row, Header))
     End Function
 
     ' By hand: 50 ft of water gives 62.3016 * 50 / 144 = 21.632 psi, so 11.632 psi drives the
@@ -70,6 +74,11 @@ Public Class SolveTests
                 Assert.Equal(3, Pipes.Rows)
                 Assert.Equal(5.816, Cell(Pipes, 1, "dP Stag."), 0.02)
                 Assert.Equal(24.7, Cell(Pipes, 2, "P Stag." & vbCrLf & "Out"), 0.02)
+                ' The pipe's name (a text column), its flow rate, and its pressures as plain
+                ' decimals (only the Reynolds number takes E-notation).
+                Assert.Equal("Pipe", CellText(Pipes, 1, "Name"))
+                Assert.Equal(80.53, Cell(Pipes, 1, "Vol." & vbCrLf & "Flow"), 0.2)
+                Assert.Equal("35.87", CellText(Pipes, 1, "P Static" & vbCrLf & "In"))
             End Sub)
     End Sub
 
