@@ -1596,11 +1596,13 @@ Partial Module GlobalMod
         piPipeFlowDevelopmentLength = 1
     End Enum
 
+    ' Slots of ParameterData.PreferredUnits (as COMPDATA.GetPreferredFlowUnits and
+    ' GetPreferredPressureUnits read them).
     Public Enum ParameterUnitsEnum
-        units_FlowRate = 0
-        units_MassFlowRate = 1
-        units_Head = 2
-        units_Pressure = 3
+        units_FlowRate = 4
+        units_MassFlowRate = 5
+        units_Head = 0
+        units_Pressure = 6
     End Enum
 
     Public Enum ParamSubTypeEnum
