@@ -320,6 +320,8 @@ Partial Module SolveMod
     Public Sub SetupModelToRun(ByVal RunningSolver As Boolean, ByVal ShowFormIterateMessages As Boolean, ByVal ResetLegs As Boolean)
         Call SetupSolutionControl()
         If SolverError <> SolverErrorEnum.NO_ERRORS Then Exit Sub
+        ' The progress window shows the tolerances and the iteration limit just set up.
+        If ShowFormIterateMessages AndAlso FORMIterate IsNot Nothing Then Call SetFormIterate()
 
         Call SetupSolverOnlyArrays_Fathom(ShowFormIterateMessages)
         If SolverError <> SolverErrorEnum.NO_ERRORS Then Exit Sub
