@@ -20,6 +20,8 @@ Imports Northwoods.Go
 
     Public Sub New()
         MyBase.New()
+        ' A junction is selected through its icon (as Select All and the model's selection do).
+        Selectable = False
         mImage = New AFTDiagramImage
         mPort = New GoPort
         mPort.Selectable = False

@@ -2239,12 +2239,13 @@ Partial Module GlobalMod
         Length = 2
     End Enum
 
+    ' As CJctTank.TankType: 0 an infinite reservoir, 1 an open-top tank, 2 a closed-top tank.
     Public Enum TankTypeEnum
-        Tank = 0
-        Reservoir = 1
-        InfiniteReservoir = 2
-        FiniteOpen = 3
-        FiniteClosed = 4
+        InfiniteReservoir = 0
+        FiniteOpen = 1
+        FiniteClosed = 2
+        Tank = 1
+        Reservoir = 2
     End Enum
 
     Public Enum TextDelimEnum

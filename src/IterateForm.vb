@@ -64,6 +64,8 @@ Friend Class IterateForm
         ' The solver enables View Output when the run has results to show; they are then set up
         ' in the output window, which marks the model as having output.
         If BTN_ViewOutput.Enabled Then Call SolveMod.ViewResults(False, True)
+        ' Setting up the output sets the output window's menus; the window shown keeps its own.
+        PRIMARY.ChangeMenus(FORMMDI.PrimaryWindowActive)
 
         BTN_Pause.Enabled = False
         BTN_Cancel.Text = "&Close"

@@ -289,9 +289,10 @@ Friend Class WorkspaceForm
         Call WORKMOD.SetSelectedArrays()
     End Sub
 
-    ''' <summary>Shows the counts of pipes and junctions in the status bar.</summary>
+    ''' <summary>Takes the diagram's selection into the model and shows the counts in the status bar.</summary>
     Public Sub UpdateSelectionCount()
         If FORMMDI Is Nothing Then Exit Sub
+        SelectionArraysUpdate(DiagramWS, 0)
         Call FORMMDI.UpdateStatusBarObjectInfo(True)
     End Sub
 

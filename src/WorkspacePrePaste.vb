@@ -102,9 +102,14 @@ Imports Northwoods.Go
         DeltaY = Margin + view.RENVEVIABoundsSelectedAll.Top - mSourceBounds.Top
         Call WorkspacePasteCopy(view, WORKMOD.ProcessClipStrOffsetEnum.PrePasteLocation, 0)
         Call FORMMDI.SetForPrePaste(False)
+        ' The pasted objects are the selection now; the Edit menu follows.
+        FORMWorkspace.UpdateSelectionCount()
+        Call WORKMOD.UpdateEditMenus()
+        Call WORKMOD.UpdateStaticEditMenus()
     End Sub
 
+    ' Once the drag's own transaction is over, so that Undo takes back the paste.
     Private Sub PictureDropped(ByVal sender As Object, ByVal e As EventArgs)
-        If IsInDocument Then TryPaste()
+        If IsInDocument Then mWaitingView.BeginInvoke(New MethodInvoker(AddressOf TryPaste))
     End Sub
 End Class
