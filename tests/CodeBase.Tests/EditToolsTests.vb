@@ -1,0 +1,97 @@
+Option Compare Text
+
+Imports System.Reflection
+Imports System.Windows.Forms
+
+' The Edit, View and Arrange menus of the main window on the Workspace, with SimpleNetwork.psm
+' open (a reservoir, a branch and an assigned pressure joined by two pipes), as the menu items
+' call the program's routines.
+<Collection("Program")>
+Public Class EditToolsTests
+
+    Private ReadOnly mSession As ProgramSession
+
+    Public Sub New(ByVal Session As ProgramSession)
+        mSession = Session
+    End Sub
+
+    Private Sub OpenSimpleNetworkOnTheWorkspace()
+        Dim Name As String = "EditTools" & Guid.NewGuid().ToString("N") & ".psm"
+        Dim FileName As String = IO.Path.Combine(mSession.TempDir, Name)
+        IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(EditToolsTests).Assembly.Location), "SimpleNetwork.psm"), FileName, True)
+        CodeBase.GlobalMod.ProjectPathName = FileName
+        CodeBase.GlobalMod.ProjectName = Name
+        CodeBase.Dialog.OpenNamedBuildFile()
+        CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMWorkspace)
+        Application.DoEvents()
+        Assert.Equal(CodeBase.GlobalMod.PrimaryWindowEnum.WORKSPACE_WINDOW, CodeBase.GlobalMod.FORMMDI.PrimaryWindowActive)
+    End Sub
+
+    ' Edit > Select All, Edit > Duplicate, the copy's picture dragged to a free place, Edit > Undo.
+    <Fact>
+    Public Sub SelectAllDuplicatesTheNetworkAndUndoTakesTheCopyBack()
+        mSession.Run(
+            Sub()
+                OpenSimpleNetworkOnTheWorkspace()
+                Dim Diagram As CodeBase.RENVEVIADiagram = CodeBase.GlobalMod.FORMWorkspace.DiagramWS
+                CodeBase.GlobalMod.FORMMDI.MNU_EditSelectAll()
+                Assert.Equal(3, CodeBase.GlobalMod.NumberSelectedJunctions)
+                Assert.Equal(2, CodeBase.GlobalMod.NumberSelectedPipes)
+
+                CodeBase.GlobalMod.FORMMDI.MNU_EditDuplicate()
+                Dim Picture As CodeBase.WorkspacePrePaste = CodeBase.WORKMOD.WorkspacePrePasteObject
+                Assert.True(Picture.IsInDocument)
+                Assert.Equal(3, CodeBase.GlobalMod.MaxJctIndex)
+
+                ' As the dragging tool drops it: the move is its transaction, the drop comes inside.
+                Diagram.StartTransaction()
+                Picture.Position = New PointF(Picture.Left, Picture.Top + 300)
+                GetType(CodeBase.WorkspacePrePaste).GetMethod("PictureDropped", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Picture, New Object() {Diagram, EventArgs.Empty})
+                Diagram.FinishTransaction("Move Selection")
+                Application.DoEvents()
+                Assert.Equal(6, CodeBase.GlobalMod.MaxJctIndex)
+                Assert.Equal(4, CodeBase.GlobalMod.MaxPipeIndex)
+                Assert.Equal(4, CodeBase.GlobalMod.JctObj(4).Number)
+
+                CodeBase.WORKMOD.WorkspaceUndo(Diagram)
+                Assert.Equal(3, CodeBase.GlobalMod.MaxJctIndex)
+                Assert.Equal(2, CodeBase.GlobalMod.MaxPipeIndex)
+            End Sub)
+    End Sub
+
+    ' View > Show Object Status: the reservoir (an infinite one, tank type 0) is defined, and so
+    ' is the model.
+    <Fact>
+    Public Sub ShowObjectStatusFindsTheReservoirDefined()
+        mSession.Run(
+            Sub()
+                OpenSimpleNetworkOnTheWorkspace()
+                CodeBase.WORKMOD.ShowObjStatus()
+                Try
+                    Assert.True(CodeBase.GlobalMod.FORMMenus.tb_View_ShowObjectStatus.Pressed)
+                    Assert.NotEqual(CodeBase.COMPDATA.WorkspacePref.UndefinedColor, CodeBase.GlobalMod.JctObj(1).GoJunction.AFTLabel.TextColor)
+                    Assert.True(CodeBase.GlobalMod.FORMMDI.CheckList_Status(3))
+                    Assert.True(CodeBase.GlobalMod.FORMMDI.ModelReady)
+                Finally
+                    CodeBase.WORKMOD.ShowObjStatus()
+                End Try
+            End Sub)
+    End Sub
+
+    ' Analysis > Run Model, then Close: the Workspace keeps its Edit and Arrange menus.
+    <Fact>
+    Public Sub AfterARunTheWorkspaceKeepsItsEditAndArrangeMenus()
+        mSession.Run(
+            Sub()
+                OpenSimpleNetworkOnTheWorkspace()
+                CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
+                CodeBase.GlobalMod.FORMIterate.Show()
+                Application.DoEvents()
+                Assert.Equal("Solution Progress - Complete", CodeBase.GlobalMod.FORMIterate.Text)
+                CodeBase.GlobalMod.FORMIterate.Close()
+                Assert.True(CodeBase.GlobalMod.FORMMenus.ts_Edit.Enabled)
+                Assert.True(CodeBase.GlobalMod.FORMMenus.ts_Arrange.Enabled)
+            End Sub)
+    End Sub
+
+End Class
