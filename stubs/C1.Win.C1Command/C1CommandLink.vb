@@ -216,6 +216,8 @@ Namespace C1.Win.C1Command
             ' a command menu's drop-down may be shown by several links: it belongs to the opening one
             Dim menuCmd As C1CommandMenu = TryCast(mCommand, C1CommandMenu)
             If menuCmd IsNot Nothing Then menuCmd.OpeningFrom(CType(sender, ToolStripItem))
+            ' a menu of the main menu bar is clicked as it opens
+            If menuCmd IsNot Nothing AndAlso TypeOf mOwner Is C1MainMenu AndAlso menuCmd.Enabled Then menuCmd.Invoke(New ClickEventArgs(Me))
         End Sub
 
         Private Sub ItemClick(ByVal sender As Object, ByVal e As EventArgs)
