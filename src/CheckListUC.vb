@@ -12,14 +12,21 @@ Public Class CheckListUC
     Private mFields() As Integer = {0, 2, 3, 8, 5, 4, 6, 7}
     Private mNames() As String = {"Specify Solution Control", "Specify System Properties", "Define All Pipes and Junctions", "Section Pipes", "Specify Transient Control", "Specify Optimization Control", "Specify Cost Settings", "Specify GSC Settings"}
     Private mLoading As Boolean
+    ' CheckList_Status index of each line shown: a line shows while its status bar button does.
+    Private mShown As New List(Of Integer)
 
     ' Reads the status of each item again.
     Public Sub SetupUCBeforeLoad()
         Dim i As Integer
         mLoading = True
         LST_CheckList.Items.Clear()
+        mShown.Clear()
+        Dim Buttons() As ToolStripItem = {FORMMDIControls.bSolution, FORMMDIControls.bSystem, FORMMDIControls.bPJ, FORMMDIControls.bSection, FORMMDIControls.bTransient, FORMMDIControls.bOptimization, FORMMDIControls.bCost, FORMMDIControls.bGSCSettings}
         For i = 0 To UBound(mFields)
-            LST_CheckList.Items.Add(mNames(i), FORMMDI.CheckList_Status(mFields(i)))
+            If Buttons(i).Available Then
+                mShown.Add(mFields(i))
+                LST_CheckList.Items.Add(mNames(i), FORMMDI.CheckList_Status(mFields(i)))
+            End If
         Next i
         mLoading = False
         If FORMMDI.ModelReady Then
@@ -41,7 +48,7 @@ Public Class CheckListUC
 
     Private Sub OpenItem()
         If LST_CheckList.SelectedIndex < 0 Then Exit Sub
-        Select Case mFields(LST_CheckList.SelectedIndex)
+        Select Case mShown(LST_CheckList.SelectedIndex)
             Case 0
                 FORMMDI.MNU_AnalysisSolution()
             Case 2

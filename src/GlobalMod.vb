@@ -263,9 +263,9 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum analysisTypeEnum
-        analysisTypeSteady = 0
-        analysisTypeTransientWH = 1
+        analysisTypeSteady = 1
         analysisTypeTransientXTS = 2
+        analysisTypeTransientWH = 3
     End Enum
 
     Public Enum AnimationModeEnum

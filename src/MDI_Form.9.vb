@@ -15,7 +15,7 @@ Partial Friend Class MDI_Form
     Public Property SlurryModulesAccess() As slurrymodulesAccessEnum
 
         Get
-
+            Return mvarSlurryModulesAccess
         End Get
         Set(ByVal Value As slurrymodulesAccessEnum)
             mvarSlurryModulesAccess = Value
@@ -34,7 +34,7 @@ Partial Friend Class MDI_Form
     Public Property AnalysisType() As analysisTypeEnum
 
         Get
-
+            Return mvarAnalysisType
         End Get
         Set(ByVal Value As analysisTypeEnum)
 
@@ -133,7 +133,7 @@ Partial Friend Class MDI_Form
     Public Property gscAccess() As gscAccessEnum
 
         Get
-
+            Return mvarGSCAccess
         End Get
         Set(ByVal Value As gscAccessEnum)
 
@@ -154,7 +154,7 @@ Partial Friend Class MDI_Form
     Public Property APS_ANS_SizingMode() As aps_ans_sizingmodeEnum
 
         Get
-
+            Return mvarAPS_ANS_SizingMode
         End Get
         Set(ByVal Value As aps_ans_sizingmodeEnum)
             mvarAPS_ANS_SizingMode = Value
@@ -171,7 +171,7 @@ Partial Friend Class MDI_Form
     Public Property NFPAMode() As NFPAmodeEnum
 
         Get
-
+            Return mvarNFPAMode
         End Get
         Set(ByVal Value As NFPAmodeEnum)
             mvarNFPAMode = Value
@@ -181,7 +181,7 @@ Partial Friend Class MDI_Form
     Public Property pfaAccess() As pfaAccessEnum
 
         Get
-
+            Return mvarPFAAccess
         End Get
         Set(ByVal Value As pfaAccessEnum)
             mvarPFAAccess = Value

@@ -60,6 +60,8 @@ Public Class SettingsWindowsTests
                 Dim CheckList As System.Windows.Forms.CheckedListBox = CodeBase.GlobalMod.FormChecklist.CheckListUC_OnForm.LST_CheckList
                 CodeBase.GlobalMod.FORMMDI(2) = False
                 Assert.False(CheckList.GetItemChecked(1))
+                ' Its lines are those of the status bar: the transient and optimization modules' are hidden here.
+                Assert.DoesNotContain("Specify Transient Control", CheckList.Items.Cast(Of String)())
 
                 OpenWindow(Of CodeBase.SystemPropertiesForm_Fathom)(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_AnalysisFluid, Sub(F)
                                          Assert.Equal("Water at 1 atm", F.TVW_ProjectFluids.Nodes(0).Text)
