@@ -755,7 +755,7 @@ Partial Module GlobalMod
 
     Public Enum eTankType
         UnspecifiedVolume = 0
-        UnconfinedGasVolume = 1
+        UnconfinedGasVolume = 2
     End Enum
 
     Public Enum eThreeWayValveLossType
@@ -963,20 +963,20 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum HEATTransferMethodEnum
-        heatMethodNone = 0
-        heatMethodAdiabatic = 1
-        heatMethodConstantFlux = 2
-        heatMethodConstantRate = 3
-        heatMethodConvection = 4
+        heatMethodNone = 1
+        heatMethodAdiabatic = 0
+        heatMethodConstantFlux = 3
+        heatMethodConstantRate = 4
+        heatMethodConvection = 2
         heatMethodConvectionFlux = 5
     End Enum
 
     Public Enum HeatTransferModelEnum
-        heatTransferIsothermal = 0
-        heatTransferAdiabatic = 1
-        heatTransferHeatFluxInput = 2
-        heatTransferHeatRateInput = 3
-        heatTransferConvective = 4
+        heatTransferIsothermal = 1
+        heatTransferAdiabatic = 0
+        heatTransferHeatFluxInput = 3
+        heatTransferHeatRateInput = 4
+        heatTransferConvective = 2
         heatTransferConvectiveAndFluxInput = 5
     End Enum
 
@@ -1262,8 +1262,8 @@ Partial Module GlobalMod
 
     Public Enum KnownParameters
         KnownLiquidProperties = 0
-        KnownLiquidAndSurfacePressure = 1
-        KnownLiquidElevation = 2
+        KnownLiquidAndSurfacePressure = 2
+        KnownLiquidElevation = 1
     End Enum
 
     Public Enum labelLocationEnum
@@ -1867,10 +1867,10 @@ Partial Module GlobalMod
 
     Public Enum PumpControlType
         ctrlNone = 0
-        ctrlDischargePress = 1
-        ctrlDischargePressAndFlow = 2
-        ctrlFlow = 3
-        ctrlFlowAndDischargePress = 4
+        ctrlFlow = 1
+        ctrlFlowAndDischargePress = 2
+        ctrlDischargePress = 3
+        ctrlDischargePressAndFlow = 4
         ctrlSuctionPress = 5
         ctrlSuctionPressAndFlow = 6
     End Enum
@@ -2240,11 +2240,11 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum TankTypeEnum
-        Tank = 0
-        Reservoir = 1
-        InfiniteReservoir = 2
-        FiniteOpen = 3
-        FiniteClosed = 4
+        Tank = 1
+        Reservoir = 2
+        InfiniteReservoir = 0
+        FiniteOpen = 1
+        FiniteClosed = 2
     End Enum
 
     Public Enum TextDelimEnum
@@ -2284,9 +2284,9 @@ Partial Module GlobalMod
     Public Enum transientOptionEnum
         transientOptionUseTime = 0
         transientOptionUseFirstEvent = 1
-        transientOptionSingleEvent = 2
-        transientOptionDualEventCyclic = 3
-        transientOptionDualEventSequential = 4
+        transientOptionSingleEvent = 1
+        transientOptionDualEventCyclic = 2
+        transientOptionDualEventSequential = 3
     End Enum
 
     Public Enum transientPercentSteadyEnum
@@ -2364,8 +2364,8 @@ Partial Module GlobalMod
 
     Public Enum VaporAndLiquidUserEnum
         UserInitiallyEnterLiquidLevelAndPressure = 0
-        UserInitiallyEnterLiquidLevel = 1
-        UserInitiallyEnterPressure = 2
+        UserInitiallyEnterLiquidLevel = 2
+        UserInitiallyEnterPressure = 1
     End Enum
 
     Public Enum VarConfigEnum
