@@ -363,7 +363,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum ConstantDensityEnum
-        [Constant] = 0
+        [Constant] = -1
     End Enum
 
     Public Enum ConstantDensitySettingEnum
@@ -372,7 +372,7 @@ Partial Module GlobalMod
 
     Public Enum ControlClosedType
         ControlValveFullOpen = 0
-        ControlValveNeverFail = 1
+        ControlValveNeverFail = 2
     End Enum
 
     Public Enum ControlState
@@ -512,21 +512,21 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum CurveFitTypeEnum
-        [CONSTANT] = 0
+        [CONSTANT] = 1
     End Enum
 
     Public Enum curvefittypeEnums
-        curvefittypePolynomial = 0
-        curvefittypeXYInterpolation = 1
+        curvefittypePolynomial = 1
+        curvefittypeXYInterpolation = 2
     End Enum
 
     Public Enum CVFailedCause
-        CVFailedOutletBackflowPressureDrops = 0
-        CVFailedOutletBackflowAddPressureNeeded = 1
-        CVFailedInletAddPressureNeeded = 2
-        CVFailedInletBacklowPressureDrops = 3
-        CVFailedInletBacklowAddPressureNeeded = 4
-        CVFailedOutletAddPressureNeeded = 5
+        CVFailedOutletBackflowPressureDrops = 5
+        CVFailedOutletBackflowAddPressureNeeded = 6
+        CVFailedInletAddPressureNeeded = 1
+        CVFailedInletBacklowPressureDrops = 2
+        CVFailedInletBacklowAddPressureNeeded = 3
+        CVFailedOutletAddPressureNeeded = 4
     End Enum
 
     Public Enum cvoverrideFunctionEnum
@@ -606,7 +606,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum eComplexityLevel
-        PRO = 0
+        PRO = 100
     End Enum
 
     Public Enum editEnum
@@ -843,8 +843,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum FathomCurveFitTypeEnum
-        Enum_Fathom_Poly4 = 0
-        Enum_Fathom_Raw = 1
+        Enum_Fathom_Poly4 = 1
+        Enum_Fathom_Raw = 2
     End Enum
 
     Public Enum FileTypeEnum
@@ -1043,10 +1043,10 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum JctLossTypes
-        NOLOSS = 0
-        CV = 1
-        KV = 2
-        FRACTION_LOSS_COEFF = 3
+        NOLOSS = -1
+        CV = 0
+        KV = 7
+        FRACTION_LOSS_COEFF = 1
     End Enum
 
     Public Enum JctNumbers
@@ -1166,7 +1166,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum JunctionSpecialConditionEnum
-        SPECIALCONDITION_PASSTHROUGH = 0
+        SPECIALCONDITION_PASSTHROUGH = 2
     End Enum
 
     Public Enum JunctionType
@@ -1250,14 +1250,14 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum KCorrectForNonnewtonianMethodEnum
-        KCorrectForNonnewtonianNone = 0
+        KCorrectForNonnewtonianNone = 2
         KCorrectForNonnewtonianK1 = 1
     End Enum
 
     Public Enum KCorrectMethodsEnum
-        No_Correction = 0
+        No_Correction = 2
         adjusted_turbulent_k = 1
-        constant_ratio = 2
+        constant_ratio = 0
     End Enum
 
     Public Enum KnownParameters
@@ -1675,8 +1675,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum PipeCalcDes
-        NONODEMODE = 0
-        DESMODE = 1
+        NONODEMODE = 2
+        DESMODE = 0
     End Enum
 
     Public Enum PipeGeomEnum
@@ -2071,9 +2071,9 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum ShowNameNumberEnum
-        number = 0
-        name = 1
-        folderandname = 2
+        number = 1
+        name = 2
+        folderandname = 3
     End Enum
 
     Public Enum ShowNameNumbers
@@ -2348,7 +2348,7 @@ Partial Module GlobalMod
 
     Public Enum ValveClosedTypeEnum
         CLOSED_AS_FULL_OPEN = 0
-        CLOSED_AS_NEVER_FAIL = 1
+        CLOSED_AS_NEVER_FAIL = 2
     End Enum
 
     Public Enum valveLossEnum
