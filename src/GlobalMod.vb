@@ -869,21 +869,21 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum FLUIDTYPEEnum
-        tableEmpirical = 0
-        tableHenry = 1
-        tableCavitationData = 2
-        user_sp = 3
-        aft = 4
+        tableEmpirical = 2
+        tableHenry = 3
+        tableCavitationData = 4
+        user_sp = 0
+        aft = 1
         purewater = 5
         processFluidType = 6
         TempDepLiquid = 7
         BlackOilLiquid = 8
-        RENVEVIAChemicalProps = 9
-        RENVEVIAChemicalPropsTable = 10
-        SteamProps = 11
+        RENVEVIAChemicalProps = 2
+        RENVEVIAChemicalPropsTable = 3
+        SteamProps = 4
         fluidTypeCustom = 12
-        FluidTypeBuiltIn = 13
-        fluidtypePredefined = 14
+        FluidTypeBuiltIn = 2
+        fluidtypePredefined = 3
     End Enum
 
     Public Enum fluidVariablePropertiesEnum
