@@ -56,16 +56,16 @@ Partial Module GlobalMod
 
     ''' <summary>
     ''' True when any pipe or junction of the model is in automated sizing (optimization level 3,
-    ''' optlevelDiscrete, or more).
+    ''' optlevelOptimized, or more).
     ''' </summary>
     Public Function IsAutomatedSizingUsedAny() As Boolean
         Dim i As Integer
 
         For i = 1 To MaxPipeIndex
-            If PipeObj(i).OptimizeFlag >= optlevelEnum.optlevelDiscrete Then Return True
+            If PipeObj(i).OptimizeFlag >= optlevelEnum.optlevelOptimized Then Return True
         Next i
         For i = 1 To MaxJctIndex
-            If JctObj(i).JctOptimizationLevel >= optlevelEnum.optlevelDiscrete Then Return True
+            If JctObj(i).JctOptimizationLevel >= optlevelEnum.optlevelOptimized Then Return True
         Next i
         Return False
 

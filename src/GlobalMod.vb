@@ -1054,8 +1054,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum JctSizingLevels
-        SIZED_LEVEL = 0
-        SIZE_IN_MERLIN = 1
+        SIZED_LEVEL = 5
+        SIZE_IN_MERLIN = 3
         REPORT_COST_NO_SIZING = 2
     End Enum
 
@@ -1488,11 +1488,11 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum OptimizationCostOptions
-        OptCostOptCostAllWithCost = 0
+        OptCostOptCostAllWithCost = 2
     End Enum
 
     Public Enum OptimizationLevelEnum
-        CostFunction = 0
+        CostFunction = 2
     End Enum
 
     Public Enum OptimizationNeeded
@@ -1514,10 +1514,10 @@ Partial Module GlobalMod
 
     Public Enum optlevelEnum
         optlevelNone = 0
-        optlevelCostReportOnly = 1
-        optlevelDependentDesignCase = 2
-        optlevelDiscrete = 3
-        optlevelOptimized = 4
+        optlevelCostReportOnly = 2
+        optlevelDependentDesignCase = 1
+        optlevelDiscrete = 5
+        optlevelOptimized = 3
     End Enum
 
     Public Enum optobjCostTypeEnum
@@ -1684,12 +1684,12 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum PipeGeometryEnum
-        DuctGeometryRectangularBox = 0
-        PipeGeometryRectangular = 1
+        DuctGeometryRectangularBox = 4
+        PipeGeometryRectangular = 4
     End Enum
 
     Public Enum PipeGeometryType
-        Duct = 0
+        Duct = 4
     End Enum
 
     Public Enum PipeInputType
