@@ -1565,9 +1565,9 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum optstTypeEnum
-        optstDualCyclic = 0
-        optstTime = 1
-        optstSingle = 2
+        optstDualCyclic = 2
+        optstTime = 0
+        optstSingle = 1
         optstDualSequential = 3
     End Enum
 
@@ -1814,7 +1814,7 @@ Partial Module GlobalMod
         OUTPUT_WINDOW = 3
         GRAPH_RESULTS_WINDOW = 4
         VISUAL_REPORT_WINDOW = 5
-        VRESULT_WINDOW = 6
+        VRESULT_WINDOW = 5
         TECHNICAL_RESOURCES_WINDOW = 7
         FLOW_GRAPH_WINDOW = 8
         SCENARIO_MANAGER_WINDOW = 9
@@ -1880,7 +1880,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum PumpSlurryDerateMethodEnum
-        UserLosses = 0
+        UserLosses = 3
     End Enum
 
     Public Enum pumpsumOutputEnum
@@ -2152,7 +2152,7 @@ Partial Module GlobalMod
 
     Public Enum SPECIALCONDEnum
         Normal = 0
-        Disabled = 1
+        Disabled = 2
     End Enum
 
     Public Enum SpecialConditionEnum
