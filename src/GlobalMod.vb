@@ -467,21 +467,21 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum CT_JUNCTION_TYPE
-        CTJct_FlowKnown = 16
-        CTJct_AreaChg = 6
+        CTJct_FlowKnown = 3
+        CTJct_AreaChg = 5
         CTJct_Branch = 1
-        CTJct_CV = 10
-        CTJct_Elbow = 5
-        CTJct_GenComp = 19
+        CTJct_CV = 9
+        CTJct_Elbow = 6
+        CTJct_GenComp = 20
         CTJct_HXMulti = 15
-        CTJct_Orifice = 8
+        CTJct_Orifice = 12
         CTJct_PresKnown = 4
         CTJct_Pump = 17
         CTJct_Tank = 2
-        CTJct_Spray = 12
+        CTJct_Spray = 16
         CTJct_TeeWye = 7
         CTJct_3WayValve = 27
-        CTJct_Valve = 11
+        CTJct_Valve = 8
     End Enum
 
     Public Enum CTFlowControlType
@@ -639,13 +639,13 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum eIndexVariables
-        POCV1index = 0
-        POCV2index = 1
+        POCV1index = 1
+        POCV2index = 2
     End Enum
 
     Public Enum eJctOutputType
-        InP = 0
-        OutP = 1
+        InP = 1
+        OutP = 3
     End Enum
 
     Public Enum eJunctionType
@@ -692,8 +692,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum EnumJctVariable
-        JctVar_Flow = 0
-        JctVar_MassFlow = 1
+        JctVar_Flow = 30
+        JctVar_MassFlow = 29
     End Enum
 
     Public Enum EnumMassFlowUnits
@@ -701,8 +701,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum EnumPreferredUnitsIndex
-        jctFlow = 0
-        JctMassFlow = 1
+        jctFlow = 4
+        JctMassFlow = 5
     End Enum
 
     Public Enum EnumSystemFlowType
@@ -1135,16 +1135,16 @@ Partial Module GlobalMod
 
     Public Enum JunctionEnum
         Turbine = 0
-        jpump = 1
-        jbranch = 2
-        jcontrolvalve = 3
-        jflowknown = 4
-        jgencomp = 5
-        jheatexch = 6
-        jorifice = 7
-        jspray = 8
+        jpump = 17
+        jbranch = 1
+        jcontrolvalve = 9
+        jflowknown = 3
+        jgencomp = 20
+        jheatexch = 15
+        jorifice = 12
+        jspray = 16
         jleak = 9
-        jvalve = 10
+        jvalve = 8
     End Enum
 
     Public Enum JunctionOptimizeEnum
@@ -1170,11 +1170,11 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum JunctionType
-        JctGateValve = 0
-        JctRV = 1
-        JctCV = 2
-        JctPCV = 3
-        JctThreeWayValve = 4
+        JctGateValve = 8
+        JctRV = 21
+        JctCV = 10
+        JctPCV = 9
+        JctThreeWayValve = 27
     End Enum
 
     ''' <summary>
@@ -1364,10 +1364,10 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum ModelObjectType
-        Tank = 0
-        PressureKnownNode = 1
-        Pump = 2
-        ControlValve = 3
+        Tank = 2
+        PressureKnownNode = 4
+        Pump = 17
+        ControlValve = 9
     End Enum
 
     Public Enum ModelStatusEnum
@@ -1392,8 +1392,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum modelTypeEnum
-        jcttypePRESSURYSAFETYVALVE = 0
-        jcttypePUMP = 1
+        jcttypePRESSURYSAFETYVALVE = 9
+        jcttypePUMP = 17
         Enum_Model_Fathom_4 = 2
     End Enum
 
@@ -1587,8 +1587,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum ParameterEnum
-        parameterTime = 0
-        Time = 1
+        parameterTime = 24
+        Time = 24
     End Enum
 
     Public Enum ParameterID
@@ -1604,9 +1604,9 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum ParamSubTypeEnum
-        SubTypeFlowVolume = 0
+        SubTypeFlowVolume = 2
         SubTypeArea = 1
-        SubTypeMass = 2
+        SubTypeMass = 28
     End Enum
 
     Public Enum paramValEnum
