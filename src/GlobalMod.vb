@@ -1652,16 +1652,16 @@ Partial Module GlobalMod
 
     Public Enum Pipe_Roughness_Type
         Pipe_XX_Roughness = 0
-        Pipe_XX_Absolute_Roughness = 1
-        Pipe_XX_Relative = 2
-        Pipe_XX_Smooth = 3
-        Pipe_XX_Chezy_Coeff = 4
-        Pipe_XX_User_Friction = 5
-        Pipe_XX_Frictionless = 6
-        Pipe_XX_Material = 7
-        Pipe_XX_CIP_Formula = 8
-        Pipe_XX_Roughness_Coeff = 9
-        Pipe_XX_Panhandle_A = 10
+        Pipe_XX_Absolute_Roughness = 10
+        Pipe_XX_Relative = 1
+        Pipe_XX_Smooth = 2
+        Pipe_XX_Chezy_Coeff = 3
+        Pipe_XX_User_Friction = 4
+        Pipe_XX_Frictionless = 7
+        Pipe_XX_Material = 5
+        Pipe_XX_CIP_Formula = 6
+        Pipe_XX_Roughness_Coeff = 8
+        Pipe_XX_Panhandle_A = 9
     End Enum
 
     Public Enum Pipe_Status

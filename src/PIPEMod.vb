@@ -17,7 +17,7 @@ Module PIPEMod
         cCOLEBROOK = 2          'smooth pipe, e worked out by the solver
         cCW = 3                 'Hazen-Williams C
         cF_EXACT = 4            'explicit friction factor
-        cFRICTIONLESS = 5
+        cFRICTIONLESS = 7
         cCV_IN_BASED = 6        'resistance from a Cv per inch of size
         cCV_METRIC_BASED = 7    'resistance from a Kv per metre of size
         cENG_FT2_PER_S = 8      'kinematic resistance, ft2/s
