@@ -107,6 +107,37 @@ Public Class SettingsWindowsTests
             End Sub)
     End Sub
 
+    ' The laminar correction chosen for the fittings (the Adjusted Turbulent K Factor method) is
+    ' kept on OK and shown again; it is not overwritten with None at the usual complexity level.
+    <Fact>
+    Public Sub TheChosenLaminarCorrectionMethodIsKept()
+        mSession.Run(
+            Sub()
+                Dim Method As Integer = CodeBase.COMPDATA.SystemData.KCorrectForNonnewtonianMethod
+                Dim InTurbulent As Boolean = CodeBase.COMPDATA.SystemData.UseATKFInTurbulent
+                Dim Corrections As Integer = CodeBase.COMPDATA.SystemData.KCorrectForNonnewtonian
+                Dim Shown As Boolean = False
+                Try
+                    OpenWindow(Of CodeBase.SystemPropertiesForm_Fathom)(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_AnalysisFluid, Sub(F)
+                                             F.OPT_Fittings_EqLen.Checked = True
+                                             F.CHK_ATKFInTurbulent.Checked = True
+                                             F.BTN_OK.PerformClick()
+                                         End Sub)
+                    Assert.Equal(1, CodeBase.COMPDATA.SystemData.KCorrectForNonnewtonianMethod)
+                    Assert.True(CodeBase.COMPDATA.SystemData.UseATKFInTurbulent)
+                    OpenWindow(Of CodeBase.SystemPropertiesForm_Fathom)(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_AnalysisFluid, Sub(F)
+                                             Shown = F.OPT_Fittings_EqLen.Checked
+                                             F.BTN_Cancel.PerformClick()
+                                         End Sub)
+                    Assert.True(Shown)
+                Finally
+                    CodeBase.COMPDATA.SystemData.KCorrectForNonnewtonianMethod = Method
+                    CodeBase.COMPDATA.SystemData.UseATKFInTurbulent = InTurbulent
+                    CodeBase.COMPDATA.SystemData.KCorrectForNonnewtonian = Corrections
+                End Try
+            End Sub)
+    End Sub
+
     ' The number checks as the settings windows call them: a minimum kept with 1 (0 allowed) or
     ' 0 (0 refused), no maximum with 2.
     <Fact>
