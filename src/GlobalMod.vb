@@ -602,7 +602,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum eBooleanVariable
-        BooleanTrue = 0
+        BooleanTrue = 1
     End Enum
 
     Public Enum eComplexityLevel
@@ -2464,8 +2464,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum yesnoEnum
-        YesValue = 0
-        NoValue = 1
+        YesValue = 1
+        NoValue = 0
     End Enum
 
 End Module
