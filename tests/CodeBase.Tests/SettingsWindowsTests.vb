@@ -14,7 +14,7 @@ Public Class SettingsWindowsTests
 
     ' Runs the menu command Open; once its window of type T is up, Answer works it (handed to the
     ' window's thread, as the session's guard hands it its Close).
-    Private Sub OpenWindow(Of T As System.Windows.Forms.Form)(ByVal Open As Action, ByVal Answer As Action(Of T))
+    Friend Shared Sub OpenWindow(Of T As System.Windows.Forms.Form)(ByVal Open As Action, ByVal Answer As Action(Of T))
         Dim Failure As Exception = Nothing
         Dim Answered As Integer = 0
         Dim Watch As New System.Threading.Timer(
