@@ -242,7 +242,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum AFTTypeEnum
-        Pump = 0
+        Pump = 17
     End Enum
 
     Public Enum ALITEMSEnum
@@ -357,9 +357,9 @@ Partial Module GlobalMod
 
     Public Enum ComponentTypeEnum
         TYPE_DP_Cell = 0
-        TYPE_Control_Valve = 1
+        TYPE_Control_Valve = 9
         TYPE_BypassValve = 2
-        TYPE_Pump = 3
+        TYPE_Pump = 17
     End Enum
 
     Public Enum ConstantDensityEnum
@@ -395,7 +395,7 @@ Partial Module GlobalMod
 
     Public Enum ControlValveControlsEnum
         ControlPressure = 0
-        ControlFlow = 1
+        ControlFlow = 0
     End Enum
 
     Public Enum ControlValveLossEnum
@@ -405,8 +405,8 @@ Partial Module GlobalMod
     Public Enum ControlValveTypeEnum
         BallValve = 0
         GateValve = 1
-        CntrlValveClosure = 2
-        CntrlValveFlow = 3
+        CntrlValveClosure = 3
+        CntrlValveFlow = 2
     End Enum
 
     Public Enum CopyObjectEnum
@@ -1469,7 +1469,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum ObjTypeEnum
-        objTypeTank = 0
+        objTypeTank = 2
     End Enum
 
     ' The pipe type code of the tag and scenario records (COMPDATA.objtypesEnum.objtypePipe).
@@ -1479,7 +1479,7 @@ Partial Module GlobalMod
 
     Public Enum OPGroupEnum
         OPNotset = 0
-        OPCosts = 1
+        OPCosts = 10
         OPNoChartSupport = 2
     End Enum
 
