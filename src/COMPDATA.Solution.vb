@@ -21,8 +21,8 @@ Partial Module COMPDATA
 
     ' SolutionData.RelaxationType
     Public Enum RelaxEnum
-        RelaxFixed = 0
-        RelaxAutomatic = 1
+        RelaxFixed = 1
+        RelaxAutomatic = 0
     End Enum
 
     ' SpecialCondition of a junction as the output checks read it
