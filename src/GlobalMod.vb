@@ -857,8 +857,8 @@ Partial Module GlobalMod
 
     Public Enum FlowTypeEnum
         ftVolumetric = 0
-        flowrate = 1
-        TYPE_VOLFLOW = 2
+        flowrate = 0
+        TYPE_VOLFLOW = 0
         Volume = 3
         Mass = 4
     End Enum
@@ -1597,10 +1597,10 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum ParameterUnitsEnum
-        units_FlowRate = 0
-        units_MassFlowRate = 1
-        units_Head = 2
-        units_Pressure = 3
+        units_FlowRate = 4
+        units_MassFlowRate = 5
+        units_Head = 0
+        units_Pressure = 6
     End Enum
 
     Public Enum ParamSubTypeEnum
@@ -1647,7 +1647,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum pflowTypeEnum
-        fmassflowrate = 0
+        fmassflowrate = 1
     End Enum
 
     Public Enum Pipe_Roughness_Type
@@ -1797,11 +1797,11 @@ Partial Module GlobalMod
 
     Public Enum PressureTypeEnum
         ptHeadHt = 0
-        PressurePSI = 1
-        PressureHydraulicHead = 2
-        TYPE_HGL = 3
-        HeadType = 4
-        PressureType = 5
+        PressurePSI = 0
+        PressureHydraulicHead = 1
+        TYPE_HGL = 0
+        HeadType = 0
+        PressureType = 1
     End Enum
 
     Public Enum PressureTypeEnum1
