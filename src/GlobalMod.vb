@@ -2416,11 +2416,11 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum viscModelConsts
-        viscPowerLaw = 0
-        viscBingham = 1
-        viscNewtonian = 2
-        viscWilsonAddieClift = 3
-        viscSRC2Layer = 4
+        viscPowerLaw = 3
+        viscBingham = 4
+        viscNewtonian = 0
+        viscWilsonAddieClift = 5
+        viscSRC2Layer = 7
     End Enum
 
     Public Enum ViscosityModelEnum
