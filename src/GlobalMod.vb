@@ -2434,13 +2434,13 @@ Partial Module GlobalMod
         ViscosityModelPolynomialFit = 7
         ViscosityModelChempak = 8
         bingham_plastic = 9
-        duffy = 10
-        brecher_hayashi = 11
-        power_law = 12
-        bingham = 13
+        duffy = 1
+        brecher_hayashi = 2
+        power_law = 3
+        bingham = 4
         turton_levenspiel = 14
         suspension_slurry = 15
-        Newtonian_Viscosity_Model = 16
+        Newtonian_Viscosity_Model = 0
     End Enum
 
     Public Enum VolumeTypeEnum
