@@ -1555,13 +1555,13 @@ Partial Module GlobalMod
 
     Public Enum optPropertyModel
         modConst = 0
-        modFiber1 = 1
-        modFiber2 = 2
-        modFiber3 = 3
-        modPulp = 4
-        modPulpBH = 5
-        modPowerLaw = 6
-        modSherwood = 7
+        modFiber1 = 5
+        modFiber2 = 6
+        modFiber3 = 7
+        modPulp = 1
+        modPulpBH = 2
+        modPowerLaw = 3
+        modSherwood = 4
     End Enum
 
     Public Enum optstTypeEnum
