@@ -305,12 +305,12 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum BaseAreaTypeEnum
-        baseareaUpstreamReduced = 0
-        baseareaUserDiameter = 1
-        baseareaDownstreamReduced = 2
-        baseareaUpstream = 3
-        baseareaDownstream = 4
-        baseareaUserArea = 5
+        baseareaUpstreamReduced = 4
+        baseareaUserDiameter = 3
+        baseareaDownstreamReduced = 5
+        baseareaUpstream = 0
+        baseareaDownstream = 1
+        baseareaUserArea = 2
     End Enum
 
     Public Enum CCond
@@ -2295,7 +2295,7 @@ Partial Module GlobalMod
 
     Public Enum transientRepeatEnum
         transientRepeatNone = 0
-        transientRepeatEnd = 1
+        transientRepeatEnd = -1
     End Enum
 
     Public Enum transientSpecCondEnum
@@ -2307,7 +2307,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum TransientTypeEnum
-        TransientTypeSingleEvent = 0
+        TransientTypeSingleEvent = 1
         TransientTypeAbsAllEvents = 1
     End Enum
 
