@@ -981,9 +981,9 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum hexsumOutputEnum
-        hexsumName = 0
-        hexsumThermalInNumberAndName = 1
-        hexsumModel = 2
+        hexsumName = 8
+        hexsumThermalInNumberAndName = 16
+        hexsumModel = 18
     End Enum
 
     Public Enum HxPipeLoss
