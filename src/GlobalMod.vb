@@ -1694,15 +1694,15 @@ Partial Module GlobalMod
 
     Public Enum PipeInputType
         userCorrFactor = 0
-        pipeRoughness = 1
-        pipeHeatTransferModel = 2
-        pipeFluidName = 3
-        pipeJctLabels = 4
-        pipeMaterial = 5
-        pipeSize = 6
-        pipeMaterialType = 7
-        pipeName = 8
-        pipeModelStatus = 9
+        pipeRoughness = 105
+        pipeHeatTransferModel = 108
+        pipeFluidName = 109
+        pipeJctLabels = 110
+        pipeMaterial = 111
+        pipeSize = 112
+        pipeMaterialType = 113
+        pipeName = 114
+        pipeModelStatus = 115
     End Enum
 
     Public Enum pipeIntConvectionEnum
