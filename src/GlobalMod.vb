@@ -1730,15 +1730,15 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum PipeOutputParamEnum
-        PipeFromNodeLabel = 0
-        PipeToNodeLabel = 1
-        PTNF_VelX = 2
-        PTNF_VelY_At_Outlet = 3
-        PTNF_VelZY_At_Outlet = 4
-        PTNF_VelYZ_At_Inlet = 5
-        PTNF_VelZZ_At_Inlet = 6
-        PTNF_VelZZ_At_Outlet = 7
-        PipeReynoldsNum = 8
+        PipeFromNodeLabel = 1
+        PipeToNodeLabel = 2
+        PTNF_VelX = 5
+        PTNF_VelY_At_Outlet = 6
+        PTNF_VelZY_At_Outlet = 20
+        PTNF_VelYZ_At_Inlet = 32
+        PTNF_VelZZ_At_Inlet = 33
+        PTNF_VelZZ_At_Outlet = 34
+        PipeReynoldsNum = 89
     End Enum
 
     Public Enum PipeOutputTabTagEnum
