@@ -69,6 +69,8 @@ Public Class SolveTests
                 Dim Pipes As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRD_PipeOutput
                 Assert.Equal(3, Pipes.Rows)
                 Assert.Equal(5.816, Cell(Pipes, 1, "dP Stag."), 0.02)
+                Assert.Equal(80.53, Cell(Pipes, 1, "Vol." & vbCrLf & "Flow Rate"), 0.2)
+                Assert.Equal(8.224, Cell(Pipes, 1, "Velocity"), 0.02)
                 Assert.Equal(24.7, Cell(Pipes, 2, "P Stag." & vbCrLf & "Out"), 0.02)
             End Sub)
     End Sub
