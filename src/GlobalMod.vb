@@ -1960,8 +1960,8 @@ Partial Module GlobalMod
         JPPcompconst_VOL_FLOW = 9
         JPPcompconst_MASS_FLOW = 10
         JPPcompconst_MANUAL = 11
-        FIXED_FLOW = 12
-        FIXED_MASS_FLOW = 13
+        FIXED_FLOW = 1
+        FIXED_MASS_FLOW = 2
         PumpTypeInterpolated = 14
         PumpTypeFixed = 15
         TabularValues = 16
@@ -1969,11 +1969,11 @@ Partial Module GlobalMod
         KnownFlowVal = 18
         KnownFlowHT = 19
         CurveFit = 20
-        FlowPump = 21
-        WaterHammer = 22
-        FlowSquared = 23
-        ConstantPressure = 24
-        ConstantHead = 25
+        FlowPump = 1
+        WaterHammer = 2
+        FlowSquared = 3
+        ConstantPressure = 4
+        ConstantHead = 5
     End Enum
 
     Public Enum pumptypesEnum
