@@ -242,7 +242,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum AFTTypeEnum
-        Pump = 0
+        Pump = 17
     End Enum
 
     Public Enum ALITEMSEnum
@@ -305,12 +305,12 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum BaseAreaTypeEnum
-        baseareaUpstreamReduced = 0
-        baseareaUserDiameter = 1
-        baseareaDownstreamReduced = 2
-        baseareaUpstream = 3
-        baseareaDownstream = 4
-        baseareaUserArea = 5
+        baseareaUpstreamReduced = 4
+        baseareaUserDiameter = 3
+        baseareaDownstreamReduced = 5
+        baseareaUpstream = 0
+        baseareaDownstream = 1
+        baseareaUserArea = 2
     End Enum
 
     Public Enum CCond
@@ -357,13 +357,13 @@ Partial Module GlobalMod
 
     Public Enum ComponentTypeEnum
         TYPE_DP_Cell = 0
-        TYPE_Control_Valve = 1
+        TYPE_Control_Valve = 9
         TYPE_BypassValve = 2
-        TYPE_Pump = 3
+        TYPE_Pump = 17
     End Enum
 
     Public Enum ConstantDensityEnum
-        [Constant] = 0
+        [Constant] = -1
     End Enum
 
     Public Enum ConstantDensitySettingEnum
@@ -372,7 +372,7 @@ Partial Module GlobalMod
 
     Public Enum ControlClosedType
         ControlValveFullOpen = 0
-        ControlValveNeverFail = 1
+        ControlValveNeverFail = 2
     End Enum
 
     Public Enum ControlState
@@ -395,7 +395,7 @@ Partial Module GlobalMod
 
     Public Enum ControlValveControlsEnum
         ControlPressure = 0
-        ControlFlow = 1
+        ControlFlow = 0
     End Enum
 
     Public Enum ControlValveLossEnum
@@ -405,8 +405,8 @@ Partial Module GlobalMod
     Public Enum ControlValveTypeEnum
         BallValve = 0
         GateValve = 1
-        CntrlValveClosure = 2
-        CntrlValveFlow = 3
+        CntrlValveClosure = 3
+        CntrlValveFlow = 2
     End Enum
 
     Public Enum CopyObjectEnum
@@ -467,21 +467,21 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum CT_JUNCTION_TYPE
-        CTJct_FlowKnown = 16
-        CTJct_AreaChg = 6
+        CTJct_FlowKnown = 3
+        CTJct_AreaChg = 5
         CTJct_Branch = 1
-        CTJct_CV = 10
-        CTJct_Elbow = 5
-        CTJct_GenComp = 19
+        CTJct_CV = 9
+        CTJct_Elbow = 6
+        CTJct_GenComp = 20
         CTJct_HXMulti = 15
-        CTJct_Orifice = 8
+        CTJct_Orifice = 12
         CTJct_PresKnown = 4
         CTJct_Pump = 17
         CTJct_Tank = 2
-        CTJct_Spray = 12
+        CTJct_Spray = 16
         CTJct_TeeWye = 7
         CTJct_3WayValve = 27
-        CTJct_Valve = 11
+        CTJct_Valve = 8
     End Enum
 
     Public Enum CTFlowControlType
@@ -512,21 +512,21 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum CurveFitTypeEnum
-        [CONSTANT] = 0
+        [CONSTANT] = 1
     End Enum
 
     Public Enum curvefittypeEnums
-        curvefittypePolynomial = 0
-        curvefittypeXYInterpolation = 1
+        curvefittypePolynomial = 1
+        curvefittypeXYInterpolation = 2
     End Enum
 
     Public Enum CVFailedCause
-        CVFailedOutletBackflowPressureDrops = 0
-        CVFailedOutletBackflowAddPressureNeeded = 1
-        CVFailedInletAddPressureNeeded = 2
-        CVFailedInletBacklowPressureDrops = 3
-        CVFailedInletBacklowAddPressureNeeded = 4
-        CVFailedOutletAddPressureNeeded = 5
+        CVFailedOutletBackflowPressureDrops = 5
+        CVFailedOutletBackflowAddPressureNeeded = 6
+        CVFailedInletAddPressureNeeded = 1
+        CVFailedInletBacklowPressureDrops = 2
+        CVFailedInletBacklowAddPressureNeeded = 3
+        CVFailedOutletAddPressureNeeded = 4
     End Enum
 
     Public Enum cvoverrideFunctionEnum
@@ -602,11 +602,11 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum eBooleanVariable
-        BooleanTrue = 0
+        BooleanTrue = 1
     End Enum
 
     Public Enum eComplexityLevel
-        PRO = 0
+        PRO = 100
     End Enum
 
     Public Enum editEnum
@@ -639,13 +639,13 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum eIndexVariables
-        POCV1index = 0
-        POCV2index = 1
+        POCV1index = 1
+        POCV2index = 2
     End Enum
 
     Public Enum eJctOutputType
-        InP = 0
-        OutP = 1
+        InP = 1
+        OutP = 3
     End Enum
 
     Public Enum eJunctionType
@@ -692,8 +692,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum EnumJctVariable
-        JctVar_Flow = 0
-        JctVar_MassFlow = 1
+        JctVar_Flow = 30
+        JctVar_MassFlow = 29
     End Enum
 
     Public Enum EnumMassFlowUnits
@@ -701,8 +701,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum EnumPreferredUnitsIndex
-        jctFlow = 0
-        JctMassFlow = 1
+        jctFlow = 4
+        JctMassFlow = 5
     End Enum
 
     Public Enum EnumSystemFlowType
@@ -755,7 +755,7 @@ Partial Module GlobalMod
 
     Public Enum eTankType
         UnspecifiedVolume = 0
-        UnconfinedGasVolume = 1
+        UnconfinedGasVolume = 2
     End Enum
 
     Public Enum eThreeWayValveLossType
@@ -843,8 +843,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum FathomCurveFitTypeEnum
-        Enum_Fathom_Poly4 = 0
-        Enum_Fathom_Raw = 1
+        Enum_Fathom_Poly4 = 1
+        Enum_Fathom_Raw = 2
     End Enum
 
     Public Enum FileTypeEnum
@@ -857,8 +857,8 @@ Partial Module GlobalMod
 
     Public Enum FlowTypeEnum
         ftVolumetric = 0
-        flowrate = 1
-        TYPE_VOLFLOW = 2
+        flowrate = 0
+        TYPE_VOLFLOW = 0
         Volume = 3
         Mass = 4
     End Enum
@@ -869,21 +869,21 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum FLUIDTYPEEnum
-        tableEmpirical = 0
-        tableHenry = 1
-        tableCavitationData = 2
-        user_sp = 3
-        aft = 4
+        tableEmpirical = 2
+        tableHenry = 3
+        tableCavitationData = 4
+        user_sp = 0
+        aft = 1
         purewater = 5
         processFluidType = 6
         TempDepLiquid = 7
         BlackOilLiquid = 8
-        RENVEVIAChemicalProps = 9
-        RENVEVIAChemicalPropsTable = 10
-        SteamProps = 11
+        RENVEVIAChemicalProps = 2
+        RENVEVIAChemicalPropsTable = 3
+        SteamProps = 4
         fluidTypeCustom = 12
-        FluidTypeBuiltIn = 13
-        fluidtypePredefined = 14
+        FluidTypeBuiltIn = 2
+        fluidtypePredefined = 3
     End Enum
 
     Public Enum fluidVariablePropertiesEnum
@@ -963,27 +963,27 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum HEATTransferMethodEnum
-        heatMethodNone = 0
-        heatMethodAdiabatic = 1
-        heatMethodConstantFlux = 2
-        heatMethodConstantRate = 3
-        heatMethodConvection = 4
+        heatMethodNone = 1
+        heatMethodAdiabatic = 0
+        heatMethodConstantFlux = 3
+        heatMethodConstantRate = 4
+        heatMethodConvection = 2
         heatMethodConvectionFlux = 5
     End Enum
 
     Public Enum HeatTransferModelEnum
-        heatTransferIsothermal = 0
-        heatTransferAdiabatic = 1
-        heatTransferHeatFluxInput = 2
-        heatTransferHeatRateInput = 3
-        heatTransferConvective = 4
+        heatTransferIsothermal = 1
+        heatTransferAdiabatic = 0
+        heatTransferHeatFluxInput = 3
+        heatTransferHeatRateInput = 4
+        heatTransferConvective = 2
         heatTransferConvectiveAndFluxInput = 5
     End Enum
 
     Public Enum hexsumOutputEnum
-        hexsumName = 0
-        hexsumThermalInNumberAndName = 1
-        hexsumModel = 2
+        hexsumName = 8
+        hexsumThermalInNumberAndName = 16
+        hexsumModel = 18
     End Enum
 
     Public Enum HxPipeLoss
@@ -1043,10 +1043,10 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum JctLossTypes
-        NOLOSS = 0
-        CV = 1
-        KV = 2
-        FRACTION_LOSS_COEFF = 3
+        NOLOSS = -1
+        CV = 0
+        KV = 7
+        FRACTION_LOSS_COEFF = 1
     End Enum
 
     Public Enum JctNumbers
@@ -1054,8 +1054,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum JctSizingLevels
-        SIZED_LEVEL = 0
-        SIZE_IN_MERLIN = 1
+        SIZED_LEVEL = 5
+        SIZE_IN_MERLIN = 3
         REPORT_COST_NO_SIZING = 2
     End Enum
 
@@ -1135,16 +1135,16 @@ Partial Module GlobalMod
 
     Public Enum JunctionEnum
         Turbine = 0
-        jpump = 1
-        jbranch = 2
-        jcontrolvalve = 3
-        jflowknown = 4
-        jgencomp = 5
-        jheatexch = 6
-        jorifice = 7
-        jspray = 8
+        jpump = 17
+        jbranch = 1
+        jcontrolvalve = 9
+        jflowknown = 3
+        jgencomp = 20
+        jheatexch = 15
+        jorifice = 12
+        jspray = 16
         jleak = 9
-        jvalve = 10
+        jvalve = 8
     End Enum
 
     Public Enum JunctionOptimizeEnum
@@ -1166,15 +1166,15 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum JunctionSpecialConditionEnum
-        SPECIALCONDITION_PASSTHROUGH = 0
+        SPECIALCONDITION_PASSTHROUGH = 2
     End Enum
 
     Public Enum JunctionType
-        JctGateValve = 0
-        JctRV = 1
-        JctCV = 2
-        JctPCV = 3
-        JctThreeWayValve = 4
+        JctGateValve = 8
+        JctRV = 21
+        JctCV = 10
+        JctPCV = 9
+        JctThreeWayValve = 27
     End Enum
 
     ''' <summary>
@@ -1250,20 +1250,20 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum KCorrectForNonnewtonianMethodEnum
-        KCorrectForNonnewtonianNone = 0
+        KCorrectForNonnewtonianNone = 2
         KCorrectForNonnewtonianK1 = 1
     End Enum
 
     Public Enum KCorrectMethodsEnum
-        No_Correction = 0
+        No_Correction = 2
         adjusted_turbulent_k = 1
-        constant_ratio = 2
+        constant_ratio = 0
     End Enum
 
     Public Enum KnownParameters
         KnownLiquidProperties = 0
-        KnownLiquidAndSurfacePressure = 1
-        KnownLiquidElevation = 2
+        KnownLiquidAndSurfacePressure = 2
+        KnownLiquidElevation = 1
     End Enum
 
     Public Enum labelLocationEnum
@@ -1364,10 +1364,10 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum ModelObjectType
-        Tank = 0
-        PressureKnownNode = 1
-        Pump = 2
-        ControlValve = 3
+        Tank = 2
+        PressureKnownNode = 4
+        Pump = 17
+        ControlValve = 9
     End Enum
 
     Public Enum ModelStatusEnum
@@ -1392,8 +1392,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum modelTypeEnum
-        jcttypePRESSURYSAFETYVALVE = 0
-        jcttypePUMP = 1
+        jcttypePRESSURYSAFETYVALVE = 9
+        jcttypePUMP = 17
         Enum_Model_Fathom_4 = 2
     End Enum
 
@@ -1469,7 +1469,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum ObjTypeEnum
-        objTypeTank = 0
+        objTypeTank = 2
     End Enum
 
     ' The pipe type code of the tag and scenario records (COMPDATA.objtypesEnum.objtypePipe).
@@ -1479,7 +1479,7 @@ Partial Module GlobalMod
 
     Public Enum OPGroupEnum
         OPNotset = 0
-        OPCosts = 1
+        OPCosts = 10
         OPNoChartSupport = 2
     End Enum
 
@@ -1488,11 +1488,11 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum OptimizationCostOptions
-        OptCostOptCostAllWithCost = 0
+        OptCostOptCostAllWithCost = 2
     End Enum
 
     Public Enum OptimizationLevelEnum
-        CostFunction = 0
+        CostFunction = 2
     End Enum
 
     Public Enum OptimizationNeeded
@@ -1514,10 +1514,10 @@ Partial Module GlobalMod
 
     Public Enum optlevelEnum
         optlevelNone = 0
-        optlevelCostReportOnly = 1
-        optlevelDependentDesignCase = 2
-        optlevelDiscrete = 3
-        optlevelOptimized = 4
+        optlevelCostReportOnly = 2
+        optlevelDependentDesignCase = 1
+        optlevelDiscrete = 5
+        optlevelOptimized = 3
     End Enum
 
     Public Enum optobjCostTypeEnum
@@ -1555,19 +1555,19 @@ Partial Module GlobalMod
 
     Public Enum optPropertyModel
         modConst = 0
-        modFiber1 = 1
-        modFiber2 = 2
-        modFiber3 = 3
-        modPulp = 4
-        modPulpBH = 5
-        modPowerLaw = 6
-        modSherwood = 7
+        modFiber1 = 5
+        modFiber2 = 6
+        modFiber3 = 7
+        modPulp = 1
+        modPulpBH = 2
+        modPowerLaw = 3
+        modSherwood = 4
     End Enum
 
     Public Enum optstTypeEnum
-        optstDualCyclic = 0
-        optstTime = 1
-        optstSingle = 2
+        optstDualCyclic = 2
+        optstTime = 0
+        optstSingle = 1
         optstDualSequential = 3
     End Enum
 
@@ -1587,8 +1587,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum ParameterEnum
-        parameterTime = 0
-        Time = 1
+        parameterTime = 24
+        Time = 24
     End Enum
 
     Public Enum ParameterID
@@ -1606,9 +1606,9 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum ParamSubTypeEnum
-        SubTypeFlowVolume = 0
+        SubTypeFlowVolume = 2
         SubTypeArea = 1
-        SubTypeMass = 2
+        SubTypeMass = 28
     End Enum
 
     Public Enum paramValEnum
@@ -1649,21 +1649,21 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum pflowTypeEnum
-        fmassflowrate = 0
+        fmassflowrate = 1
     End Enum
 
     Public Enum Pipe_Roughness_Type
         Pipe_XX_Roughness = 0
-        Pipe_XX_Absolute_Roughness = 1
-        Pipe_XX_Relative = 2
-        Pipe_XX_Smooth = 3
-        Pipe_XX_Chezy_Coeff = 4
-        Pipe_XX_User_Friction = 5
-        Pipe_XX_Frictionless = 6
-        Pipe_XX_Material = 7
-        Pipe_XX_CIP_Formula = 8
-        Pipe_XX_Roughness_Coeff = 9
-        Pipe_XX_Panhandle_A = 10
+        Pipe_XX_Absolute_Roughness = 10
+        Pipe_XX_Relative = 1
+        Pipe_XX_Smooth = 2
+        Pipe_XX_Chezy_Coeff = 3
+        Pipe_XX_User_Friction = 4
+        Pipe_XX_Frictionless = 7
+        Pipe_XX_Material = 5
+        Pipe_XX_CIP_Formula = 6
+        Pipe_XX_Roughness_Coeff = 8
+        Pipe_XX_Panhandle_A = 9
     End Enum
 
     Public Enum Pipe_Status
@@ -1677,8 +1677,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum PipeCalcDes
-        NONODEMODE = 0
-        DESMODE = 1
+        NONODEMODE = 2
+        DESMODE = 0
     End Enum
 
     Public Enum PipeGeomEnum
@@ -1686,12 +1686,12 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum PipeGeometryEnum
-        DuctGeometryRectangularBox = 0
-        PipeGeometryRectangular = 1
+        DuctGeometryRectangularBox = 4
+        PipeGeometryRectangular = 4
     End Enum
 
     Public Enum PipeGeometryType
-        Duct = 0
+        Duct = 4
     End Enum
 
     ' The pipe output parameter numbers (PipeOutputParams) of the text-only columns.
@@ -1802,11 +1802,11 @@ Partial Module GlobalMod
 
     Public Enum PressureTypeEnum
         ptHeadHt = 0
-        PressurePSI = 1
-        PressureHydraulicHead = 2
-        TYPE_HGL = 3
-        HeadType = 4
-        PressureType = 5
+        PressurePSI = 0
+        PressureHydraulicHead = 1
+        TYPE_HGL = 0
+        HeadType = 0
+        PressureType = 1
     End Enum
 
     Public Enum PressureTypeEnum1
@@ -1819,7 +1819,7 @@ Partial Module GlobalMod
         OUTPUT_WINDOW = 3
         GRAPH_RESULTS_WINDOW = 4
         VISUAL_REPORT_WINDOW = 5
-        VRESULT_WINDOW = 6
+        VRESULT_WINDOW = 5
         TECHNICAL_RESOURCES_WINDOW = 7
         FLOW_GRAPH_WINDOW = 8
         SCENARIO_MANAGER_WINDOW = 9
@@ -1872,10 +1872,10 @@ Partial Module GlobalMod
 
     Public Enum PumpControlType
         ctrlNone = 0
-        ctrlDischargePress = 1
-        ctrlDischargePressAndFlow = 2
-        ctrlFlow = 3
-        ctrlFlowAndDischargePress = 4
+        ctrlFlow = 1
+        ctrlFlowAndDischargePress = 2
+        ctrlDischargePress = 3
+        ctrlDischargePressAndFlow = 4
         ctrlSuctionPress = 5
         ctrlSuctionPressAndFlow = 6
     End Enum
@@ -1885,55 +1885,55 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum PumpSlurryDerateMethodEnum
-        UserLosses = 0
+        UserLosses = 3
     End Enum
 
     Public Enum pumpsumOutputEnum
-        pumpsumIdealPower = 0
-        pumpsumPumpEff = 1
-        pumpsumShaftPower = 2
-        pumpsumMotorEff = 3
-        pumpsumMotorPower = 4
-        pumpsumVFDEff = 5
-        pumpsumOverallPower = 6
-        pumpsumOverallEff = 7
-        pumpsumVolumeFlow = 8
-        pumpsumMassFlow = 9
-        pumpsumDP = 10
-        pumpsumDH = 11
-        pumpsumSpeed = 12
-        pumpsumBEP = 13
-        pumpsumPctBEP = 14
-        pumpsumNPSHA = 15
-        pumpsumNPSHR = 16
-        pumpsumCH = 17
-        pumpsumCQ = 18
-        pumpsumCE = 19
-        pumpsumVolumeFlowAcc = 20
-        pumpsumMassFlowAcc = 21
-        pumpsumOverallPowerAcc = 22
-        pumpsumIdealPowerAcc = 23
-        pumpsumShaftPowerAcc = 24
-        pumpsumMotorPowerAcc = 25
-        pumpsumNPSHMarginAbsolute = 26
-        pumpsumEnergyCost = 27
-        pumpsumNPSHMarginRatio = 28
-        pumpsumRFr = 29
-        pumpsumRFq = 30
-        pumpsumRFd = 31
-        pumpsumRFt = 32
-        pumpsumPStaticIn = 33
-        pumpsumPStaticOut = 34
-        pumpsumPStagIn = 35
-        pumpsumPStagOut = 36
-        P_ACT_DEL = 37
-        P_ACT_DEL_FINAL = 38
-        P_PUMPEFF_FINAL = 39
-        pumpsumName = 40
-        pumpsumNumPumps = 41
-        pumpsumImpellerInfo = 42
-        pumpsumModel = 43
-        pumpsumSteadyCurveType = 44
+        pumpsumIdealPower = 16
+        pumpsumPumpEff = 19
+        pumpsumShaftPower = 17
+        pumpsumMotorEff = 20
+        pumpsumMotorPower = 18
+        pumpsumVFDEff = 21
+        pumpsumOverallPower = 7
+        pumpsumOverallEff = 5
+        pumpsumVolumeFlow = 1
+        pumpsumMassFlow = 2
+        pumpsumDP = 3
+        pumpsumDH = 4
+        pumpsumSpeed = 6
+        pumpsumBEP = 8
+        pumpsumPctBEP = 9
+        pumpsumNPSHA = 10
+        pumpsumNPSHR = 11
+        pumpsumCH = 12
+        pumpsumCQ = 13
+        pumpsumCE = 14
+        pumpsumVolumeFlowAcc = 22
+        pumpsumMassFlowAcc = 23
+        pumpsumOverallPowerAcc = 24
+        pumpsumIdealPowerAcc = 25
+        pumpsumShaftPowerAcc = 26
+        pumpsumMotorPowerAcc = 27
+        pumpsumNPSHMarginAbsolute = 28
+        pumpsumEnergyCost = 36
+        pumpsumNPSHMarginRatio = 37
+        pumpsumRFr = 32
+        pumpsumRFq = 33
+        pumpsumRFd = 34
+        pumpsumRFt = 35
+        pumpsumPStaticIn = 42
+        pumpsumPStaticOut = 43
+        pumpsumPStagIn = 44
+        pumpsumPStagOut = 45
+        P_ACT_DEL = 38
+        P_ACT_DEL_FINAL = 39
+        P_PUMPEFF_FINAL = 40
+        pumpsumName = 15
+        pumpsumNumPumps = 29
+        pumpsumImpellerInfo = 30
+        pumpsumModel = 31
+        pumpsumSteadyCurveType = 41
     End Enum
 
     Public Enum PumpTransientModelEnum
@@ -1965,8 +1965,8 @@ Partial Module GlobalMod
         JPPcompconst_VOL_FLOW = 9
         JPPcompconst_MASS_FLOW = 10
         JPPcompconst_MANUAL = 11
-        FIXED_FLOW = 12
-        FIXED_MASS_FLOW = 13
+        FIXED_FLOW = 1
+        FIXED_MASS_FLOW = 2
         PumpTypeInterpolated = 14
         PumpTypeFixed = 15
         TabularValues = 16
@@ -1974,11 +1974,11 @@ Partial Module GlobalMod
         KnownFlowVal = 18
         KnownFlowHT = 19
         CurveFit = 20
-        FlowPump = 21
-        WaterHammer = 22
-        FlowSquared = 23
-        ConstantPressure = 24
-        ConstantHead = 25
+        FlowPump = 1
+        WaterHammer = 2
+        FlowSquared = 3
+        ConstantPressure = 4
+        ConstantHead = 5
     End Enum
 
     Public Enum pumptypesEnum
@@ -2076,9 +2076,9 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum ShowNameNumberEnum
-        number = 0
-        name = 1
-        folderandname = 2
+        number = 1
+        name = 2
+        folderandname = 3
     End Enum
 
     Public Enum ShowNameNumbers
@@ -2157,7 +2157,7 @@ Partial Module GlobalMod
 
     Public Enum SPECIALCONDEnum
         Normal = 0
-        Disabled = 1
+        Disabled = 2
     End Enum
 
     Public Enum SpecialConditionEnum
@@ -2290,9 +2290,9 @@ Partial Module GlobalMod
     Public Enum transientOptionEnum
         transientOptionUseTime = 0
         transientOptionUseFirstEvent = 1
-        transientOptionSingleEvent = 2
-        transientOptionDualEventCyclic = 3
-        transientOptionDualEventSequential = 4
+        transientOptionSingleEvent = 1
+        transientOptionDualEventCyclic = 2
+        transientOptionDualEventSequential = 3
     End Enum
 
     Public Enum transientPercentSteadyEnum
@@ -2301,7 +2301,7 @@ Partial Module GlobalMod
 
     Public Enum transientRepeatEnum
         transientRepeatNone = 0
-        transientRepeatEnd = 1
+        transientRepeatEnd = -1
     End Enum
 
     Public Enum transientSpecCondEnum
@@ -2313,7 +2313,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum TransientTypeEnum
-        TransientTypeSingleEvent = 0
+        TransientTypeSingleEvent = 1
         TransientTypeAbsAllEvents = 1
     End Enum
 
@@ -2354,7 +2354,7 @@ Partial Module GlobalMod
 
     Public Enum ValveClosedTypeEnum
         CLOSED_AS_FULL_OPEN = 0
-        CLOSED_AS_NEVER_FAIL = 1
+        CLOSED_AS_NEVER_FAIL = 2
     End Enum
 
     Public Enum valveLossEnum
@@ -2370,8 +2370,8 @@ Partial Module GlobalMod
 
     Public Enum VaporAndLiquidUserEnum
         UserInitiallyEnterLiquidLevelAndPressure = 0
-        UserInitiallyEnterLiquidLevel = 1
-        UserInitiallyEnterPressure = 2
+        UserInitiallyEnterLiquidLevel = 2
+        UserInitiallyEnterPressure = 1
     End Enum
 
     Public Enum VarConfigEnum
@@ -2422,11 +2422,11 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum viscModelConsts
-        viscPowerLaw = 0
-        viscBingham = 1
-        viscNewtonian = 2
-        viscWilsonAddieClift = 3
-        viscSRC2Layer = 4
+        viscPowerLaw = 3
+        viscBingham = 4
+        viscNewtonian = 0
+        viscWilsonAddieClift = 5
+        viscSRC2Layer = 7
     End Enum
 
     Public Enum ViscosityModelEnum
@@ -2440,13 +2440,13 @@ Partial Module GlobalMod
         ViscosityModelPolynomialFit = 7
         ViscosityModelChempak = 8
         bingham_plastic = 9
-        duffy = 10
-        brecher_hayashi = 11
-        power_law = 12
-        bingham = 13
+        duffy = 1
+        brecher_hayashi = 2
+        power_law = 3
+        bingham = 4
         turton_levenspiel = 14
         suspension_slurry = 15
-        Newtonian_Viscosity_Model = 16
+        Newtonian_Viscosity_Model = 0
     End Enum
 
     Public Enum VolumeTypeEnum
@@ -2470,8 +2470,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum yesnoEnum
-        YesValue = 0
-        NoValue = 1
+        YesValue = 1
+        NoValue = 0
     End Enum
 
 End Module

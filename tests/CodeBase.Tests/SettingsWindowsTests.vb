@@ -14,7 +14,7 @@ Public Class SettingsWindowsTests
 
     ' Runs the menu command Open; once its window of type T is up, Answer works it (handed to the
     ' window's thread, as the session's guard hands it its Close).
-    Private Sub OpenWindow(Of T As System.Windows.Forms.Form)(ByVal Open As Action, ByVal Answer As Action(Of T))
+    Friend Shared Sub OpenWindow(Of T As System.Windows.Forms.Form)(ByVal Open As Action, ByVal Answer As Action(Of T))
         Dim Failure As Exception = Nothing
         Dim Answered As Integer = 0
         Dim Watch As New System.Threading.Timer(
@@ -129,6 +129,37 @@ Public Class SettingsWindowsTests
                                                                     F.BTN_Cancel.PerformClick()
                                                                 End Sub)
                 Assert.Equal(New String() {"Cost Settings"}, Tabs)
+            End Sub)
+    End Sub
+
+    ' The laminar correction chosen for the fittings (the Adjusted Turbulent K Factor method) is
+    ' kept on OK and shown again; it is not overwritten with None at the usual complexity level.
+    <Fact>
+    Public Sub TheChosenLaminarCorrectionMethodIsKept()
+        mSession.Run(
+            Sub()
+                Dim Method As Integer = CodeBase.COMPDATA.SystemData.KCorrectForNonnewtonianMethod
+                Dim InTurbulent As Boolean = CodeBase.COMPDATA.SystemData.UseATKFInTurbulent
+                Dim Corrections As Integer = CodeBase.COMPDATA.SystemData.KCorrectForNonnewtonian
+                Dim Shown As Boolean = False
+                Try
+                    OpenWindow(Of CodeBase.SystemPropertiesForm_Fathom)(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_AnalysisFluid, Sub(F)
+                                             F.OPT_Fittings_EqLen.Checked = True
+                                             F.CHK_ATKFInTurbulent.Checked = True
+                                             F.BTN_OK.PerformClick()
+                                         End Sub)
+                    Assert.Equal(1, CodeBase.COMPDATA.SystemData.KCorrectForNonnewtonianMethod)
+                    Assert.True(CodeBase.COMPDATA.SystemData.UseATKFInTurbulent)
+                    OpenWindow(Of CodeBase.SystemPropertiesForm_Fathom)(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_AnalysisFluid, Sub(F)
+                                             Shown = F.OPT_Fittings_EqLen.Checked
+                                             F.BTN_Cancel.PerformClick()
+                                         End Sub)
+                    Assert.True(Shown)
+                Finally
+                    CodeBase.COMPDATA.SystemData.KCorrectForNonnewtonianMethod = Method
+                    CodeBase.COMPDATA.SystemData.UseATKFInTurbulent = InTurbulent
+                    CodeBase.COMPDATA.SystemData.KCorrectForNonnewtonian = Corrections
+                End Try
             End Sub)
     End Sub
 
