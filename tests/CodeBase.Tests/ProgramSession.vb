@@ -69,6 +69,9 @@ Public Class ProgramSession
         Next
     End Sub
 
+    ' The kind of window a test is answering itself (SettingsWindowsTests.OpenWindow): left to it.
+    Friend Shared Answering As Type
+
     Private Sub CloseDialogs(ByVal State As Object)
         Dim Forms As New List(Of Form)
         Try
@@ -79,7 +82,7 @@ Public Class ProgramSession
             Exit Sub
         End Try
         For Each F As Form In Forms
-            If F.Modal AndAlso F.IsHandleCreated Then
+            If F.Modal AndAlso F.IsHandleCreated AndAlso Not (Answering IsNot Nothing AndAlso Answering.IsInstanceOfType(F)) Then
                 SyncLock DialogsShown
                     DialogsShown.Add(DialogText(F))
                 End SyncLock

@@ -42,8 +42,13 @@ Public Class SettingsWindowsTests
                     End If
                 Next
             End Sub, Nothing, 5, 5)
-        Open()
-        Watch.Dispose()
+        ProgramSession.Answering = GetType(T)
+        Try
+            Open()
+        Finally
+            ProgramSession.Answering = Nothing
+            Watch.Dispose()
+        End Try
         If Failure IsNot Nothing Then Throw New Exception("In the window", Failure)
     End Sub
 
