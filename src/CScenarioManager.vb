@@ -216,7 +216,9 @@ Friend Class CScenarioManager
                 GoJct.Document.Remove(GoJct)
             End If
         Next n
-        Return Scenario(Index).LoadScenario(True)
+        SetScenario = Scenario(Index).LoadScenario(True)
+        ' The pipes drawn are joined to their junctions' ports, as wherever else pipes are added.
+        AutoConnectAll(True)
     End Function
 
     ' The model's data is stored into the current scenario.
