@@ -503,12 +503,24 @@ Namespace Northwoods.Go
             Dim fromPt As PointF = If(mFromPort Is Nothing, GetPoint(0), mFromPort.GetLinkPoint())
             Dim toPt As PointF = If(mToPort Is Nothing, GetPoint(last), mToPort.GetLinkPoint())
             If fromPt = GetPoint(0) AndAlso toPt = GetPoint(last) Then Exit Sub
+            Dim oldMid As PointF = Middle()
             If Orthogonal Then
                 AdjustPoints(0, fromPt, last, toPt)
             Else
                 ModifyEndPoints(0, fromPt, last, toPt)
             End If
+            ' The middle label of the labeled link holding this one keeps its place by the link's middle.
+            Dim ll As GoLabeledLink = TryCast(Parent, GoLabeledLink)
+            If ll IsNot Nothing AndAlso ll.RealLink Is Me AndAlso ll.MidLabel IsNot Nothing Then
+                Dim newMid As PointF = Middle()
+                ll.MidLabel.Position = New PointF(ll.MidLabel.Left + newMid.X - oldMid.X, ll.MidLabel.Top + newMid.Y - oldMid.Y)
+            End If
         End Sub
+
+        Private Function Middle() As PointF
+            Dim a As PointF = GetPoint(0), b As PointF = GetPoint(PointsCount - 1)
+            Return New PointF((a.X + b.X) / 2, (a.Y + b.Y) / 2)
+        End Function
 
         ''' <summary>Moves the end points and keeps the segments next to them orthogonal.</summary>
         Protected Overridable Function AdjustPoints(ByVal startIndex As Integer, ByVal newFromPoint As PointF, ByVal endIndex As Integer, ByVal newToPoint As PointF) As Boolean

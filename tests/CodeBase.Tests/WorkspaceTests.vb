@@ -76,6 +76,28 @@ Public Class WorkspaceTests
             End Sub)
     End Sub
 
+    ' SimpleNetwork.psm opened as File > Open reads it, then its branch J2 dragged down: the pipe
+    ' ending there and the pipe leaving it follow, with their labels.
+    <Fact>
+    Public Sub AJunctionOfAnOpenedModelTakesItsPipesAlong()
+        mSession.Run(
+            Sub()
+                Dim FileName As String = IO.Path.Combine(mSession.TempDir, "Opened" & Guid.NewGuid().ToString("N") & ".psm")
+                IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(WorkspaceTests).Assembly.Location), "SimpleNetwork.psm"), FileName, True)
+                CodeBase.GlobalMod.ProjectPathName = FileName
+                CodeBase.Dialog.OpenNamedBuildFile()
+                Dim Branch As CodeBase.AFTDiagramJunction = CodeBase.GlobalMod.JctObj(2).GoJunction
+                Dim Into As Northwoods.Go.GoLink = CodeBase.GlobalMod.PipeObj(1).GoPipe.RealLink
+                Dim OutOf As Northwoods.Go.GoLink = CodeBase.GlobalMod.PipeObj(2).GoPipe.RealLink
+                Dim Label As PointF = CodeBase.GlobalMod.PipeObj(1).GoPipe.AFTLabel.Position
+
+                Branch.Center = New PointF(Branch.Center.X, Branch.Center.Y + 150)
+                Assert.Equal(Branch.Center, Into.GetPoint(Into.PointsCount - 1))
+                Assert.Equal(Branch.Center, OutOf.GetPoint(0))
+                Assert.Equal(Label.Y + 75, CodeBase.GlobalMod.PipeObj(1).GoPipe.AFTLabel.Top)
+            End Sub)
+    End Sub
+
     <Fact>
     Public Sub AMoveAfterAnUndoIsUndoneNext()
         mSession.Run(
