@@ -1257,38 +1257,108 @@ Partial Friend Class GraphDataForm
         Me.tab_Specs.Dock = System.Windows.Forms.DockStyle.Fill
         ' The pages stand in the order of formusageEnum, which the page index selects.
         Me.tab_PvS.Name = "tab_PvS"
-        Me.tab_PvS.Text = "tab_PvS"
+        Me.tab_PvS.Text = "Pump vs. System"
         Me.tab_Specs.TabPages.Add(Me.tab_PvS)
         Me.tab_SystemCurve.Name = "tab_SystemCurve"
-        Me.tab_SystemCurve.Text = "tab_SystemCurve"
+        Me.tab_SystemCurve.Text = "System Curve"
         Me.tab_Specs.TabPages.Add(Me.tab_SystemCurve)
         Me.tab_TransientPipe.Name = "tab_TransientPipe"
-        Me.tab_TransientPipe.Text = "tab_TransientPipe"
+        Me.tab_TransientPipe.Text = "Transient Pipe"
         Me.tab_Specs.TabPages.Add(Me.tab_TransientPipe)
         Me.tab_TransientJct.Name = "tab_TransientJct"
-        Me.tab_TransientJct.Text = "tab_TransientJct"
+        Me.tab_TransientJct.Text = "Transient Junction"
         Me.tab_Specs.TabPages.Add(Me.tab_TransientJct)
         Me.tab_Profile.Name = "tab_Profile"
-        Me.tab_Profile.Text = "tab_Profile"
+        Me.tab_Profile.Text = "Profile"
         Me.tab_Specs.TabPages.Add(Me.tab_Profile)
         Me.tab_Gradeline.Name = "tab_Gradeline"
-        Me.tab_Gradeline.Text = "tab_Gradeline"
+        Me.tab_Gradeline.Text = "Gradeline"
         Me.tab_Specs.TabPages.Add(Me.tab_Gradeline)
         Me.tab_Solutions.Name = "tab_Solutions"
-        Me.tab_Solutions.Text = "tab_Solutions"
+        Me.tab_Solutions.Text = "Solutions"
         Me.tab_Specs.TabPages.Add(Me.tab_Solutions)
         Me.tab_XTS.Name = "tab_XTS"
-        Me.tab_XTS.Text = "tab_XTS"
+        Me.tab_XTS.Text = "XTS"
         Me.tab_Specs.TabPages.Add(Me.tab_XTS)
         Me.tab_SlurrySystem.Name = "tab_SlurrySystem"
-        Me.tab_SlurrySystem.Text = "tab_SlurrySystem"
+        Me.tab_SlurrySystem.Text = "Slurry System"
         Me.tab_Specs.TabPages.Add(Me.tab_SlurrySystem)
         Me.tab_Forces.Name = "tab_Forces"
-        Me.tab_Forces.Text = "tab_Forces"
+        Me.tab_Forces.Text = "Forces"
         Me.tab_Specs.TabPages.Add(Me.tab_Forces)
         Me.tab_PFA.Name = "tab_PFA"
-        Me.tab_PFA.Text = "tab_PFA"
+        Me.tab_PFA.Text = "PFA"
         Me.tab_Specs.TabPages.Add(Me.tab_PFA)
+        ' The profile page: its panel holds a table of captions and editors and is as tall as the
+        ' table, so ResizeMe fits the tab to it. The bottom strip holds Generate; the directions
+        ' fill the form while there is no output.
+        Me.lbl_ProfilePathType.Text = "Path Type:"
+        Me.lbl_ProfilePipes.Text = "Pipes:"
+        Me.lbl_ProfileXUnits.Text = "Length Units:"
+        Me.lbl_ProfileMaxMin.Text = "Max/Min:"
+        Me.lbl_ProfileAnimate.Text = "Animate:"
+        Me.lbl_ProfileAnimationTimeUnits.Text = "Time Units:"
+        Me.Opt_ProfileAnimateSolver.Text = "Solver"
+        Me.Opt_ProfileAnimateOutput.Text = "Output"
+        Me.opt_ProfileAnimateNone.Text = "None"
+        Me.pnl_ProfileAnimate.Controls.AddRange(New Control() {Me.Opt_ProfileAnimateSolver, Me.Opt_ProfileAnimateOutput, Me.opt_ProfileAnimateNone})
+        Me.Opt_ProfileAnimateSolver.SetBounds(0, 0, 68, 24)
+        Me.Opt_ProfileAnimateOutput.SetBounds(70, 0, 68, 24)
+        Me.opt_ProfileAnimateNone.SetBounds(140, 0, 68, 24)
+        Me.pnl_ProfileAnimate.Height = 24
+        Dim i As Integer = 0
+        For Each b As Button In New Button() {Me.btn_ProfilePipesSelectList_All, Me.btn_ProfilePipesSelectList_None, Me.btn_ProfilePipesSelectList_Invert, Me.btn_ProfilePipesSelectList_Workspace, Me.btn_ProfilePipesSelectList_Special}
+            b.Text = Choose(i + 1, "All", "None", "Invert", "Workspace", "Special")
+            Me.pnl_ProfilePipeListCommands.Controls.Add(b)
+            b.SetBounds(i * 60, 2, 58, 24)
+            i = i + 1
+        Next
+        Me.pnl_ProfilePipeListCommands.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnl_ProfilePipeListCommands.Height = 28
+        Me.chklst_ProfilePipes.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.GRD_ProfilePipes.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnl_ProfilePipes.Height = 130
+        Me.pnl_ProfilePipes.Controls.AddRange(New Control() {Me.chklst_ProfilePipes, Me.GRD_ProfilePipes, Me.pnl_ProfilePipeListCommands})
+        Me.tl_Profile.ColumnCount = 2
+        Me.tl_Profile.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 90.0!))
+        Me.tl_Profile.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.tl_Profile.Dock = System.Windows.Forms.DockStyle.Top
+        Me.tl_Profile.AutoSize = True
+        Me.tl_Profile.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Dim Rows As Control()() = {New Control() {Me.lbl_ProfilePathType, Me.cmb_ProfilePathType}, New Control() {Me.lbl_ProfilePipes, Me.pnl_ProfilePipes}, New Control() {Me.tvw_ProfileParameters}, New Control() {Me.lbl_ProfileXUnits, Me.cmb_ProfileXUnits}, New Control() {Me.lbl_ProfileMaxMin, Me.cmb_ProfileMaxMin}, New Control() {Me.lbl_ProfileAnimate, Me.pnl_ProfileAnimate}, New Control() {Me.lbl_ProfileAnimationTimeUnits, Me.cmb_ProfileAnimationTimeUnits}}
+        Me.tl_Profile.RowCount = Rows.Length
+        For r As Integer = 0 To Rows.Length - 1
+            Me.tl_Profile.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.AutoSize))
+            For c As Integer = 0 To Rows(r).Length - 1
+                If TypeOf Rows(r)(c) Is Label Then
+                    Rows(r)(c).AutoSize = True
+                    Rows(r)(c).Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left
+                Else
+                    Rows(r)(c).Dock = System.Windows.Forms.DockStyle.Fill
+                End If
+                Me.tl_Profile.Controls.Add(Rows(r)(c), c, r)
+            Next
+            If Rows(r).Length = 1 Then Me.tl_Profile.SetColumnSpan(Rows(r)(0), 2)
+        Next
+        Me.pnl_Profile.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnl_Profile.AutoSize = True
+        Me.pnl_Profile.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.pnl_Profile.Controls.Add(Me.tl_Profile)
+        Me.tab_Profile.Controls.Add(Me.pnl_Profile)
+        Me.tab_Profile.AutoScroll = True
+        Me.btn_Apply.Text = "Generate"
+        Me.btn_Apply.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnl_Apply.Controls.Add(Me.btn_Apply)
+        Me.lbl_Error.ForeColor = System.Drawing.Color.Red
+        Me.pnlBottom.Padding = New System.Windows.Forms.Padding(0, 40, 0, 0)
+        Me.pnlBottom.Controls.AddRange(New Control() {Me.pnl_Apply, Me.lbl_Error})
+        Me.pnl_Apply.SetBounds(0, 8, 100, 27)
+        Me.pnlBottom.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlBottom.Height = 42
+        Me.lbl_Directions.Text = "Run the model to graph its results."
+        Me.lbl_Directions.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.Controls.Add(Me.pnlBottom)
+        Me.Controls.Add(Me.lbl_Directions)
         Me.tab_TransientJct.Controls.Add(Flow)
         Me.Controls.Add(Me.tab_Specs)
         CType(Me.tab_Specs, System.ComponentModel.ISupportInitialize).EndInit()

@@ -36,7 +36,7 @@ Partial Class MDIControlsGraph
         'DockPanel1 (graph list)
         '
         Me.DockPanel1.Dock = System.Windows.Forms.DockStyle.Top
-        Me.DockPanel1.Height = 200
+        Me.DockPanel1.Height = 150
         Me.DockPanel1.Name = "DockPanel1"
         '
         'Splitter1
@@ -47,7 +47,7 @@ Partial Class MDIControlsGraph
         'DockPanel2 (graph data)
         '
         Me.DockPanel2.Dock = System.Windows.Forms.DockStyle.Top
-        Me.DockPanel2.Height = 250
+        Me.DockPanel2.Height = 520
         Me.DockPanel2.Name = "DockPanel2"
         '
         'Splitter2

@@ -29,6 +29,13 @@ Namespace DevExpress.XtraTab
             Me.UseVisualStyleBackColor = True
         End Sub
 
+        ' A page placed while its control made its window had no tab row above it yet, and the
+        ' window system may report that place last: the page keeps to its control's page area.
+        Protected Overrides Sub OnLocationChanged(ByVal e As EventArgs)
+            MyBase.OnLocationChanged(e)
+            If Owner IsNot Nothing AndAlso Owner.IsHandleCreated AndAlso Parent Is Owner AndAlso Bounds <> Owner.DisplayRectangle Then Bounds = Owner.DisplayRectangle
+        End Sub
+
         Public Property PageVisible As Boolean
             Get
                 Return mPageVisible
