@@ -934,21 +934,22 @@ Partial Module GlobalMod
         graphPlotTypeGradeline = 1
     End Enum
 
+    ' A profile parameter is its place in PipeProfileParameters (GraphDataForm.LoadInternalPipeSolutionParameters).
     Public Enum GraphProfileEnum
-        GraphProfilePressureStagnation = 0
-        GraphProfilePressureStatic = 1
-        GraphProfileTemperature = 2
-        GraphProfileTemperatureWall = 3
-        GraphProfileTemperatureOuterSurf = 4
-        GraphProfileEGL = 5
-        GraphProfileElevation = 6
-        GraphProfileHGL = 7
-        GraphProfileMassFlowrate = 8
-        GraphProfileVolumetricFlowrate = 9
+        GraphProfileEGL = 0
+        GraphProfileElevation = 1
+        GraphProfileFrictionFactor = 2
+        GraphProfileHGL = 3
+        GraphProfileMassFlowrate = 4
+        GraphProfilePressureStagnation = 5
+        GraphProfilePressureStatic = 6
+        GraphProfileResidenceTime = 7
+        GraphProfileReynoldsNumber = 8
+        GraphProfileTemperature = 9
         GraphProfileVelocity = 10
-        GraphProfileResidenceTime = 11
-        GraphProfileFrictionFactor = 12
-        GraphProfileReynoldsNumber = 13
+        GraphProfileVolumetricFlowrate = 11
+        GraphProfileTemperatureWall = 12
+        GraphProfileTemperatureOuterSurf = 13
     End Enum
 
     Public Enum gridsizeEnum

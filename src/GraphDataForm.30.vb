@@ -55,7 +55,7 @@ Partial Friend Class GraphDataForm
                 ' stopping the load.
                 For Each C In DataGraphSet.List1
                     Try
-                        Me.chklst_GradelinePipes.SetItemChecked(Me.chklst_GradelinePipes.AFTListGetIndex(C), True)
+                        Me.chklst_GradelinePipes.SetItemChecked(Me.chklst_GradelinePipes.AFTListGetIndex(CInt(C)), True)
                     Catch ex As Exception
                     End Try
                 Next
@@ -200,7 +200,7 @@ Partial Friend Class GraphDataForm
                     Try
                         ' A pipe is flagged as missing when the lookup returns -1 or throws. That
                         ' flag drives the animation fallback below.
-                        Dim ListGetIndexValue As Integer = Me.chklst_ProfilePipes.AFTListGetIndex(C)
+                        Dim ListGetIndexValue As Integer = Me.chklst_ProfilePipes.AFTListGetIndex(CInt(C))
                         If ListGetIndexValue = -1 Then
                             IsAnInvisiblePipe = True
                         Else
@@ -221,7 +221,7 @@ Partial Friend Class GraphDataForm
                     Next
                     For Each C In DataGraphSet.List1
                         Try
-                            Me.chklst_ProfilePipes.SetItemChecked(Me.chklst_ProfilePipes.AFTListGetIndex(C), True)
+                            Me.chklst_ProfilePipes.SetItemChecked(Me.chklst_ProfilePipes.AFTListGetIndex(CInt(C)), True)
                         Catch ex As Exception
                         End Try
                     Next

@@ -1317,7 +1317,7 @@ Partial Friend Class GraphDataForm
         Me.pnl_ProfilePipeListCommands.Height = 28
         Me.chklst_ProfilePipes.Dock = System.Windows.Forms.DockStyle.Fill
         Me.GRD_ProfilePipes.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.pnl_ProfilePipes.Height = 130
+        Me.pnl_ProfilePipes.Height = 110
         Me.pnl_ProfilePipes.Controls.AddRange(New Control() {Me.chklst_ProfilePipes, Me.GRD_ProfilePipes, Me.pnl_ProfilePipeListCommands})
         Me.tl_Profile.ColumnCount = 2
         Me.tl_Profile.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 90.0!))

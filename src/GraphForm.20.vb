@@ -24,9 +24,19 @@ Partial Friend Class GraphForm
                 Return "There is no data to graph for the selected items and parameters."
             End If
 
+            ' The titles the graph data form wrote are this graph's defaults: their tags keep them,
+            ' so that a title the user edits later is told from them.
+            GraphHeader.Tag = GraphHeader.Text
+            GraphAxisX.Title.Tag = GraphAxisX.Title.Text
+            GraphAxisY.Title.Tag = GraphAxisY.Title.Text
+            If GraphAxisY2 IsNot Nothing Then GraphAxisY2.Title.Tag = GraphAxisY2.Title.Text
+
             resetMinMaxColors()
             For i = 0 To GRA_Data.Series.Count - 1
                 If GRA_Data.Series(i).Name = "Junctions" Then Continue For
+                ' The legend titles the graph data form made (NumSetTitles, slot i + 1 for series
+                ' i) become the series' tags, which FormatSeriesLine shows in the legend.
+                If NumSetTitles IsNot Nothing AndAlso i + 1 <= NumSetTitles.GetUpperBound(0) AndAlso NumSetTitles(i + 1) <> "" Then GRA_Data.Series(i).Tag = NumSetTitles(i + 1)
                 FormatSeriesLine(i, GRA_Data.Series(i))
             Next
             ShowPoints(tb_gr_ShowPointMarkers.Checked, False)
