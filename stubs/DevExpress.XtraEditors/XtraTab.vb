@@ -31,9 +31,17 @@ Namespace DevExpress.XtraTab
 
         ' A page placed while its control made its window had no tab row above it yet, and the
         ' window system may report that place last: the page keeps to its control's page area.
+        Private mFitting As Boolean
+
         Protected Overrides Sub OnLocationChanged(ByVal e As EventArgs)
             MyBase.OnLocationChanged(e)
-            If Owner IsNot Nothing AndAlso Owner.IsHandleCreated AndAlso Parent Is Owner AndAlso Bounds <> Owner.DisplayRectangle Then Bounds = Owner.DisplayRectangle
+            If mFitting OrElse Owner Is Nothing OrElse Not Owner.IsHandleCreated OrElse Parent IsNot Owner OrElse Bounds = Owner.DisplayRectangle Then Return
+            mFitting = True
+            Try
+                Bounds = Owner.DisplayRectangle
+            Finally
+                mFitting = False
+            End Try
         End Sub
 
         Public Property PageVisible As Boolean

@@ -56,6 +56,38 @@ Public Class GraphResultsTests
             End Sub)
     End Sub
 
+    ' A static pressure profile, drawn again after the pane is shown the graph once more (as
+    ' Graph Results does when it comes back): the pane takes the graph's pipes back, and the line
+    ' runs from the first pipe's inlet static pressure to the last pipe's outlet static pressure.
+    <Fact>
+    Public Sub AStaticPressureProfileIsDrawnAgainFromTheGraphsOwnPipes()
+        mSession.Run(
+            Sub()
+                OpenAndRun()
+                CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
+                Application.DoEvents()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_Profile
+                    .cmb_ProfilePathType.SelectedIndex = 0
+                    For i As Integer = 0 To .chklst_ProfilePipes.Items.Count - 1
+                        .chklst_ProfilePipes.SetItemChecked(i, True)
+                    Next
+                    .tvw_ProfileParameters.SetGraphs(New List(Of CodeBase.GraphMultiParms) From {New CodeBase.GraphMultiParms With {.Y1 = CodeBase.GlobalMod.GraphProfileEnum.GraphProfilePressureStatic, .Y1Units = "psia", .Y1Show = True, .Y1SteadyState = True}})
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                    .chklst_ProfilePipes.SetItemChecked(0, False)
+                    .GraphParamsLoad(CodeBase.GlobalMod.FORMGraph.GraphGraphset.GetProperties())
+                    Assert.Equal(2, .chklst_ProfilePipes.CheckedItems.Count)
+                    Assert.True(CBool(.Generate(True)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                End With
+                Dim Drawn = CodeBase.GlobalMod.FORMGraph.GRA_Data.Series.Cast(Of DevExpress.XtraCharts.Series).Where(Function(S) S.Name <> "Junctions").ToList()
+                Assert.Single(Drawn)
+                Dim First As Integer = 1
+                Dim Last As Integer = 2
+                Assert.Equal(CodeBase.SolveMod.MaxMinPipePress(First, 1), Drawn(0).Points(0).Values(0), 3)
+                Assert.Equal(CodeBase.SolveMod.MaxMinPipePress(Last, 2), Drawn(0).Points(3).Values(0), 3)
+            End Sub)
+    End Sub
+
     ' The Visual Report, drawn from its control dialog, labels each pipe with the output values
     ' chosen for it: here the stagnation pressure drop, as the pipe output table shows it.
     <Fact>
