@@ -2044,12 +2044,13 @@ Partial Module GlobalMod
         scaletableCv = 1
     End Enum
 
+    ' The range a select button passes to GraphDataForm.SelectList, as its Select Case reads it.
     Public Enum SelectListRangeEnum
-        rangeNone = 0
-        rangeSpecial = 1
-        rangeWorkspace = 2
-        rangeAll = 3
-        rangeInvert = 4
+        rangeAll = 0
+        rangeNone = 1
+        rangeInvert = 2
+        rangeWorkspace = 3
+        rangeSpecial = 4
     End Enum
 
     Public Enum sepTypeEnum

@@ -1289,63 +1289,34 @@ Partial Friend Class GraphDataForm
         Me.tab_PFA.Name = "tab_PFA"
         Me.tab_PFA.Text = "PFA"
         Me.tab_Specs.TabPages.Add(Me.tab_PFA)
-        ' The profile page: its panel holds a table of captions and editors and is as tall as the
-        ' table, so ResizeMe fits the tab to it. The bottom strip holds Generate; the directions
-        ' fill the form while there is no output.
+        ' The profile and gradeline pages: each page's panel holds a table of captions and editors
+        ' and is as tall as the table, so ResizeMe fits the tab to it. The bottom strip holds
+        ' Generate; the directions fill the form while there is no output.
         Me.lbl_ProfilePathType.Text = "Path Type:"
         Me.lbl_ProfilePipes.Text = "Pipes:"
         Me.lbl_ProfileXUnits.Text = "Length Units:"
         Me.lbl_ProfileMaxMin.Text = "Max/Min:"
         Me.lbl_ProfileAnimate.Text = "Animate:"
         Me.lbl_ProfileAnimationTimeUnits.Text = "Time Units:"
-        Me.Opt_ProfileAnimateSolver.Text = "Solver"
-        Me.Opt_ProfileAnimateOutput.Text = "Output"
-        Me.opt_ProfileAnimateNone.Text = "None"
-        Me.pnl_ProfileAnimate.Controls.AddRange(New Control() {Me.Opt_ProfileAnimateSolver, Me.Opt_ProfileAnimateOutput, Me.opt_ProfileAnimateNone})
-        Me.Opt_ProfileAnimateSolver.SetBounds(0, 0, 68, 24)
-        Me.Opt_ProfileAnimateOutput.SetBounds(70, 0, 68, 24)
-        Me.opt_ProfileAnimateNone.SetBounds(140, 0, 68, 24)
-        Me.pnl_ProfileAnimate.Height = 24
-        Dim i As Integer = 0
-        For Each b As Button In New Button() {Me.btn_ProfilePipesSelectList_All, Me.btn_ProfilePipesSelectList_None, Me.btn_ProfilePipesSelectList_Invert, Me.btn_ProfilePipesSelectList_Workspace, Me.btn_ProfilePipesSelectList_Special}
-            b.Text = Choose(i + 1, "All", "None", "Invert", "Workspace", "Special")
-            Me.pnl_ProfilePipeListCommands.Controls.Add(b)
-            b.SetBounds(i * 60, 2, 58, 24)
-            i = i + 1
-        Next
-        Me.pnl_ProfilePipeListCommands.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.pnl_ProfilePipeListCommands.Height = 28
-        Me.chklst_ProfilePipes.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.GRD_ProfilePipes.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.pnl_ProfilePipes.Height = 110
-        Me.pnl_ProfilePipes.Controls.AddRange(New Control() {Me.chklst_ProfilePipes, Me.GRD_ProfilePipes, Me.pnl_ProfilePipeListCommands})
-        Me.tl_Profile.ColumnCount = 2
-        Me.tl_Profile.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 90.0!))
-        Me.tl_Profile.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.tl_Profile.Dock = System.Windows.Forms.DockStyle.Top
-        Me.tl_Profile.AutoSize = True
-        Me.tl_Profile.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
-        Dim Rows As Control()() = {New Control() {Me.lbl_ProfilePathType, Me.cmb_ProfilePathType}, New Control() {Me.lbl_ProfilePipes, Me.pnl_ProfilePipes}, New Control() {Me.tvw_ProfileParameters}, New Control() {Me.lbl_ProfileXUnits, Me.cmb_ProfileXUnits}, New Control() {Me.lbl_ProfileMaxMin, Me.cmb_ProfileMaxMin}, New Control() {Me.lbl_ProfileAnimate, Me.pnl_ProfileAnimate}, New Control() {Me.lbl_ProfileAnimationTimeUnits, Me.cmb_ProfileAnimationTimeUnits}}
-        Me.tl_Profile.RowCount = Rows.Length
-        For r As Integer = 0 To Rows.Length - 1
-            Me.tl_Profile.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.AutoSize))
-            For c As Integer = 0 To Rows(r).Length - 1
-                If TypeOf Rows(r)(c) Is Label Then
-                    Rows(r)(c).AutoSize = True
-                    Rows(r)(c).Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left
-                Else
-                    Rows(r)(c).Dock = System.Windows.Forms.DockStyle.Fill
-                End If
-                Me.tl_Profile.Controls.Add(Rows(r)(c), c, r)
-            Next
-            If Rows(r).Length = 1 Then Me.tl_Profile.SetColumnSpan(Rows(r)(0), 2)
-        Next
-        Me.pnl_Profile.Dock = System.Windows.Forms.DockStyle.Top
-        Me.pnl_Profile.AutoSize = True
-        Me.pnl_Profile.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
-        Me.pnl_Profile.Controls.Add(Me.tl_Profile)
-        Me.tab_Profile.Controls.Add(Me.pnl_Profile)
-        Me.tab_Profile.AutoScroll = True
+        LayOutOptions(Me.pnl_ProfileAnimate, Me.Opt_ProfileAnimateSolver, "Solver", Me.Opt_ProfileAnimateOutput, "Output", Me.opt_ProfileAnimateNone, "None")
+        LayOutList(Me.pnl_ProfilePipes, Me.chklst_ProfilePipes, Me.GRD_ProfilePipes, Me.pnl_ProfilePipeListCommands, Me.btn_ProfilePipesSelectList_All, Me.btn_ProfilePipesSelectList_None, Me.btn_ProfilePipesSelectList_Invert, Me.btn_ProfilePipesSelectList_Workspace, Me.btn_ProfilePipesSelectList_Special)
+        LayOutPage(Me.tab_Profile, Me.pnl_Profile, Me.tl_Profile, {Me.lbl_ProfilePathType, Me.cmb_ProfilePathType}, {Me.lbl_ProfilePipes, Me.pnl_ProfilePipes}, {Me.tvw_ProfileParameters}, {Me.lbl_ProfileXUnits, Me.cmb_ProfileXUnits}, {Me.lbl_ProfileMaxMin, Me.cmb_ProfileMaxMin}, {Me.lbl_ProfileAnimate, Me.pnl_ProfileAnimate}, {Me.lbl_ProfileAnimationTimeUnits, Me.cmb_ProfileAnimationTimeUnits})
+        Me.lbl_GradelinePathType.Text = "Path Type:"
+        Me.lbl_GradelineParametersDDLeft.Text = "Parameters:"
+        Me.lbl_GradelineSteadyState.Text = "Steady State:"
+        Me.lbl_GradelineMaxMin.Text = "Max/Min:"
+        Me.lbl_GradelineDesignAlert.Text = "Design Alerts:"
+        Me.lbl_GradelineAnimate.Text = "Animate:"
+        Me.lbl_GradelineAnimationTimeUnits.Text = "Time Units:"
+        Me.lbl_GradelineXUnits.Text = "Length Units:"
+        Me.lbl_GradelineYUnits.Text = "Gradeline Units:"
+        LayOutOptions(Me.pnl_GradelineMaxMin, Me.chk_GradelineMax, "Maximum", Me.chk_GradelineMin, "Minimum")
+        LayOutOptions(Me.pnl_GradelineAnimate, Me.OPT_GradelineAnimateSolver, "Solver", Me.OPT_GradelineAnimateOutput, "Output", Me.OPT_GradelineAnimateNone, "None")
+        LayOutList(Me.pnl_GradelinePipes, Me.chklst_GradelinePipes, Me.GRD_GradelinePipes, Me.pnl_GradelinePipesCommands, Me.btn_GradelineSelectList_All, Me.btn_GradelineSelectList_None, Me.btn_GradelineSelectList_Invert, Me.btn_GradelineSelectList_Workspace, Me.btn_GradelineSelectList_Special)
+        Me.chklst_GradelineParameters.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnl_GradelineParameters.Height = 56
+        Me.pnl_GradelineParameters.Controls.Add(Me.chklst_GradelineParameters)
+        LayOutPage(Me.tab_Gradeline, Me.pnl_Gradeline, Me.tl_Gradeline, {Me.lbl_GradelinePathType, Me.cmb_GradelinePathType}, {New Label With {.Text = "Pipes:"}, Me.pnl_GradelinePipes}, {Me.lbl_GradelineParametersDDLeft, Me.pnl_GradelineParameters}, {Me.lbl_GradelineSteadyState, Me.chk_GradelineSteadyState}, {Me.lbl_GradelineMaxMin, Me.pnl_GradelineMaxMin}, {Me.lbl_GradelineDesignAlert, Me.chk_GradelineDesignAlerts}, {Me.lbl_GradelineAnimate, Me.pnl_GradelineAnimate}, {Me.lbl_GradelineAnimationTimeUnits, Me.cmb_GradelineAnimationTimeUnits}, {Me.lbl_GradelineXUnits, Me.cmb_GradelineXUnits}, {Me.lbl_GradelineYUnits, Me.cmb_GradelineYUnits})
         Me.btn_Apply.Text = "Generate"
         Me.btn_Apply.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnl_Apply.Controls.Add(Me.btn_Apply)
@@ -1366,6 +1337,62 @@ Partial Friend Class GraphDataForm
         Me.Name = "GraphDataForm"
         Me.Text = "Graph Data"
         Me.ResumeLayout(False)
+    End Sub
+
+    ' A page's panel, as tall as its table: one row a caption and its editor, or one control
+    ' across both columns.
+    Private Sub LayOutPage(ByVal Page As ScrollableControl, ByVal Pnl As Panel, ByVal Tl As TableLayoutPanel, ByVal ParamArray Rows As Control()())
+        Tl.ColumnCount = 2
+        Tl.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 90.0!))
+        Tl.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100.0!))
+        Tl.Dock = DockStyle.Top
+        Tl.AutoSize = True
+        Tl.AutoSizeMode = AutoSizeMode.GrowAndShrink
+        Tl.RowCount = Rows.Length
+        For r As Integer = 0 To Rows.Length - 1
+            Tl.RowStyles.Add(New RowStyle(SizeType.AutoSize))
+            For c As Integer = 0 To Rows(r).Length - 1
+                If TypeOf Rows(r)(c) Is Label Then
+                    Rows(r)(c).AutoSize = True
+                    Rows(r)(c).Anchor = AnchorStyles.Top Or AnchorStyles.Left
+                Else
+                    Rows(r)(c).Dock = DockStyle.Fill
+                End If
+                Tl.Controls.Add(Rows(r)(c), c, r)
+            Next
+            If Rows(r).Length = 1 Then Tl.SetColumnSpan(Rows(r)(0), 2)
+        Next
+        Pnl.Dock = DockStyle.Top
+        Pnl.AutoSize = True
+        Pnl.AutoSizeMode = AutoSizeMode.GrowAndShrink
+        Pnl.Controls.Add(Tl)
+        Page.Controls.Add(Pnl)
+        Page.AutoScroll = True
+    End Sub
+
+    ' A pipe list (or its group grid) over its All, None, Invert, Workspace and Special buttons.
+    Private Sub LayOutList(ByVal Pnl As Panel, ByVal List As Control, ByVal Grid As Control, ByVal Commands As Panel, ByVal ParamArray Buttons As Button())
+        For i As Integer = 0 To Buttons.Length - 1
+            Commands.Controls.Add(Buttons(i))
+            Buttons(i).Text = Choose(i + 1, "All", "None", "Invert", "Workspace", "Special")
+            Buttons(i).SetBounds(i * 60, 2, 58, 24)
+        Next
+        Commands.Dock = DockStyle.Bottom
+        Commands.Height = 28
+        List.Dock = DockStyle.Fill
+        Grid.Dock = DockStyle.Fill
+        Pnl.Height = 110
+        Pnl.Controls.AddRange(New Control() {List, Grid, Commands})
+    End Sub
+
+    ' Options side by side in their panel, each with its text.
+    Private Sub LayOutOptions(ByVal Pnl As Panel, ByVal ParamArray Options As Object())
+        For i As Integer = 0 To Options.Length - 1 Step 2
+            Pnl.Controls.Add(Options(i))
+            Options(i).Text = Options(i + 1)
+            Options(i).SetBounds(i * 38, 0, 74, 24)
+        Next
+        Pnl.Height = 24
     End Sub
 
 End Class
