@@ -88,6 +88,27 @@ Public Class GraphResultsTests
             End Sub)
     End Sub
 
+    ' The gradeline page with its All button: energy and hydraulic gradelines and the elevation
+    ' along both pipes.
+    <Fact>
+    Public Sub TheGradelinesAreDrawnAlongThePipesTheAllButtonChecks()
+        mSession.Run(
+            Sub()
+                OpenAndRun()
+                CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
+                Application.DoEvents()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_Gradeline
+                    .btn_GradelineSelectList_All.PerformClick()
+                    Assert.Equal(2, .chklst_GradelinePipes.CheckedItems.Count)
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                End With
+                Dim Drawn = CodeBase.GlobalMod.FORMGraph.GRA_Data.Series.Cast(Of DevExpress.XtraCharts.Series).Where(Function(S) S.Name <> "Junctions").ToList()
+                Assert.Equal(3, Drawn.Count)
+                Assert.All(Drawn, Sub(S) Assert.Equal(200.0, S.Points(S.Points.Count - 1).NumericalArgument, 1))
+            End Sub)
+    End Sub
+
     ' The Visual Report, drawn from its control dialog, labels each pipe with the output values
     ' chosen for it: here the stagnation pressure drop, as the pipe output table shows it.
     <Fact>
