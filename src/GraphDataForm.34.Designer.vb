@@ -692,6 +692,10 @@ Partial Friend Class GraphDataForm
         Me.cmb_GradelinePathType.Name = "cmb_GradelinePathType"
         Me.cmb_GradelinePathType.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmb_GradelinePathType.Items.AddRange(New Object() {"Pipes", "Groups"})
+        Me.cmb_SolutionsComponentsFilter.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmb_SolutionsComponentsFilter.Items.AddRange(New Object() {"Pipes", "Junctions"})
+        Me.cmb_SolutionsParameter.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmb_SolutionsParameter.Items.AddRange(New Object() {"Parameters Shown in Output", "All Parameters"})
         Flow.Controls.Add(Me.cmb_GradelinePathType)
         Me.lbl_GradelineParametersDDLeft.Name = "lbl_GradelineParametersDDLeft"
         Flow.Controls.Add(Me.lbl_GradelineParametersDDLeft)
@@ -1289,7 +1293,7 @@ Partial Friend Class GraphDataForm
         Me.tab_PFA.Name = "tab_PFA"
         Me.tab_PFA.Text = "PFA"
         Me.tab_Specs.TabPages.Add(Me.tab_PFA)
-        ' The profile and gradeline pages: each page's panel holds a table of captions and editors
+        ' The profile, gradeline and solutions pages: each page's panel holds a table of captions and editors
         ' and is as tall as the table, so ResizeMe fits the tab to it. The bottom strip holds
         ' Generate; the directions fill the form while there is no output.
         Me.lbl_ProfilePathType.Text = "Path Type:"
@@ -1317,6 +1321,17 @@ Partial Friend Class GraphDataForm
         Me.pnl_GradelineParameters.Height = 56
         Me.pnl_GradelineParameters.Controls.Add(Me.chklst_GradelineParameters)
         LayOutPage(Me.tab_Gradeline, Me.pnl_Gradeline, Me.tl_Gradeline, {Me.lbl_GradelinePathType, Me.cmb_GradelinePathType}, {New Label With {.Text = "Pipes:"}, Me.pnl_GradelinePipes}, {Me.lbl_GradelineParametersDDLeft, Me.pnl_GradelineParameters}, {Me.lbl_GradelineSteadyState, Me.chk_GradelineSteadyState}, {Me.lbl_GradelineMaxMin, Me.pnl_GradelineMaxMin}, {Me.lbl_GradelineDesignAlert, Me.chk_GradelineDesignAlerts}, {Me.lbl_GradelineAnimate, Me.pnl_GradelineAnimate}, {Me.lbl_GradelineAnimationTimeUnits, Me.cmb_GradelineAnimationTimeUnits}, {Me.lbl_GradelineXUnits, Me.cmb_GradelineXUnits}, {Me.lbl_GradelineYUnits, Me.cmb_GradelineYUnits})
+        Me.lbl_SolutionsPipesOrJunctions.Text = "Graph:"
+        Me.lbl_SolutionsComponents.Text = "Pipes:"
+        Me.lbl_SolutionsParameterFilter.Text = "List:"
+        Me.lbl_SolutionsParameters.Text = "Parameters:"
+        Me.lbl_SolutionsXUnits.Text = "X Units:"
+        Me.lbl_SolutionsYUnits.Text = "Units:"
+        LayOutList(Me.pnl_SolutionsPipes, Me.chklst_SolutionsComponents, Me.grd_SolutionsComponents, Me.pnl_SolutionsComponentsCommands, Me.btn_SolutionsComponentsSelectListSelected_All, Me.btn_SolutionsComponentsSelectListSelected_None, Me.btn_SolutionsComponentsSelectListSelected_Invert, Me.btn_SolutionsComponentsSelectListSelected_Workspace, Me.btn_SolutionsComponentsSelectListSelected_Special)
+        Me.chklst_SolutionsParameters.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnl_SolutionsParameter.Height = 110
+        Me.pnl_SolutionsParameter.Controls.Add(Me.chklst_SolutionsParameters)
+        LayOutPage(Me.tab_Solutions, Me.pnl_Solutions, Me.tl_Solutions, {Me.lbl_SolutionsPipesOrJunctions, Me.cmb_SolutionsComponentsFilter}, {Me.lbl_SolutionsComponents, Me.pnl_SolutionsPipes}, {Me.lbl_SolutionsParameterFilter, Me.cmb_SolutionsParameter}, {Me.lbl_SolutionsParameters, Me.pnl_SolutionsParameter}, {Me.lbl_SolutionsXUnits, Me.cmb_SolutionsXUnits}, {Me.lbl_SolutionsYUnits, Me.cmb_SolutionsYUnits})
         Me.btn_Apply.Text = "Generate"
         Me.btn_Apply.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnl_Apply.Controls.Add(Me.btn_Apply)
