@@ -1293,7 +1293,7 @@ Partial Friend Class GraphDataForm
         Me.tab_PFA.Name = "tab_PFA"
         Me.tab_PFA.Text = "PFA"
         Me.tab_Specs.TabPages.Add(Me.tab_PFA)
-        ' The profile, gradeline and solutions pages: each page's panel holds a table of captions and editors
+        ' The system curve, profile, gradeline and solutions pages: each page's panel holds a table of captions and editors
         ' and is as tall as the table, so ResizeMe fits the tab to it. The bottom strip holds
         ' Generate; the directions fill the form while there is no output.
         Me.lbl_ProfilePathType.Text = "Path Type:"
@@ -1332,6 +1332,32 @@ Partial Friend Class GraphDataForm
         Me.pnl_SolutionsParameter.Height = 110
         Me.pnl_SolutionsParameter.Controls.Add(Me.chklst_SolutionsParameters)
         LayOutPage(Me.tab_Solutions, Me.pnl_Solutions, Me.tl_Solutions, {Me.lbl_SolutionsPipesOrJunctions, Me.cmb_SolutionsComponentsFilter}, {Me.lbl_SolutionsComponents, Me.pnl_SolutionsPipes}, {Me.lbl_SolutionsParameterFilter, Me.cmb_SolutionsParameter}, {Me.lbl_SolutionsParameters, Me.pnl_SolutionsParameter}, {Me.lbl_SolutionsXUnits, Me.cmb_SolutionsXUnits}, {Me.lbl_SolutionsYUnits, Me.cmb_SolutionsYUnits})
+        Me.lbl_SystemJunctions.Text = "Junction:"
+        Me.lbl_SystemFlowType.Text = "Flow Rate:"
+        Me.lbl_SystemPressureType.Text = "Pressure:"
+        Me.lbl_SystemFlowRate.Text = "Flow Range:"
+        Me.lbl_SystemDataPoints.Text = "Data Points:"
+        Me.lbl_SystemSearchMethod.Text = "Search Method:"
+        Me.lbl_SystemValveStateChanges.Text = "Valve Changes:"
+        Me.cmb_SystemFlowType.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmb_SystemPressureType.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmb_SystemSearchMethod.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Dim FlowUnits As New Panel With {.Height = 22}
+        Dim PressureUnits As New Panel With {.Height = 22}
+        FlowUnits.Controls.AddRange(New Control() {Me.cmb_SystemXUnits, Me.cmb_SystemFlowType})
+        PressureUnits.Controls.AddRange(New Control() {Me.cmb_SystemYUnits, Me.cmb_SystemPressureType})
+        For Each c As Control In New Control() {Me.cmb_SystemFlowType, Me.cmb_SystemPressureType}
+            c.Dock = System.Windows.Forms.DockStyle.Left
+            c.Width = 100
+        Next
+        Me.cmb_SystemXUnits.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.cmb_SystemYUnits.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnl_SystemFlowRate.Controls.AddRange(New Control() {Me.txt_SystemFlowStart, Me.txt_SystemFlowEnd, Me.LBL_SystemFlowUnits})
+        Me.txt_SystemFlowStart.SetBounds(0, 0, 80, 20)
+        Me.txt_SystemFlowEnd.SetBounds(86, 0, 80, 20)
+        Me.LBL_SystemFlowUnits.SetBounds(172, 3, 100, 17)
+        Me.pnl_SystemFlowRate.Height = 22
+        LayOutPage(Me.tab_SystemCurve, Me.pnl_SystemCurve, Me.tl_System, {Me.lbl_SystemJunctions, Me.cmb_SystemJunctions}, {Me.lbl_SystemFlowType, FlowUnits}, {Me.lbl_SystemPressureType, PressureUnits}, {Me.lbl_SystemFlowRate, Me.pnl_SystemFlowRate}, {Me.lbl_SystemDataPoints, Me.cmb_SystemDataPoints}, {Me.lbl_SystemSearchMethod, Me.cmb_SystemSearchMethod}, {Me.lbl_SystemValveStateChanges, Me.chk_SystemValveStateChanges})
         Me.btn_Apply.Text = "Generate"
         Me.btn_Apply.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnl_Apply.Controls.Add(Me.btn_Apply)
