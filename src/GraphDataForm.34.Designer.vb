@@ -6,8 +6,9 @@ Partial Friend Class GraphDataForm
 
     Private isDisposed As Boolean
 
-    ' Creates the controls the pieces declare: the tab pages in the tab control, the other controls
-    ' in a scrolling panel of the first page, in the order they are declared.
+    ' Creates the controls the pieces declare: the tab pages in the tab control; the system curve,
+    ' profile, gradeline and solutions pages laid out at the end; the other pages' controls, not
+    ' laid out yet, in a scrolling panel of the transient junction page, in the order declared.
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Me.mnuSeparator = New System.Windows.Forms.ToolStripSeparator()
