@@ -6,8 +6,9 @@ Partial Friend Class GraphDataForm
 
     Private isDisposed As Boolean
 
-    ' Creates the controls the pieces declare: the tab pages in the tab control, the other controls
-    ' in a scrolling panel of the first page, in the order they are declared.
+    ' Creates the controls the pieces declare: the tab pages in the tab control; the system curve,
+    ' profile, gradeline and solutions pages laid out at the end; the other pages' controls, not
+    ' laid out yet, in a scrolling panel of the transient junction page, in the order declared.
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Me.mnuSeparator = New System.Windows.Forms.ToolStripSeparator()
@@ -692,6 +693,10 @@ Partial Friend Class GraphDataForm
         Me.cmb_GradelinePathType.Name = "cmb_GradelinePathType"
         Me.cmb_GradelinePathType.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmb_GradelinePathType.Items.AddRange(New Object() {"Pipes", "Groups"})
+        Me.cmb_SolutionsComponentsFilter.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmb_SolutionsComponentsFilter.Items.AddRange(New Object() {"Pipes", "Junctions"})
+        Me.cmb_SolutionsParameter.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmb_SolutionsParameter.Items.AddRange(New Object() {"Parameters Shown in Output", "All Parameters"})
         Flow.Controls.Add(Me.cmb_GradelinePathType)
         Me.lbl_GradelineParametersDDLeft.Name = "lbl_GradelineParametersDDLeft"
         Flow.Controls.Add(Me.lbl_GradelineParametersDDLeft)
@@ -1257,38 +1262,116 @@ Partial Friend Class GraphDataForm
         Me.tab_Specs.Dock = System.Windows.Forms.DockStyle.Fill
         ' The pages stand in the order of formusageEnum, which the page index selects.
         Me.tab_PvS.Name = "tab_PvS"
-        Me.tab_PvS.Text = "tab_PvS"
+        Me.tab_PvS.Text = "Pump vs. System"
         Me.tab_Specs.TabPages.Add(Me.tab_PvS)
         Me.tab_SystemCurve.Name = "tab_SystemCurve"
-        Me.tab_SystemCurve.Text = "tab_SystemCurve"
+        Me.tab_SystemCurve.Text = "System Curve"
         Me.tab_Specs.TabPages.Add(Me.tab_SystemCurve)
         Me.tab_TransientPipe.Name = "tab_TransientPipe"
-        Me.tab_TransientPipe.Text = "tab_TransientPipe"
+        Me.tab_TransientPipe.Text = "Transient Pipe"
         Me.tab_Specs.TabPages.Add(Me.tab_TransientPipe)
         Me.tab_TransientJct.Name = "tab_TransientJct"
-        Me.tab_TransientJct.Text = "tab_TransientJct"
+        Me.tab_TransientJct.Text = "Transient Junction"
         Me.tab_Specs.TabPages.Add(Me.tab_TransientJct)
         Me.tab_Profile.Name = "tab_Profile"
-        Me.tab_Profile.Text = "tab_Profile"
+        Me.tab_Profile.Text = "Profile"
         Me.tab_Specs.TabPages.Add(Me.tab_Profile)
         Me.tab_Gradeline.Name = "tab_Gradeline"
-        Me.tab_Gradeline.Text = "tab_Gradeline"
+        Me.tab_Gradeline.Text = "Gradeline"
         Me.tab_Specs.TabPages.Add(Me.tab_Gradeline)
         Me.tab_Solutions.Name = "tab_Solutions"
-        Me.tab_Solutions.Text = "tab_Solutions"
+        Me.tab_Solutions.Text = "Solutions"
         Me.tab_Specs.TabPages.Add(Me.tab_Solutions)
         Me.tab_XTS.Name = "tab_XTS"
-        Me.tab_XTS.Text = "tab_XTS"
+        Me.tab_XTS.Text = "XTS"
         Me.tab_Specs.TabPages.Add(Me.tab_XTS)
         Me.tab_SlurrySystem.Name = "tab_SlurrySystem"
-        Me.tab_SlurrySystem.Text = "tab_SlurrySystem"
+        Me.tab_SlurrySystem.Text = "Slurry System"
         Me.tab_Specs.TabPages.Add(Me.tab_SlurrySystem)
         Me.tab_Forces.Name = "tab_Forces"
-        Me.tab_Forces.Text = "tab_Forces"
+        Me.tab_Forces.Text = "Forces"
         Me.tab_Specs.TabPages.Add(Me.tab_Forces)
         Me.tab_PFA.Name = "tab_PFA"
-        Me.tab_PFA.Text = "tab_PFA"
+        Me.tab_PFA.Text = "PFA"
         Me.tab_Specs.TabPages.Add(Me.tab_PFA)
+        ' The system curve, profile, gradeline and solutions pages: each page's panel holds a table of captions and editors
+        ' and is as tall as the table, so ResizeMe fits the tab to it. The bottom strip holds
+        ' Generate; the directions fill the form while there is no output.
+        Me.lbl_ProfilePathType.Text = "Path Type:"
+        Me.lbl_ProfilePipes.Text = "Pipes:"
+        Me.lbl_ProfileXUnits.Text = "Length Units:"
+        Me.lbl_ProfileMaxMin.Text = "Max/Min:"
+        Me.lbl_ProfileAnimate.Text = "Animate:"
+        Me.lbl_ProfileAnimationTimeUnits.Text = "Time Units:"
+        LayOutOptions(Me.pnl_ProfileAnimate, Me.Opt_ProfileAnimateSolver, "Solver", Me.Opt_ProfileAnimateOutput, "Output", Me.opt_ProfileAnimateNone, "None")
+        LayOutList(Me.pnl_ProfilePipes, Me.chklst_ProfilePipes, Me.GRD_ProfilePipes, Me.pnl_ProfilePipeListCommands, Me.btn_ProfilePipesSelectList_All, Me.btn_ProfilePipesSelectList_None, Me.btn_ProfilePipesSelectList_Invert, Me.btn_ProfilePipesSelectList_Workspace, Me.btn_ProfilePipesSelectList_Special)
+        LayOutPage(Me.tab_Profile, Me.pnl_Profile, Me.tl_Profile, {Me.lbl_ProfilePathType, Me.cmb_ProfilePathType}, {Me.lbl_ProfilePipes, Me.pnl_ProfilePipes}, {Me.tvw_ProfileParameters}, {Me.lbl_ProfileXUnits, Me.cmb_ProfileXUnits}, {Me.lbl_ProfileMaxMin, Me.cmb_ProfileMaxMin}, {Me.lbl_ProfileAnimate, Me.pnl_ProfileAnimate}, {Me.lbl_ProfileAnimationTimeUnits, Me.cmb_ProfileAnimationTimeUnits})
+        Me.lbl_GradelinePathType.Text = "Path Type:"
+        Me.lbl_GradelineParametersDDLeft.Text = "Parameters:"
+        Me.lbl_GradelineSteadyState.Text = "Steady State:"
+        Me.lbl_GradelineMaxMin.Text = "Max/Min:"
+        Me.lbl_GradelineDesignAlert.Text = "Design Alerts:"
+        Me.lbl_GradelineAnimate.Text = "Animate:"
+        Me.lbl_GradelineAnimationTimeUnits.Text = "Time Units:"
+        Me.lbl_GradelineXUnits.Text = "Length Units:"
+        Me.lbl_GradelineYUnits.Text = "Gradeline Units:"
+        LayOutOptions(Me.pnl_GradelineMaxMin, Me.chk_GradelineMax, "Maximum", Me.chk_GradelineMin, "Minimum")
+        LayOutOptions(Me.pnl_GradelineAnimate, Me.OPT_GradelineAnimateSolver, "Solver", Me.OPT_GradelineAnimateOutput, "Output", Me.OPT_GradelineAnimateNone, "None")
+        LayOutList(Me.pnl_GradelinePipes, Me.chklst_GradelinePipes, Me.GRD_GradelinePipes, Me.pnl_GradelinePipesCommands, Me.btn_GradelineSelectList_All, Me.btn_GradelineSelectList_None, Me.btn_GradelineSelectList_Invert, Me.btn_GradelineSelectList_Workspace, Me.btn_GradelineSelectList_Special)
+        Me.chklst_GradelineParameters.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnl_GradelineParameters.Height = 56
+        Me.pnl_GradelineParameters.Controls.Add(Me.chklst_GradelineParameters)
+        LayOutPage(Me.tab_Gradeline, Me.pnl_Gradeline, Me.tl_Gradeline, {Me.lbl_GradelinePathType, Me.cmb_GradelinePathType}, {New Label With {.Text = "Pipes:"}, Me.pnl_GradelinePipes}, {Me.lbl_GradelineParametersDDLeft, Me.pnl_GradelineParameters}, {Me.lbl_GradelineSteadyState, Me.chk_GradelineSteadyState}, {Me.lbl_GradelineMaxMin, Me.pnl_GradelineMaxMin}, {Me.lbl_GradelineDesignAlert, Me.chk_GradelineDesignAlerts}, {Me.lbl_GradelineAnimate, Me.pnl_GradelineAnimate}, {Me.lbl_GradelineAnimationTimeUnits, Me.cmb_GradelineAnimationTimeUnits}, {Me.lbl_GradelineXUnits, Me.cmb_GradelineXUnits}, {Me.lbl_GradelineYUnits, Me.cmb_GradelineYUnits})
+        Me.lbl_SolutionsPipesOrJunctions.Text = "Graph:"
+        Me.lbl_SolutionsComponents.Text = "Pipes:"
+        Me.lbl_SolutionsParameterFilter.Text = "List:"
+        Me.lbl_SolutionsParameters.Text = "Parameters:"
+        Me.lbl_SolutionsXUnits.Text = "X Units:"
+        Me.lbl_SolutionsYUnits.Text = "Units:"
+        LayOutList(Me.pnl_SolutionsPipes, Me.chklst_SolutionsComponents, Me.grd_SolutionsComponents, Me.pnl_SolutionsComponentsCommands, Me.btn_SolutionsComponentsSelectListSelected_All, Me.btn_SolutionsComponentsSelectListSelected_None, Me.btn_SolutionsComponentsSelectListSelected_Invert, Me.btn_SolutionsComponentsSelectListSelected_Workspace, Me.btn_SolutionsComponentsSelectListSelected_Special)
+        Me.chklst_SolutionsParameters.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnl_SolutionsParameter.Height = 110
+        Me.pnl_SolutionsParameter.Controls.Add(Me.chklst_SolutionsParameters)
+        LayOutPage(Me.tab_Solutions, Me.pnl_Solutions, Me.tl_Solutions, {Me.lbl_SolutionsPipesOrJunctions, Me.cmb_SolutionsComponentsFilter}, {Me.lbl_SolutionsComponents, Me.pnl_SolutionsPipes}, {Me.lbl_SolutionsParameterFilter, Me.cmb_SolutionsParameter}, {Me.lbl_SolutionsParameters, Me.pnl_SolutionsParameter}, {Me.lbl_SolutionsXUnits, Me.cmb_SolutionsXUnits}, {Me.lbl_SolutionsYUnits, Me.cmb_SolutionsYUnits})
+        Me.lbl_SystemJunctions.Text = "Junction:"
+        Me.lbl_SystemFlowType.Text = "Flow Rate:"
+        Me.lbl_SystemPressureType.Text = "Pressure:"
+        Me.lbl_SystemFlowRate.Text = "Flow Range:"
+        Me.lbl_SystemDataPoints.Text = "Data Points:"
+        Me.lbl_SystemSearchMethod.Text = "Search Method:"
+        Me.lbl_SystemValveStateChanges.Text = "Valve Changes:"
+        Me.cmb_SystemFlowType.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmb_SystemPressureType.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmb_SystemSearchMethod.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Dim FlowUnits As New Panel With {.Height = 22}
+        Dim PressureUnits As New Panel With {.Height = 22}
+        FlowUnits.Controls.AddRange(New Control() {Me.cmb_SystemXUnits, Me.cmb_SystemFlowType})
+        PressureUnits.Controls.AddRange(New Control() {Me.cmb_SystemYUnits, Me.cmb_SystemPressureType})
+        For Each c As Control In New Control() {Me.cmb_SystemFlowType, Me.cmb_SystemPressureType}
+            c.Dock = System.Windows.Forms.DockStyle.Left
+            c.Width = 100
+        Next
+        Me.cmb_SystemXUnits.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.cmb_SystemYUnits.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnl_SystemFlowRate.Controls.AddRange(New Control() {Me.txt_SystemFlowStart, Me.txt_SystemFlowEnd, Me.LBL_SystemFlowUnits})
+        Me.txt_SystemFlowStart.SetBounds(0, 0, 80, 20)
+        Me.txt_SystemFlowEnd.SetBounds(86, 0, 80, 20)
+        Me.LBL_SystemFlowUnits.SetBounds(172, 3, 100, 17)
+        Me.pnl_SystemFlowRate.Height = 22
+        LayOutPage(Me.tab_SystemCurve, Me.pnl_SystemCurve, Me.tl_System, {Me.lbl_SystemJunctions, Me.cmb_SystemJunctions}, {Me.lbl_SystemFlowType, FlowUnits}, {Me.lbl_SystemPressureType, PressureUnits}, {Me.lbl_SystemFlowRate, Me.pnl_SystemFlowRate}, {Me.lbl_SystemDataPoints, Me.cmb_SystemDataPoints}, {Me.lbl_SystemSearchMethod, Me.cmb_SystemSearchMethod}, {Me.lbl_SystemValveStateChanges, Me.chk_SystemValveStateChanges})
+        Me.btn_Apply.Text = "Generate"
+        Me.btn_Apply.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnl_Apply.Controls.Add(Me.btn_Apply)
+        Me.lbl_Error.ForeColor = System.Drawing.Color.Red
+        Me.pnlBottom.Padding = New System.Windows.Forms.Padding(0, 40, 0, 0)
+        Me.pnlBottom.Controls.AddRange(New Control() {Me.pnl_Apply, Me.lbl_Error})
+        Me.pnl_Apply.SetBounds(0, 8, 100, 27)
+        Me.pnlBottom.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlBottom.Height = 42
+        Me.lbl_Directions.Text = "Run the model to graph its results."
+        Me.lbl_Directions.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.Controls.Add(Me.pnlBottom)
+        Me.Controls.Add(Me.lbl_Directions)
         Me.tab_TransientJct.Controls.Add(Flow)
         Me.Controls.Add(Me.tab_Specs)
         CType(Me.tab_Specs, System.ComponentModel.ISupportInitialize).EndInit()
@@ -1296,6 +1379,62 @@ Partial Friend Class GraphDataForm
         Me.Name = "GraphDataForm"
         Me.Text = "Graph Data"
         Me.ResumeLayout(False)
+    End Sub
+
+    ' A page's panel, as tall as its table: one row a caption and its editor, or one control
+    ' across both columns.
+    Private Sub LayOutPage(ByVal Page As ScrollableControl, ByVal Pnl As Panel, ByVal Tl As TableLayoutPanel, ByVal ParamArray Rows As Control()())
+        Tl.ColumnCount = 2
+        Tl.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 90.0!))
+        Tl.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100.0!))
+        Tl.Dock = DockStyle.Top
+        Tl.AutoSize = True
+        Tl.AutoSizeMode = AutoSizeMode.GrowAndShrink
+        Tl.RowCount = Rows.Length
+        For r As Integer = 0 To Rows.Length - 1
+            Tl.RowStyles.Add(New RowStyle(SizeType.AutoSize))
+            For c As Integer = 0 To Rows(r).Length - 1
+                If TypeOf Rows(r)(c) Is Label Then
+                    Rows(r)(c).AutoSize = True
+                    Rows(r)(c).Anchor = AnchorStyles.Top Or AnchorStyles.Left
+                Else
+                    Rows(r)(c).Dock = DockStyle.Fill
+                End If
+                Tl.Controls.Add(Rows(r)(c), c, r)
+            Next
+            If Rows(r).Length = 1 Then Tl.SetColumnSpan(Rows(r)(0), 2)
+        Next
+        Pnl.Dock = DockStyle.Top
+        Pnl.AutoSize = True
+        Pnl.AutoSizeMode = AutoSizeMode.GrowAndShrink
+        Pnl.Controls.Add(Tl)
+        Page.Controls.Add(Pnl)
+        Page.AutoScroll = True
+    End Sub
+
+    ' A pipe list (or its group grid) over its All, None, Invert, Workspace and Special buttons.
+    Private Sub LayOutList(ByVal Pnl As Panel, ByVal List As Control, ByVal Grid As Control, ByVal Commands As Panel, ByVal ParamArray Buttons As Button())
+        For i As Integer = 0 To Buttons.Length - 1
+            Commands.Controls.Add(Buttons(i))
+            Buttons(i).Text = Choose(i + 1, "All", "None", "Invert", "Workspace", "Special")
+            Buttons(i).SetBounds(i * 60, 2, 58, 24)
+        Next
+        Commands.Dock = DockStyle.Bottom
+        Commands.Height = 28
+        List.Dock = DockStyle.Fill
+        Grid.Dock = DockStyle.Fill
+        Pnl.Height = 110
+        Pnl.Controls.AddRange(New Control() {List, Grid, Commands})
+    End Sub
+
+    ' Options side by side in their panel, each with its text.
+    Private Sub LayOutOptions(ByVal Pnl As Panel, ByVal ParamArray Options As Object())
+        For i As Integer = 0 To Options.Length - 1 Step 2
+            Pnl.Controls.Add(Options(i))
+            Options(i).Text = Options(i + 1)
+            Options(i).SetBounds(i * 38, 0, 74, 24)
+        Next
+        Pnl.Height = 24
     End Sub
 
 End Class
