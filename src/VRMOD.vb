@@ -86,7 +86,7 @@ Module VRMOD
                 For Col = 1 To .Cols - 1
                     Dim D As Integer = GetDisplayIndexFromColumn(OutputData.NumPipeParamsUsed, OutputData.DisplayOrderPipe, Col)
                     If OutputData.DisplayOrderPipe(D).ParamID = VisualOutput.PipeParameters(1, n) Then
-                        Lines = Lines & vbCrLf & VRValueLine(.TextMatrix(Pipe.OutputGridRow, Col), OutputData.DisplayOrderPipe(D).OutputDisplayUnits)
+                        Lines = Lines & vbCrLf & VRValueLine(PipeOutputParams(VisualOutput.PipeParameters(1, n)).VRText, .TextMatrix(Pipe.OutputGridRow, Col), OutputData.DisplayOrderPipe(D).OutputDisplayUnits)
                         Exit For
                     End If
                 Next Col
@@ -105,7 +105,7 @@ Module VRMOD
                 For Col = 1 To .Cols - 1
                     Dim D As Integer = GetDisplayIndexFromColumn(OutputData.NumJctParamsUsed, OutputData.DisplayOrderJct, Col)
                     If OutputData.DisplayOrderJct(D).ParamID = VisualOutput.JctParameters(1, n) Then
-                        Lines = Lines & vbCrLf & VRValueLine(.TextMatrix(Jct.OutputGridRow, Col), OutputData.DisplayOrderJct(D).OutputDisplayUnits)
+                        Lines = Lines & vbCrLf & VRValueLine(JctOutputParams(VisualOutput.JctParameters(1, n)).VRText, .TextMatrix(Jct.OutputGridRow, Col), OutputData.DisplayOrderJct(D).OutputDisplayUnits)
                         Exit For
                     End If
                 Next Col
@@ -114,7 +114,8 @@ Module VRMOD
         Return Lines
     End Function
 
-    Private Function VRValueLine(ByVal Value As Object, ByVal Units As String) As String
+    ' The parameter's report text (such as "Q="), its value and, when shown, its units.
+    Private Function VRValueLine(ByVal Label As String, ByVal Value As Object, ByVal Units As String) As String
         Dim S As String
         If IsNumeric(Value) Then
             S = FormattedNumber(CDbl(Value), CDbl(Value), CDbl(Value), VisualOutput.Digits)
@@ -122,7 +123,7 @@ Module VRMOD
             S = CStr(Value)
         End If
         If VisualOutput.ShowUnits <> 0 Then S = S & " " & Units
-        Return S
+        Return LTrim(Label & " " & S)
     End Function
 
     ''' <summary>Shows or hides the value labels (Hide True hides them all).</summary>

@@ -36,6 +36,10 @@ Partial Class VisualOptionsForm
         Me.NUM_Digits = New System.Windows.Forms.NumericUpDown()
         Me.BTN_OK = New System.Windows.Forms.Button()
         Me.BTN_Cancel = New System.Windows.Forms.Button()
+        Me.LBL_PipeOutput = New System.Windows.Forms.Label()
+        Me.LST_PipeOutput = New System.Windows.Forms.CheckedListBox()
+        Me.LBL_JctOutput = New System.Windows.Forms.Label()
+        Me.LST_JctOutput = New System.Windows.Forms.CheckedListBox()
         Me.SuspendLayout()
         '
         'CHK_ShowTitle
@@ -129,7 +133,7 @@ Partial Class VisualOptionsForm
         '
         'BTN_OK
         '
-        Me.BTN_OK.Location = New System.Drawing.Point(100, 242)
+        Me.BTN_OK.Location = New System.Drawing.Point(498, 242)
         Me.BTN_OK.Size = New System.Drawing.Size(84, 27)
         Me.BTN_OK.Name = "BTN_OK"
         Me.BTN_OK.Text = "&OK"
@@ -137,16 +141,46 @@ Partial Class VisualOptionsForm
         '
         'BTN_Cancel
         '
-        Me.BTN_Cancel.Location = New System.Drawing.Point(192, 242)
+        Me.BTN_Cancel.Location = New System.Drawing.Point(590, 242)
         Me.BTN_Cancel.Size = New System.Drawing.Size(84, 27)
         Me.BTN_Cancel.Name = "BTN_Cancel"
         Me.BTN_Cancel.Text = "&Cancel"
         Me.BTN_Cancel.TabIndex = 11
         '
+        'LBL_PipeOutput
+        '
+        Me.LBL_PipeOutput.Location = New System.Drawing.Point(284, 12)
+        Me.LBL_PipeOutput.Size = New System.Drawing.Size(190, 17)
+        Me.LBL_PipeOutput.Name = "LBL_PipeOutput"
+        Me.LBL_PipeOutput.Text = "Pipe Output"
+        '
+        'LST_PipeOutput
+        '
+        Me.LST_PipeOutput.CheckOnClick = True
+        Me.LST_PipeOutput.Location = New System.Drawing.Point(284, 32)
+        Me.LST_PipeOutput.Size = New System.Drawing.Size(190, 200)
+        Me.LST_PipeOutput.Name = "LST_PipeOutput"
+        Me.LST_PipeOutput.TabIndex = 12
+        '
+        'LBL_JctOutput
+        '
+        Me.LBL_JctOutput.Location = New System.Drawing.Point(484, 12)
+        Me.LBL_JctOutput.Size = New System.Drawing.Size(190, 17)
+        Me.LBL_JctOutput.Name = "LBL_JctOutput"
+        Me.LBL_JctOutput.Text = "Junction Output"
+        '
+        'LST_JctOutput
+        '
+        Me.LST_JctOutput.CheckOnClick = True
+        Me.LST_JctOutput.Location = New System.Drawing.Point(484, 32)
+        Me.LST_JctOutput.Size = New System.Drawing.Size(190, 200)
+        Me.LST_JctOutput.Name = "LST_JctOutput"
+        Me.LST_JctOutput.TabIndex = 13
+        '
         'VisualOptionsForm
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(288, 278)
+        Me.ClientSize = New System.Drawing.Size(686, 278)
         Me.Controls.Add(Me.CHK_ShowTitle)
         Me.Controls.Add(Me.CHK_ShowFilename)
         Me.Controls.Add(Me.CHK_ShowComment)
@@ -160,6 +194,10 @@ Partial Class VisualOptionsForm
         Me.Controls.Add(Me.NUM_Digits)
         Me.Controls.Add(Me.BTN_OK)
         Me.Controls.Add(Me.BTN_Cancel)
+        Me.Controls.Add(Me.LBL_PipeOutput)
+        Me.Controls.Add(Me.LST_PipeOutput)
+        Me.Controls.Add(Me.LBL_JctOutput)
+        Me.Controls.Add(Me.LST_JctOutput)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
@@ -186,4 +224,8 @@ Partial Class VisualOptionsForm
     Public WithEvents NUM_Digits As System.Windows.Forms.NumericUpDown
     Public WithEvents BTN_OK As System.Windows.Forms.Button
     Public WithEvents BTN_Cancel As System.Windows.Forms.Button
+    Friend WithEvents LBL_PipeOutput As System.Windows.Forms.Label
+    Public WithEvents LST_PipeOutput As System.Windows.Forms.CheckedListBox
+    Friend WithEvents LBL_JctOutput As System.Windows.Forms.Label
+    Public WithEvents LST_JctOutput As System.Windows.Forms.CheckedListBox
 End Class
