@@ -212,7 +212,7 @@ Module GRAPHICS
     ''' Clears the results held by the pipes and junctions, so the output windows show none.
     ''' With Confirm, when there are results, the user is asked first; Cancel comes back True
     ''' when the user keeps them. The other flags are kept for the callers' sake: every window
-    ''' reads the results from the objects.
+    ''' reads the results from the objects, but the Visual Report, drawn from them, is cleared.
     ''' </summary>
     Public Sub ClearOutputWindows(Optional ByVal ShowNoms As Boolean = False, Optional ByVal ClearGraphs As Boolean = True, Optional ByVal Confirm As Boolean = False, Optional ByRef Cancel As Boolean = False, Optional ByVal ClearScenarioResults As Boolean = False)
         Dim i As Integer
@@ -222,7 +222,7 @@ Module GRAPHICS
         For i = 1 To MaxPipeIndex
             If PipeObj(i).OutputFlowPipe <> 0 Then ResultsExist = True : Exit For
         Next i
-        If Not ResultsExist Then Exit Sub
+        If Not ResultsExist Then ClearVR() : Exit Sub
 
         If Confirm Then
             If MsgBox("This change clears the output of the last run. Continue?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No Then
@@ -237,6 +237,7 @@ Module GRAPHICS
         For i = 1 To MaxJctIndex
             JctObj(i).ClearOutput()
         Next i
+        ClearVR()
         GraphicsChange = True
     End Sub
 

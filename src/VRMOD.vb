@@ -122,7 +122,7 @@ Module VRMOD
         Else
             S = CStr(Value)
         End If
-        If VisualOutput.ShowUnits <> 0 Then S = S & " " & Units
+        If VisualOutput.ShowUnits <> 0 And IsNumeric(Value) Then S = S & " " & Units
         Return LTrim(Label & " " & S)
     End Function
 

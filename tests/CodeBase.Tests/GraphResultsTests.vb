@@ -56,28 +56,46 @@ Public Class GraphResultsTests
             End Sub)
     End Sub
 
-    ' The Visual Report, drawn from its control dialog, labels each pipe with the output values
-    ' chosen for it: here the stagnation pressure drop, as the pipe output table shows it.
+    ' The Visual Report, drawn from its control dialog, labels each pipe and junction with the
+    ' output values checked in the dialog's lists: here the pipes' stagnation pressure drop and the
+    ' junctions' inlet static pressure, as the output tables show them, after each its report text.
     <Fact>
     Public Sub TheVisualReportLabelsThePipesWithTheChosenOutput()
         mSession.Run(
             Sub()
                 OpenAndRun()
                 Dim Grid As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRD_PipeOutput
+                Dim JGrid As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRDLST_JunctionOutput(0)
                 Dim Col As Integer = Enumerable.Range(0, Grid.Cols).First(Function(C) Grid.TextMatrix(0, C).StartsWith("dP Stag."))
-                With CodeBase.COMPDATA.OutputData
-                    CodeBase.GRAPHICS.VisualOutput.NumPipeParams(1) = 1
-                    CodeBase.GRAPHICS.VisualOutput.PipeParameters(1, 1) = .DisplayOrderPipe(CodeBase.OUTPUT.GetDisplayIndexFromColumn(.NumPipeParamsUsed, .DisplayOrderPipe, Col)).ParamID
-                End With
                 Dim Options As New CodeBase.VisualOptionsForm
                 Options.Show()
+                Dim D, JCol As Integer
+                Dim PipeText, JctText, JctUnits As String
+                With CodeBase.COMPDATA.OutputData
+                    D = CodeBase.OUTPUT.GetDisplayIndexFromColumn(.NumPipeParamsUsed, .DisplayOrderPipe, Col)
+                    PipeText = CodeBase.COMPDATA.PipeOutputParams(.DisplayOrderPipe(D).ParamID).VRText
+                    Options.LST_PipeOutput.SetItemChecked(D - 1, True)
+                    JctText = CodeBase.COMPDATA.JctOutputParams(.DisplayOrderJct(2).ParamID).VRText
+                    JctUnits = .DisplayOrderJct(2).OutputDisplayUnits
+                    Options.LST_JctOutput.SetItemChecked(1, True)
+                    For JCol = 1 To JGrid.Cols - 1
+                        If CodeBase.OUTPUT.GetDisplayIndexFromColumn(.NumJctParamsUsed, .DisplayOrderJct, JCol) = 2 Then Exit For
+                    Next
+                End With
                 Options.CHK_ShowUnits.Checked = True
                 Options.BTN_OK.PerformClick()
                 Dim Labels As List(Of String) = CodeBase.GlobalMod.FORMVisual.DiagramVR.Document.OfType(Of Northwoods.Go.GoText).Select(Function(T) T.Text).ToList()
                 For Each Row As Integer In {1, 2}
-                    Dim Expected As String = Grid.TextMatrix(Row, Col) & " psid"
+                    Dim Expected As String = PipeText & " " & Grid.TextMatrix(Row, Col) & " psid"
                     Assert.Contains(Labels, Function(L) L.StartsWith("P" & Row & " ") AndAlso L.EndsWith(vbCrLf & Expected))
                 Next
+                Dim J1 As String = JctText & " " & JGrid.TextMatrix(CodeBase.GlobalMod.JctObj(1).OutputGridRow, JCol) & " " & JctUnits
+                Assert.Contains(Labels, Function(L) L.StartsWith("J1 ") AndAlso L.EndsWith(vbCrLf & J1))
+                ' The assigned pressure has no inlet value: the label shows N/A without units.
+                Assert.Contains(Labels, Function(L) L.StartsWith("J3 ") AndAlso L.EndsWith(vbCrLf & JctText & " N/A"))
+                ' Clearing the results clears the report drawn from them.
+                CodeBase.GRAPHICS.ClearOutputWindows()
+                Assert.Equal(0, CodeBase.GlobalMod.FORMVisual.DiagramVR.Document.Count)
             End Sub)
     End Sub
 
