@@ -1205,7 +1205,7 @@ Partial Module GlobalMod
         VENTURI = 14
         HEAT_EXCHANGER = 15
         HEAT_EXCH = 15
-        HXSJunction = 15
+        HXSJunction = 3
         SPRAY = 16
         Pump = 17
         JET_PUMP = 18
