@@ -1031,7 +1031,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum JctEnum
-        jctThreeWayValve = 0
+        jctThreeWayValve = JunctionTypeEnum.THREEWAY_VALVE
     End Enum
 
     Public Enum JctFlowKnowPositionEnum
