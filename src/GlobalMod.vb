@@ -778,8 +778,8 @@ Partial Module GlobalMod
 
     Public Enum EUSERDX
         custtypeThreeWayValve = 0
-        JctLossTypeCv = 1
-        JctLossTypeKv = 2
+        JctLossTypeCv = eThreeWayValveLossType.ThreeWayValveLossTypeConstant
+        JctLossTypeKv = eThreeWayValveLossType.ThreeWayValveLossTypeKvConstant
     End Enum
 
     Public Enum eVariableProperties

@@ -36,6 +36,7 @@ Partial Module JUNCTION
             F.cCMB_Name.Text = .Name
             F.cTXT_JctNumber.Text = ToSTR(.Number)
             F.cTXT_Elevation.Text = ToSTR(.Elevation)
+            If F.cCMB_ElevationUnits.Items.Count = 0 Then Load_Length_Units(F.cCMB_ElevationUnits)
             Change_ComboBox_ListIndex(F.cCMB_ElevationUnits, .ElevationUnits)
             F.cCHK_ElevationSame.Checked = (.SecondElevationUsed = 0)
             If .SecondElevationUsed <> 0 Then F.cTXT_ElevationOut.Text = ToSTR(.ElevationOut) Else F.cTXT_ElevationOut.Text = ""
