@@ -13,7 +13,7 @@ Friend Class ControlValveForm
             CMB_SetpointType = AddChoice("Setpoint Type", SetpointTypes(.ValveType), .ControlType)
             AddHandler CMB_SetpointType.SelectedIndexChanged, AddressOf Setpoint_Changed
             AddValue("Control Setting", .ControlValue, .ControlUnits, SetpointUnitType(.ValveType, .ControlType))
-            AddChoice("Pressure Type", {"Static", "Stagnation"}, .Stagnation)
+            AddChoice("Pressure Type", {"Static", "Stagnation"}, .Stagnation, {ConstStatic, ConstStagnation})
             AddCheck("Always Control (add pressure if necessary)", .AlwaysControl)
             AddChoice("Full Open Loss Type", {"No Loss", "Cv", "K", "Kv"}, .LossType, {-1, 0, 1, 7})
             AddValue("Full Open Loss", .FullOpenLoss)

@@ -8,7 +8,7 @@ Friend Class PressureJctForm
     Protected Overrides Sub LoadTypeData()
         With FormJctObj.JPresKnown
             AddValue("Pressure", .Pressure, .PressureUnits, UnitTypeEnum.UnitType_Pressure)
-            AddChoice("Pressure Type", {"Static", "Stagnation"}, .Stagnation)
+            AddChoice("Pressure Type", {"Static", "Stagnation"}, .Stagnation, {ConstStatic, ConstStagnation})
             AddValue("Temperature", .Temperature, .TemperatureUnits, UnitTypeEnum.UnitType_Temperature)
         End With
     End Sub
