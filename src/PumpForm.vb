@@ -7,7 +7,9 @@ Friend Class PumpForm
 
     Protected Overrides Sub LoadTypeData()
         With FormJctObj.JPump
-            AddValue("Speed (%)", .Speed)
+            AddHandler AddChoice("Pump Model", {"Pump Curve", "Fixed Flow (Volumetric)", "Fixed Flow (Mass)", "Fixed Head Rise", "Fixed Pressure Rise"}, .PumpType).SelectedIndexChanged, AddressOf PumpType_Changed
+            AddValue("Design Flow or Fixed Value", .DesignFlowHead, .DesignFlowHeadUnits, FixedUnitType(.PumpType))
+            AddValue("Speed (%)", 100 * .Speed)
             AddHandler AddChoice("Control", {"None", "Volumetric Flow", "Mass Flow", "Discharge Head", "Discharge Pressure", "Suction Head", "Suction Pressure"}, .ControlType).SelectedIndexChanged, AddressOf Control_Changed
             AddValue("Control Setting", .ControlValue, .ControlUnits, ControlUnitType(.ControlType))
             AddCheck("Submerged Pump", .SubmergedPump = -1)
@@ -26,13 +28,24 @@ Friend Class PumpForm
         End Select
     End Function
 
+    ' Pump types 1 and 2 fix a volumetric or mass flow, 3 a head rise and 4 a pressure rise.
+    Private Function FixedUnitType(ByVal PumpType As Integer) As Integer
+        If PumpType = 4 Then FixedUnitType = UnitTypeEnum.UnitType_PressureLoss Else FixedUnitType = ControlUnitType(PumpType)
+    End Function
+
+    Private Sub PumpType_Changed(ByVal sender As Object, ByVal e As EventArgs)
+        SetEntryUnitType("Design Flow or Fixed Value", FixedUnitType(EntryChoice("Pump Model")))
+    End Sub
+
     Private Sub Control_Changed(ByVal sender As Object, ByVal e As EventArgs)
         SetEntryUnitType("Control Setting", ControlUnitType(EntryChoice("Control")))
     End Sub
 
     Protected Overrides Function SaveTypeData() As Boolean
         With FormJctObj.JPump
-            .Speed = EntryValue("Speed (%)")
+            .PumpType = EntryChoice("Pump Model")
+            .DesignFlowHeadUnits = EntryUnits("Design Flow or Fixed Value") : .DesignFlowHead = EntryValue("Design Flow or Fixed Value")
+            .Speed = EntryValue("Speed (%)") / 100
             .ControlType = EntryChoice("Control")
             .ControlUnits = EntryUnits("Control Setting") : .ControlValue = EntryValue("Control Setting")
             .SubmergedPump = If(EntryChecked("Submerged Pump"), -1, 0)
