@@ -60,7 +60,7 @@ Friend Class JunctionForm
         ClearEntries()
         Me.Text = FormJctObj.SpecificJunctionType.JctTypeName & " Properties"
         TXT_JctNumber.Text = ToSTR(FormJctObj.Number)
-        CMB_Name.Text = FormJctObj.Name
+        SetupJctName(Me)
         AddEntry("Number", TXT_JctNumber)
         AddEntry("Name", CMB_Name)
         AddValue("Elevation", FormJctObj.Elevation, FormJctObj.ElevationUnits, UnitTypeEnum.UnitType_Length)
