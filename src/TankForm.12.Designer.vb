@@ -340,7 +340,7 @@ Partial Friend Class TankForm
         Me.LBL_LiquidDensity.Location = New System.Drawing.Point(8, 76)
         Me.LBL_LiquidDensity.Size = New System.Drawing.Size(165, 20)
         Me.FRM_ReservoirData.Name = "FRM_ReservoirData"
-        Me.FRM_ReservoirData.Location = New System.Drawing.Point(8, 264)
+        Me.FRM_ReservoirData.Location = New System.Drawing.Point(8, 213)
         Me.FRM_ReservoirData.Size = New System.Drawing.Size(381, 133)
         Me.OPT_LiquidSurfaceType_Absolute.Name = "OPT_LiquidSurfaceType_Absolute"
         Me.OPT_LiquidSurfaceType_Absolute.Text = "Absolute"
@@ -698,6 +698,7 @@ Partial Friend Class TankForm
         Me.LBL_ReadOnly.Name = "LBL_ReadOnly"
         Me.LBL_ReadOnly.Text = "READ-ONLY INFORMATION"
         Me.LBL_ReadOnly.AutoSize = False
+        Me.LBL_ReadOnly.Visible = False
         Me.LBL_SameAs.Name = "LBL_SameAs"
         Me.LBL_SameAs.Text = "Copy Data From J&ct..."
         Me.LBL_SameAs.AutoSize = False
@@ -1100,6 +1101,7 @@ Partial Friend Class TankForm
         Me.TAB_Specs.Controls.Add(Me.TAB_Notes)
         Me.TAB_Specs.Controls.Add(Me.TAB_Status)
         Me.TAB_ReservoirModel.Controls.Add(Me._FRM_TabFolder_0)
+        Me._FRM_TabFolder_0.Controls.Add(Me.LBL_LiquidElevation)
         Me._FRM_TabFolder_0.Controls.Add(Me.FRM_ReservoirModel)
         Me._FRM_TabFolder_0.Controls.Add(Me.FRM_LiquidSurfaceBasis)
         Me._FRM_TabFolder_0.Controls.Add(Me.FRM_InitialState)
@@ -1138,7 +1140,6 @@ Partial Friend Class TankForm
         Me.FRM_ReservoirData.Controls.Add(Me.TXT_LiquidDensity)
         Me.FRM_ReservoirData.Controls.Add(Me.CMB_LiquidDensityUnits)
         Me.FRM_ReservoirData.Controls.Add(Me.CHK_UpdateDensity)
-        Me.FRM_LiquidElevation.Controls.Add(Me.LBL_LiquidElevation)
         Me.FRM_LiquidElevation.Controls.Add(Me.TXT_LiquidElevation)
         Me.FRM_LiquidElevation.Controls.Add(Me.CMB_LiquidElevationUnits)
         Me.FRM_TankGeometry.Controls.Add(Me.LBL_TankBottom)
