@@ -1,7 +1,7 @@
 Option Compare Text
 
-' A junction's property window as the workspace opens it: the name and number display chosen
-' with its two boxes is kept as the number the junction's label and texts read.
+' A junction's property window as the workspace opens it: what is chosen in it is kept as the
+' values the junction's texts, file and solver read.
 <Collection("Program")>
 Public Class JunctionWindowTests
 
@@ -46,6 +46,115 @@ Public Class JunctionWindowTests
                                                                              F.BTN_Cancel.PerformClick()
                                                                          End Sub)
                 Assert.Equal("True/False", Shown)
+            End Sub)
+    End Sub
+
+    ' Opens the window of junction Jct as a double-click on the workspace does.
+    Private Shared Sub OpenJct(Of T As System.Windows.Forms.Form)(ByVal Jct As Integer, ByVal Answer As Action(Of T))
+        Dim Cancelled As Boolean
+        SettingsWindowsTests.OpenWindow(Of T)(Sub()
+                                                  CodeBase.GlobalMod.FORMWorkspace.WorkspaceJctIndex = Jct
+                                                  CodeBase.WORKMOD.ShowJctSpecForm(1, Cancelled)
+                                              End Sub, Answer)
+    End Sub
+
+    ' The edit of a property window's entry Caption (beside its label).
+    Private Shared Function Entry(ByVal F As CodeBase.SpecForm, ByVal Caption As String) As System.Windows.Forms.Control
+        Dim Label As System.Windows.Forms.Control = F.TBL_Data.Controls.Cast(Of System.Windows.Forms.Control).First(Function(C) C.Text = Caption)
+        Return F.TBL_Data.GetControlFromPosition(1, F.TBL_Data.GetRow(Label))
+    End Function
+
+    ' Chooses Item in the list of entry Caption.
+    Private Shared Sub Choose(ByVal F As CodeBase.SpecForm, ByVal Caption As String, ByVal Item As String)
+        Dim List As System.Windows.Forms.ComboBox = Entry(F, Caption)
+        List.SelectedIndex = List.Items.IndexOf(Item)
+    End Sub
+
+    <Fact>
+    Public Sub TheKvLossChosenInTheThreeWayValveWindowIsReadBackAfterSaveAndOpen()
+        mSession.Run(
+            Sub()
+                CodeBase.GlobalMod.ModelSavedFlag = True
+                CodeBase.GlobalMod.FORMMDI.MNU_FileNew()
+                Dim Ws As CodeBase.WorkspaceForm = CodeBase.GlobalMod.FORMWorkspace
+                Ws.IMG_Toolbox(CodeBase.GlobalMod.JunctionTypeEnum.THREEWAY_VALVE).PerformClick()
+                CodeBase.GlobalMod.JctObj(1).GoJunction.Center = New PointF(288, 288)
+                Dim AddPipe As Reflection.MethodInfo = GetType(CodeBase.WorkspaceForm).GetMethod("AddPipeFromToolbox", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                AddPipe.Invoke(Ws, New Object() {New PointF(96, 288), New PointF(288, 288)})
+                AddPipe.Invoke(Ws, New Object() {New PointF(288, 288), New PointF(480, 288)})
+                AddPipe.Invoke(Ws, New Object() {New PointF(288, 288), New PointF(288, 480)})
+
+                OpenJct(Of CodeBase.ThreeWayForm)(1, Sub(F)
+                                                         F.TXT_Elevation.Text = "10"
+                                                         F.CMB_ElevationUnits.SelectedIndex = 0
+                                                         F.OPT_Loss_KvConstant.Checked = True
+                                                         F.BTN_OK.PerformClick()
+                                                     End Sub)
+                Assert.True(CodeBase.GlobalMod.JctObj(1).IsJctDefined(False, False) <> 0)
+                Dim FileName As String = IO.Path.Combine(mSession.TempDir, "ThreeWay.psm")
+                CodeBase.GlobalMod.ProjectPathName = FileName
+                CodeBase.GlobalMod.ProjectName = "ThreeWay.psm"
+                CodeBase.Dialog.SaveProjectDialog(False)
+                CodeBase.GlobalMod.FORMMDI.MNU_FileNew()
+                CodeBase.GlobalMod.ProjectPathName = FileName
+                CodeBase.Dialog.OpenNamedBuildFile()
+                Dim Shown As String = ""
+                OpenJct(Of CodeBase.ThreeWayForm)(1, Sub(F)
+                                                         Shown = F.OPT_Loss_KvConstant.Checked & "/" & F.OPT_Loss_CvConstant.Checked
+                                                         F.BTN_Cancel.PerformClick()
+                                                     End Sub)
+                Assert.Equal("True/False", Shown)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheStaticPressureChosenInTheAssignedPressureWindowIsKeptAsStatic()
+        mSession.Run(
+            Sub()
+                CodeBase.GlobalMod.FORMWorkspace.IMG_Toolbox(CodeBase.GlobalMod.JunctionTypeEnum.PRESSURE_KNOWN).PerformClick()
+                Dim Jct As Integer = CodeBase.GlobalMod.MaxJctIndex
+                Dim Names As Integer = 0
+                OpenJct(Of CodeBase.PressureJctForm)(Jct, Sub(F)
+                                                              Names = F.CMB_Name.Items.Count
+                                                              Choose(F, "Pressure Type", "Static")
+                                                              F.BTN_OK.PerformClick()
+                                                          End Sub)
+                ' The name list offers the names of the assigned pressures.
+                Assert.NotEqual(0, Names)
+                ' As the junction's texts and the solver read it (0 is stagnation).
+                Assert.Equal(CodeBase.GlobalMod.ConstStatic, CodeBase.GlobalMod.JctObj(Jct).JPresKnown.Stagnation)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ThePumpWindowKeepsItsSpeedAsAFractionAndItsFixedFlow()
+        mSession.Run(
+            Sub()
+                CodeBase.GlobalMod.FORMWorkspace.IMG_Toolbox(CodeBase.GlobalMod.JunctionTypeEnum.Pump).PerformClick()
+                Dim Jct As Integer = CodeBase.GlobalMod.MaxJctIndex
+                OpenJct(Of CodeBase.PumpForm)(Jct, Sub(F)
+                                                       Entry(F, "Speed (%)").Text = "85"
+                                                       Choose(F, "Pump Model", "Fixed Flow (Volumetric)")
+                                                       Entry(F, "Design Flow or Fixed Value").Text = "2"
+                                                       F.BTN_OK.PerformClick()
+                                                   End Sub)
+                With CodeBase.GlobalMod.JctObj(Jct).JPump
+                    Assert.Equal(0.85F, .Speed, 3)
+                    Assert.Equal(1, .PumpType)
+                    Assert.Equal(2.0F, .DesignFlowHead)
+                    Assert.True(CodeBase.CommonStrings.UnitsExist(.DesignFlowHeadUnits))
+                End With
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AHeatExchangerFromTheToolboxIsPlacedWithItsLabel()
+        mSession.Run(
+            Sub()
+                Dim Before As Integer = CodeBase.GlobalMod.MaxJctIndex
+                CodeBase.GlobalMod.FORMWorkspace.IMG_Toolbox(CodeBase.GlobalMod.JunctionTypeEnum.HEAT_EXCHANGER).PerformClick()
+                Assert.Equal(Before + 1, CodeBase.GlobalMod.MaxJctIndex)
+                Assert.Equal("J" & CodeBase.GlobalMod.JctObj(Before + 1).Number, CodeBase.GlobalMod.JctObj(Before + 1).JctLabelText())
             End Sub)
     End Sub
 
