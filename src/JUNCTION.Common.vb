@@ -29,7 +29,7 @@ Partial Module JUNCTION
 
     ''' <summary>
     ''' Fills a property window's common fields from its junction: name, number, elevations,
-    ''' initial pressure and temperature, special condition and icon.
+    ''' initial pressure and temperature, special condition, label and icon.
     ''' </summary>
     Public Sub LoadCommonJctData(ByVal F As iCommonJunctionForm)
         With F.cFormJCTObj
@@ -61,6 +61,8 @@ Partial Module JUNCTION
                 Case 2 : F.cOPT_SpecialCondition_Alt2.Checked = True
                 Case Else : F.cOPT_SpecialCondition_None.Checked = True
             End Select
+            F.cCHK_DisplayNumber.Checked = (.ShowNameNum = ShowNameNumberEnum.number Or .ShowNameNum = ShowNameNumberEnum.folderandname)
+            F.cCHK_DisplayName.Checked = (.ShowNameNum = ShowNameNumberEnum.name Or .ShowNameNum = ShowNameNumberEnum.folderandname)
         End With
         ChangeJctIcon(F.cIMG_Icon, F.cFormJCTObj)
     End Sub

@@ -91,6 +91,8 @@ Public Class JunctionWindowTests
                                                          F.BTN_OK.PerformClick()
                                                      End Sub)
                 Assert.True(CodeBase.GlobalMod.JctObj(1).IsJctDefined(False, False) <> 0)
+                ' Its number stays shown on the workspace, as the window showed it.
+                Assert.Equal(CInt(CodeBase.GlobalMod.ShowNameNumberEnum.number), CodeBase.GlobalMod.JctObj(1).ShowNameNum)
                 Dim FileName As String = IO.Path.Combine(mSession.TempDir, "ThreeWay.psm")
                 CodeBase.GlobalMod.ProjectPathName = FileName
                 CodeBase.GlobalMod.ProjectName = "ThreeWay.psm"
