@@ -113,6 +113,8 @@ Public Class JunctionWindowTests
     Public Sub TheStaticPressureChosenInTheAssignedPressureWindowIsKeptAsStatic()
         mSession.Run(
             Sub()
+                CodeBase.GlobalMod.ModelSavedFlag = True
+                CodeBase.GlobalMod.FORMMDI.MNU_FileNew()
                 CodeBase.GlobalMod.FORMWorkspace.IMG_Toolbox(CodeBase.GlobalMod.JunctionTypeEnum.PRESSURE_KNOWN).PerformClick()
                 Dim Jct As Integer = CodeBase.GlobalMod.MaxJctIndex
                 Dim Names As Integer = 0
@@ -132,6 +134,8 @@ Public Class JunctionWindowTests
     Public Sub ThePumpWindowKeepsItsSpeedAsAFractionAndItsFixedFlow()
         mSession.Run(
             Sub()
+                CodeBase.GlobalMod.ModelSavedFlag = True
+                CodeBase.GlobalMod.FORMMDI.MNU_FileNew()
                 CodeBase.GlobalMod.FORMWorkspace.IMG_Toolbox(CodeBase.GlobalMod.JunctionTypeEnum.Pump).PerformClick()
                 Dim Jct As Integer = CodeBase.GlobalMod.MaxJctIndex
                 OpenJct(Of CodeBase.PumpForm)(Jct, Sub(F)
@@ -153,6 +157,8 @@ Public Class JunctionWindowTests
     Public Sub AHeatExchangerFromTheToolboxIsPlacedWithItsLabel()
         mSession.Run(
             Sub()
+                CodeBase.GlobalMod.ModelSavedFlag = True
+                CodeBase.GlobalMod.FORMMDI.MNU_FileNew()
                 Dim Before As Integer = CodeBase.GlobalMod.MaxJctIndex
                 CodeBase.GlobalMod.FORMWorkspace.IMG_Toolbox(CodeBase.GlobalMod.JunctionTypeEnum.HEAT_EXCHANGER).PerformClick()
                 Assert.Equal(Before + 1, CodeBase.GlobalMod.MaxJctIndex)
