@@ -778,8 +778,8 @@ Partial Module GlobalMod
 
     Public Enum EUSERDX
         custtypeThreeWayValve = 0
-        JctLossTypeCv = 1
-        JctLossTypeKv = 2
+        JctLossTypeCv = eThreeWayValveLossType.ThreeWayValveLossTypeConstant
+        JctLossTypeKv = eThreeWayValveLossType.ThreeWayValveLossTypeKvConstant
     End Enum
 
     Public Enum eVariableProperties
@@ -1032,7 +1032,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum JctEnum
-        jctThreeWayValve = 0
+        jctThreeWayValve = JunctionTypeEnum.THREEWAY_VALVE
     End Enum
 
     Public Enum JctFlowKnowPositionEnum
@@ -1206,7 +1206,7 @@ Partial Module GlobalMod
         VENTURI = 14
         HEAT_EXCHANGER = 15
         HEAT_EXCH = 15
-        HXSJunction = 15
+        HXSJunction = 3
         SPRAY = 16
         Pump = 17
         JET_PUMP = 18
