@@ -1184,7 +1184,7 @@ Partial Module GlobalMod
     ''' </summary>
     Public Enum JunctionTypeEnum
         NotUsed = 0
-        PSIMJunction = 0
+        PSIMJunction = 1
         BRANCH = 1
         RESERVOIR = 2
         TANK = 2
