@@ -104,12 +104,14 @@ Partial Class MDIControls
         '
         Me.tbOverview.Name = "tbOverview"
         Me.tbOverview.Text = "Overview"
+        Me.tbOverview.PageVisible = False
         '
         'tbChecklist
         '
         Me.tbChecklist.Controls.Add(Me.GroupControl1)
         Me.tbChecklist.Name = "tbChecklist"
         Me.tbChecklist.Text = "Checklist"
+        Me.tbChecklist.PageVisible = False
         '
         'MdiControlsGraph1
         '

@@ -19,6 +19,12 @@ Friend Class MDIControls
         tb_View_ShowMap_Click()
     End Sub
 
+    ''' <summary>The side panel's heading names the page it shows.</summary>
+    Private Sub tabTop_SelectedPageChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabTop.SelectedPageChanged
+        If FORMMDI Is Nothing OrElse FORMMDI.DockLayer Is Nothing OrElse tabTop.SelectedTabPage Is Nothing Then Exit Sub
+        FORMMDI.DockLayer.DockPanelScenario.Text = tabTop.SelectedTabPage.Text
+    End Sub
+
     Private Sub rbCheckList_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbCheckList.Click
         tbChecklist.PageVisible = True
         tabTop.SelectedTabPage = tbChecklist
