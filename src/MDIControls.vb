@@ -15,8 +15,16 @@ Friend Class MDIControls
         If FormOverview IsNot Nothing Then FormOverview.Show()
     End Sub
 
+    ' The status-bar buttons show their page, or hide it again when it is the one shown, so the page
+    ' it covered comes back.
     Private Sub rbOverview_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbOverview.Click
-        tb_View_ShowMap_Click()
+        If tabTop.SelectedTabPage Is tbOverview Then HidePage(tbOverview) Else tb_View_ShowMap_Click()
+    End Sub
+
+    ' The heading of the page that comes back is set as after a menu command.
+    Private Sub HidePage(ByVal page As DevExpress.XtraTab.XtraTabPage)
+        page.PageVisible = False
+        FORMMDI.UpdateStatusBarObjectInfo(False)
     End Sub
 
     ''' <summary>The side panel's heading names the page it shows.</summary>
@@ -26,6 +34,7 @@ Friend Class MDIControls
     End Sub
 
     Private Sub rbCheckList_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbCheckList.Click
+        If tabTop.SelectedTabPage Is tbChecklist Then HidePage(tbChecklist) : Exit Sub
         tbChecklist.PageVisible = True
         tabTop.SelectedTabPage = tbChecklist
     End Sub
