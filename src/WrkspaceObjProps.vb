@@ -38,6 +38,8 @@ Friend Class WrkspaceObjProps
                 FORMMDI.MNU_ViewModelData()
             Case "Output Control"
                 FORMMDI.MNU_AnalysisOutput()
+            Case "Visual Report Control"
+                FORMMDI.MNU_ViewVisualReport()
         End Select
     End Sub
 
