@@ -117,4 +117,22 @@ Public Class WorkspaceTests
             End Sub)
     End Sub
 
+    ' The side panel follows the primary window: the Visual Report's note and button on the
+    ' properties page, then the Workspace's properties page under its own heading again.
+    <Fact>
+    Public Sub TheSidePanelFollowsThePrimaryWindow()
+        mSession.Run(
+            Sub()
+                Dim Side As CodeBase.MDIControls = CodeBase.GlobalMod.FORMMDIControls
+                Dim Heading As Control = CodeBase.GlobalMod.FORMMDI.DockLayer.DockPanelScenario
+                CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMVisual)
+                Assert.Same(Side.tbProperties, Side.tabTop.SelectedTabPage)
+                Assert.Equal("Visual Report", Heading.Text)
+                Assert.Equal("Visual Report Control", CodeBase.GlobalMod.FORMMDI.WrkspaceObjProps1.btnInfo.Text)
+                CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMWorkspace)
+                Assert.Same(Side.tbProperties, Side.tabTop.SelectedTabPage)
+                Assert.StartsWith("Properties", Heading.Text)
+            End Sub)
+    End Sub
+
 End Class
