@@ -314,8 +314,8 @@ Partial Module SolveMod
     ''' arrays of the pipes and junctions (with the fluid sources) and the indexes of their
     ''' connections, then the legs built from the junctions and pipes with the closed status of
     ''' every pipe, junction and leg (SetModelStatus), the fluid of each and the pipes' fluid
-    ''' properties, and the type of every leg (DetermineLegStatus). An error is left in
-    ''' SolverError.
+    ''' properties, the type of every leg (DetermineLegStatus), and each junction's boundary
+    ''' condition (SetJctSpecificData). An error is left in SolverError.
     ''' </summary>
     Public Sub SetupModelToRun(ByVal RunningSolver As Boolean, ByVal ShowFormIterateMessages As Boolean, ByVal ResetLegs As Boolean)
         Call SetupSolutionControl()
@@ -340,6 +340,9 @@ Partial Module SolveMod
         Call ChangeProperties()
 
         Call DetermineLegStatus(ShowFormIterateMessages)
+        ' Each junction's boundary condition (a fixed-flow pump's or assigned flow's FlowJct, a
+        ' pump's JctConstant, set pressures), which the known flows and the solver read.
+        Call SetJctSpecificData()
     End Sub
 
     ''' <summary>
