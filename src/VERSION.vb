@@ -26,8 +26,7 @@ Module VERSION
         jctCheckValve = JunctionTypeEnum.CHECK_VALVE
         CheckValve = JunctionTypeEnum.CHECK_VALVE
         JctTypeControlValve = JunctionTypeEnum.CONTROL_VALVE
-        jctTypePCV = JunctionTypeEnum.CONTROL_VALVE
-        jctTypePRVCV = JunctionTypeEnum.CONTROL_VALVE
+        jctTypePSV = JunctionTypeEnum.CONTROL_VALVE
         jctTypePressureReducing = JunctionTypeEnum.CONTROL_VALVE
         jctTypePressureSustaining = JunctionTypeEnum.CONTROL_VALVE
         jctCFV = JunctionTypeEnum.CONTROL_VALVE
@@ -57,7 +56,7 @@ Module VERSION
         eJTpump = JunctionTypeEnum.Pump
         Pump = JunctionTypeEnum.Pump
         JCT_PUMP = JunctionTypeEnum.Pump
-        jctTypePSV = JunctionTypeEnum.RELIEF_VALVE
+        jctTypePCV = JunctionTypeEnum.Pump
         jctTypeReliefValve = JunctionTypeEnum.RELIEF_VALVE
         JCT_SAFETY_VALVE = JunctionTypeEnum.RELIEF_VALVE
         JctTypeReservoir = JunctionTypeEnum.RESERVOIR
@@ -110,6 +109,7 @@ Module VERSION
         JCT_RCV = 123
         JCT_TANK_MIXER = 124
         JCT_TURBINE_WH = 125
+        jctTypePRVCV = 126
     End Enum
 
     Private Const APP_NAME As String = "PSIM"
