@@ -1714,8 +1714,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum pipeLocationEnum
-        EndOne = 0
-        EndTwo = 1
+        EndOne = 1
+        EndTwo = 2
     End Enum
 
     Public Enum PipeLossTypeEnum
@@ -1763,7 +1763,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum pipeSpecialConditionSolverEnum
-        SolverVoid = 0
+        SolverVoid = 1
         SolverThreeWayValveOpen = 1
         SolverThreeWayValveClosed = 2
     End Enum
@@ -2145,12 +2145,12 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum SpecCondEnum
-        statClosed = 0
+        statClosed = 1
         statOpenAtRV = 1
         statClosedAtCV = 2
         statOpenAtCV = 3
         statFailedClosed = 4
-        statOpen = 5
+        statOpen = 2
         statClosedAtTWPrimaryPort = 6
         statClosedAtTWSecondaryPort = 7
     End Enum

@@ -29,7 +29,6 @@ Module VERSION
         jctTypePSV = JunctionTypeEnum.CONTROL_VALVE
         jctTypePressureReducing = JunctionTypeEnum.CONTROL_VALVE
         jctTypePressureSustaining = JunctionTypeEnum.CONTROL_VALVE
-        jctCFV = JunctionTypeEnum.CONTROL_VALVE
         jctCtrlValve = JunctionTypeEnum.CONTROL_VALVE
         ControlValve = JunctionTypeEnum.CONTROL_VALVE
         FlowControlValve = JunctionTypeEnum.CONTROL_VALVE
@@ -110,6 +109,7 @@ Module VERSION
         JCT_TANK_MIXER = 124
         JCT_TURBINE_WH = 125
         jctTypePRVCV = 126
+        jctCFV = 127
     End Enum
 
     Private Const APP_NAME As String = "PSIM"
