@@ -2,11 +2,9 @@ Option Compare Text
 
 Imports System.Windows.Forms
 
-' The steady-state solve of a pump lifting water 50 ft (PumpNetwork.psm, the toolbox's model
-' saved by the program, its pump curve entered in the file): a reservoir at 50 ft of water,
-' 100 ft of pipe, a pump of curve H = 120 - 0.005 Q^2 (feet, gal/min) and 70% efficiency,
-' 100 ft of pipe, a reservoir at 100 ft; the pipes as in SimpleNetwork.psm (2 in, 0.0018 in
-' roughness), water at 70 deg. F (62.30 lbm/ft3, 0.9817 cP).
+' The steady-state solve of models built with the toolbox and saved by the program, their
+' pipes as in SimpleNetwork.psm (100 ft each, 2 in, 0.0018 in roughness), water at 70 deg. F
+' (62.30 lbm/ft3, 0.9817 cP), checked by hand with Darcy-Weisbach and Colebrook's f.
 <Collection("Program")>
 Public Class PumpSolveTests
 
@@ -16,47 +14,82 @@ Public Class PumpSolveTests
         mSession = Session
     End Sub
 
-    Private Shared Function Cell(ByVal Grid As CodeBase.AFTGrid, ByVal Row As Integer, ByVal Header As String) As Double
+    ' Opens the model from its file as File > Open does (the last model cleared first) and
+    ' solves it as Analysis > Run Model and View Output do (see SolveTests).
+    Private Sub OpenAndSolve(ByVal Model As String)
+        Dim Name As String = Model & Guid.NewGuid().ToString("N") & ".psm"
+        Dim FileName As String = IO.Path.Combine(mSession.TempDir, Name)
+        IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(PumpSolveTests).Assembly.Location), Model & ".psm"), FileName, True)
+        CodeBase.GlobalMod.ProjectPathName = FileName
+        CodeBase.GlobalMod.ProjectName = Name
+        CodeBase.WORKMOD.ClearModelObjects()
+        CodeBase.GRAPHICS.ClearOutputWindows(False, False, False, False, False)
+        CodeBase.WORKMOD.InitializeProjectObjects()
+        CodeBase.Dialog.OpenNamedBuildFile()
+        Dim DialogsBefore As Integer = mSession.DialogsShown.Count
+        CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
+        CodeBase.GlobalMod.FORMIterate.Show()
+        Application.DoEvents()
+        Assert.Equal("Solution Progress - Complete", CodeBase.GlobalMod.FORMIterate.Text)
+        CodeBase.GlobalMod.FORMIterate.BTN_ViewOutput.PerformClick()
+        CodeBase.GlobalMod.FORMIterate.Close()
+        CodeBase.OUTPUT.ArrangeFormOutput()
+        Assert.Empty(mSession.DialogsShown.Skip(DialogsBefore))
+    End Sub
+
+    Private Shared Function Cell(ByVal Grid As CodeBase.AFTGrid, ByVal Row As Integer, ByVal Header As String) As String
         For Col As Integer = 0 To Grid.Cols - 1
-            If Grid.TextMatrix(0, Col).StartsWith(Header) Then Return CDbl(Grid.TextMatrix(Row, Col))
+            If Grid.TextMatrix(0, Col).StartsWith(Header) Then Return Grid.TextMatrix(Row, Col)
         Next
         Throw New Exception("No column " & Header)
     End Function
 
-    ' By hand, where the curve meets the 50 ft lift plus Darcy-Weisbach/Colebrook losses of the
-    ' two pipes: 87.63 gal/min (12.163 lbm/s, 8.949 ft/s, Re 140,900, f 0.02123, 15.80 ft lost in
-    ' each pipe), 81.61 ft of head, 35.31 psid; 62.30 * 0.19523 * 81.61 / 550 / 0.7 = 2.578 hp.
+    ' PumpNetwork.psm: a reservoir at 50 ft of water, a pipe, a pump of curve
+    ' H = 120 - 0.005 Q^2 (feet, gal/min) and 70% efficiency, a pipe, a reservoir at 100 ft.
+    ' By hand, where the curve meets the 50 ft lift and the pipes' losses: 87.63 gal/min
+    ' (12.163 lbm/s, 8.949 ft/s, Re 140,900, f 0.02123, 15.80 ft lost in each pipe), 81.61 ft of
+    ' head, 35.31 psid; 62.30 * 0.19523 * 81.61 / 550 / 0.7 = 2.578 hp.
     <Fact>
     Public Sub APumpRunsWhereItsCurveMeetsTheLiftAndPipeLossesAndItsSummaryShowsIt()
         mSession.Run(
             Sub()
-                Dim Name As String = "PumpNetwork" & Guid.NewGuid().ToString("N") & ".psm"
-                Dim FileName As String = IO.Path.Combine(mSession.TempDir, Name)
-                IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(PumpSolveTests).Assembly.Location), "PumpNetwork.psm"), FileName, True)
-                CodeBase.GlobalMod.ProjectPathName = FileName
-                CodeBase.GlobalMod.ProjectName = Name
-                CodeBase.Dialog.OpenNamedBuildFile()
-                Dim DialogsBefore As Integer = mSession.DialogsShown.Count
-                ' As Analysis > Run Model and View Output do (see SolveTests).
-                CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
-                CodeBase.GlobalMod.FORMIterate.Show()
-                Application.DoEvents()
-                Assert.Equal("Solution Progress - Complete", CodeBase.GlobalMod.FORMIterate.Text)
-                CodeBase.GlobalMod.FORMIterate.BTN_ViewOutput.PerformClick()
-                CodeBase.GlobalMod.FORMIterate.Close()
-                CodeBase.OUTPUT.ArrangeFormOutput()
-                Assert.Empty(mSession.DialogsShown.Skip(DialogsBefore))
-
+                OpenAndSolve("PumpNetwork")
                 Assert.Equal(12.163, CodeBase.GlobalMod.PipeObj(1).OutputFlowPipe, 0.01)
                 Assert.Equal(35.31, CodeBase.GlobalMod.PipeObj(2).OutputPressureStag(1) - CodeBase.GlobalMod.PipeObj(1).OutputPressureStag(2), 0.02)
 
                 Dim Pumps As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRDLST_Summary(CodeBase.OutputForm.summarygridEnum.summarygridPump)
                 Assert.Equal(2, Pumps.Rows)
-                Assert.Equal(87.63, Cell(Pumps, 1, "Vol." & vbCrLf & "Flow"), 0.05)
-                Assert.Equal(35.31, Cell(Pumps, 1, "dP"), 0.02)
-                Assert.Equal(81.61, Cell(Pumps, 1, "dH"), 0.05)
-                Assert.Equal(70.0, Cell(Pumps, 1, "Overall" & vbCrLf & "Efficiency"), 0.01)
-                Assert.Equal(2.578, Cell(Pumps, 1, "Overall" & vbCrLf & "Power"), 0.005)
+                Assert.Equal(87.63, CDbl(Cell(Pumps, 1, "Vol." & vbCrLf & "Flow")), 0.05)
+                Assert.Equal(35.31, CDbl(Cell(Pumps, 1, "dP")), 0.02)
+                Assert.Equal(81.61, CDbl(Cell(Pumps, 1, "dH")), 0.05)
+                Assert.Equal(70.0, CDbl(Cell(Pumps, 1, "Overall" & vbCrLf & "Efficiency")), 0.01)
+                Assert.Equal(2.578, CDbl(Cell(Pumps, 1, "Overall" & vbCrLf & "Power")), 0.005)
+            End Sub)
+    End Sub
+
+    ' ControlValveNetwork.psm: SimpleNetwork.psm with a flow control valve set to 50 gal/min in
+    ' place of the branch. By hand: 6.940 lbm/s at 5.106 ft/s, Re 80,370, f 0.02235, 2.351 psi
+    ' lost in each pipe, so the valve takes 36.328 - 2.351 = 33.978 psia down to
+    ' 24.696 + 2.351 = 27.047 psia, 6.931 psid (16.02 ft); its inlet static pressure is
+    ' 0.176 psi (rho V^2 / 2 gc) below.
+    <Fact>
+    Public Sub AFlowControlValveHoldsItsFlowAndTheValveSummaryShowsItOpenWithItsDrop()
+        mSession.Run(
+            Sub()
+                OpenAndSolve("ControlValveNetwork")
+                Assert.Equal(6.9404, CodeBase.GlobalMod.PipeObj(1).OutputFlowPipe, 0.001)
+                Assert.Equal(6.9404, CodeBase.GlobalMod.PipeObj(2).OutputFlowPipe, 0.001)
+                Assert.Equal(33.978, CodeBase.GlobalMod.PipeObj(1).OutputPressureStag(2), 0.01)
+                Assert.Equal(27.047, CodeBase.GlobalMod.PipeObj(2).OutputPressureStag(1), 0.01)
+
+                Dim Valves As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRDLST_Summary(CodeBase.OutputForm.summarygridEnum.summarygridValve)
+                Assert.Equal(2, Valves.Rows)
+                Assert.Equal("FCV", Cell(Valves, 1, "Valve" & vbCrLf & "Type"))
+                Assert.Equal(50.0, CDbl(Cell(Valves, 1, "Vol." & vbCrLf & "Flow")), 0.02)
+                Assert.Equal(6.931, CDbl(Cell(Valves, 1, "dP")), 0.02)
+                Assert.Equal(16.02, CDbl(Cell(Valves, 1, "dH")), 0.05)
+                Assert.Equal(33.80, CDbl(Cell(Valves, 1, "P Static" & vbCrLf & "In")), 0.02)
+                Assert.Equal("Open", Cell(Valves, 1, "Valve" & vbCrLf & "State"))
             End Sub)
     End Sub
 
