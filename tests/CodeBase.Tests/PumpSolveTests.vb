@@ -7,11 +7,24 @@ Imports System.Windows.Forms
 ' (62.30 lbm/ft3, 0.9817 cP), checked by hand with Darcy-Weisbach and Colebrook's f.
 <Collection("Program")>
 Public Class PumpSolveTests
+    Implements IDisposable
 
     Private ReadOnly mSession As ProgramSession
 
     Public Sub New(ByVal Session As ProgramSession)
         mSession = Session
+    End Sub
+
+    ' The model is cleared afterwards as File > Open clears it, so the tests that read a model
+    ' file straight in find no pump or valve of this one.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        mSession.Run(AddressOf ClearModel)
+    End Sub
+
+    Private Shared Sub ClearModel()
+        CodeBase.WORKMOD.ClearModelObjects()
+        CodeBase.GRAPHICS.ClearOutputWindows(False, False, False, False, False)
+        CodeBase.WORKMOD.InitializeProjectObjects()
     End Sub
 
     ' Opens the model from its file as File > Open does (the last model cleared first) and
@@ -22,9 +35,7 @@ Public Class PumpSolveTests
         IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(PumpSolveTests).Assembly.Location), Model & ".psm"), FileName, True)
         CodeBase.GlobalMod.ProjectPathName = FileName
         CodeBase.GlobalMod.ProjectName = Name
-        CodeBase.WORKMOD.ClearModelObjects()
-        CodeBase.GRAPHICS.ClearOutputWindows(False, False, False, False, False)
-        CodeBase.WORKMOD.InitializeProjectObjects()
+        ClearModel()
         CodeBase.Dialog.OpenNamedBuildFile()
         Dim DialogsBefore As Integer = mSession.DialogsShown.Count
         CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
