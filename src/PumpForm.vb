@@ -7,7 +7,10 @@ Friend Class PumpForm
 
     Protected Overrides Sub LoadTypeData()
         With FormJctObj.JPump
-            AddValue("Speed (%)", .Speed)
+            AddHandler AddChoice("Pump Model", {"Pump Curve", "Fixed Volumetric Flow", "Fixed Mass Flow"}, .PumpType).SelectedIndexChanged, AddressOf Model_Changed
+            AddValue("Fixed Flow", .DesignFlowHead, .DesignFlowHeadUnits, FixedFlowUnitType(.PumpType))
+            ' The pump keeps its speed as a fraction of full speed.
+            AddValue("Speed (%)", 100 * .Speed)
             AddHandler AddChoice("Control", {"None", "Volumetric Flow", "Mass Flow", "Discharge Head", "Discharge Pressure", "Suction Head", "Suction Pressure"}, .ControlType).SelectedIndexChanged, AddressOf Control_Changed
             AddValue("Control Setting", .ControlValue, .ControlUnits, ControlUnitType(.ControlType))
             AddCheck("Submerged Pump", .SubmergedPump = -1)
@@ -26,13 +29,24 @@ Friend Class PumpForm
         End Select
     End Function
 
+    ' Pump types 1 and 2 fix a volumetric or a mass flow (DesignFlowHead).
+    Private Function FixedFlowUnitType(ByVal PumpType As Integer) As Integer
+        If PumpType = 2 Then FixedFlowUnitType = UnitTypeEnum.UnitType_MassFlow Else FixedFlowUnitType = UnitTypeEnum.UnitType_VolumeFlow
+    End Function
+
+    Private Sub Model_Changed(ByVal sender As Object, ByVal e As EventArgs)
+        SetEntryUnitType("Fixed Flow", FixedFlowUnitType(EntryChoice("Pump Model")))
+    End Sub
+
     Private Sub Control_Changed(ByVal sender As Object, ByVal e As EventArgs)
         SetEntryUnitType("Control Setting", ControlUnitType(EntryChoice("Control")))
     End Sub
 
     Protected Overrides Function SaveTypeData() As Boolean
         With FormJctObj.JPump
-            .Speed = EntryValue("Speed (%)")
+            .PumpType = EntryChoice("Pump Model")
+            .DesignFlowHeadUnits = EntryUnits("Fixed Flow") : .DesignFlowHead = EntryValue("Fixed Flow")
+            .Speed = EntryValue("Speed (%)") / 100
             .ControlType = EntryChoice("Control")
             .ControlUnits = EntryUnits("Control Setting") : .ControlValue = EntryValue("Control Setting")
             .SubmergedPump = If(EntryChecked("Submerged Pump"), -1, 0)
