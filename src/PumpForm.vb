@@ -9,6 +9,7 @@ Friend Class PumpForm
         With FormJctObj.JPump
             AddHandler AddChoice("Pump Model", {"Pump Curve", "Fixed Flow (Volumetric)", "Fixed Flow (Mass)", "Fixed Head Rise", "Fixed Pressure Rise"}, .PumpType).SelectedIndexChanged, AddressOf PumpType_Changed
             AddValue("Design Flow or Fixed Value", .DesignFlowHead, .DesignFlowHeadUnits, FixedUnitType(.PumpType))
+            AddCurveEntries()
             AddValue("Speed (%)", 100 * .Speed)
             AddHandler AddChoice("Control", {"None", "Volumetric Flow", "Mass Flow", "Discharge Head", "Discharge Pressure", "Suction Head", "Suction Pressure"}, .ControlType).SelectedIndexChanged, AddressOf Control_Changed
             AddValue("Control Setting", .ControlValue, .ControlUnits, ControlUnitType(.ControlType))
@@ -41,7 +42,113 @@ Friend Class PumpForm
         SetEntryUnitType("Control Setting", ControlUnitType(EntryChoice("Control")))
     End Sub
 
+    ''' <summary>
+    ''' The pump curve as lists of flows and heads (or pressure rises, as the pump keeps its curve)
+    ''' in the pump's units, and the order of the polynomial fitted to them. A curve already there
+    ''' shows as five points from no flow to its largest flow.
+    ''' </summary>
+    Private Sub AddCurveEntries()
+        Dim Flows As String = "", Heads As String = ""
+        Dim Order As Integer = 0
+        Dim i As Integer
+        Dim MaxFlow As Single, Q As Single
+        Dim Parm() As Single
+        With FormJctObj.JPump
+            If .CurrentConfig > 0 And .CurrentConfig <= .NumConfigs Then
+                With .PumpConfig(.CurrentConfig)
+                    If .CurveFitType = CURVE_FIT_TYPES.EXPON_POLY_CF Then
+                        ReDim Parm(.NumCurveFitConsts)
+                        For i = 0 To .NumCurveFitConsts - 1
+                            Parm(i) = .CurveFitConstant(i)
+                            If Parm(i) <> 0 Then Order = i
+                        Next i
+                        MaxFlow = .MaxGraphX
+                        If MaxFlow <= 0 And Parm(0) <> 0 Then MaxFlow = FindPumpCurveZero(Parm, .NumCurveFitConsts)
+                        For i = 0 To 4
+                            If MaxFlow <= 0 Then Exit For
+                            Q = MaxFlow * i / 4
+                            Flows = Flows & If(i > 0, ", ", "") & ToSTR(Q)
+                            Heads = Heads & If(i > 0, ", ", "") & ToSTR(GetPolyValue(Q, Parm, .NumCurveFitConsts - 1))
+                        Next i
+                    End If
+                End With
+            End If
+            AddEntry("Curve Flows", New TextBox With {.Text = Flows}, UnitsCombo(If(.FlowType = 1, UnitTypeEnum.UnitType_MassFlow, UnitTypeEnum.UnitType_VolumeFlow), .FlowUnits))
+            AddEntry("Curve Heads", New TextBox With {.Text = Heads}, UnitsCombo(If(.PressureType = 1, UnitTypeEnum.UnitType_PressureLoss, UnitTypeEnum.UnitType_Length), .PressureUnits))
+        End With
+        AddChoice("Curve Fit Order", {"1", "2", "3", "4"}, If(Order < 1, 2, Order), {1, 2, 3, 4})
+        Dim Graph As New Button With {.Text = "Show Curve"}
+        AddHandler Graph.Click, AddressOf Graph_Click
+        AddEntry("Curve Graph", Graph)
+    End Sub
+
+    ' A list of the units of UnitType showing Units, else the preferred units.
+    Private Function UnitsCombo(ByVal UnitType As Integer, ByVal Units As String) As AFTComboBox
+        Dim Combo As New AFTComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
+        LoadUnitsInCombo(Combo, UnitType)
+        If Not Change_ComboBox_ListIndex(Combo, Units) Then Change_ComboBox_ListIndex(Combo, COMPDATA.ParameterData.PreferredUnits(UnitType))
+        UnitsCombo = Combo
+    End Function
+
+    ''' <summary>
+    ''' Fits the curve points entered into the constants of the pump's current configuration (the
+    ''' first, made if there is none), in the units chosen; with no points the curve stays as it
+    ''' is. False, with a message, when the points can't be fitted.
+    ''' </summary>
+    Private Function SaveCurve() As Boolean
+        Dim Flows() As String = Split(EntryText("Curve Flows"), ",")
+        Dim Heads() As String = Split(EntryText("Curve Heads"), ",")
+        Dim N As Integer = Flows.Length
+        Dim i As Integer
+        Dim Order As Integer = EntryChoice("Curve Fit Order")
+        Dim MaxFlow As Single
+
+        SaveCurve = False
+        If EntryEmpty("Curve Flows") And EntryEmpty("Curve Heads") Then Return True
+        If Heads.Length <> N Or N < 2 Then
+            MsgBox("Enter as many curve heads as curve flows, at least two, each list separated by commas.", MsgBoxStyle.Exclamation, AFTAppName)
+            Exit Function
+        End If
+        Dim X(N) As Single, Y(N) As Single, C(4) As Single
+        For i = 1 To N
+            If Not IsNumeric(Flows(i - 1)) Or Not IsNumeric(Heads(i - 1)) Then
+                MsgBox("The curve flows and heads must be numbers.", MsgBoxStyle.Exclamation, AFTAppName)
+                Exit Function
+            End If
+            X(i) = CSng(Flows(i - 1)) : Y(i) = CSng(Heads(i - 1))
+            If X(i) > MaxFlow Then MaxFlow = X(i)
+        Next i
+        PolyCurveFit(X, Y, N, Order, C)
+        With FormJctObj.JPump
+            .FlowUnits = EntryUnitsCombo("Curve Flows").Text
+            .PressureUnits = EntryUnitsCombo("Curve Heads").Text
+            If .CurrentConfig < 1 Or .CurrentConfig > .NumConfigs Then
+                If .NumConfigs = 0 Then .AddPumpConfig()
+                .CurrentConfig = 1
+            End If
+            With .PumpConfig(.CurrentConfig)
+                .CurveFitType = CURVE_FIT_TYPES.EXPON_POLY_CF
+                For i = 0 To .NumCurveFitConsts - 1
+                    .CurveFitConstant(i) = If(i <= 4, C(i), 0)
+                Next i
+                .MaxGraphX = MaxFlow
+            End With
+        End With
+        SaveCurve = True
+    End Function
+
+    ' Shows the graph of the curve as entered.
+    Private Sub Graph_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If Not SaveCurve() Then Exit Sub
+        If FormJctObj.JPump.NumConfigs = 0 Then Exit Sub
+        Dim Graph As New PumpGraphForm
+        Graph.FormJctObj = FormJctObj
+        Graph.LocalPumpIndex = CurrentJctIndex
+        Graph.ShowForm()
+    End Sub
+
     Protected Overrides Function SaveTypeData() As Boolean
+        If Not SaveCurve() Then Return False
         With FormJctObj.JPump
             .PumpType = EntryChoice("Pump Model")
             .DesignFlowHeadUnits = EntryUnits("Design Flow or Fixed Value") : .DesignFlowHead = EntryValue("Design Flow or Fixed Value")
