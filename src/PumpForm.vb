@@ -73,8 +73,8 @@ Friend Class PumpForm
                     End If
                 End With
             End If
-            AddEntry("Curve Flows", New TextBox With {.Text = Flows}, UnitsCombo(If(.FlowType = 1, UnitTypeEnum.UnitType_MassFlow, UnitTypeEnum.UnitType_VolumeFlow), .FlowUnits))
-            AddEntry("Curve Heads", New TextBox With {.Text = Heads}, UnitsCombo(If(.PressureType = 1, UnitTypeEnum.UnitType_PressureLoss, UnitTypeEnum.UnitType_Length), .PressureUnits))
+            AddCurveList("Curve Flows", Flows, If(.FlowType = 1, UnitTypeEnum.UnitType_MassFlow, UnitTypeEnum.UnitType_VolumeFlow), .FlowUnits)
+            AddCurveList("Curve Heads", Heads, If(.PressureType = 1, UnitTypeEnum.UnitType_PressureLoss, UnitTypeEnum.UnitType_Length), .PressureUnits)
         End With
         AddChoice("Curve Fit Order", {"1", "2", "3", "4"}, If(Order < 1, 2, Order), {1, 2, 3, 4})
         Dim Graph As New Button With {.Text = "Show Curve"}
@@ -82,13 +82,14 @@ Friend Class PumpForm
         AddEntry("Curve Graph", Graph)
     End Sub
 
-    ' A list of the units of UnitType showing Units, else the preferred units.
-    Private Function UnitsCombo(ByVal UnitType As Integer, ByVal Units As String) As AFTComboBox
+    ' A list of numbers with units of UnitType, showing Units, else the preferred units (chosen
+    ' once the list is on the window, which would reset it).
+    Private Sub AddCurveList(ByVal Caption As String, ByVal Numbers As String, ByVal UnitType As Integer, ByVal Units As String)
         Dim Combo As New AFTComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
         LoadUnitsInCombo(Combo, UnitType)
+        AddEntry(Caption, New TextBox With {.Text = Numbers}, Combo)
         If Not Change_ComboBox_ListIndex(Combo, Units) Then Change_ComboBox_ListIndex(Combo, COMPDATA.ParameterData.PreferredUnits(UnitType))
-        UnitsCombo = Combo
-    End Function
+    End Sub
 
     ''' <summary>
     ''' Fits the curve points entered into the constants of the pump's current configuration (the

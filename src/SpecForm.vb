@@ -54,7 +54,9 @@ Friend Class SpecForm
         TBL_Data.Controls.Add(New Label With {.Text = Caption, .AutoSize = True, .Anchor = AnchorStyles.Left}, 0, Row)
         Edit.Anchor = AnchorStyles.Left Or AnchorStyles.Right
         TBL_Data.Controls.Add(Edit, 1, Row)
-        If UnitsCombo IsNot Nothing Then UnitsCombo.Anchor = AnchorStyles.Left : TBL_Data.Controls.Add(UnitsCombo, 2, Row)
+        ' A units list is bound: it takes the window's binding context now, or showing the window
+        ' would set it back to its first units.
+        If UnitsCombo IsNot Nothing Then UnitsCombo.Anchor = AnchorStyles.Left : UnitsCombo.BindingContext = BindingContext : TBL_Data.Controls.Add(UnitsCombo, 2, Row)
         If Not Entries.ContainsKey(Caption) Then Entries(Caption) = New Entry With {.Edit = Edit, .UnitsCombo = UnitsCombo}
     End Sub
 

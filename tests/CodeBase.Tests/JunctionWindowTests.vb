@@ -153,6 +153,44 @@ Public Class JunctionWindowTests
             End Sub)
     End Sub
 
+    ' H = 120 - 0.005 Q^2 (feet, gal/min) entered as four points: the pump reads the fitted curve
+    ' in the units chosen, 81.605 ft at 87.63 gal/min (see PumpSolveTests), and shows it again as
+    ' points in those units.
+    <Fact>
+    Public Sub CurvePointsEnteredInThePumpWindowGiveTheCurveThePumpReads()
+        mSession.Run(
+            Sub()
+                CodeBase.GlobalMod.ModelSavedFlag = True
+                CodeBase.GlobalMod.FORMMDI.MNU_FileNew()
+                CodeBase.GlobalMod.FORMWorkspace.IMG_Toolbox(CodeBase.GlobalMod.JunctionTypeEnum.Pump).PerformClick()
+                Dim Jct As Integer = CodeBase.GlobalMod.MaxJctIndex
+                Dim Shown As String = ""
+                OpenJct(Of CodeBase.PumpForm)(Jct, Sub(F)
+                                                       Entry(F, "Curve Flows").Text = "0, 50, 100, 150"
+                                                       CodeBase.CommonControls.Change_ComboBox_ListIndex(UnitsOf(F, "Curve Flows"), "gal/min")
+                                                       Entry(F, "Curve Heads").Text = "120, 107.5, 70, 7.5"
+                                                       CodeBase.CommonControls.Change_ComboBox_ListIndex(UnitsOf(F, "Curve Heads"), "feet")
+                                                       F.BTN_OK.PerformClick()
+                                                   End Sub)
+                With CodeBase.GlobalMod.JctObj(Jct).JPump
+                    Assert.Equal("gal/min", .FlowUnits)
+                    Assert.Equal("feet", .PressureUnits)
+                    Assert.Equal(81.605, .CalcHeadRise(.CurrentConfig, 87.63), 2)
+                End With
+                OpenJct(Of CodeBase.PumpForm)(Jct, Sub(F)
+                                                       Shown = Entry(F, "Curve Flows").Text & " " & UnitsOf(F, "Curve Flows").Text
+                                                       F.BTN_Cancel.PerformClick()
+                                                   End Sub)
+                Assert.Equal("0, 37.5, 75, 112.5, 150 gal/min", Shown)
+            End Sub)
+    End Sub
+
+    ' The units list beside entry Caption.
+    Private Shared Function UnitsOf(ByVal F As CodeBase.SpecForm, ByVal Caption As String) As CodeBase.AFTComboBox
+        Dim Label As System.Windows.Forms.Control = F.TBL_Data.Controls.Cast(Of System.Windows.Forms.Control).First(Function(C) C.Text = Caption)
+        Return F.TBL_Data.GetControlFromPosition(2, F.TBL_Data.GetRow(Label))
+    End Function
+
     <Fact>
     Public Sub AHeatExchangerFromTheToolboxIsPlacedWithItsLabel()
         mSession.Run(
