@@ -104,4 +104,21 @@ Public Class PumpSolveTests
             End Sub)
     End Sub
 
+    ' PressureReducingValveNetwork.psm: ControlValveNetwork.psm with the valve a pressure reducing
+    ' valve holding 27 psia (stagnation) at its outlet. The second pipe then carries what 27 less
+    ' 24.696 psia drives through it, by hand 2.304 psi: 6.867 lbm/s at 5.052 ft/s, Re 79,530,
+    ' f 0.02237 (the 5 ft/s starting guess is 6.796 lbm/s); the first pipe loses as much, so the
+    ' valve takes 36.328 - 2.304 = 34.024 psia down to 27, 7.024 psid.
+    <Fact>
+    Public Sub APressureReducingValveHoldsItsOutletPressureAndTheFlowIsWhatThatDrivesDownstream()
+        mSession.Run(
+            Sub()
+                OpenAndSolve("PressureReducingValveNetwork")
+                Assert.Equal(6.8673, CodeBase.GlobalMod.PipeObj(2).OutputFlowPipe, 0.002)
+                Assert.Equal(6.8673, CodeBase.GlobalMod.PipeObj(1).OutputFlowPipe, 0.002)
+                Assert.Equal(27.0, CodeBase.GlobalMod.PipeObj(2).OutputPressureStag(1), 0.005)
+                Assert.Equal(34.024, CodeBase.GlobalMod.PipeObj(1).OutputPressureStag(2), 0.01)
+            End Sub)
+    End Sub
+
 End Class
