@@ -5,17 +5,20 @@ Option Compare Text
 ' flow, resistance and added pressures here.
 Friend Class CLegObject
 
-    ' Type 1 (variable) is the one that makes a junction pressure an unknown (SolveMod).
+    ' The solver compares the numbers: 1 (variable) makes a junction pressure an unknown
+    ' (SetNEQNS); below 4 a leg's flow is still open (MapKnownFlows starts it and may make it
+    ' summed or dependent), 4 and above it is known; closed and topping legs are 8 and above;
+    ' set legs come first of the known ones (InitialGuess).
     Public Enum legtypeEnum
-        legtypeClosed = 0
+        legtypeDependentIndirect = 0
         legtypeVariable = 1
-        legtypeSet = 2
-        legtypeSetInternal = 3
-        legtypeSetExternal = 4
-        legtypeDependent = 5
-        legtypeDependentDirect = 6
-        legtypeDependentIndirect = 7
-        legtypeSummed = 8
+        legtypeDependent = 2
+        legtypeDependentDirect = 3
+        legtypeSet = 4
+        legtypeSetInternal = 5
+        legtypeSetExternal = 6
+        legtypeSummed = 7
+        legtypeClosed = 8
         legtypeTopping = 9
     End Enum
 

@@ -105,10 +105,10 @@ Public Class PumpSolveTests
     End Sub
 
     ' PressureReducingValveNetwork.psm: ControlValveNetwork.psm with the valve a pressure reducing
-    ' valve holding 27 psia (stagnation) at its outlet. The second pipe then carries what 27 less
-    ' 24.696 psia drives through it, by hand 2.304 psi: 6.867 lbm/s at 5.052 ft/s, Re 79,530,
-    ' f 0.02237 (the 5 ft/s starting guess is 6.796 lbm/s); the first pipe loses as much, so the
-    ' valve takes 36.328 - 2.304 = 34.024 psia down to 27, 7.024 psid.
+    ' valve holding 27 psia (stagnation) at its outlet, saved open as the program saves a new valve.
+    ' The second pipe then carries what 27 less 24.696 psia drives through it, by hand 2.304 psi:
+    ' 6.867 lbm/s at 5.052 ft/s, Re 79,530, f 0.02237 (the 5 ft/s starting guess is 6.796 lbm/s);
+    ' the first pipe loses as much, so the valve takes 36.328 - 2.304 = 34.024 psia down to 27.
     <Fact>
     Public Sub APressureReducingValveHoldsItsOutletPressureAndTheFlowIsWhatThatDrivesDownstream()
         mSession.Run(
