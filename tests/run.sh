@@ -8,9 +8,10 @@ fi
 dotnet build tests/CodeBase.Tests/CodeBase.Tests.vbproj -nologo -v:q -clp:ErrorsOnly
 runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 out="$(mktemp -d)"
-# libgdiplus now and then aborts the whole runner (heap corruption in GdipDeleteGraphics); then it runs once more.
-for attempt in 1 2; do
-  MONO_IOMAP=all xvfb-run -a -s "-screen 0 1600x1000x24" mono "$runner" \
+# Mono now and then aborts the whole runner on a native heap fault (in libgdiplus); then it runs again. The runner
+# gets a session of its own (Mono's crash handling must not reach this script) and a time limit (it may hang).
+for attempt in 1 2 3; do
+  MONO_IOMAP=all timeout 600 setsid xvfb-run -a -s "-screen 0 1600x1000x24" mono "$runner" \
     tests/CodeBase.Tests/bin/Debug/net48/CodeBase.Tests.dll -noshadow -noappdomain -xml "$out/results.xml" || true
   [ -s "$out/results.xml" ] && break
   echo "The test runner stopped without results; running the tests again."
