@@ -6,7 +6,7 @@ Partial Friend Class GraphDataForm
 
     Private isDisposed As Boolean
 
-    ' Creates the controls the pieces declare: the tab pages in the tab control; the system curve,
+    ' Creates the controls the pieces declare: the tab pages in the tab control; the pump vs. system, system curve,
     ' profile, gradeline and solutions pages laid out at the end; the other pages' controls, not
     ' laid out yet, in a scrolling panel of the transient junction page, in the order declared.
     Private Sub InitializeComponent()
@@ -1294,7 +1294,7 @@ Partial Friend Class GraphDataForm
         Me.tab_PFA.Name = "tab_PFA"
         Me.tab_PFA.Text = "PFA"
         Me.tab_Specs.TabPages.Add(Me.tab_PFA)
-        ' The system curve, profile, gradeline and solutions pages: each page's panel holds a table of captions and editors
+        ' The pump vs. system, system curve, profile, gradeline and solutions pages: each page's panel holds a table of captions and editors
         ' and is as tall as the table, so ResizeMe fits the tab to it. The bottom strip holds
         ' Generate; the directions fill the form while there is no output.
         Me.lbl_ProfilePathType.Text = "Path Type:"
@@ -1359,6 +1359,39 @@ Partial Friend Class GraphDataForm
         Me.LBL_SystemFlowUnits.SetBounds(172, 3, 100, 17)
         Me.pnl_SystemFlowRate.Height = 22
         LayOutPage(Me.tab_SystemCurve, Me.pnl_SystemCurve, Me.tl_System, {Me.lbl_SystemJunctions, Me.cmb_SystemJunctions}, {Me.lbl_SystemFlowType, FlowUnits}, {Me.lbl_SystemPressureType, PressureUnits}, {Me.lbl_SystemFlowRate, Me.pnl_SystemFlowRate}, {Me.lbl_SystemDataPoints, Me.cmb_SystemDataPoints}, {Me.lbl_SystemSearchMethod, Me.cmb_SystemSearchMethod}, {Me.lbl_SystemValveStateChanges, Me.chk_SystemValveStateChanges})
+        Me.lbl_PVSCurveType.Text = "Curve Type:"
+        Me.lbl_PvSPumps.Text = "Pumps:"
+        Me.lbl_PvSGenerationMethod.Text = "Method:"
+        Me.lbl_PvSFlowType.Text = "Flow Rate:"
+        Me.lbl_PvSPressureType.Text = "Pressure:"
+        Me.lbl_PvSFlowRange.Text = "Flow Range:"
+        Me.lbl_PvSFlowRateUser.Text = "From/To:"
+        Me.lbl_PvSDataPoints.Text = "Data Points:"
+        Me.lbl_PvSControlValves.Text = "Control Valves:"
+        Me.lbl_PvSValveStateChanges.Text = "Valve Changes:"
+        Me.lbl_PvSShowIndividualPumpCurves.Text = "Each Pump:"
+        Me.lbl_PvSShowCompositePumpCurves.Text = "Composite:"
+        Me.lbl_PvSShowCompositeEfficiencyCurve.Text = "Efficiency:"
+        For Each c As ComboBox In New ComboBox() {Me.cmb_PvSCurveType, Me.cmb_PvSGenerationMethod, Me.cmb_PVSFlowType, Me.cmb_PvSPressureType}
+            c.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Next
+        Me.pnl_PvSXUnits.Controls.AddRange(New Control() {Me.cmb_PvSXUnits, Me.cmb_PVSFlowType})
+        Me.pnl_PvSYUnits.Controls.AddRange(New Control() {Me.cmb_PvSYUnits, Me.cmb_PvSPressureType})
+        For Each c As Control In New Control() {Me.cmb_PVSFlowType, Me.cmb_PvSPressureType}
+            c.Dock = System.Windows.Forms.DockStyle.Left
+            c.Width = 100
+            c.Parent.Height = 22
+        Next
+        Me.cmb_PvSXUnits.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.cmb_PvSYUnits.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.tl_PvSFlowRateUser.ColumnCount = 3
+        Me.tl_PvSFlowRateUser.Controls.AddRange(New Control() {Me.txt_PvSFlowStart, Me.txt_PvSFlowEnd, Me.lbl_PvSFlowStartUnits})
+        Me.tl_PvSFlowRateUser.Height = 26
+        Me.pnl_PvSControlValvesDDLeft.Controls.Add(Me.lbl_PvSControlValves)
+        LayOutOptions(Me.pnl_PvSFlowRange, Me.opt_PvSFlowRangeAutomatic, "Automatic", Me.opt_PvSFlowRangeUser, "User")
+        LayOutList(Me.pnl_PvSPumpsDDRight, Me.lst_PvSSinglePumps, Me.chklst_PvSMultiplePumps, Me.pnl_PVSPumpsListCommands, Me.btn_PvSSelectAllPumps, Me.btn_PvSSelectNonePumps)
+        LayOutList(Me.pnl_PVSControlValves, Me.chklst_PvSControlValves, Me.chklst_PvSControlValves, Me.pnl_PVSControlValvesListCommands, Me.btn_PvSSelectAllControlValves, Me.btn_PvSSelectNoneControlValves)
+        LayOutPage(Me.tab_PvS, Me.pnl_PVS, Me.tl_PvS, {Me.lbl_PVSCurveType, Me.cmb_PvSCurveType}, {Me.lbl_PvSPumps, Me.pnl_PvSPumpsDDRight}, {Me.lbl_PvSGenerationMethod, Me.cmb_PvSGenerationMethod}, {Me.lbl_PvSFlowType, Me.pnl_PvSXUnits}, {Me.lbl_PvSPressureType, Me.pnl_PvSYUnits}, {Me.lbl_PvSFlowRange, Me.pnl_PvSFlowRange}, {Me.lbl_PvSFlowRateUser, Me.tl_PvSFlowRateUser}, {Me.lbl_PvSDataPoints, Me.cmb_PvSDataPoints}, {Me.pnl_PvSControlValvesDDLeft, Me.pnl_PVSControlValves}, {Me.lbl_PvSValveStateChanges, Me.chk_PvSValveStateChanges}, {Me.lbl_PvSShowIndividualPumpCurves, Me.chk_PvSShowIndividualPumpCurves}, {Me.lbl_PvSShowCompositePumpCurves, Me.chk_PvSShowCompositePumpCurves}, {Me.lbl_PvSShowCompositeEfficiencyCurve, Me.chk_PvSShowCompositeEfficiencyCurve})
         Me.btn_Apply.Text = "Generate"
         Me.btn_Apply.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnl_Apply.Controls.Add(Me.btn_Apply)
@@ -1412,7 +1445,8 @@ Partial Friend Class GraphDataForm
         Page.AutoScroll = True
     End Sub
 
-    ' A pipe list (or its group grid) over its All, None, Invert, Workspace and Special buttons.
+    ' A pipe list (or its group grid) over its All, None, Invert, Workspace and Special buttons;
+    ' a list with no grid stands in both places.
     Private Sub LayOutList(ByVal Pnl As Panel, ByVal List As Control, ByVal Grid As Control, ByVal Commands As Panel, ByVal ParamArray Buttons As Button())
         For i As Integer = 0 To Buttons.Length - 1
             Commands.Controls.Add(Buttons(i))
@@ -1424,7 +1458,7 @@ Partial Friend Class GraphDataForm
         List.Dock = DockStyle.Fill
         Grid.Dock = DockStyle.Fill
         Pnl.Height = 110
-        Pnl.Controls.AddRange(New Control() {List, Grid, Commands})
+        Pnl.Controls.AddRange(New Control() {List, Grid, Commands}.Distinct().ToArray())
     End Sub
 
     ' Options side by side in their panel, each with its text.
