@@ -44,11 +44,9 @@ Partial Friend Module SolveMod
                 Exit Function
             End If
 
-            ' Pumps report zero junction pressure drop here.
-            If JctObj(JctIndex).JctType = JctTypeEnum.jctPump Then
-                DeltaP = 0
-
-            ElseIf JctObj(JctIndex).JctType <> JctTypeEnum.jctTeeFlowSplit _
+            ' A pump that is not submerged falls in the first branch: its drop is minus its rise,
+            ' which the pump summary and the pump vs. system graphs read.
+            If JctObj(JctIndex).JctType <> JctTypeEnum.jctTeeFlowSplit _
                     And JctObj(JctIndex).JctType <> JctTypeEnum.jctTeeBranchFlowCombining _
                     And JctObj(JctIndex).JctType <> JctTypeEnum.jctWyeFlowSplit _
                     And JctObj(JctIndex).JctType <> JctTypeEnum.jctPipeExpandContract _
