@@ -335,10 +335,12 @@ Partial Module GlobalMod
         cJControl = 1
     End Enum
 
+    ' Junction model statuses (CJctCommon.ModelStatus) past those of ModelStatusEnum, so an open
+    ' (0) or closed junction is none of them.
     Public Enum ComponentStatusEnum
-        DeadEnd = 0
-        Disconnected = 1
-        FRZDataDeleted = 2
+        DeadEnd = 12
+        Disconnected = 13
+        FRZDataDeleted = 14
     End Enum
 
     Public Enum ComponentType
