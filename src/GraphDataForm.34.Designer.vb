@@ -1372,15 +1372,16 @@ Partial Friend Class GraphDataForm
         Me.lbl_PvSShowIndividualPumpCurves.Text = "Each Pump:"
         Me.lbl_PvSShowCompositePumpCurves.Text = "Composite:"
         Me.lbl_PvSShowCompositeEfficiencyCurve.Text = "Efficiency:"
-        For Each c As ComboBox In New ComboBox() {Me.cmb_PvSCurveType, Me.cmb_PvSGenerationMethod, Me.cmb_PVSFlowType, Me.cmb_PvSPressureType}
+        For Each c As ComboBox In New ComboBox() {Me.cmb_PvSCurveType, Me.cmb_PvSGenerationMethod, Me.cmb_PVSFlowType, Me.cmb_PvSPressureType, Me.cmb_PvSXUnits, Me.cmb_PvSYUnits}
             c.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Next
+        Me.pnl_PvSXUnits.Height = 22
+        Me.pnl_PvSYUnits.Height = 22
         Me.pnl_PvSXUnits.Controls.AddRange(New Control() {Me.cmb_PvSXUnits, Me.cmb_PVSFlowType})
         Me.pnl_PvSYUnits.Controls.AddRange(New Control() {Me.cmb_PvSYUnits, Me.cmb_PvSPressureType})
         For Each c As Control In New Control() {Me.cmb_PVSFlowType, Me.cmb_PvSPressureType}
             c.Dock = System.Windows.Forms.DockStyle.Left
             c.Width = 100
-            c.Parent.Height = 22
         Next
         Me.cmb_PvSXUnits.Dock = System.Windows.Forms.DockStyle.Fill
         Me.cmb_PvSYUnits.Dock = System.Windows.Forms.DockStyle.Fill
