@@ -593,11 +593,16 @@ Namespace DevExpress.XtraCharts
                     If String.IsNullOrEmpty(e.LabelText) Then Continue For
                     Dim sz As Size = TextRenderer.MeasureText(g, e.LabelText, Me.Font)
                     Dim r As New Rectangle(CInt(pts(i).X) - sz.Width \ 2, CInt(pts(i).Y) - sz.Height - 4, sz.Width, sz.Height)
-                    ' Overlapping labels move up until they are clear, when asked to.
+                    ' Overlapping labels move up until they are clear, when asked to; such a label keeps
+                    ' within the plot's sides, and one that would leave it by the top goes below its point
+                    ' and moves down instead.
                     If s.Label.ResolveOverlappingMode <> ResolveOverlappingMode.None Then
+                        r.X = Math.Max(mPlot.Left, Math.Min(mPlot.Right - r.Width, r.X))
+                        Dim Down As Integer = If(r.Top < mPlot.Top, 1, -1)
+                        If Down > 0 Then r.Y = CInt(pts(i).Y) + 4
                         Dim tries As Integer = 0
                         While used.Any(Function(u) u.IntersectsWith(r)) AndAlso tries < 20
-                            r.Offset(0, -(sz.Height \ 2 + s.Label.ResolveOverlappingMinIndent))
+                            r.Offset(0, Down * (sz.Height \ 2 + s.Label.ResolveOverlappingMinIndent))
                             tries += 1
                         End While
                     End If

@@ -1148,7 +1148,8 @@ Namespace DevExpress.XtraCharts
             max = Double.NaN
             If Diagram Is Nothing OrElse Diagram.Chart Is Nothing Then Return
             For Each s As Series In Diagram.Chart.Series
-                If Not s.Visible OrElse Diagram.AxisXOf(s) IsNot Me AndAlso Diagram.AxisYOf(s) IsNot Me Then Continue For
+                ' A series kept out of the legend (labels riding the top of the range) leaves the values' range alone.
+                If Not s.Visible OrElse Not (IsX OrElse s.ShowInLegend) OrElse Diagram.AxisXOf(s) IsNot Me AndAlso Diagram.AxisYOf(s) IsNot Me Then Continue For
                 For Each p As SeriesPoint In s.Points
                     Dim v As Double = If(IsX, p.NumericalArgument, p.Values(0))
                     If Double.IsNaN(v) OrElse Double.IsInfinity(v) Then Continue For
