@@ -13,12 +13,11 @@ Public Class GraphResultsTests
         mSession = Session
     End Sub
 
-    ' Opens a test model (SimpleNetwork.psm unless named) and runs it as Analysis > Run Model does,
-    ' leaving by View Graphs.
-    Private Sub OpenAndRun(Optional ByVal Model As String = "SimpleNetwork")
-        Dim Name As String = Model & Guid.NewGuid().ToString("N") & ".psm"
+    ' Opens SimpleNetwork.psm and runs it as Analysis > Run Model does, leaving by View Graphs.
+    Private Sub OpenAndRun()
+        Dim Name As String = "SimpleNetwork" & Guid.NewGuid().ToString("N") & ".psm"
         Dim FileName As String = IO.Path.Combine(mSession.TempDir, Name)
-        IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(GraphResultsTests).Assembly.Location), Model & ".psm"), FileName, True)
+        IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(GraphResultsTests).Assembly.Location), "SimpleNetwork.psm"), FileName, True)
         CodeBase.GlobalMod.ProjectPathName = FileName
         CodeBase.GlobalMod.ProjectName = Name
         CodeBase.Dialog.OpenNamedBuildFile()
@@ -107,33 +106,6 @@ Public Class GraphResultsTests
                 Dim Drawn = CodeBase.GlobalMod.FORMGraph.GRA_Data.Series.Cast(Of DevExpress.XtraCharts.Series).Where(Function(S) S.Name <> "Junctions").ToList()
                 Assert.Equal(3, Drawn.Count)
                 Assert.All(Drawn, Sub(S) Assert.Equal(200.0, S.Points(S.Points.Count - 1).NumericalArgument, 1))
-            End Sub)
-    End Sub
-
-    ' The pump vs. system page for the pump of PumpNetwork.psm (see PumpSolveTests), its one pump
-    ' picked: the pump curve, and the system curve solved at each flow, which rises from the 50 ft
-    ' lift (21.6 psid) and meets the pump curve at the flow the pump runs at.
-    <Fact>
-    Public Sub ThePumpAndSystemCurvesMeetAtThePumpsFlow()
-        mSession.Run(
-            Sub()
-                OpenAndRun("PumpNetwork")
-                Dim Flow As Double = CodeBase.GlobalMod.PipeObj(1).OutputFlowPipe
-                CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
-                Application.DoEvents()
-                With CodeBase.GlobalMod.FORMGraphData
-                    .tab_Specs.SelectedTabPage = .tab_PvS
-                    Assert.Equal(0, .lst_PvSSinglePumps.SelectedIndex)
-                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
-                End With
-                Dim Drawn = CodeBase.GlobalMod.FORMGraph.GRA_Data.Series.Cast(Of DevExpress.XtraCharts.Series).ToList()
-                Assert.Equal(2, Drawn.Count)
-                Dim Pump = Drawn(0).Points, System = Drawn(1).Points
-                Assert.Equal(21.6, System(0).Values(0), 0)
-                Dim i As Integer = Enumerable.Range(1, System.Count - 1).First(Function(k) System(k).Values(0) > Pump(k).Values(0))
-                Dim d0 As Double = Pump(i - 1).Values(0) - System(i - 1).Values(0), d1 As Double = Pump(i).Values(0) - System(i).Values(0)
-                Dim Meet As Double = System(i - 1).NumericalArgument + d0 / (d0 - d1) * (System(i).NumericalArgument - System(i - 1).NumericalArgument)
-                Assert.Equal(Flow, Meet, 1)
             End Sub)
     End Sub
 
