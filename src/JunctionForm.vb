@@ -68,6 +68,12 @@ Friend Class JunctionForm
         TXT_Notes.Text = FormJctObj.Notes
     End Sub
 
+    ' The name shows from its start: filled before the table laid the list out, its text box kept
+    ' only the name's end in view (the caret goes to the end and back, which scrolls it).
+    Private Sub JunctionForm_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
+        CMB_Name.SelectionStart = Len(CMB_Name.Text) : CMB_Name.SelectionStart = 0
+    End Sub
+
     Protected Overrides Function SaveData() As Boolean
         FormJctObj.Name = Trim(CMB_Name.Text)
         FormJctObj.ElevationUnits = EntryUnits("Elevation")
