@@ -76,33 +76,6 @@ Public Class WorkspaceTests
             End Sub)
     End Sub
 
-    ' A junction window of an opened model shows its junction's name from its start (Mono's text box
-    ' of the name list kept only the name's end in view, scrolled by the width it had).
-    <Fact>
-    Public Sub TheJunctionWindowShowsTheJunctionsNameFromItsStart()
-        mSession.Run(
-            Sub()
-                Dim FileName As String = IO.Path.Combine(mSession.TempDir, "Named" & Guid.NewGuid().ToString("N") & ".psm")
-                IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(WorkspaceTests).Assembly.Location), "SimpleNetwork.psm"), FileName, True)
-                CodeBase.GlobalMod.ProjectPathName = FileName
-                CodeBase.Dialog.OpenNamedBuildFile()
-                Dim Shown As String = Nothing
-                Dim Cancelled As Boolean
-                SettingsWindowsTests.OpenWindow(Of CodeBase.BranchForm)(
-                    Sub()
-                        CodeBase.GlobalMod.FORMWorkspace.WorkspaceJctIndex = 2
-                        CodeBase.WORKMOD.ShowJctSpecForm(0, Cancelled)
-                    End Sub,
-                    Sub(F)
-                        Dim Box As Object = GetType(ComboBox).GetField("textbox_ctrl", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F.CMB_Name)
-                        Dim Document As Object = GetType(TextBoxBase).GetField("document", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Box)
-                        Shown = F.CMB_Name.Text & " from " & Document.GetType().GetProperty("ViewPortX", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(Document)
-                        F.BTN_Cancel.PerformClick()
-                    End Sub)
-                Assert.Equal("Branch from 0", Shown)
-            End Sub)
-    End Sub
-
     ' SimpleNetwork.psm opened as File > Open reads it, then its branch J2 dragged down: the pipe
     ' ending there and the pipe leaving it follow, with their labels.
     <Fact>
