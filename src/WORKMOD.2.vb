@@ -717,7 +717,10 @@ Partial Module WORKMOD
         FORMMDI.InitializeMainForms()
 
         FORMGraph.GRA_Data.Enabled = True
+        ' An empty graph and a new graph data pane, so the next model's pages and lists are set up afresh.
+        FORMGraph = Nothing
         FormGraphTabber.ClearGraphs(True)
+        FORMMDI.InitializeGraphForms()
         FORMMDI.GraphList.lst_Current.Nodes.Clear()
 
         Graph.CurrentGraphGroups.Clear()
