@@ -13,13 +13,20 @@ Public Class GraphResultsTests
         mSession = Session
     End Sub
 
-    ' Opens SimpleNetwork.psm and runs it as Analysis > Run Model does, leaving by View Graphs.
-    Private Sub OpenAndRun()
-        Dim Name As String = "SimpleNetwork" & Guid.NewGuid().ToString("N") & ".psm"
+    ' Opens a test model (SimpleNetwork.psm unless named) as File > Open does, the last model
+    ' cleared first, and runs it as Analysis > Run Model does, leaving by View Graphs.
+    Private Sub OpenAndRun(Optional ByVal Model As String = "SimpleNetwork")
+        Dim Name As String = Model & Guid.NewGuid().ToString("N") & ".psm"
         Dim FileName As String = IO.Path.Combine(mSession.TempDir, Name)
-        IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(GraphResultsTests).Assembly.Location), "SimpleNetwork.psm"), FileName, True)
+        IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(GraphResultsTests).Assembly.Location), Model & ".psm"), FileName, True)
         CodeBase.GlobalMod.ProjectPathName = FileName
         CodeBase.GlobalMod.ProjectName = Name
+        ' The main window as large as the screen, as it starts maximized (Mono, with no window manager,
+        ' leaves it small, and showing the graph pane again in it then never ends).
+        CodeBase.GlobalMod.FORMMDI.Bounds = New Drawing.Rectangle(0, 0, 1600, 1000)
+        CodeBase.WORKMOD.ClearModelObjects()
+        CodeBase.GRAPHICS.ClearOutputWindows(False, False, False, False, False)
+        CodeBase.WORKMOD.InitializeProjectObjects()
         CodeBase.Dialog.OpenNamedBuildFile()
         CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
         CodeBase.GlobalMod.FORMIterate.Show()
@@ -106,6 +113,28 @@ Public Class GraphResultsTests
                 Dim Drawn = CodeBase.GlobalMod.FORMGraph.GRA_Data.Series.Cast(Of DevExpress.XtraCharts.Series).Where(Function(S) S.Name <> "Junctions").ToList()
                 Assert.Equal(3, Drawn.Count)
                 Assert.All(Drawn, Sub(S) Assert.Equal(200.0, S.Points(S.Points.Count - 1).NumericalArgument, 1))
+            End Sub)
+    End Sub
+
+    ' The graph pane follows the model opened: the pump vs. system page with the pump of
+    ' PumpNetwork.psm after the plain model was graphed, and no such page once that is back.
+    <Fact>
+    Public Sub APumpModelGraphedAfterThePlainOneOffersItsPump()
+        mSession.Run(
+            Sub()
+                For Each Model As String In {"SimpleNetwork", "PumpNetwork", "SimpleNetwork"}
+                    OpenAndRun(Model)
+                    CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
+                    Application.DoEvents()
+                    With CodeBase.GlobalMod.FORMGraphData
+                        Assert.Equal(Model = "PumpNetwork", .tab_PvS.PageVisible)
+                        If Model = "PumpNetwork" Then
+                            Assert.Equal(1, .lst_PvSSinglePumps.Items.Count)
+                            Assert.Equal(0, .lst_PvSSinglePumps.SelectedIndex)
+                            Assert.Matches("^2\s+Pump\s", .lst_PvSSinglePumps.GetItemText(.lst_PvSSinglePumps.Items(0)))
+                        End If
+                    End With
+                Next
             End Sub)
     End Sub
 
