@@ -88,7 +88,7 @@ Friend Class PumpForm
         Dim Combo As New AFTComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
         LoadUnitsInCombo(Combo, UnitType)
         AddEntry(Caption, New TextBox With {.Text = Numbers}, Combo)
-        If Not Change_ComboBox_ListIndex(Combo, Units) Then Change_ComboBox_ListIndex(Combo, COMPDATA.ParameterData.PreferredUnits(UnitType))
+        If Not Change_ComboBox_ListIndex(Combo, Units) Then SelectPreferredUnits(Combo, UnitType)
     End Sub
 
     ''' <summary>

@@ -104,7 +104,7 @@ Friend Class SpecForm
     End Sub
 
     ' Shows the preferred units of UnitType, else the first units of the list.
-    Private Sub SelectPreferredUnits(ByVal Combo As AFTComboBox, ByVal UnitType As Integer)
+    Protected Sub SelectPreferredUnits(ByVal Combo As AFTComboBox, ByVal UnitType As Integer)
         If Change_ComboBox_ListIndex(Combo, COMPDATA.ParameterData.PreferredUnits(UnitType)) Then Exit Sub
         If Combo.Items.Count > 0 Then Combo.SelectedIndex = 0
     End Sub
