@@ -16,12 +16,7 @@ Public Class EditToolsTests
     End Sub
 
     Private Sub OpenSimpleNetworkOnTheWorkspace()
-        Dim Name As String = "EditTools" & Guid.NewGuid().ToString("N") & ".psm"
-        Dim FileName As String = IO.Path.Combine(mSession.TempDir, Name)
-        IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(EditToolsTests).Assembly.Location), "SimpleNetwork.psm"), FileName, True)
-        CodeBase.GlobalMod.ProjectPathName = FileName
-        CodeBase.GlobalMod.ProjectName = Name
-        CodeBase.Dialog.OpenNamedBuildFile()
+        mSession.OpenModel("SimpleNetwork")
         CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMWorkspace)
         Application.DoEvents()
         Assert.Equal(CodeBase.GlobalMod.PrimaryWindowEnum.WORKSPACE_WINDOW, CodeBase.GlobalMod.FORMMDI.PrimaryWindowActive)

@@ -16,18 +16,13 @@ Public Class GraphResultsTests
     ' Opens a test model (SimpleNetwork.psm unless named) as File > Open does, the last model
     ' cleared first, and runs it as Analysis > Run Model does, leaving by View Graphs.
     Private Sub OpenAndRun(Optional ByVal Model As String = "SimpleNetwork")
-        Dim Name As String = Model & Guid.NewGuid().ToString("N") & ".psm"
-        Dim FileName As String = IO.Path.Combine(mSession.TempDir, Name)
-        IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(GraphResultsTests).Assembly.Location), Model & ".psm"), FileName, True)
-        CodeBase.GlobalMod.ProjectPathName = FileName
-        CodeBase.GlobalMod.ProjectName = Name
         ' The main window as large as the screen, as it starts maximized (Mono, with no window manager,
         ' leaves it small, and showing the graph pane again in it then never ends).
         CodeBase.GlobalMod.FORMMDI.Bounds = New Drawing.Rectangle(0, 0, 1600, 1000)
         CodeBase.WORKMOD.ClearModelObjects()
         CodeBase.GRAPHICS.ClearOutputWindows(False, False, False, False, False)
         CodeBase.WORKMOD.InitializeProjectObjects()
-        CodeBase.Dialog.OpenNamedBuildFile()
+        mSession.OpenModel(Model)
         CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
         CodeBase.GlobalMod.FORMIterate.Show()
         Application.DoEvents()

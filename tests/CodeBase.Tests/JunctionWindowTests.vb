@@ -15,12 +15,7 @@ Public Class JunctionWindowTests
     Public Sub TheNumberOnlyDisplayChosenInTheReservoirWindowIsKept()
         mSession.Run(
             Sub()
-                Dim Name As String = "SimpleNetwork" & Guid.NewGuid().ToString("N") & ".psm"
-                Dim FileName As String = IO.Path.Combine(mSession.TempDir, Name)
-                IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(JunctionWindowTests).Assembly.Location), "SimpleNetwork.psm"), FileName, True)
-                CodeBase.GlobalMod.ProjectPathName = FileName
-                CodeBase.GlobalMod.ProjectName = Name
-                CodeBase.Dialog.OpenNamedBuildFile()
+                mSession.OpenModel("SimpleNetwork")
                 Dim Reservoir As Integer = 0
                 For I As Integer = 1 To CodeBase.GlobalMod.MaxJctIndex
                     If CodeBase.GlobalMod.JctObj(I).JctType = CodeBase.GlobalMod.JunctionTypeEnum.RESERVOIR Then Reservoir = I

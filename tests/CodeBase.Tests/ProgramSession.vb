@@ -69,6 +69,17 @@ Public Class ProgramSession
         Next
     End Sub
 
+    ' Opens a test model (a file beside the tests) as File > Open does, from a copy under a name of
+    ' its own in the session's folder, since the program locks the model file it opens.
+    Public Sub OpenModel(ByVal Model As String)
+        Dim Name As String = Model & Guid.NewGuid().ToString("N") & ".psm"
+        Dim FileName As String = IO.Path.Combine(TempDir, Name)
+        IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(ProgramSession).Assembly.Location), Model & ".psm"), FileName, True)
+        CodeBase.GlobalMod.ProjectPathName = FileName
+        CodeBase.GlobalMod.ProjectName = Name
+        CodeBase.Dialog.OpenNamedBuildFile()
+    End Sub
+
     ' The kind of window a test is answering itself (SettingsWindowsTests.OpenWindow): left to it.
     Friend Shared Answering As Type
 

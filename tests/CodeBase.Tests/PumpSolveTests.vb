@@ -30,13 +30,8 @@ Public Class PumpSolveTests
     ' Opens the model from its file as File > Open does (the last model cleared first) and
     ' solves it as Analysis > Run Model and View Output do (see SolveTests).
     Private Sub OpenAndSolve(ByVal Model As String)
-        Dim Name As String = Model & Guid.NewGuid().ToString("N") & ".psm"
-        Dim FileName As String = IO.Path.Combine(mSession.TempDir, Name)
-        IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(PumpSolveTests).Assembly.Location), Model & ".psm"), FileName, True)
-        CodeBase.GlobalMod.ProjectPathName = FileName
-        CodeBase.GlobalMod.ProjectName = Name
         ClearModel()
-        CodeBase.Dialog.OpenNamedBuildFile()
+        mSession.OpenModel(Model)
         Dim DialogsBefore As Integer = mSession.DialogsShown.Count
         CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
         CodeBase.GlobalMod.FORMIterate.Show()

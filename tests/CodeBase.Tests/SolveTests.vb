@@ -16,13 +16,7 @@ Public Class SolveTests
     End Sub
 
     Private Sub OpenSimpleNetwork()
-        ' A name of its own each time, since the program locks the model file it opens.
-        Dim Name As String = "SimpleNetwork" & Guid.NewGuid().ToString("N") & ".psm"
-        Dim FileName As String = IO.Path.Combine(mSession.TempDir, Name)
-        IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(SolveTests).Assembly.Location), "SimpleNetwork.psm"), FileName, True)
-        CodeBase.GlobalMod.ProjectPathName = FileName
-        CodeBase.GlobalMod.ProjectName = Name
-        CodeBase.Dialog.OpenNamedBuildFile()
+        mSession.OpenModel("SimpleNetwork")
     End Sub
 
     Private Shared Function CellText(ByVal Grid As CodeBase.AFTGrid, ByVal Row As Integer, ByVal Header As String) As String

@@ -82,10 +82,7 @@ Public Class WorkspaceTests
     Public Sub AJunctionOfAnOpenedModelTakesItsPipesAlong()
         mSession.Run(
             Sub()
-                Dim FileName As String = IO.Path.Combine(mSession.TempDir, "Opened" & Guid.NewGuid().ToString("N") & ".psm")
-                IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(WorkspaceTests).Assembly.Location), "SimpleNetwork.psm"), FileName, True)
-                CodeBase.GlobalMod.ProjectPathName = FileName
-                CodeBase.Dialog.OpenNamedBuildFile()
+                mSession.OpenModel("SimpleNetwork")
                 Dim Branch As CodeBase.AFTDiagramJunction = CodeBase.GlobalMod.JctObj(2).GoJunction
                 Dim Into As Northwoods.Go.GoLink = CodeBase.GlobalMod.PipeObj(1).GoPipe.RealLink
                 Dim OutOf As Northwoods.Go.GoLink = CodeBase.GlobalMod.PipeObj(2).GoPipe.RealLink
