@@ -21,9 +21,8 @@ Public Class CheckListUC
         mLoading = True
         LST_CheckList.Items.Clear()
         mShown.Clear()
-        Dim Buttons() As ToolStripItem = {FORMMDIControls.bSolution, FORMMDIControls.bSystem, FORMMDIControls.bPJ, FORMMDIControls.bSection, FORMMDIControls.bTransient, FORMMDIControls.bOptimization, FORMMDIControls.bCost, FORMMDIControls.bGSCSettings}
         For i = 0 To UBound(mFields)
-            If Buttons(i).Available Then
+            If FORMMDI.GetStatusBarIndex(mFields(i)).Available Then
                 mShown.Add(mFields(i))
                 LST_CheckList.Items.Add(mNames(i), FORMMDI.CheckList_Status(mFields(i)))
             End If

@@ -21,7 +21,7 @@ Partial Friend Class MDI_Form
     ''' Maps a status-bar index to its ribbon button. Any index not listed (1, or anything outside 0
     ''' to 8) returns Nothing, so callers must check the result.
     ''' </summary>
-    Private Function GetStatusBarIndex(ByRef Index As Integer) As RibbonItem
+    Friend Function GetStatusBarIndex(ByRef Index As Integer) As RibbonItem
 
         '*/ now get the levels here...
         '*/ <Local Variables> ---------------------------
