@@ -10,6 +10,8 @@ Friend Class PumpForm
             AddHandler AddChoice("Pump Model", {"Pump Curve", "Fixed Flow (Volumetric)", "Fixed Flow (Mass)", "Fixed Head Rise", "Fixed Pressure Rise"}, .PumpType).SelectedIndexChanged, AddressOf PumpType_Changed
             AddValue("Design Flow or Fixed Value", .DesignFlowHead, .DesignFlowHeadUnits, FixedUnitType(.PumpType))
             AddCurveEntries()
+            AddValue("Nominal Efficiency", .NominalEfficiency, .NominalEfficiencyUnits, UnitTypeEnum.UnitType_Percent)
+            AddValue("Nominal NPSH Required", .NominalNPSH, .NominalNPSHUnits, UnitTypeEnum.UnitType_Length)
             AddValue("Speed (%)", 100 * .Speed)
             AddHandler AddChoice("Control", {"None", "Volumetric Flow", "Mass Flow", "Discharge Head", "Discharge Pressure", "Suction Head", "Suction Pressure"}, .ControlType).SelectedIndexChanged, AddressOf Control_Changed
             AddValue("Control Setting", .ControlValue, .ControlUnits, ControlUnitType(.ControlType))
@@ -44,15 +46,16 @@ Friend Class PumpForm
 
     ''' <summary>
     ''' The pump curve as lists of flows and heads (or pressure rises, as the pump keeps its curve)
-    ''' in the pump's units, and the order of the polynomial fitted to them. A curve already there
-    ''' shows as five points from no flow to its largest flow.
+    ''' in the pump's units, efficiencies and NPSH required at those flows, and the order of the
+    ''' polynomials fitted to them. A curve already there shows as five points from no flow to its
+    ''' largest flow.
     ''' </summary>
     Private Sub AddCurveEntries()
-        Dim Flows As String = "", Heads As String = ""
+        Dim Flows As String = "", Heads As String = "", Effs As String = "", NPSHs As String = ""
         Dim Order As Integer = 0
         Dim i As Integer
         Dim MaxFlow As Single, Q As Single
-        Dim Parm() As Single
+        Dim Parm() As Single, EffParm(4) As Single, NPSHParm(4) As Single
         With FormJctObj.JPump
             If .CurrentConfig > 0 And .CurrentConfig <= .NumConfigs Then
                 With .PumpConfig(.CurrentConfig)
@@ -62,6 +65,9 @@ Friend Class PumpForm
                             Parm(i) = .CurveFitConstant(i)
                             If Parm(i) <> 0 Then Order = i
                         Next i
+                        For i = 0 To 4
+                            EffParm(i) = .EffCurveFitConstant(i) : NPSHParm(i) = .NPSHCurveFitConstant(i)
+                        Next i
                         MaxFlow = .MaxGraphX
                         If MaxFlow <= 0 And Parm(0) <> 0 Then MaxFlow = FindPumpCurveZero(Parm, .NumCurveFitConsts)
                         For i = 0 To 4
@@ -69,12 +75,16 @@ Friend Class PumpForm
                             Q = MaxFlow * i / 4
                             Flows = Flows & If(i > 0, ", ", "") & ToSTR(Q)
                             Heads = Heads & If(i > 0, ", ", "") & ToSTR(GetPolyValue(Q, Parm, .NumCurveFitConsts - 1))
+                            If .EfficiencyDataExists Then Effs = Effs & If(i > 0, ", ", "") & ToSTR(GetPolyValue(Q, EffParm, 4))
+                            If .NPSHDataExists Then NPSHs = NPSHs & If(i > 0, ", ", "") & ToSTR(GetPolyValue(Q, NPSHParm, 4))
                         Next i
                     End If
                 End With
             End If
             AddCurveList("Curve Flows", Flows, If(.FlowType = 1, UnitTypeEnum.UnitType_MassFlow, UnitTypeEnum.UnitType_VolumeFlow), .FlowUnits)
             AddCurveList("Curve Heads", Heads, If(.PressureType = 1, UnitTypeEnum.UnitType_PressureLoss, UnitTypeEnum.UnitType_Length), .PressureUnits)
+            AddCurveList("Curve Efficiencies", If(.PowerType = 0, Effs, ""), UnitTypeEnum.UnitType_Percent, .PowerUnits)
+            AddText("Curve NPSH Required (head units)", NPSHs)
         End With
         AddChoice("Curve Fit Order", {"1", "2", "3", "4"}, If(Order < 1, 2, Order), {1, 2, 3, 4})
         Dim Graph As New Button With {.Text = "Show Curve"}
@@ -120,9 +130,13 @@ Friend Class PumpForm
             If X(i) > MaxFlow Then MaxFlow = X(i)
         Next i
         PolyCurveFit(X, Y, N, Order, C)
+        Dim EffC(4) As Single, NPSHC(4) As Single
+        If Not FitCurveList("Curve Efficiencies", X, N, Order, EffC) OrElse Not FitCurveList("Curve NPSH Required (head units)", X, N, Order, NPSHC) Then Exit Function
         With FormJctObj.JPump
             .FlowUnits = EntryUnitsCombo("Curve Flows").Text
             .PressureUnits = EntryUnitsCombo("Curve Heads").Text
+            ' Efficiencies entered take the place of a power curve (PowerType 1) that the window doesn't show.
+            If Not EntryEmpty("Curve Efficiencies") Then .PowerType = PumpPowerTypeEnum.BHP : .PowerUnits = EntryUnitsCombo("Curve Efficiencies").Text
             If .CurrentConfig < 1 Or .CurrentConfig > .NumConfigs Then
                 If .NumConfigs = 0 Then .AddPumpConfig()
                 .CurrentConfig = 1
@@ -132,10 +146,35 @@ Friend Class PumpForm
                 For i = 0 To .NumCurveFitConsts - 1
                     .CurveFitConstant(i) = If(i <= 4, C(i), 0)
                 Next i
+                If FormJctObj.JPump.PowerType = PumpPowerTypeEnum.BHP Then .EffCurveFitType = CURVE_FIT_TYPES.EXPON_POLY_CF : .NumEffCurveFitConsts = 5
+                .NPSHCurveFitType = CURVE_FIT_TYPES.EXPON_POLY_CF : .NumNPSHCurveFitConsts = 5
+                For i = 0 To 4
+                    If FormJctObj.JPump.PowerType = PumpPowerTypeEnum.BHP Then .EffCurveFitConstant(i) = EffC(i)
+                    .NPSHCurveFitConstant(i) = NPSHC(i)
+                Next i
+                .UpdateCheckForDataExist()
                 .MaxGraphX = MaxFlow
             End With
         End With
         SaveCurve = True
+    End Function
+
+    ' Fits the numbers of list Caption, one for each of the N flows X, into C (all 0 while the
+    ' list is empty). False, with a message, when they aren't N numbers.
+    Private Function FitCurveList(ByVal Caption As String, ByVal X() As Single, ByVal N As Integer, ByVal Order As Integer, ByRef C() As Single) As Boolean
+        Dim Values() As String = Split(EntryText(Caption), ",")
+        Dim Y(N) As Single
+        Dim i As Integer
+        If EntryEmpty(Caption) Then Return True
+        For i = 1 To N
+            If Values.Length <> N OrElse Not IsNumeric(Values(i - 1)) Then
+                MsgBox("Enter the " & Caption & " as " & N & " numbers, one for each curve flow, separated by commas.", MsgBoxStyle.Exclamation, AFTAppName)
+                Return False
+            End If
+            Y(i) = CSng(Values(i - 1))
+        Next i
+        PolyCurveFit(X, Y, N, Order, C)
+        FitCurveList = True
     End Function
 
     ' Shows the graph of the curve as entered.
@@ -158,6 +197,8 @@ Friend Class PumpForm
             .ControlUnits = EntryUnits("Control Setting") : .ControlValue = EntryValue("Control Setting")
             .SubmergedPump = If(EntryChecked("Submerged Pump"), -1, 0)
             .SubmergedPumpPressureUnits = EntryUnits("Submerged Pump Pressure") : .SubmergedPumpPressure = EntryValue("Submerged Pump Pressure")
+            .NominalEfficiencyUnits = EntryUnits("Nominal Efficiency") : .NominalEfficiency = EntryValue("Nominal Efficiency")
+            .NominalNPSHUnits = EntryUnits("Nominal NPSH Required") : .NominalNPSH = EntryValue("Nominal NPSH Required")
             .IntegralCheckValve = EntryChecked("Integral Check Valve")
         End With
         SaveTypeData = True
