@@ -133,7 +133,7 @@ Partial Module COMMON
     Public Function LaunchApp(ByVal Target As String, Optional ByVal Flag As Integer = 0, Optional ByVal Wait As Boolean = False, Optional ByVal Arguments As String = Nothing) As Boolean
         If CommonStrings.EmptyString(Target) Then Return False
         If Flag <> 1 And Not IO.File.Exists(Target) Then
-            MsgBox("The file " & Target & " could not be found.", MsgBoxStyle.Exclamation)
+            MsgBox("The file " & Target & " could not be found.", MsgBoxStyle.Exclamation, AFTAppName)
             Return False
         End If
         Try
@@ -144,7 +144,7 @@ Partial Module COMMON
             If Wait And Proc IsNot Nothing Then Proc.WaitForExit()
             Return True
         Catch ex As Exception
-            MsgBox("Could not open " & Target & ": " & ex.Message, MsgBoxStyle.Exclamation)
+            MsgBox("Could not open " & Target & ": " & ex.Message, MsgBoxStyle.Exclamation, AFTAppName)
             Return False
         End Try
     End Function
@@ -171,7 +171,7 @@ Partial Module COMMON
     ''' Tells the user of an error in a routine.
     ''' </summary>
     Public Sub DisplayErrMsg(ByVal Routine As String, ByVal Description As String)
-        MsgBox("An error occurred in " & Routine & ":" & vbCrLf & Description, MsgBoxStyle.Exclamation)
+        MsgBox("An error occurred in " & Routine & ":" & vbCrLf & Description, MsgBoxStyle.Exclamation, AFTAppName)
     End Sub
 
     ''' <summary>
@@ -180,7 +180,7 @@ Partial Module COMMON
     ''' </summary>
     Public Sub HandleError(ByVal Major As Boolean, ByVal Routine As String, ByVal ErrorNumber As Integer, ByVal Description As String, ByVal Advice As String)
         Dim Style As MsgBoxStyle = If(Major, MsgBoxStyle.Critical, MsgBoxStyle.Exclamation)
-        MsgBox("Error " & ErrorNumber & " in " & Routine & ": " & Description & vbCrLf & vbCrLf & Advice, Style)
+        MsgBox("Error " & ErrorNumber & " in " & Routine & ": " & Description & vbCrLf & vbCrLf & Advice, Style, AFTAppName)
     End Sub
 
     ''' <summary>
@@ -196,7 +196,7 @@ Partial Module COMMON
     ''' </summary>
     Public Function UserCancelCheck(ByRef Cancel As Boolean) As Boolean
         If Not Cancel Then Return False
-        If MsgBox("Discard the changes made in this window?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No Then
+        If MsgBox("Discard the changes made in this window?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, AFTAppName) = MsgBoxResult.No Then
             Return True
         End If
         Return False

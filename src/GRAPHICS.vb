@@ -225,7 +225,7 @@ Module GRAPHICS
         If Not ResultsExist Then ClearVR() : Exit Sub
 
         If Confirm Then
-            If MsgBox("This change clears the output of the last run. Continue?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No Then
+            If MsgBox("This change clears the output of the last run. Continue?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, AFTAppName) = MsgBoxResult.No Then
                 Cancel = True
                 Exit Sub
             End If

@@ -35,6 +35,7 @@ Friend Class InputForm
             g.Name = "GRDLST_JunctionInput_" & I
             g.Dock = DockStyle.Fill
             GRDLST_JunctionInput.Add(g)
+            AddHandler g.DoubleClick, AddressOf Grid_DoubleClick
         Next I
         PrintFormat = New PrintFormatProps(Me)
     End Sub
@@ -86,6 +87,20 @@ Friend Class InputForm
         Next r
         Return False
     End Function
+
+    ''' <summary>
+    ''' A double-click on a pipe or junction row opens its property window (WORKMOD.OpenSpecWindow,
+    ''' outside the Workspace); Model Data is then shown again with what its OK wrote.
+    ''' </summary>
+    Private Sub Grid_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles GRD_PipeInput.DoubleClick
+        Dim g As AFTGrid = sender
+        If g.Row < g.FixedRows Then Exit Sub
+        Dim Index As Integer = CommonNumbers.CInteger(CStr(g.get_RowData(g.Row)), False)
+        If Index <= 0 Then Exit Sub
+        If g Is GRD_PipeInput Then FORMWorkspace.WorkspacePipeIndex = Index Else FORMWorkspace.WorkspaceJctIndex = Index
+        Call WORKMOD.OpenSpecWindow(0, 0)
+        FORMMDI.ActiveContentChanged(Me)
+    End Sub
 
     ''' <summary>Links the print sections to the Model Data tabs now shown.</summary>
     Public Sub SetupPrintFormatting()

@@ -57,18 +57,18 @@ Partial Module JUNCTION
 
         If Len(Trim(Entry.Text)) = 0 Then Exit Sub
         If Not IsNumeric(Entry.Text) Then
-            MsgBox("Improper entry for temperature.", MsgBoxStyle.Exclamation)
+            MsgBox("Improper entry for temperature.", MsgBoxStyle.Exclamation, AFTAppName)
             Failed = True
             Exit Sub
         End If
         If Not CommonStrings.UnitsExist(UnitsList.Text) Then
-            MsgBox("Please select the temperature units.", MsgBoxStyle.Exclamation)
+            MsgBox("Please select the temperature units.", MsgBoxStyle.Exclamation, AFTAppName)
             Failed = True
             Exit Sub
         End If
         Value = CDbl(Entry.Text)
         If ConvertTemperature(Value, UnitsList.Text, "deg. R") < 0 Then
-            MsgBox("A temperature below absolute zero is not allowed.", MsgBoxStyle.Exclamation)
+            MsgBox("A temperature below absolute zero is not allowed.", MsgBoxStyle.Exclamation, AFTAppName)
             Failed = True
         End If
     End Sub
@@ -81,17 +81,17 @@ Partial Module JUNCTION
         If Not Check Then Exit Sub
         If Len(Trim(Entry.Text)) = 0 Then Exit Sub
         If Not IsNumeric(Entry.Text) Then
-            MsgBox("Improper entry for " & Description & ".", MsgBoxStyle.Exclamation)
+            MsgBox("Improper entry for " & Description & ".", MsgBoxStyle.Exclamation, AFTAppName)
             Failed = True
             Exit Sub
         End If
         If Not CommonStrings.UnitsExist(UnitsList.Text) Then
-            MsgBox("Please select the units of " & Description & ".", MsgBoxStyle.Exclamation)
+            MsgBox("Please select the units of " & Description & ".", MsgBoxStyle.Exclamation, AFTAppName)
             Failed = True
             Exit Sub
         End If
         If IsPressAbsolute(UnitsList.Text) And CDbl(Entry.Text) < 0 Then
-            MsgBox("A negative absolute " & Description & " is not allowed.", MsgBoxStyle.Exclamation)
+            MsgBox("A negative absolute " & Description & " is not allowed.", MsgBoxStyle.Exclamation, AFTAppName)
             Failed = True
         End If
     End Sub

@@ -224,7 +224,7 @@ Partial Module JUNCTION
 
         If Len(Trim(Entry)) = 0 Then Exit Sub
         If Not IsNumeric(Entry) Then
-            MsgBox("Improper entry for the time offset.", MsgBoxStyle.Exclamation)
+            MsgBox("Improper entry for the time offset.", MsgBoxStyle.Exclamation, AFTAppName)
             Exit Sub
         End If
         Offset = CSingle(Entry, False, False)

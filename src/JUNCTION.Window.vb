@@ -25,14 +25,14 @@ Partial Module JUNCTION
         Dim Num, j As Integer
 
         If Not IsNumeric(Entry) OrElse CDbl(Entry) <> Int(CDbl(Entry)) OrElse CDbl(Entry) < 1 Then
-            MsgBox("The junction number must be a whole number greater than zero.", MsgBoxStyle.Exclamation)
+            MsgBox("The junction number must be a whole number greater than zero.", MsgBoxStyle.Exclamation, AFTAppName)
             Failed = True
             Exit Sub
         End If
         Num = CInteger(Entry, False)
         For j = 1 To MaxJctIndex
             If j <> F.cCurrentJctIndex AndAlso JctObj(j).Number = Num Then
-                MsgBox("Junction number " & ToSTR(Num) & " is already used. Please enter another number.", MsgBoxStyle.Exclamation)
+                MsgBox("Junction number " & ToSTR(Num) & " is already used. Please enter another number.", MsgBoxStyle.Exclamation, AFTAppName)
                 Failed = True
                 Exit Sub
             End If

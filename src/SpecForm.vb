@@ -76,9 +76,23 @@ Friend Class SpecForm
         If E.UnitsCombo IsNot Nothing Then
             If Not Change_ComboBox_ListIndex(E.UnitsCombo, Units) Then SelectPreferredUnits(E.UnitsCombo, UnitType)
             If UnitsExist(Units) Then E.Edit.Text = ToSTR(Value)
+            E.UnitsCombo.Tag = E.UnitsCombo.Text
+            AddHandler E.UnitsCombo.SelectedIndexChanged, Sub() ConvertEntry(E)
         ElseIf Value <> Unset Then
             E.Edit.Text = ToSTR(Value)
         End If
+    End Sub
+
+    ' A units change converts the number shown (the units list's Tag holds the units it is in),
+    ' as the program's own windows do; units of another kind leave it as it is.
+    Private Sub ConvertEntry(ByVal E As Entry)
+        With E.UnitsCombo
+            If IsNumeric(E.Edit.Text) AndAlso UnitsExist(.Tag) AndAlso UnitsExist(.Text) AndAlso _
+               GetUnitFamilyIndexFromUnitName(.Tag) = GetUnitFamilyIndexFromUnitName(.Text) Then
+                E.Edit.Text = ToSTR(ConvertValue(0, CDbl(E.Edit.Text), .Tag, .Text))
+            End If
+            .Tag = .Text
+        End With
     End Sub
 
     ' A list of choices; Values gives each item's value (0, 1, 2 … when left out). Returns the

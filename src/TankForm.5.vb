@@ -610,7 +610,7 @@ Partial Friend Class TankForm
     Private Sub BTN_DepthDefault_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles BTN_DepthDefault.Click
         ' The depth or elevation choice becomes the one new tanks start with, stored as
         ' Transfer_Tank_Data stores UsePipeElevation.
-        If OPT_DepthType_Depth.Checked Then
+        If OPT_TableTab_DepthType_Depth.Checked Then
             COMPDATA.ParameterData.TankDefaultUseElevation = 0
         Else
             COMPDATA.ParameterData.TankDefaultUseElevation = -1

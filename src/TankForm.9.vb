@@ -234,6 +234,12 @@ Partial Friend Class TankForm
 
     End Sub
 	
+    ' The table tab's depth type choice is the other tab's too.
+    Private Sub OPT_TableTab_DepthType_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OPT_TableTab_DepthType_Depth.CheckedChanged, OPT_TableTab_DepthType_Elevation.CheckedChanged
+        If Not sender.Checked Then Exit Sub
+        If sender Is OPT_TableTab_DepthType_Depth Then OPT_DepthType_Depth.Checked = True Else OPT_DepthType_Elevation.Checked = True
+    End Sub
+
     Private Sub OPT_IncludeCost_All_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OPT_IncludeCost_All.CheckedChanged
 
     End Sub

@@ -63,6 +63,7 @@ Partial Module WORKMOD
             FORMWorkspace.OpeningSpecWindow = False
             If Not PipeFormVar.Cancelled Then
                 FORMWorkspace.WorkspacePipeIndex = 0
+                WorkspaceChangeFlag = True
                 If PipeFormVar.JumpToJctIndex > 0 Then FORMWorkspace.WorkspaceJctIndex = PipeFormVar.JumpToJctIndex
             Else
                 ' Cancelling clears both indices, so no jump to another dialog follows.

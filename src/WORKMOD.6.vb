@@ -244,6 +244,8 @@ Partial Module WORKMOD
                 WriteDebugLineToFile("  Setting specific form = nothing", 0, "", 1, 0, False)
             ' The model is marked unsaved after every completed dialog, including a cancelled one.
             ModelSavedFlag = False : FORMMDI.UpdateStatusBarObjectInfo(True)
+            ' An OK changed the model: Model Data fills its tables again when shown.
+            If Not Cancel_Op Then WorkspaceChangeFlag = True
             If GeneralDebugFlag = gendebugEnum.gendebugSpecWinClose Then WriteDebugLineToFile("  Leaving ShowJctSpecForm", 0, "", 1, 0, False)
 
         End If
