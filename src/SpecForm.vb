@@ -89,7 +89,7 @@ Friend Class SpecForm
         With E.UnitsCombo
             If IsNumeric(E.Edit.Text) AndAlso UnitsExist(.Tag) AndAlso UnitsExist(.Text) AndAlso _
                GetUnitFamilyIndexFromUnitName(.Tag) = GetUnitFamilyIndexFromUnitName(.Text) Then
-                E.Edit.Text = ToSTR(ConvertValue(0, CDbl(E.Edit.Text), .Tag, .Text))
+                E.Edit.Text = ToSTR(CSng(ConvertValue(0, CDbl(E.Edit.Text), .Tag, .Text)))
             End If
             .Tag = .Text
         End With
