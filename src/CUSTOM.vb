@@ -11,8 +11,9 @@ Partial Module CUSTOM
     Public Const StandardFluidsFile As String = "Fluids.dat"
 
     ''' <summary>
-    ''' Reads the database fluids: the lines of the [FLUIDS] section of each connected database
-    ''' (its "Number= n" line, then one fluid a line as CCustomFluid.BuildData writes it).
+    ''' Reads the database fluids and pipe materials: the lines of the [FLUIDS] and [PIPE MATERIALS]
+    ''' sections of each connected database (a "Number= n" line, then one fluid a line as
+    ''' CCustomFluid.BuildData writes it, or one pipe type a line as AddPipeMaterialLine reads it).
     ''' </summary>
     Public Sub ReadCustomFluids()
         Dim d, i, NumItems, FileNum, ErrFlag As Integer
@@ -21,6 +22,8 @@ Partial Module CUSTOM
 
         COMPDATA.NumCustomFluids = 0
         ReDim COMPDATA.CustomFluidObj(0)
+        COMPDATA.NumberOfPipeMaterials = 0
+        ReDim COMPDATA.PipeMaterialList(0)
         If COMPDATA.DatabaseObj Is Nothing OrElse UBound(COMPDATA.DatabaseObj) < 1 OrElse COMPDATA.DatabaseObj(1) Is Nothing Then Exit Sub
         If Len(COMPDATA.DatabaseObj(1).FileName) = 0 Then COMPDATA.DatabaseObj(1).FileName = BuildFilePath(StandardFluidsFile)
 
@@ -42,6 +45,11 @@ Partial Module CUSTOM
                     AddCustomFluid(NewFluidObj)
                 Next i
             End If
+            FindHeading(FileNum, COMPDATA.DatabaseObj(1).GetDBSectionHeader(3), ErrFlag)
+            If ErrFlag = 0 Then ReadNumberOfItems(FileNum, "Number", NumItems, ErrFlag)
+            For i = 1 To If(ErrFlag = 0, NumItems, 0)
+                If Not EOF(FileNum) Then AddPipeMaterialLine(LineInput(FileNum))
+            Next i
             FileClose(FileNum)
         Next d
     End Sub

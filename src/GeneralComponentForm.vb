@@ -7,14 +7,14 @@ Friend Class GeneralComponentForm
 
     Protected Overrides Sub LoadTypeData()
         With FormJctObj.JGenComp
-            AddValue("Loss Factor (K)", .LossValueUser, Unset:=-1)
+            AddLossEntries(FormJctObj.JGenComp, {1, 3})
             AddValue("Restricted Area", .RestrictedArea, .RestrictedAreaUnits, UnitTypeEnum.UnitType_Area)
         End With
     End Sub
 
     Protected Overrides Function SaveTypeData() As Boolean
+        If Not SaveLossEntries(FormJctObj.JGenComp) Then Return False
         With FormJctObj.JGenComp
-            .LossValueUser = EntryValue("Loss Factor (K)")
             .RestrictedAreaUnits = EntryUnits("Restricted Area") : .RestrictedArea = EntryValue("Restricted Area")
         End With
         SaveTypeData = True

@@ -7,15 +7,15 @@ Friend Class HexForm
 
     Protected Overrides Sub LoadTypeData()
         With FormJctObj.JHeatExch
-            AddValue("Loss Factor (K)", .LossValueUser, Unset:=-1)
+            AddLossEntries(FormJctObj.JHeatExch, {1, 3})
             AddValue("Heat Rate", .HeatRate, .HeatRateUnits, UnitTypeEnum.UnitType_HeatRate)
             AddValue("Second Inlet Temperature", .SecondInletTemp, .SecondInletTempUnits, UnitTypeEnum.UnitType_Temperature)
         End With
     End Sub
 
     Protected Overrides Function SaveTypeData() As Boolean
+        If Not SaveLossEntries(FormJctObj.JHeatExch) Then Return False
         With FormJctObj.JHeatExch
-            .LossValueUser = EntryValue("Loss Factor (K)")
             .HeatRateUnits = EntryUnits("Heat Rate") : .HeatRate = EntryValue("Heat Rate")
             .SecondInletTempUnits = EntryUnits("Second Inlet Temperature") : .SecondInletTemp = EntryValue("Second Inlet Temperature")
         End With

@@ -74,6 +74,106 @@ Friend Class JunctionForm
         CMB_Name.SelectionStart = Len(CMB_Name.Text) : CMB_Name.SelectionStart = 0
     End Sub
 
+    ''' <summary>
+    ''' Curve entries: lists of flows and of YCaption values with their units, and the order of the
+    ''' polynomial fitted to them. The curve of constants C shows as five points from no flow to
+    ''' MaxFlow.
+    ''' </summary>
+    Protected Sub AddCurveEntries(ByVal YCaption As String, ByVal C() As Single, ByVal MaxFlow As Single, ByVal FlowUnitType As Integer, ByVal FlowUnits As String, ByVal YUnitType As Integer, ByVal YUnits As String)
+        Dim Flows As String = "", Ys As String = ""
+        Dim i, Order As Integer
+        For i = 0 To UBound(C)
+            If C(i) <> 0 Then Order = i
+        Next i
+        For i = 0 To 4
+            If MaxFlow <= 0 Then Exit For
+            Flows = Flows & If(i > 0, ", ", "") & ToSTR(MaxFlow * i / 4)
+            Ys = Ys & If(i > 0, ", ", "") & ToSTR(GetPolyValue(MaxFlow * i / 4, C, UBound(C)))
+        Next i
+        AddCurveList("Curve Flows", Flows, FlowUnitType, FlowUnits)
+        AddCurveList(YCaption, Ys, YUnitType, YUnits)
+        AddChoice("Curve Fit Order", {"1", "2", "3", "4"}, If(Order < 1, 2, Order), {1, 2, 3, 4})
+    End Sub
+
+    ' A list of numbers with units of UnitType, showing Units, else the preferred units (chosen
+    ' once the list is on the window, which would reset it).
+    Private Sub AddCurveList(ByVal Caption As String, ByVal Numbers As String, ByVal UnitType As Integer, ByVal Units As String)
+        Dim Combo As New AFTComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
+        LoadUnitsInCombo(Combo, UnitType)
+        AddEntry(Caption, New TextBox With {.Text = Numbers}, Combo)
+        If Not Change_ComboBox_ListIndex(Combo, Units) Then SelectPreferredUnits(Combo, UnitType)
+    End Sub
+
+    ''' <summary>
+    ''' Fits the curve points entered to the order chosen: C its five constants, MaxFlow the largest
+    ''' flow; C stays Nothing when no points are entered. False, with a message, when the points
+    ''' can't be fitted.
+    ''' </summary>
+    Protected Function FitCurve(ByVal YCaption As String, ByRef C() As Single, ByRef MaxFlow As Single) As Boolean
+        Dim Flows() As String = Split(EntryText("Curve Flows"), ",")
+        Dim Ys() As String = Split(EntryText(YCaption), ",")
+        Dim N As Integer = Flows.Length
+        Dim i As Integer
+
+        FitCurve = False
+        If EntryEmpty("Curve Flows") And EntryEmpty(YCaption) Then Return True
+        If Ys.Length <> N Or N < 2 Then
+            MsgBox("Enter as many " & LCase(YCaption) & " as curve flows, at least two, each list separated by commas.", MsgBoxStyle.Exclamation, AFTAppName)
+            Exit Function
+        End If
+        Dim X(N) As Single, Y(N) As Single
+        For i = 1 To N
+            If Not IsNumeric(Flows(i - 1)) Or Not IsNumeric(Ys(i - 1)) Then
+                MsgBox("The curve flows and " & LCase(Mid(YCaption, 7)) & " must be numbers.", MsgBoxStyle.Exclamation, AFTAppName)
+                Exit Function
+            End If
+            X(i) = CSng(Flows(i - 1)) : Y(i) = CSng(Ys(i - 1))
+            If X(i) > MaxFlow Then MaxFlow = X(i)
+        Next i
+        ReDim C(4)
+        PolyCurveFit(X, Y, N, EntryChoice("Curve Fit Order"), C)
+        FitCurve = True
+    End Function
+
+    ''' <summary>
+    ''' The loss model of an orifice, heat exchanger or general component (Models: the loss types
+    ''' offered, 0 a discharge coefficient, 1 a loss factor, 3 a pressure drop curve), its K or Cd,
+    ''' and its curve of pressure drops (heads or pressures, as the class keeps them) in flow.
+    ''' </summary>
+    Protected Sub AddLossEntries(ByVal Loss As CJctCurveLossBase, ByVal Models() As Integer)
+        Dim Names() As String = {"Discharge Coefficient (Cd)", "Loss Factor (K)", "", "Pressure Drop Curve"}
+        Dim C(4) As Single
+        Dim i As Integer
+        For i = 0 To 4
+            C(i) = Loss.CurveFitConstant(i)
+        Next i
+        AddChoice("Loss Model", Models.Select(Function(M) Names(M)).ToArray, Loss.LossType, Models)
+        AddValue("K or Cd", Loss.LossValueUser, Unset:=-1)
+        AddCurveEntries("Curve Pressure Drops", C, Loss.MaxGraphX, If(Loss.FlowType = 1, UnitTypeEnum.UnitType_MassFlow, UnitTypeEnum.UnitType_VolumeFlow), Loss.FlowUnits, _
+                        If(Loss.PressureType = 1, UnitTypeEnum.UnitType_PressureLoss, UnitTypeEnum.UnitType_Length), Loss.PressureUnits)
+    End Sub
+
+    ' Writes the loss entries; False, with a message, when the curve points can't be fitted.
+    Protected Function SaveLossEntries(ByVal Loss As CJctCurveLossBase) As Boolean
+        Dim C() As Single = Nothing
+        Dim MaxFlow As Single
+        Dim i As Integer
+        If Not FitCurve("Curve Pressure Drops", C, MaxFlow) Then Return False
+        Loss.LossType = EntryChoice("Loss Model")
+        Loss.LossValueUser = EntryValue("K or Cd")
+        If C IsNot Nothing Then
+            Loss.FlowUnits = EntryUnitsCombo("Curve Flows").Text
+            Loss.PressureUnits = EntryUnitsCombo("Curve Pressure Drops").Text
+            Loss.CurveFitType = CURVE_FIT_TYPES.EXPON_POLY_CF
+            Loss.NumCurveFitConsts = 5
+            For i = 0 To 4
+                Loss.CurveFitConstant(i) = C(i)
+            Next i
+            Loss.MaxGraphX = MaxFlow
+        End If
+        SaveLossEntries = True
+    End Function
+
     Protected Overrides Function SaveData() As Boolean
         FormJctObj.Name = Trim(CMB_Name.Text)
         FormJctObj.ElevationUnits = EntryUnits("Elevation")

@@ -7,7 +7,7 @@ Friend Class OrificeForm
 
     Protected Overrides Sub LoadTypeData()
         With FormJctObj.JOrifice
-            AddValue("Loss Factor (K)", .LossValueUser, Unset:=-1)
+            AddLossEntries(FormJctObj.JOrifice, {1, 0, 3})
             AddValue("Flow Area", .FlowArea, .FlowAreaUnits, UnitTypeEnum.UnitType_Area)
             AddCheck("Exit Orifice", .ExitType = -1)
             AddValue("Exit Pressure", .BackPressure, .BackPressureUnits, UnitTypeEnum.UnitType_Pressure)
@@ -16,8 +16,10 @@ Friend Class OrificeForm
     End Sub
 
     Protected Overrides Function SaveTypeData() As Boolean
+        If Not SaveLossEntries(FormJctObj.JOrifice) Then Return False
         With FormJctObj.JOrifice
-            .LossValueUser = EntryValue("Loss Factor (K)")
+            ' A Cd or curve is read for an orifice sized by its flow area.
+            If .LossType <> 1 Then .OrificeType = 2
             .FlowAreaUnits = EntryUnits("Flow Area") : .FlowArea = EntryValue("Flow Area")
             .ExitType = If(EntryChecked("Exit Orifice"), -1, 0)
             .BackPressureUnits = EntryUnits("Exit Pressure") : .BackPressure = EntryValue("Exit Pressure")

@@ -213,6 +213,29 @@ Module PIPEMod
     End Function
 
     ''' <summary>
+    ''' Adds one type (schedule) of a database's pipe materials section to the pipe material
+    ''' database: "material, density, density units, size, type, inner diameter, wall thickness,
+    ''' their units"; a material or size not there yet comes first.
+    ''' </summary>
+    Public Sub AddPipeMaterialLine(ByVal DataLine As String)
+        Dim F() As String = Split(DataLine, ",").Select(Function(S) Trim(S)).ToArray
+        If F.Length < 8 Then Exit Sub
+        Dim MatIndex As Integer = GetMatNameIndex(F(0))
+        If MatIndex = 0 Then
+            NumberOfPipeMaterials = NumberOfPipeMaterials + 1
+            ReDim Preserve PipeMaterialList(NumberOfPipeMaterials)
+            MatIndex = NumberOfPipeMaterials
+            PipeMaterialList(MatIndex) = New CPipeMaterial With {.Name = F(0)}
+            PipeMaterialList(MatIndex)(0, 0) = CSng(Val(F(1)))
+            PipeMaterialList(MatIndex).PropertyUnits.Add(F(2))
+        End If
+        With PipeMaterialList(MatIndex)
+            If .GetSizeIndex(F(3)) = 0 Then .PipeSize.Add(New CPipeMaterial.CPipeSize With {.Name = F(3)})
+            .PipeSize(.GetSizeIndex(F(3))).PipeType.Add(New CPipeType With {.Name = F(4), .ID = CSng(Val(F(5))), .IDUnits = F(7), .WallThicknessFeet = CSng(Val(F(6)) * Convert_To_Feet(F(7)))})
+        End With
+    End Sub
+
+    ''' <summary>
     ''' Finds a material, its size and its type in the pipe material database. Each index is 0
     ''' where the name is not found, and the ones after it are 0 then too.
     ''' </summary>

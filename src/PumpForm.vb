@@ -9,7 +9,7 @@ Friend Class PumpForm
         With FormJctObj.JPump
             AddHandler AddChoice("Pump Model", {"Pump Curve", "Fixed Flow (Volumetric)", "Fixed Flow (Mass)", "Fixed Head Rise", "Fixed Pressure Rise"}, .PumpType).SelectedIndexChanged, AddressOf PumpType_Changed
             AddValue("Design Flow or Fixed Value", .DesignFlowHead, .DesignFlowHeadUnits, FixedUnitType(.PumpType))
-            AddCurveEntries()
+            AddPumpCurveEntries()
             AddValue("Speed (%)", 100 * .Speed)
             AddHandler AddChoice("Control", {"None", "Volumetric Flow", "Mass Flow", "Discharge Head", "Discharge Pressure", "Suction Head", "Suction Pressure"}, .ControlType).SelectedIndexChanged, AddressOf Control_Changed
             AddValue("Control Setting", .ControlValue, .ControlUnits, ControlUnitType(.ControlType))
@@ -47,12 +47,10 @@ Friend Class PumpForm
     ''' in the pump's units, and the order of the polynomial fitted to them. A curve already there
     ''' shows as five points from no flow to its largest flow.
     ''' </summary>
-    Private Sub AddCurveEntries()
-        Dim Flows As String = "", Heads As String = ""
-        Dim Order As Integer = 0
+    Private Sub AddPumpCurveEntries()
         Dim i As Integer
-        Dim MaxFlow As Single, Q As Single
-        Dim Parm() As Single
+        Dim MaxFlow As Single
+        Dim Parm(0) As Single
         With FormJctObj.JPump
             If .CurrentConfig > 0 And .CurrentConfig <= .NumConfigs Then
                 With .PumpConfig(.CurrentConfig)
@@ -60,35 +58,18 @@ Friend Class PumpForm
                         ReDim Parm(.NumCurveFitConsts)
                         For i = 0 To .NumCurveFitConsts - 1
                             Parm(i) = .CurveFitConstant(i)
-                            If Parm(i) <> 0 Then Order = i
                         Next i
                         MaxFlow = .MaxGraphX
                         If MaxFlow <= 0 And Parm(0) <> 0 Then MaxFlow = FindPumpCurveZero(Parm, .NumCurveFitConsts)
-                        For i = 0 To 4
-                            If MaxFlow <= 0 Then Exit For
-                            Q = MaxFlow * i / 4
-                            Flows = Flows & If(i > 0, ", ", "") & ToSTR(Q)
-                            Heads = Heads & If(i > 0, ", ", "") & ToSTR(GetPolyValue(Q, Parm, .NumCurveFitConsts - 1))
-                        Next i
                     End If
                 End With
             End If
-            AddCurveList("Curve Flows", Flows, If(.FlowType = 1, UnitTypeEnum.UnitType_MassFlow, UnitTypeEnum.UnitType_VolumeFlow), .FlowUnits)
-            AddCurveList("Curve Heads", Heads, If(.PressureType = 1, UnitTypeEnum.UnitType_PressureLoss, UnitTypeEnum.UnitType_Length), .PressureUnits)
+            AddCurveEntries("Curve Heads", Parm, MaxFlow, If(.FlowType = 1, UnitTypeEnum.UnitType_MassFlow, UnitTypeEnum.UnitType_VolumeFlow), .FlowUnits, _
+                            If(.PressureType = 1, UnitTypeEnum.UnitType_PressureLoss, UnitTypeEnum.UnitType_Length), .PressureUnits)
         End With
-        AddChoice("Curve Fit Order", {"1", "2", "3", "4"}, If(Order < 1, 2, Order), {1, 2, 3, 4})
         Dim Graph As New Button With {.Text = "Show Curve"}
         AddHandler Graph.Click, AddressOf Graph_Click
         AddEntry("Curve Graph", Graph)
-    End Sub
-
-    ' A list of numbers with units of UnitType, showing Units, else the preferred units (chosen
-    ' once the list is on the window, which would reset it).
-    Private Sub AddCurveList(ByVal Caption As String, ByVal Numbers As String, ByVal UnitType As Integer, ByVal Units As String)
-        Dim Combo As New AFTComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
-        LoadUnitsInCombo(Combo, UnitType)
-        AddEntry(Caption, New TextBox With {.Text = Numbers}, Combo)
-        If Not Change_ComboBox_ListIndex(Combo, Units) Then SelectPreferredUnits(Combo, UnitType)
     End Sub
 
     ''' <summary>
@@ -97,29 +78,12 @@ Friend Class PumpForm
     ''' is. False, with a message, when the points can't be fitted.
     ''' </summary>
     Private Function SaveCurve() As Boolean
-        Dim Flows() As String = Split(EntryText("Curve Flows"), ",")
-        Dim Heads() As String = Split(EntryText("Curve Heads"), ",")
-        Dim N As Integer = Flows.Length
         Dim i As Integer
-        Dim Order As Integer = EntryChoice("Curve Fit Order")
+        Dim C() As Single = Nothing
         Dim MaxFlow As Single
 
-        SaveCurve = False
-        If EntryEmpty("Curve Flows") And EntryEmpty("Curve Heads") Then Return True
-        If Heads.Length <> N Or N < 2 Then
-            MsgBox("Enter as many curve heads as curve flows, at least two, each list separated by commas.", MsgBoxStyle.Exclamation, AFTAppName)
-            Exit Function
-        End If
-        Dim X(N) As Single, Y(N) As Single, C(4) As Single
-        For i = 1 To N
-            If Not IsNumeric(Flows(i - 1)) Or Not IsNumeric(Heads(i - 1)) Then
-                MsgBox("The curve flows and heads must be numbers.", MsgBoxStyle.Exclamation, AFTAppName)
-                Exit Function
-            End If
-            X(i) = CSng(Flows(i - 1)) : Y(i) = CSng(Heads(i - 1))
-            If X(i) > MaxFlow Then MaxFlow = X(i)
-        Next i
-        PolyCurveFit(X, Y, N, Order, C)
+        If Not FitCurve("Curve Heads", C, MaxFlow) Then Return False
+        If C Is Nothing Then Return True
         With FormJctObj.JPump
             .FlowUnits = EntryUnitsCombo("Curve Flows").Text
             .PressureUnits = EntryUnitsCombo("Curve Heads").Text

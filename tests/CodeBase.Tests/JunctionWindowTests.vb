@@ -45,7 +45,7 @@ Public Class JunctionWindowTests
     End Sub
 
     ' Opens the window of junction Jct as a double-click on the workspace does.
-    Private Shared Sub OpenJct(Of T As System.Windows.Forms.Form)(ByVal Jct As Integer, ByVal Answer As Action(Of T))
+    Friend Shared Sub OpenJct(Of T As System.Windows.Forms.Form)(ByVal Jct As Integer, ByVal Answer As Action(Of T))
         Dim Cancelled As Boolean
         SettingsWindowsTests.OpenWindow(Of T)(Sub()
                                                   CodeBase.GlobalMod.FORMWorkspace.WorkspaceJctIndex = Jct
@@ -54,7 +54,7 @@ Public Class JunctionWindowTests
     End Sub
 
     ' The edit of a property window's entry Caption (beside its label).
-    Private Shared Function Entry(ByVal F As CodeBase.SpecForm, ByVal Caption As String) As System.Windows.Forms.Control
+    Friend Shared Function Entry(ByVal F As CodeBase.SpecForm, ByVal Caption As String) As System.Windows.Forms.Control
         Dim Label As System.Windows.Forms.Control = F.TBL_Data.Controls.Cast(Of System.Windows.Forms.Control).First(Function(C) C.Text = Caption)
         Return F.TBL_Data.GetControlFromPosition(1, F.TBL_Data.GetRow(Label))
     End Function
@@ -181,7 +181,7 @@ Public Class JunctionWindowTests
     End Sub
 
     ' The units list beside entry Caption.
-    Private Shared Function UnitsOf(ByVal F As CodeBase.SpecForm, ByVal Caption As String) As CodeBase.AFTComboBox
+    Friend Shared Function UnitsOf(ByVal F As CodeBase.SpecForm, ByVal Caption As String) As CodeBase.AFTComboBox
         Dim Label As System.Windows.Forms.Control = F.TBL_Data.Controls.Cast(Of System.Windows.Forms.Control).First(Function(C) C.Text = Caption)
         Return F.TBL_Data.GetControlFromPosition(2, F.TBL_Data.GetRow(Label))
     End Function

@@ -1,0 +1,100 @@
+Option Compare Text
+
+' The pipe window's material library, fittings and design alerts, and the loss models of the
+' orifice, heat exchanger and general component windows, as the workspace opens them.
+<Collection("Program")>
+Public Class PipeWindowTests
+
+    Private ReadOnly mSession As ProgramSession
+
+    Public Sub New(ByVal Session As ProgramSession)
+        mSession = Session
+    End Sub
+
+    ' Opens the window of pipe 1 as a double-click on the workspace does.
+    Private Shared Sub OpenPipe(ByVal Answer As Action(Of CodeBase.PipeForm))
+        SettingsWindowsTests.OpenWindow(Of CodeBase.PipeForm)(Sub()
+                                                                  CodeBase.GlobalMod.FORMWorkspace.WorkspacePipeIndex = 1
+                                                                  CodeBase.WORKMOD.OpenSpecWindow(0, 0)
+                                                              End Sub, Answer)
+    End Sub
+
+    Private Shared Sub Choose(ByVal F As CodeBase.PipeForm, ByVal Caption As String, ByVal Item As String)
+        Dim List As System.Windows.Forms.ComboBox = JunctionWindowTests.Entry(F, Caption)
+        List.SelectedIndex = List.Items.IndexOf(Item)
+    End Sub
+
+    ' Steel, 2 inch, schedule 40 of the program's own database: the window shows its 2.067 inch
+    ' inner diameter, and the pipe keeps it after OK.
+    <Fact>
+    Public Sub AMaterialSizeAndScheduleChosenGiveThePipeItsInnerDiameter()
+        mSession.Run(
+            Sub()
+                mSession.OpenModel("SimpleNetwork")
+                ' The program's own database beside the program (the runner is the process here).
+                CodeBase.COMPDATA.DatabaseObj(1).FileName = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(CodeBase.StartForm).Assembly.Location), "Fluids.dat")
+                CodeBase.CUSTOM.ReadCustomFluids()
+                Dim Shown As String = ""
+                OpenPipe(Sub(F)
+                             Choose(F, "Material", "Steel - ANSI")
+                             Choose(F, "Size", "2 inch")
+                             Choose(F, "Schedule", "Schedule 40")
+                             CodeBase.CommonControls.Change_ComboBox_ListIndex(JunctionWindowTests.UnitsOf(F, "Inner Diameter"), "inches")
+                             Choose(F, "Schedule", "Schedule 80")
+                             Choose(F, "Schedule", "Schedule 40")
+                             Shown = JunctionWindowTests.Entry(F, "Inner Diameter").Text
+                             F.BTN_OK.PerformClick()
+                         End Sub)
+                Assert.Equal("2.067", Shown)
+                With CodeBase.GlobalMod.PipeObj(1)
+                    Assert.Equal("Steel - ANSI/2 inch/Schedule 40", .Material & "/" & .Size & "/" & .MaterialType)
+                    Assert.Equal(2.067, 12 * .ID * CodeBase.UNITS.Convert_To_Feet(.IDUnits), 3)
+                End With
+            End Sub)
+    End Sub
+
+    ' An additional K and a design alert set entered are kept in the pipe's loss list and alerts.
+    <Fact>
+    Public Sub AnAdditionalKAndADesignAlertSetAreKeptByThePipe()
+        mSession.Run(
+            Sub()
+                mSession.OpenModel("SimpleNetwork")
+                OpenPipe(Sub(F)
+                             JunctionWindowTests.Entry(F, "Additional K").Text = "1.5"
+                             JunctionWindowTests.Entry(F, "Design Alert Sets").Text = "3"
+                             F.BTN_OK.PerformClick()
+                         End Sub)
+                With CodeBase.GlobalMod.PipeObj(1)
+                    Assert.Equal(1.5F, .AddLossObj.CalcTotalK(False, 1), 3)
+                    Assert.Equal("1/3", .NumDesignAlerts & "/" & .DesignAlertSetID(1))
+                End With
+            End Sub)
+    End Sub
+
+    ' DP = 2 + 0.001 Q^2 (feet, gal/min) entered as points with the curve model: the orifice keeps
+    ' the model and the fitted curve, which it reads through its flow area.
+    <Fact>
+    Public Sub ALossCurveChosenInTheOrificeWindowIsFitted()
+        mSession.Run(
+            Sub()
+                CodeBase.GlobalMod.ModelSavedFlag = True
+                CodeBase.GlobalMod.FORMMDI.MNU_FileNew()
+                CodeBase.GlobalMod.FORMWorkspace.IMG_Toolbox(CodeBase.GlobalMod.JunctionTypeEnum.ORIFICE).PerformClick()
+                Dim Jct As Integer = CodeBase.GlobalMod.MaxJctIndex
+                JunctionWindowTests.OpenJct(Of CodeBase.OrificeForm)(Jct, Sub(F)
+                                                                               CType(JunctionWindowTests.Entry(F, "Loss Model"), System.Windows.Forms.ComboBox).SelectedItem = "Pressure Drop Curve"
+                                                                               JunctionWindowTests.Entry(F, "Curve Flows").Text = "0, 50, 100"
+                                                                               JunctionWindowTests.Entry(F, "Curve Pressure Drops").Text = "2, 4.5, 12"
+                                                                               CodeBase.CommonControls.Change_ComboBox_ListIndex(JunctionWindowTests.UnitsOf(F, "Curve Flows"), "gal/min")
+                                                                               CodeBase.CommonControls.Change_ComboBox_ListIndex(JunctionWindowTests.UnitsOf(F, "Curve Pressure Drops"), "feet")
+                                                                               F.BTN_OK.PerformClick()
+                                                                           End Sub)
+                With CodeBase.GlobalMod.JctObj(Jct).JOrifice
+                    Assert.Equal("3/2/gal/min/feet", .LossType & "/" & .OrificeType & "/" & .FlowUnits & "/" & .PressureUnits)
+                    Assert.Equal(2.0F, .CurveFitConstant(0), 3)
+                    Assert.Equal(0.001F, .CurveFitConstant(2), 5)
+                End With
+            End Sub)
+    End Sub
+
+End Class
