@@ -9,7 +9,7 @@ Friend Class PumpForm
         With FormJctObj.JPump
             AddHandler AddChoice("Pump Model", {"Pump Curve", "Fixed Flow (Volumetric)", "Fixed Flow (Mass)", "Fixed Head Rise", "Fixed Pressure Rise"}, .PumpType).SelectedIndexChanged, AddressOf PumpType_Changed
             AddValue("Design Flow or Fixed Value", .DesignFlowHead, .DesignFlowHeadUnits, FixedUnitType(.PumpType))
-            AddCurveEntries()
+            AddPumpCurveEntries()
             AddValue("Nominal Efficiency", .NominalEfficiency, .NominalEfficiencyUnits, UnitTypeEnum.UnitType_Percent)
             AddValue("Nominal NPSH Required", .NominalNPSH, .NominalNPSHUnits, UnitTypeEnum.UnitType_Length)
             AddValue("Speed (%)", 100 * .Speed)
@@ -50,12 +50,11 @@ Friend Class PumpForm
     ''' polynomials fitted to them. A curve already there shows as five points from no flow to its
     ''' largest flow.
     ''' </summary>
-    Private Sub AddCurveEntries()
-        Dim Flows As String = "", Heads As String = "", Effs As String = "", NPSHs As String = ""
-        Dim Order As Integer = 0
+    Private Sub AddPumpCurveEntries()
         Dim i As Integer
-        Dim MaxFlow As Single, Q As Single
-        Dim Parm() As Single, EffParm(4) As Single, NPSHParm(4) As Single
+        Dim MaxFlow As Single
+        Dim Parm(0) As Single, EffParm(4) As Single, NPSHParm(4) As Single
+        Dim Effs As String = "", NPSHs As String = ""
         With FormJctObj.JPump
             If .CurrentConfig > 0 And .CurrentConfig <= .NumConfigs Then
                 With .PumpConfig(.CurrentConfig)
@@ -63,42 +62,28 @@ Friend Class PumpForm
                         ReDim Parm(.NumCurveFitConsts)
                         For i = 0 To .NumCurveFitConsts - 1
                             Parm(i) = .CurveFitConstant(i)
-                            If Parm(i) <> 0 Then Order = i
-                        Next i
-                        For i = 0 To 4
-                            EffParm(i) = .EffCurveFitConstant(i) : NPSHParm(i) = .NPSHCurveFitConstant(i)
                         Next i
                         MaxFlow = .MaxGraphX
                         If MaxFlow <= 0 And Parm(0) <> 0 Then MaxFlow = FindPumpCurveZero(Parm, .NumCurveFitConsts)
                         For i = 0 To 4
+                            EffParm(i) = .EffCurveFitConstant(i) : NPSHParm(i) = .NPSHCurveFitConstant(i)
+                        Next i
+                        For i = 0 To 4
                             If MaxFlow <= 0 Then Exit For
-                            Q = MaxFlow * i / 4
-                            Flows = Flows & If(i > 0, ", ", "") & ToSTR(Q)
-                            Heads = Heads & If(i > 0, ", ", "") & ToSTR(GetPolyValue(Q, Parm, .NumCurveFitConsts - 1))
-                            If .EfficiencyDataExists Then Effs = Effs & If(i > 0, ", ", "") & ToSTR(GetPolyValue(Q, EffParm, 4))
-                            If .NPSHDataExists Then NPSHs = NPSHs & If(i > 0, ", ", "") & ToSTR(GetPolyValue(Q, NPSHParm, 4))
+                            If .EfficiencyDataExists Then Effs = Effs & If(i > 0, ", ", "") & ToSTR(GetPolyValue(MaxFlow * i / 4, EffParm, 4))
+                            If .NPSHDataExists Then NPSHs = NPSHs & If(i > 0, ", ", "") & ToSTR(GetPolyValue(MaxFlow * i / 4, NPSHParm, 4))
                         Next i
                     End If
                 End With
             End If
-            AddCurveList("Curve Flows", Flows, If(.FlowType = 1, UnitTypeEnum.UnitType_MassFlow, UnitTypeEnum.UnitType_VolumeFlow), .FlowUnits)
-            AddCurveList("Curve Heads", Heads, If(.PressureType = 1, UnitTypeEnum.UnitType_PressureLoss, UnitTypeEnum.UnitType_Length), .PressureUnits)
+            AddCurveEntries("Curve Heads", Parm, MaxFlow, If(.FlowType = 1, UnitTypeEnum.UnitType_MassFlow, UnitTypeEnum.UnitType_VolumeFlow), .FlowUnits, _
+                            If(.PressureType = 1, UnitTypeEnum.UnitType_PressureLoss, UnitTypeEnum.UnitType_Length), .PressureUnits)
             AddCurveList("Curve Efficiencies", If(.PowerType = 0, Effs, ""), UnitTypeEnum.UnitType_Percent, .PowerUnits)
             AddText("Curve NPSH Required (head units)", NPSHs)
         End With
-        AddChoice("Curve Fit Order", {"1", "2", "3", "4"}, If(Order < 1, 2, Order), {1, 2, 3, 4})
         Dim Graph As New Button With {.Text = "Show Curve"}
         AddHandler Graph.Click, AddressOf Graph_Click
         AddEntry("Curve Graph", Graph)
-    End Sub
-
-    ' A list of numbers with units of UnitType, showing Units, else the preferred units (chosen
-    ' once the list is on the window, which would reset it).
-    Private Sub AddCurveList(ByVal Caption As String, ByVal Numbers As String, ByVal UnitType As Integer, ByVal Units As String)
-        Dim Combo As New AFTComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
-        LoadUnitsInCombo(Combo, UnitType)
-        AddEntry(Caption, New TextBox With {.Text = Numbers}, Combo)
-        If Not Change_ComboBox_ListIndex(Combo, Units) Then SelectPreferredUnits(Combo, UnitType)
     End Sub
 
     ''' <summary>
@@ -107,36 +92,19 @@ Friend Class PumpForm
     ''' is. False, with a message, when the points can't be fitted.
     ''' </summary>
     Private Function SaveCurve() As Boolean
-        Dim Flows() As String = Split(EntryText("Curve Flows"), ",")
-        Dim Heads() As String = Split(EntryText("Curve Heads"), ",")
-        Dim N As Integer = Flows.Length
         Dim i As Integer
-        Dim Order As Integer = EntryChoice("Curve Fit Order")
+        Dim C() As Single = Nothing, EffC() As Single = Nothing, NPSHC() As Single = Nothing
         Dim MaxFlow As Single
 
-        SaveCurve = False
-        If EntryEmpty("Curve Flows") And EntryEmpty("Curve Heads") Then Return True
-        If Heads.Length <> N Or N < 2 Then
-            MsgBox("Enter as many curve heads as curve flows, at least two, each list separated by commas.", MsgBoxStyle.Exclamation, AFTAppName)
-            Exit Function
-        End If
-        Dim X(N) As Single, Y(N) As Single, C(4) As Single
-        For i = 1 To N
-            If Not IsNumeric(Flows(i - 1)) Or Not IsNumeric(Heads(i - 1)) Then
-                MsgBox("The curve flows and heads must be numbers.", MsgBoxStyle.Exclamation, AFTAppName)
-                Exit Function
-            End If
-            X(i) = CSng(Flows(i - 1)) : Y(i) = CSng(Heads(i - 1))
-            If X(i) > MaxFlow Then MaxFlow = X(i)
-        Next i
-        PolyCurveFit(X, Y, N, Order, C)
-        Dim EffC(4) As Single, NPSHC(4) As Single
-        If Not FitCurveList("Curve Efficiencies", X, N, Order, EffC) OrElse Not FitCurveList("Curve NPSH Required (head units)", X, N, Order, NPSHC) Then Exit Function
+        If Not FitCurve("Curve Heads", C, MaxFlow) Then Return False
+        If C Is Nothing Then Return True
+        If Not EntryEmpty("Curve Efficiencies") AndAlso Not FitCurve("Curve Efficiencies", EffC, MaxFlow) Then Return False
+        If Not EntryEmpty("Curve NPSH Required (head units)") AndAlso Not FitCurve("Curve NPSH Required (head units)", NPSHC, MaxFlow) Then Return False
         With FormJctObj.JPump
             .FlowUnits = EntryUnitsCombo("Curve Flows").Text
             .PressureUnits = EntryUnitsCombo("Curve Heads").Text
             ' Efficiencies entered take the place of a power curve (PowerType 1) that the window doesn't show.
-            If Not EntryEmpty("Curve Efficiencies") Then .PowerType = PumpPowerTypeEnum.BHP : .PowerUnits = EntryUnitsCombo("Curve Efficiencies").Text
+            If EffC IsNot Nothing Then .PowerType = PumpPowerTypeEnum.BHP : .PowerUnits = EntryUnitsCombo("Curve Efficiencies").Text
             If .CurrentConfig < 1 Or .CurrentConfig > .NumConfigs Then
                 If .NumConfigs = 0 Then .AddPumpConfig()
                 .CurrentConfig = 1
@@ -149,32 +117,14 @@ Friend Class PumpForm
                 If FormJctObj.JPump.PowerType = PumpPowerTypeEnum.BHP Then .EffCurveFitType = CURVE_FIT_TYPES.EXPON_POLY_CF : .NumEffCurveFitConsts = 5
                 .NPSHCurveFitType = CURVE_FIT_TYPES.EXPON_POLY_CF : .NumNPSHCurveFitConsts = 5
                 For i = 0 To 4
-                    If FormJctObj.JPump.PowerType = PumpPowerTypeEnum.BHP Then .EffCurveFitConstant(i) = EffC(i)
-                    .NPSHCurveFitConstant(i) = NPSHC(i)
+                    If FormJctObj.JPump.PowerType = PumpPowerTypeEnum.BHP Then .EffCurveFitConstant(i) = If(EffC Is Nothing, 0, EffC(i))
+                    .NPSHCurveFitConstant(i) = If(NPSHC Is Nothing, 0, NPSHC(i))
                 Next i
                 .UpdateCheckForDataExist()
                 .MaxGraphX = MaxFlow
             End With
         End With
         SaveCurve = True
-    End Function
-
-    ' Fits the numbers of list Caption, one for each of the N flows X, into C (all 0 while the
-    ' list is empty). False, with a message, when they aren't N numbers.
-    Private Function FitCurveList(ByVal Caption As String, ByVal X() As Single, ByVal N As Integer, ByVal Order As Integer, ByRef C() As Single) As Boolean
-        Dim Values() As String = Split(EntryText(Caption), ",")
-        Dim Y(N) As Single
-        Dim i As Integer
-        If EntryEmpty(Caption) Then Return True
-        For i = 1 To N
-            If Values.Length <> N OrElse Not IsNumeric(Values(i - 1)) Then
-                MsgBox("Enter the " & Caption & " as " & N & " numbers, one for each curve flow, separated by commas.", MsgBoxStyle.Exclamation, AFTAppName)
-                Return False
-            End If
-            Y(i) = CSng(Values(i - 1))
-        Next i
-        PolyCurveFit(X, Y, N, Order, C)
-        FitCurveList = True
     End Function
 
     ' Shows the graph of the curve as entered.
