@@ -2459,8 +2459,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum WorkspaceLockState
-        Locked = 0
-        Unlocked = 1
+        Locked = 1
+        Unlocked = 0
     End Enum
 
     Public Enum workspaceModeEnum
