@@ -769,6 +769,11 @@ Module UNITS
                 ListControl.Items.Add(F.UnitType(i).Name)
             Next i
         End If
+        ' A units box shows the model's preferred units of its type until the caller selects others.
+        If TypeOf ListControl Is ComboBox AndAlso COMPDATA.ParameterData.PreferredUnits IsNot Nothing Then
+            i = ListControl.FindStringExact(COMPDATA.ParameterData.PreferredUnits(UnitType))
+            If i >= 0 Then ListControl.SelectedIndex = i
+        End If
     End Sub
 
     Public Sub LoadUnitsInCombo(ByVal Combo As Object, ByVal UnitType As Integer, Optional ByVal ClearFirst As Boolean = True)
