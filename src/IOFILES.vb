@@ -146,11 +146,15 @@ Partial Module IOFILES
             .HighlightRequired = CBoolean(INIRead(INI_GENERAL, "HighlightRequired", CBooleanWrite(.HighlightRequired)))
             .ExtrapolateData = CInteger(INIRead(INI_GENERAL, "ExtrapolateData", ToSTR(.ExtrapolateData)))
             .NumFlashes = CInteger(INIRead(INI_GENERAL, "NumFlashes", ToSTR(.NumFlashes)))
+            .NFPAAccessMode = CInteger(INIRead(INI_GENERAL, "NFPAAccessMode", ToSTR(CInt(.NFPAAccessMode))))
+            .NFPAHWValue = CSingle(INIRead(INI_GENERAL, "NFPAHWValue", ToSTR(.NFPAHWValue)), True)
+            .NFPAAmbientPressure = CSingle(INIRead(INI_GENERAL, "NFPAAmbientPressure", ToSTR(.NFPAAmbientPressure)), True)
+            .NFPAAmbientPressureUnits = INIRead(INI_GENERAL, "NFPAAmbientPressureUnits", .NFPAAmbientPressureUnits)
         End With
         Read_INI_LastFiles()
     End Sub
 
-    Private Sub Write_INI_GeneralPref()
+    Public Sub Write_INI_GeneralPref()
         With COMPDATA.GeneralPref
             INIWrite(INI_GENERAL, "AutoSave", ToSTR(.AutoSave))
             INIWrite(INI_GENERAL, "AutoSaveMinutes", ToSTR(.AutoSaveMinutes))
@@ -164,6 +168,10 @@ Partial Module IOFILES
             INIWrite(INI_GENERAL, "ConfirmClearOutput", ToSTR(.ConfirmClearOutput))
             INIWrite(INI_GENERAL, "ExtrapolateData", ToSTR(.ExtrapolateData))
             INIWrite(INI_GENERAL, "NumFlashes", ToSTR(.NumFlashes))
+            INIWrite(INI_GENERAL, "NFPAAccessMode", ToSTR(CInt(.NFPAAccessMode)))
+            INIWrite(INI_GENERAL, "NFPAHWValue", ToSTR(.NFPAHWValue))
+            INIWrite(INI_GENERAL, "NFPAAmbientPressure", ToSTR(.NFPAAmbientPressure))
+            INIWrite(INI_GENERAL, "NFPAAmbientPressureUnits", .NFPAAmbientPressureUnits)
         End With
         Write_INI_Highlight()
     End Sub

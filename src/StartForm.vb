@@ -306,6 +306,8 @@ Friend Class StartForm
             ' The splash is hidden before SetupPSIM and closed afterwards. Statements after Close
             ' still run.
             Me.Hide()
+            ' The Open dialog starts in the current folder: the default folder of the preferences.
+            If System.IO.Directory.Exists(COMPDATA.GeneralPref.DefaultFolder) Then Environment.CurrentDirectory = COMPDATA.GeneralPref.DefaultFolder
 
             Call SetupPSIM()
 

@@ -28,11 +28,6 @@ Partial Class UserOptionsForm
         Me.TAB_NFPA = New System.Windows.Forms.TabPage()
         Me.CHK_ShowStartUpWindow = New System.Windows.Forms.CheckBox()
         Me.CHK_HighlightRequired = New System.Windows.Forms.CheckBox()
-        Me.CHK_ConfirmClearOutput = New System.Windows.Forms.CheckBox()
-        Me.CHK_SaveLastScenario = New System.Windows.Forms.CheckBox()
-        Me.CHK_AutoSave = New System.Windows.Forms.CheckBox()
-        Me.LBL_AutoSaveMinutes = New System.Windows.Forms.Label()
-        Me.NUM_AutoSaveMinutes = New System.Windows.Forms.NumericUpDown()
         Me.LBL_DefaultFolder = New System.Windows.Forms.Label()
         Me.TXT_DefaultFolder = New System.Windows.Forms.TextBox()
         Me.BTN_Browse = New System.Windows.Forms.Button()
@@ -59,11 +54,6 @@ Partial Class UserOptionsForm
         Me.TAB_General.Text = "General"
         Me.TAB_General.Controls.Add(Me.CHK_ShowStartUpWindow)
         Me.TAB_General.Controls.Add(Me.CHK_HighlightRequired)
-        Me.TAB_General.Controls.Add(Me.CHK_ConfirmClearOutput)
-        Me.TAB_General.Controls.Add(Me.CHK_SaveLastScenario)
-        Me.TAB_General.Controls.Add(Me.CHK_AutoSave)
-        Me.TAB_General.Controls.Add(Me.LBL_AutoSaveMinutes)
-        Me.TAB_General.Controls.Add(Me.NUM_AutoSaveMinutes)
         Me.TAB_General.Controls.Add(Me.LBL_DefaultFolder)
         Me.TAB_General.Controls.Add(Me.TXT_DefaultFolder)
         Me.TAB_General.Controls.Add(Me.BTN_Browse)
@@ -90,68 +80,27 @@ Partial Class UserOptionsForm
         Me.CHK_HighlightRequired.Text = "Highlight required entries"
         Me.CHK_HighlightRequired.TabIndex = 1
         '
-        'CHK_ConfirmClearOutput
-        '
-        Me.CHK_ConfirmClearOutput.Location = New System.Drawing.Point(10, 58)
-        Me.CHK_ConfirmClearOutput.Size = New System.Drawing.Size(400, 20)
-        Me.CHK_ConfirmClearOutput.Name = "CHK_ConfirmClearOutput"
-        Me.CHK_ConfirmClearOutput.Text = "Confirm before the output is cleared"
-        Me.CHK_ConfirmClearOutput.TabIndex = 2
-        '
-        'CHK_SaveLastScenario
-        '
-        Me.CHK_SaveLastScenario.Location = New System.Drawing.Point(10, 82)
-        Me.CHK_SaveLastScenario.Size = New System.Drawing.Size(400, 20)
-        Me.CHK_SaveLastScenario.Name = "CHK_SaveLastScenario"
-        Me.CHK_SaveLastScenario.Text = "Open the last scenario used"
-        Me.CHK_SaveLastScenario.TabIndex = 3
-        '
-        'CHK_AutoSave
-        '
-        Me.CHK_AutoSave.Location = New System.Drawing.Point(10, 106)
-        Me.CHK_AutoSave.Size = New System.Drawing.Size(400, 20)
-        Me.CHK_AutoSave.Name = "CHK_AutoSave"
-        Me.CHK_AutoSave.Text = "Save the model automatically"
-        Me.CHK_AutoSave.TabIndex = 4
-        '
-        'LBL_AutoSaveMinutes
-        '
-        Me.LBL_AutoSaveMinutes.Location = New System.Drawing.Point(28, 133)
-        Me.LBL_AutoSaveMinutes.Size = New System.Drawing.Size(150, 17)
-        Me.LBL_AutoSaveMinutes.Name = "LBL_AutoSaveMinutes"
-        Me.LBL_AutoSaveMinutes.Text = "Minutes between saves"
-        '
-        'NUM_AutoSaveMinutes
-        '
-        Me.NUM_AutoSaveMinutes.Location = New System.Drawing.Point(180, 130)
-        Me.NUM_AutoSaveMinutes.Size = New System.Drawing.Size(60, 20)
-        Me.NUM_AutoSaveMinutes.Name = "NUM_AutoSaveMinutes"
-        Me.NUM_AutoSaveMinutes.Minimum = 1
-        Me.NUM_AutoSaveMinutes.Maximum = 600
-        Me.NUM_AutoSaveMinutes.Value = 10
-        Me.NUM_AutoSaveMinutes.TabIndex = 5
-        '
         'LBL_DefaultFolder
         '
-        Me.LBL_DefaultFolder.Location = New System.Drawing.Point(10, 163)
+        Me.LBL_DefaultFolder.Location = New System.Drawing.Point(10, 63)
         Me.LBL_DefaultFolder.Size = New System.Drawing.Size(100, 17)
         Me.LBL_DefaultFolder.Name = "LBL_DefaultFolder"
         Me.LBL_DefaultFolder.Text = "Default Folder"
         '
         'TXT_DefaultFolder
         '
-        Me.TXT_DefaultFolder.Location = New System.Drawing.Point(112, 160)
+        Me.TXT_DefaultFolder.Location = New System.Drawing.Point(112, 60)
         Me.TXT_DefaultFolder.Size = New System.Drawing.Size(260, 20)
         Me.TXT_DefaultFolder.Name = "TXT_DefaultFolder"
-        Me.TXT_DefaultFolder.TabIndex = 6
+        Me.TXT_DefaultFolder.TabIndex = 2
         '
         'BTN_Browse
         '
-        Me.BTN_Browse.Location = New System.Drawing.Point(378, 158)
+        Me.BTN_Browse.Location = New System.Drawing.Point(378, 58)
         Me.BTN_Browse.Size = New System.Drawing.Size(64, 24)
         Me.BTN_Browse.Name = "BTN_Browse"
         Me.BTN_Browse.Text = "Browse..."
-        Me.BTN_Browse.TabIndex = 7
+        Me.BTN_Browse.TabIndex = 3
         '
         'NFPA_Options
         '
@@ -207,11 +156,6 @@ Partial Class UserOptionsForm
     Public WithEvents TAB_NFPA As System.Windows.Forms.TabPage
     Public WithEvents CHK_ShowStartUpWindow As System.Windows.Forms.CheckBox
     Public WithEvents CHK_HighlightRequired As System.Windows.Forms.CheckBox
-    Public WithEvents CHK_ConfirmClearOutput As System.Windows.Forms.CheckBox
-    Public WithEvents CHK_SaveLastScenario As System.Windows.Forms.CheckBox
-    Public WithEvents CHK_AutoSave As System.Windows.Forms.CheckBox
-    Friend WithEvents LBL_AutoSaveMinutes As System.Windows.Forms.Label
-    Public WithEvents NUM_AutoSaveMinutes As System.Windows.Forms.NumericUpDown
     Friend WithEvents LBL_DefaultFolder As System.Windows.Forms.Label
     Public WithEvents TXT_DefaultFolder As System.Windows.Forms.TextBox
     Public WithEvents BTN_Browse As System.Windows.Forms.Button

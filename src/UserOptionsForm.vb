@@ -13,10 +13,6 @@ Friend Class UserOptionsForm
         With COMPDATA.GeneralPref
             CHK_ShowStartUpWindow.Checked = .ShowStartUpWindow
             CHK_HighlightRequired.Checked = .HighlightRequired
-            CHK_ConfirmClearOutput.Checked = CBool(.ConfirmClearOutput)
-            CHK_SaveLastScenario.Checked = CBool(.SaveLastScenario)
-            CHK_AutoSave.Checked = CBool(.AutoSave)
-            NUM_AutoSaveMinutes.Value = Math.Max(NUM_AutoSaveMinutes.Minimum, Math.Min(NUM_AutoSaveMinutes.Maximum, .AutoSaveMinutes))
             TXT_DefaultFolder.Text = .DefaultFolder
         End With
     End Sub
@@ -32,10 +28,6 @@ Friend Class UserOptionsForm
         With COMPDATA.GeneralPref
             .ShowStartUpWindow = CHK_ShowStartUpWindow.Checked
             .HighlightRequired = CHK_HighlightRequired.Checked
-            .ConfirmClearOutput = CInt(CHK_ConfirmClearOutput.Checked)
-            .SaveLastScenario = CInt(CHK_SaveLastScenario.Checked)
-            .AutoSave = CInt(CHK_AutoSave.Checked)
-            .AutoSaveMinutes = CInt(NUM_AutoSaveMinutes.Value)
             .DefaultFolder = Trim(TXT_DefaultFolder.Text)
 
             With NFPA_Options
@@ -48,7 +40,12 @@ Friend Class UserOptionsForm
                     COMPDATA.GeneralPref.NFPAAmbientPressureUnits = .CMB_AmbientPressureUnits.Text
                 End If
             End With
+            ' The Open dialog starts in the current folder.
+            If System.IO.Directory.Exists(.DefaultFolder) Then Environment.CurrentDirectory = .DefaultFolder
+            FORMMDI.NFPAMode = If(.NFPAAccessMode = NFPAmodeEnum.NFPAmodeUnavailable, NFPAmodeEnum.NFPAmodeDisable, .NFPAAccessMode)
         End With
+        Write_INI_GeneralPref()
+        PRIMARY.ChangeMenus(FORMMDI.PrimaryWindowActive)
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
