@@ -157,7 +157,7 @@ Partial Module GlobalMod
     Public Const FLAG_OFF As Integer = 0
     Public Const EMPTY_STRING As String = ""
     Public Const CRLF As String = vbCrLf
-    Public Const SEP_TAB As sepTypeEnum = sepTypeEnum.sepTypeTab
+    Public Const SEP_TAB As sepTypeEnum = sepTypeEnum.sepCommaOrTab
     Public Const sepComma As sepTypeEnum = sepTypeEnum.SepTypeComma
     Public Const sepType_BackSlash As sepTypeEnum = sepTypeEnum.septypeBackSlash
 

@@ -235,6 +235,8 @@ Partial Friend Class GraphDataForm
         ' determines whether the tank or pressure known value must be increased
         ' or decreased to get to the curve end.
         BoundBuffer = 0.05 * Math.Abs(PumpHead)
+        ' At a zero pressure (a tank open at 0 psig) the first trials step by one pressure unit.
+        If BoundBuffer = 0 Then BoundBuffer = 1
 
         Select Case JctObj(SaveJct).JctType
             Case 2, 4, 16 'tank, pressureknown, spray

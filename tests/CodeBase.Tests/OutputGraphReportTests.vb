@@ -1,0 +1,63 @@
+Option Compare Text
+
+Imports System.Windows.Forms
+
+' Output Control, Graph Results and the Visual Report after a solve of SimpleNetwork.psm (a
+' reservoir, two pipes, a branch, an assigned pressure), opened from its file and run.
+<Collection("Program")>
+Public Class OutputGraphReportTests
+
+    Private ReadOnly mSession As ProgramSession
+
+    Public Sub New(ByVal Session As ProgramSession)
+        mSession = Session
+    End Sub
+
+    ' Opens the model as File > Open does and runs it as Analysis > Run Model does.
+    Private Sub OpenAndRun()
+        CodeBase.GlobalMod.FORMMDI.Bounds = New Drawing.Rectangle(0, 0, 1600, 1000)
+        CodeBase.WORKMOD.ClearModelObjects()
+        CodeBase.GRAPHICS.ClearOutputWindows(False, False, False, False, False)
+        CodeBase.WORKMOD.InitializeProjectObjects()
+        mSession.OpenModel("SimpleNetwork")
+        CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
+        CodeBase.GlobalMod.FORMIterate.Show()
+        Application.DoEvents()
+        CodeBase.GlobalMod.FORMIterate.BTN_ViewGraphs.PerformClick()
+        CodeBase.GlobalMod.FORMIterate.Close()
+        CodeBase.OUTPUT.ArrangeFormOutput()
+        CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
+        Application.DoEvents()
+    End Sub
+
+    ' A system curve at the reservoir (0 psig) and at the assigned pressure (10 psig) from 1 to 15
+    ' lbm/sec passes through the solved operating point; an empty flow range gives the code's message.
+    <Fact>
+    Public Sub TheSystemCurvePassesThroughTheOperatingPoint()
+        mSession.Run(
+            Sub()
+                OpenAndRun()
+                Dim Flow As Double = CodeBase.GlobalMod.PipeObj(1).OutputFlowPipe
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_SystemCurve
+                    For Each J As Integer In {0, 1}
+                        .cmb_SystemJunctions.SelectedIndex = J
+                        .txt_SystemFlowStart.Text = "1"
+                        .txt_SystemFlowEnd.Text = "15"
+                        Assert.True(CBool(.Generate(False)), String.Join(" | ", mSession.DialogsShown))
+                        Dim Curve = CodeBase.GlobalMod.FORMGraph.GRA_Data.Series(0).Points.Cast(Of DevExpress.XtraCharts.SeriesPoint).ToList()
+                        Assert.Equal(15.0, Curve.Last().NumericalArgument, 2)
+                        Dim i As Integer = Curve.FindIndex(Function(P) P.NumericalArgument > Flow)
+                        Dim Y As Double = Curve(i - 1).Values(0) + (Flow - Curve(i - 1).NumericalArgument) * (Curve(i).Values(0) - Curve(i - 1).Values(0)) / (Curve(i).NumericalArgument - Curve(i - 1).NumericalArgument)
+                        Assert.Equal({0.0, 10.0}(J), Y, 1)
+                    Next
+                    ' The baseline output is put back after each curve.
+                    Assert.Equal(Flow, CodeBase.GlobalMod.PipeObj(1).OutputFlowPipe, 4)
+                    .txt_SystemFlowStart.Text = ""
+                    .Generate(False)
+                    Assert.Equal("Numeric Value required", .ErrorProvider1.GetError(.txt_SystemFlowStart))
+                End With
+            End Sub)
+    End Sub
+
+End Class
