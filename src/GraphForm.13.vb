@@ -240,7 +240,8 @@ Partial Class GraphForm
 
         tsb_GraphGuide.Visible = False
 
-
+        ' The header shows unless an error stands in for a missing graph (below).
+        GraphHeader.Visibility = DefaultBoolean.True
         If lblError.Text = "" Then
             lblError.Visible = False
             btnError.Visible = False

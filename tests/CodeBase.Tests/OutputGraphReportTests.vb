@@ -60,4 +60,22 @@ Public Class OutputGraphReportTests
             End Sub)
     End Sub
 
+    ' The gradelines' graph shows its title once drawn.
+    <Fact>
+    Public Sub TheGraphTitleIsShown()
+        mSession.Run(
+            Sub()
+                OpenAndRun()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_Gradeline
+                    .btn_GradelineSelectList_All.PerformClick()
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                End With
+                With CodeBase.GlobalMod.FORMGraph.GraphHeader
+                    Assert.StartsWith("Energy Gradeline vs. Flow Length", .Text)
+                    Assert.NotEqual(DevExpress.Utils.DefaultBoolean.False, .Visibility)
+                End With
+            End Sub)
+    End Sub
+
 End Class
