@@ -61,7 +61,11 @@ Module VRMOD
             AddVRLabel(Doc, JctObj(I).NumberAndName(True), VRJctLines(JctObj(I)), Img.Bounds.Right, Img.Bounds.Bottom)
         Next I
 
-        If VisualOutput.ShowTitle <> 0 Then AddVRLabel(Doc, ProjectName, "", VisualOutput.VRTitleX, VisualOutput.VRTitleY, VisualOutput.TitleFont)
+        ' The title block: the output title (the default title when it is blank), then the file name.
+        Dim TitleLines As New List(Of String)
+        If VisualOutput.ShowTitle <> 0 Then TitleLines.Add(If(Trim(OutputData.Title) = "", OUTPUT.GetDefaultTitle, Trim(OutputData.Title)))
+        If VisualOutput.ShowFilename <> 0 Then TitleLines.Add(ProjectName)
+        If TitleLines.Count > 0 Then AddVRLabel(Doc, String.Join(vbCrLf, TitleLines), "", VisualOutput.VRTitleX, VisualOutput.VRTitleY, VisualOutput.TitleFont)
         Call ChangeVisualReportLabelVisibility(False)
     End Sub
 

@@ -78,4 +78,23 @@ Public Class OutputGraphReportTests
             End Sub)
     End Sub
 
+    ' The Visual Report's title block shows the output title, and the file name only when asked.
+    <Fact>
+    Public Sub TheVisualReportShowsTheTitleAndTheFileNameAsChosen()
+        mSession.Run(
+            Sub()
+                OpenAndRun()
+                For Each ShowFilename As Boolean In {False, True}
+                    Dim Options As New CodeBase.VisualOptionsForm
+                    Options.Show()
+                    Options.CHK_ShowTitle.Checked = True
+                    Options.CHK_ShowFilename.Checked = ShowFilename
+                    Options.BTN_OK.PerformClick()
+                    Dim Labels = CodeBase.GlobalMod.FORMVisual.DiagramVR.Document.OfType(Of Northwoods.Go.GoText).Select(Function(T) T.Text).ToList()
+                    Assert.Contains(If(ShowFilename, "PSIM Model" & vbCrLf & CodeBase.GlobalMod.ProjectName, "PSIM Model"), Labels)
+                    Assert.Equal(ShowFilename, Labels.Any(Function(L) L.Contains(CodeBase.GlobalMod.ProjectName)))
+                Next
+            End Sub)
+    End Sub
+
 End Class
