@@ -928,7 +928,9 @@ Namespace DevExpress.XtraCharts
             RaiseEvent ObjectSelected(Me, args)
             SelectedItems.Clear()
             If Not args.Cancel AndAlso info.HitObject IsNot Nothing Then SelectedItems.Add(info.HitObject)
-            If info.HitTest = ChartHitTest.Legend AndAlso Legend.UseCheckBoxes AndAlso info.Series IsNot Nothing Then info.Series.CheckedInLegend = Not info.Series.CheckedInLegend
+            ' Only a press on an item's check box (its first 16 pixels) toggles the series.
+            If info.HitTest = ChartHitTest.Legend AndAlso Legend.UseCheckBoxes AndAlso info.Series IsNot Nothing AndAlso
+                e.X < mLegendItems.First(Function(kv) kv.Value Is info.Series).Key.Left + 16 Then info.Series.CheckedInLegend = Not info.Series.CheckedInLegend
             Dim ta As TextAnnotation = TryCast(info.Annotation, TextAnnotation)
             If e.Button = MouseButtons.Left AndAlso ta IsNot Nothing AndAlso ta.RuntimeMoving Then mDragged = ta
         End Sub

@@ -97,4 +97,31 @@ Public Class OutputGraphReportTests
             End Sub)
     End Sub
 
+    ' A press on a legend item's text (to drag the legend) keeps its series; one on its check box
+    ' unticks it.
+    <Fact>
+    Public Sub OnlyALegendCheckBoxTogglesItsSeries()
+        mSession.Run(
+            Sub()
+                OpenAndRun()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_Gradeline
+                    .btn_GradelineSelectList_All.PerformClick()
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                End With
+                Dim Chart As DevExpress.XtraCharts.ChartControl = CodeBase.GlobalMod.FORMGraph.GRA_Data
+                Chart.DrawToBitmap(New Drawing.Bitmap(Chart.Width, Chart.Height), New Drawing.Rectangle(0, 0, Chart.Width, Chart.Height))
+                ' The legend item under a point (the hit's series, kept from the program).
+                Dim SeriesAt = Function(P As Drawing.Point) GetType(DevExpress.XtraCharts.ChartHitInfo).GetProperty("Series", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Chart.CalcHitInfo(P))
+                Dim Item As List(Of Drawing.Point) = (From X In Enumerable.Range(0, Chart.Width) From Y In Enumerable.Range(0, Chart.Height \ 2).Select(Function(i) 2 * i)
+                                                      Let P = New Drawing.Point(X, Y) Where Chart.CalcHitInfo(P).HitTest = DevExpress.XtraCharts.ChartHitTest.Legend AndAlso SeriesAt(P) IsNot Nothing Select P).ToList()
+                Dim Series As DevExpress.XtraCharts.Series = SeriesAt(Item(0))
+                Dim Press = Sub(P As Drawing.Point) GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Chart, {New MouseEventArgs(MouseButtons.Left, 1, P.X, P.Y, 0)})
+                Press(Item.Where(Function(P) SeriesAt(P) Is Series).Last())
+                Assert.True(Series.CheckedInLegend)
+                Press(Item(0))
+                Assert.False(Series.CheckedInLegend)
+            End Sub)
+    End Sub
+
 End Class
