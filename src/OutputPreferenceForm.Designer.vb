@@ -37,6 +37,12 @@ Partial Class OutputPreferenceForm
         Me.CHK_DecAlign = New System.Windows.Forms.CheckBox()
         Me.BTN_OK = New System.Windows.Forms.Button()
         Me.BTN_Cancel = New System.Windows.Forms.Button()
+        Me.LBL_PipeParams = New System.Windows.Forms.Label()
+        Me.LST_PipeParams = New System.Windows.Forms.CheckedListBox()
+        Me.CMB_PipeUnits = New System.Windows.Forms.ComboBox()
+        Me.LBL_JctParams = New System.Windows.Forms.Label()
+        Me.LST_JctParams = New System.Windows.Forms.CheckedListBox()
+        Me.CMB_JctUnits = New System.Windows.Forms.ComboBox()
         Me.SuspendLayout()
         '
         'LBL_Title
@@ -134,7 +140,7 @@ Partial Class OutputPreferenceForm
         '
         'BTN_OK
         '
-        Me.BTN_OK.Location = New System.Drawing.Point(240, 234)
+        Me.BTN_OK.Location = New System.Drawing.Point(700, 264)
         Me.BTN_OK.Size = New System.Drawing.Size(84, 27)
         Me.BTN_OK.Name = "BTN_OK"
         Me.BTN_OK.Text = "&OK"
@@ -142,16 +148,62 @@ Partial Class OutputPreferenceForm
         '
         'BTN_Cancel
         '
-        Me.BTN_Cancel.Location = New System.Drawing.Point(332, 234)
+        Me.BTN_Cancel.Location = New System.Drawing.Point(792, 264)
         Me.BTN_Cancel.Size = New System.Drawing.Size(84, 27)
         Me.BTN_Cancel.Name = "BTN_Cancel"
         Me.BTN_Cancel.Text = "&Cancel"
         Me.BTN_Cancel.TabIndex = 10
         '
+        'LBL_PipeParams
+        '
+        Me.LBL_PipeParams.Location = New System.Drawing.Point(428, 15)
+        Me.LBL_PipeParams.Size = New System.Drawing.Size(220, 17)
+        Me.LBL_PipeParams.Name = "LBL_PipeParams"
+        Me.LBL_PipeParams.Text = "Pipe Output Parameters"
+        '
+        'LST_PipeParams
+        '
+        Me.LST_PipeParams.Location = New System.Drawing.Point(428, 35)
+        Me.LST_PipeParams.Size = New System.Drawing.Size(220, 190)
+        Me.LST_PipeParams.Name = "LST_PipeParams"
+        Me.LST_PipeParams.CheckOnClick = True
+        Me.LST_PipeParams.TabIndex = 11
+        '
+        'CMB_PipeUnits
+        '
+        Me.CMB_PipeUnits.Location = New System.Drawing.Point(428, 232)
+        Me.CMB_PipeUnits.Size = New System.Drawing.Size(220, 21)
+        Me.CMB_PipeUnits.Name = "CMB_PipeUnits"
+        Me.CMB_PipeUnits.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CMB_PipeUnits.TabIndex = 12
+        '
+        'LBL_JctParams
+        '
+        Me.LBL_JctParams.Location = New System.Drawing.Point(656, 15)
+        Me.LBL_JctParams.Size = New System.Drawing.Size(220, 17)
+        Me.LBL_JctParams.Name = "LBL_JctParams"
+        Me.LBL_JctParams.Text = "Junction Output Parameters"
+        '
+        'LST_JctParams
+        '
+        Me.LST_JctParams.Location = New System.Drawing.Point(656, 35)
+        Me.LST_JctParams.Size = New System.Drawing.Size(220, 190)
+        Me.LST_JctParams.Name = "LST_JctParams"
+        Me.LST_JctParams.CheckOnClick = True
+        Me.LST_JctParams.TabIndex = 13
+        '
+        'CMB_JctUnits
+        '
+        Me.CMB_JctUnits.Location = New System.Drawing.Point(656, 232)
+        Me.CMB_JctUnits.Size = New System.Drawing.Size(220, 21)
+        Me.CMB_JctUnits.Name = "CMB_JctUnits"
+        Me.CMB_JctUnits.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CMB_JctUnits.TabIndex = 14
+        '
         'OutputPreferenceForm
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(428, 270)
+        Me.ClientSize = New System.Drawing.Size(888, 300)
         Me.Controls.Add(Me.LBL_Title)
         Me.Controls.Add(Me.TXT_Title)
         Me.Controls.Add(Me.LBL_Reference)
@@ -166,6 +218,12 @@ Partial Class OutputPreferenceForm
         Me.Controls.Add(Me.CHK_DecAlign)
         Me.Controls.Add(Me.BTN_OK)
         Me.Controls.Add(Me.BTN_Cancel)
+        Me.Controls.Add(Me.LBL_PipeParams)
+        Me.Controls.Add(Me.LST_PipeParams)
+        Me.Controls.Add(Me.CMB_PipeUnits)
+        Me.Controls.Add(Me.LBL_JctParams)
+        Me.Controls.Add(Me.LST_JctParams)
+        Me.Controls.Add(Me.CMB_JctUnits)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
@@ -193,4 +251,10 @@ Partial Class OutputPreferenceForm
     Public WithEvents CHK_DecAlign As System.Windows.Forms.CheckBox
     Public WithEvents BTN_OK As System.Windows.Forms.Button
     Public WithEvents BTN_Cancel As System.Windows.Forms.Button
+    Friend WithEvents LBL_PipeParams As System.Windows.Forms.Label
+    Public WithEvents LST_PipeParams As System.Windows.Forms.CheckedListBox
+    Public WithEvents CMB_PipeUnits As System.Windows.Forms.ComboBox
+    Friend WithEvents LBL_JctParams As System.Windows.Forms.Label
+    Public WithEvents LST_JctParams As System.Windows.Forms.CheckedListBox
+    Public WithEvents CMB_JctUnits As System.Windows.Forms.ComboBox
 End Class

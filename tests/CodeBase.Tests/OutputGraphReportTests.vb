@@ -30,6 +30,34 @@ Public Class OutputGraphReportTests
         Application.DoEvents()
     End Sub
 
+    ' Output Control: the pipe name unticked, the mass flow ticked, the volume flow shown in other
+    ' units and numbers with 8 significant digits; the output table follows on OK.
+    <Fact>
+    Public Sub OutputControlChoosesTheParametersTheirUnitsAndDigits()
+        mSession.Run(
+            Sub()
+                OpenAndRun()
+                Dim Form As New CodeBase.OutputPreferenceForm
+                Form.Show()
+                Dim Used As Integer = CodeBase.COMPDATA.OutputData.NumPipeParamsUsed
+                With Form.LST_PipeParams
+                    Assert.Equal({"Name of Pipe", "Volumetric Flow Rate", "Mass Flow Rate"}, { .Items(0), .Items(1), .Items(Used)})
+                    .SetItemChecked(0, False)
+                    .SetItemChecked(Used, True)
+                    .SelectedIndex = 1
+                End With
+                Form.CMB_PipeUnits.SelectedItem = "liters/hr"
+                Form.NUM_Digits.Value = 8
+                Form.BTN_OK.PerformClick()
+                Dim Grid As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRD_PipeOutput
+                Dim Headers = Enumerable.Range(1, Grid.Cols - 1).Select(Function(C) Grid.TextMatrix(0, C).Replace(vbCrLf, " ")).ToList()
+                Assert.DoesNotContain(Headers, Function(H) H.StartsWith("Name"))
+                Assert.Equal("Vol. Flow Rate (liters/hr)", Headers(0))
+                Assert.Equal("Mass Flow Rate (lbm/sec)", Headers.Last())
+                Assert.Equal("8.2262363", Grid.TextMatrix(1, 2))
+            End Sub)
+    End Sub
+
     ' A system curve at the reservoir (0 psig) and at the assigned pressure (10 psig) from 1 to 15
     ' lbm/sec passes through the solved operating point; an empty flow range gives the code's message.
     <Fact>
