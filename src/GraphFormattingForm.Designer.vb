@@ -245,6 +245,7 @@ Partial Class GraphFormattingForm
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(316, 314)
+        Me.AutoScroll = True
         Me.Controls.Add(Me.FRM_Format)
         Me.Controls.Add(Me.BTN_Apply)
         Me.Controls.Add(Me.BTN_SaveDefault)

@@ -152,4 +152,27 @@ Public Class OutputGraphReportTests
             End Sub)
     End Sub
 
+    ' The graph formatting pane: every control within reach (the pane scrolls), and Apply puts a
+    ' title typed there on the graph.
+    <Fact>
+    Public Sub TheFormattingPaneAppliesATitle()
+        mSession.Run(
+            Sub()
+                OpenAndRun()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_Gradeline
+                    .btn_GradelineSelectList_All.PerformClick()
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                End With
+                Dim Pane As CodeBase.GraphFormattingForm = CodeBase.GlobalMod.FORMGraphFormatting
+                Pane.reInit()
+                ' Every control lies within the pane's scrollable area.
+                Assert.True(Pane.DisplayRectangle.Height >= Pane.BTN_Apply.Bottom OrElse Pane.ClientSize.Height >= Pane.BTN_Apply.Bottom, Pane.DisplayRectangle.ToString())
+                Pane.TXT_Title.Text = "My Gradelines"
+                Pane.BTN_Apply.PerformClick()
+                Application.DoEvents()
+                Assert.Equal("My Gradelines", CodeBase.GlobalMod.FORMGraph.GraphHeader.Text)
+            End Sub)
+    End Sub
+
 End Class
