@@ -246,6 +246,8 @@ Namespace C1.Win.C1Command
             mItem.Image = mCommand.Image
             mItem.Enabled = mCommand.Enabled
             mItem.Available = mCommand.Visible AndAlso Not mHidden
+            ' Mono leaves a hosted control showing (over the items below it) when its item is hidden.
+            If TypeOf mItem Is ToolStripControlHost Then CType(mItem, ToolStripControlHost).Control.Visible = mCommand.Visible AndAlso Not mHidden
             Dim isOn As Boolean = mCommand.Checked OrElse mCommand.Pressed
             If TypeOf mItem Is ToolStripMenuItem Then
                 Dim mi As ToolStripMenuItem = CType(mItem, ToolStripMenuItem)

@@ -153,7 +153,7 @@ Public Class OutputGraphReportTests
     End Sub
 
     ' The graph formatting pane: every control within reach (the pane scrolls), and Apply puts a
-    ' title typed there on the graph.
+    ' title typed there on the graph; Format > Graph Title... edits it.
     <Fact>
     Public Sub TheFormattingPaneAppliesATitle()
         mSession.Run(
@@ -172,6 +172,15 @@ Public Class OutputGraphReportTests
                 Pane.BTN_Apply.PerformClick()
                 Application.DoEvents()
                 Assert.Equal("My Gradelines", CodeBase.GlobalMod.FORMGraph.GraphHeader.Text)
+                ' Format > Graph Title...: the title's editor, with no axis scale panel left showing over it.
+                With CodeBase.GlobalMod.FORMGraph
+                    .SetupFormatMenu(CodeBase.GraphForm.GraphAreaEnum.Header, False)
+                    .cmGraphObject.ShowContextMenu(.GRA_Data, New Drawing.Point(100, 100))
+                    Assert.Equal("My Gradelines", .txtGr.Text)
+                    Assert.True(.pnlText.Visible)
+                    Assert.False(.pnlScale.Visible)
+                    CType(GetType(C1.Win.C1Command.C1CommandMenu).GetField("mStrip", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(.cmGraphObject), ToolStripDropDown).Close()
+                End With
             End Sub)
     End Sub
 
