@@ -31,7 +31,7 @@ Friend Class OutputPreferenceForm
         End With
     End Sub
 
-    ' The parameters this edition offers (a DisplayStatus of 0 or more): those shown, checked and in
+    ' The parameters this edition offers (a DisplayStatus of 0 or more, a name): those shown, checked and in
     ' their display order, then the others with their default units.
     Private Sub LoadParams(ByVal List As CheckedListBox, ByVal Params() As COutputParam, ByVal Order() As OutputDisplayStruct, ByVal NumUsed As Integer, ByVal IDs As List(Of Integer), ByVal UnitNames As List(Of String))
         Dim i As Integer
@@ -40,7 +40,7 @@ Friend Class OutputPreferenceForm
             UnitNames.Add(Order(i).OutputDisplayUnits)
         Next i
         For i = 1 To UBound(Params)
-            If Params(i) IsNot Nothing AndAlso Params(i).DisplayStatus >= 0 AndAlso Not IDs.Contains(i) Then
+            If Params(i) IsNot Nothing AndAlso Params(i).DisplayStatus >= 0 AndAlso Len(Params(i).OutputCtrlName) > 0 AndAlso Not IDs.Contains(i) Then
                 IDs.Add(i)
                 UnitNames.Add(If(Params(i).UsesUnits, UNITS.GetDefaultUnits(Params(i).UnitType, ParameterData.UnitSystem), "None"))
             End If

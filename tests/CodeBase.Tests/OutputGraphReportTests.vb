@@ -144,11 +144,19 @@ Public Class OutputGraphReportTests
                 Dim Item As List(Of Drawing.Point) = (From X In Enumerable.Range(0, Chart.Width) From Y In Enumerable.Range(0, Chart.Height \ 2).Select(Function(i) 2 * i)
                                                       Let P = New Drawing.Point(X, Y) Where Chart.CalcHitInfo(P).HitTest = DevExpress.XtraCharts.ChartHitTest.Legend AndAlso SeriesAt(P) IsNot Nothing Select P).ToList()
                 Dim Series As DevExpress.XtraCharts.Series = SeriesAt(Item(0))
-                Dim Press = Sub(P As Drawing.Point) GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Chart, {New MouseEventArgs(MouseButtons.Left, 1, P.X, P.Y, 0)})
+                ' A press and its release, as a click of the mouse gives them.
+                Dim Press = Sub(P As Drawing.Point)
+                                For Each Name As String In {"OnMouseDown", "OnMouseUp"}
+                                    GetType(Control).GetMethod(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Chart, {New MouseEventArgs(MouseButtons.Left, 1, P.X, P.Y, 0)})
+                                Next
+                            End Sub
                 Press(Item.Where(Function(P) SeriesAt(P) Is Series).Last())
                 Assert.True(Series.CheckedInLegend)
                 Press(Item(0))
                 Assert.False(Series.CheckedInLegend)
+                ' The press focused the chart (as a click does); the workspace takes the focus back.
+                CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMWorkspace)
+                CodeBase.GlobalMod.FORMWorkspace.Focus()
             End Sub)
     End Sub
 
