@@ -126,13 +126,13 @@ Partial Module COMMON
     End Function
 
     ''' <summary>
-    ''' Opens a file or a web page (Flag 1) with the program the system has for it; with Wait
-    ''' the call returns when that program ends. False when there is nothing to open or it could
-    ''' not be opened.
+    ''' Opens a file, or a web or mail address (any target with Flag 1), with the program the
+    ''' system has for it; with Wait the call returns when that program ends. False when there is
+    ''' nothing to open or it could not be opened.
     ''' </summary>
     Public Function LaunchApp(ByVal Target As String, Optional ByVal Flag As Integer = 0, Optional ByVal Wait As Boolean = False, Optional ByVal Arguments As String = Nothing) As Boolean
         If CommonStrings.EmptyString(Target) Then Return False
-        If Flag <> 1 And Not IO.File.Exists(Target) Then
+        If Flag <> 1 And Not (Target Like "*://*" Or Target Like "mailto:*") And Not IO.File.Exists(Target) Then
             MsgBox("The file " & Target & " could not be found.", MsgBoxStyle.Exclamation)
             Return False
         End If

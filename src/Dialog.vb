@@ -1886,7 +1886,7 @@ NextGeneralInfo:
         ' 2. Change the name of the current scenario & project info
         savescenarioID = (Len(FORMMDI.CMDialogSave.FileName))
         ProjectPathName = FORMMDI.CMDialogSave.FileName
-        ProjectName = RightX(FORMMDI.CMDialogSave.FileName, InStrRev(FORMMDI.CMDialogSave.FileName, "\"))
+        ProjectName = RightX(FORMMDI.CMDialogSave.FileName, Math.Max(InStrRev(FORMMDI.CMDialogSave.FileName, "\"), InStrRev(FORMMDI.CMDialogSave.FileName, "/")))
 
         ' Save the new project
         COMPDATA.GeneralPref.NumBackups = -COMPDATA.GeneralPref.NumBackups
@@ -2394,6 +2394,8 @@ NextGeneralInfo:
         Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
         ' Set before reading so that a freshly opened model does not ask to be saved.
         ModelSavedFlag = True
+        ' The output file of the model opened before is not this model's.
+        OutputFilePathName = ""
         If Not ErrorTrap Then On Error GoTo 0
         FORMWorkspace.DiagramWS.RENVEVIAClear()
         OpenBuildFile(ErrorFlag)

@@ -108,7 +108,7 @@ Partial Friend Class MDI_Form
         ln: Select Case mnu_item.Name
                 ''NEW MAIN MENU BAR
 
-            Case CType(FORMMenus.tb_File, C1.Win.C1Command.C1Command).Name
+            Case CType(FORMMenus.tb_File, C1.Win.C1Command.C1Command).Name, FORMMenus.ts_File.Name
                 FORMMDI.MNU_File()
             Case CType(FORMMenus.tb_File_new, C1.Win.C1Command.C1Command).Name
                 FORMMDI.MNU_FileNew()

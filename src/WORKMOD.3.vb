@@ -124,6 +124,7 @@ Partial Module WORKMOD
         FORMWorkspace.UndoFlag = editEnum.EditNone
 
         FORMWorkspace.DiagramWS.RENVEVIAClear()
+        PrinterMod.PrintPageConfigsInitialize(True)
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default 'reset mouse pointer
         ToolboxLabelStyle = TOOLBOXLabelStyleType.TOOLBOXstyleAbbrev
         ' A reset project starts as saved, with no previous pipe tag and no link colouring.

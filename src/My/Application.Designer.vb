@@ -3,8 +3,8 @@ Option Explicit On
 
 Namespace My
 
-    ' The program's start: StartForm's Load sets the program up, shows MDI_Form and closes itself,
-    ' so the application goes on while any form is open.
+    ' The program's start: StartForm's Load sets the program up, shows MDI_Form and closes itself;
+    ' MDI_Form is then the main form, and the application ends when it closes.
     Partial Friend Class MyApplication
 
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()>
@@ -13,12 +13,13 @@ Namespace My
             Me.IsSingleInstance = False
             Me.EnableVisualStyles = True
             Me.SaveMySettingsOnExit = True
-            Me.ShutdownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterAllFormsClose
+            Me.ShutdownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses
         End Sub
 
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()>
         Protected Overrides Sub OnCreateMainForm()
             Me.MainForm = Global.CodeBase.StartForm
+            AddHandler Me.MainForm.FormClosed, Sub() Me.MainForm = Global.CodeBase.GlobalMod.FORMMDI
         End Sub
     End Class
 

@@ -238,6 +238,7 @@ Namespace Northwoods.Go
         Public Property SecondarySelectionColor As Color = Color.Cyan
         Public Property SelectInRectangleStyle As GoPickInRectangleStyle = GoPickInRectangleStyle.SelectableOnlyContained
         Public Property PrintScale As Single = 1
+        Private Const PrintDpi As Single = 200
 
         Public ReadOnly Property MouseDownTools As New List(Of GoTool)
         Public ReadOnly Property MouseMoveTools As New List(Of GoTool)
@@ -995,14 +996,18 @@ Namespace Northwoods.Go
             Dim vpmax As Integer = Math.Max(1, CInt(Math.Ceiling(size.Height / ph)))
             Dim hp As Integer = mPrintPage Mod hpmax, vp As Integer = mPrintPage \ hpmax
             Dim g As Graphics = e.Graphics
-            Dim state As GraphicsState = g.Save()
-            g.SetClip(mb)
-            g.TranslateTransform(mb.X, mb.Y)
-            g.ScaleTransform(sc, sc)
             Dim clip As New RectangleF(tl.X + hp * pw, tl.Y + vp * ph, pw, ph)
-            g.TranslateTransform(-clip.X, -clip.Y)
-            PrintView(g, clip)
-            g.Restore(state)
+            ' The page is drawn into a picture at PrintDpi (1/100 inch to the page unit), then printed:
+            ' Mono's printer graphics places text away from the shapes drawn with it.
+            Using bmp As New Bitmap(Math.Max(1, CInt(mb.Width * PrintDpi / 100)), Math.Max(1, CInt(mb.Height * PrintDpi / 100)))
+                bmp.SetResolution(PrintDpi, PrintDpi)
+                Using pg As Graphics = Graphics.FromImage(bmp)
+                    pg.ScaleTransform(sc * PrintDpi / 100, sc * PrintDpi / 100)
+                    pg.TranslateTransform(-clip.X, -clip.Y)
+                    PrintView(pg, clip)
+                End Using
+                g.DrawImage(bmp, mb)
+            End Using
             PrintDecoration(g, e, hp, hpmax, vp, vpmax)
             mPrintPage += 1
             e.HasMorePages = Not e.Cancel AndAlso mPrintPage < hpmax * vpmax
