@@ -33,6 +33,15 @@ Public Class FileExitTests
         Return Found
     End Function
 
+    ' The session's thread answers the display's requests meanwhile (it may own the clipboard,
+    ' which the program reads as it starts).
+    Private Shared Sub Pump(ByVal Seconds As Integer)
+        For i As Integer = 1 To Seconds * 10
+            Application.DoEvents()
+            Threading.Thread.Sleep(100)
+        Next
+    End Sub
+
     ' The program started as its users start it, its main window closed as the window manager
     ' closes it: the process ends.
     <Fact>
@@ -51,23 +60,30 @@ Public Class FileExitTests
         Info.EnvironmentVariables("XDG_CONFIG_HOME") = Config
         Using Program As Process = Process.Start(Info)
             Try
-                Dim Window As IntPtr = IntPtr.Zero
-                Dim Waited As Integer
-                Do While Window = IntPtr.Zero And Waited < 120
-                    Threading.Thread.Sleep(1000)
-                    Waited += 1
-                    Window = MainWindows(Display).Except(Before).FirstOrDefault()
-                Loop
-                Assert.NotEqual(IntPtr.Zero, Window)
-                Threading.Thread.Sleep(3000)
-                ' WM_PROTOCOLS with WM_DELETE_WINDOW, as a ClientMessage (33) of 32-bit format.
-                Dim XEvent(23) As Long
-                XEvent(0) = 33 : XEvent(3) = Display.ToInt64() : XEvent(4) = Window.ToInt64()
-                XEvent(5) = XInternAtom(Display, "WM_PROTOCOLS", False).ToInt64() : XEvent(6) = 32
-                XEvent(7) = XInternAtom(Display, "WM_DELETE_WINDOW", False).ToInt64()
-                XSendEvent(Display, Window, False, IntPtr.Zero, XEvent)
-                XFlush(Display)
-                Assert.True(Program.WaitForExit(60000), "The program still runs after its main window closed.")
+                mSession.Run(
+                    Sub()
+                        Dim Window As IntPtr = IntPtr.Zero
+                        Dim Waited As Integer
+                        Do While Window = IntPtr.Zero And Waited < 120
+                            Pump(1)
+                            Waited += 1
+                            Window = MainWindows(Display).Except(Before).FirstOrDefault()
+                        Loop
+                        Assert.NotEqual(IntPtr.Zero, Window)
+                        Pump(3)
+                        ' WM_PROTOCOLS with WM_DELETE_WINDOW, as a ClientMessage (33) of 32-bit format.
+                        Dim XEvent(23) As Long
+                        XEvent(0) = 33 : XEvent(3) = Display.ToInt64() : XEvent(4) = Window.ToInt64()
+                        XEvent(5) = XInternAtom(Display, "WM_PROTOCOLS", False).ToInt64() : XEvent(6) = 32
+                        XEvent(7) = XInternAtom(Display, "WM_DELETE_WINDOW", False).ToInt64()
+                        XSendEvent(Display, Window, False, IntPtr.Zero, XEvent)
+                        XFlush(Display)
+                        For i As Integer = 1 To 60
+                            If Program.HasExited Then Exit For
+                            Pump(1)
+                        Next
+                        Assert.True(Program.HasExited, "The program still runs after its main window closed.")
+                    End Sub, 240)
             Finally
                 If Not Program.HasExited Then Program.Kill()
             End Try
