@@ -124,11 +124,22 @@ Public Class FileExitTests
             End Sub)
     End Sub
 
-    ' Analysis > Run Model with the output written to a file after the run (the session closes the
-    ' progress window as the run ends).
+    ' Analysis > Run Model with the output written to a file after the run; the progress window is
+    ' answered here (closed early by the session, it would cancel the run): View Output once complete.
     Private Sub RunToFile()
         CodeBase.COMPDATA.OutputData.OutputToFile = 1
-        CodeBase.GlobalMod.FORMMDI.MNU_AnalysisRun()
+        Dim Answer As EventHandler = Sub()
+                                         Dim Progress As CodeBase.IterateForm = CodeBase.GlobalMod.FORMIterate
+                                         If Progress IsNot Nothing AndAlso Progress.Visible AndAlso Progress.Text = "Solution Progress - Complete" Then Progress.BTN_ViewOutput.PerformClick()
+                                     End Sub
+        ProgramSession.Answering = GetType(CodeBase.IterateForm)
+        AddHandler Application.Idle, Answer
+        Try
+            CodeBase.GlobalMod.FORMMDI.MNU_AnalysisRun()
+        Finally
+            RemoveHandler Application.Idle, Answer
+            ProgramSession.Answering = Nothing
+        End Try
     End Sub
 
     ' With the output written to a file after each run, a second model opened and run writes its
