@@ -766,6 +766,10 @@ Namespace DevExpress.XtraBars.Docking2010.Views.Tabbed
         Friend Overrides Sub RemovePage(ByVal doc As BaseDocument)
             Dim d As Document = TryCast(doc, Document)
             If d Is Nothing OrElse d.Group Is Nothing OrElse d.Page Is Nothing Then Exit Sub
+            ' Mono moves the focus out of a removed page before it mends its selected index (the row's
+            ' Enter then reads a page past its last): the row takes the focus first.
+            Dim Holder As IContainerControl = d.Group.Tabs.GetContainerControl()
+            If Holder IsNot Nothing AndAlso d.Page.Contains(Holder.ActiveControl) Then d.Group.Tabs.Select()
             If d.Group.Tabs.TabPages.Contains(d.Page) Then d.Group.Tabs.TabPages.Remove(d.Page)
         End Sub
 

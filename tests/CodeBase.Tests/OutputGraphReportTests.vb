@@ -154,9 +154,6 @@ Public Class OutputGraphReportTests
                 Assert.True(Series.CheckedInLegend)
                 Press(Item(0))
                 Assert.False(Series.CheckedInLegend)
-                ' The press focused the chart (as a click does); the workspace takes the focus back.
-                CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMWorkspace)
-                CodeBase.GlobalMod.FORMWorkspace.Focus()
             End Sub)
     End Sub
 
