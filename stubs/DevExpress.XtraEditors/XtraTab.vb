@@ -143,9 +143,7 @@ Namespace DevExpress.XtraTab
 
         Public Property SelectedTabPage As XtraTabPage
             Get
-                ' Mono's tab control can keep an index past its last page after pages were hidden; that is no page.
-                If MyBase.SelectedIndex < 0 OrElse MyBase.SelectedIndex >= MyBase.TabCount Then Return Nothing
-                Return TryCast(MyBase.TabPages(MyBase.SelectedIndex), XtraTabPage)
+                Return TryCast(MyBase.SelectedTab, XtraTabPage)
             End Get
             Set(value As XtraTabPage)
                 If value IsNot Nothing AndAlso MyBase.TabPages.Contains(value) Then MyBase.SelectedTab = value
@@ -165,14 +163,14 @@ Namespace DevExpress.XtraTab
         Friend Sub SyncPages()
             If mSyncing Then Return
             mSyncing = True
-            Dim selected As TabPage = SelectedTabPage
+            Dim selected As TabPage = MyBase.SelectedTab
             Try
                 Dim shown As New List(Of TabPage)
                 For Each p As XtraTabPage In mPages
                     If p.PageVisible Then shown.Add(p)
                 Next
                 ' A page about to be hidden is first left for one that stays shown.
-                If SelectedTabPage IsNot Nothing AndAlso Not shown.Contains(SelectedTabPage) AndAlso shown.Count > 0 AndAlso MyBase.TabPages.Contains(shown(0)) Then
+                If MyBase.SelectedTab IsNot Nothing AndAlso Not shown.Contains(MyBase.SelectedTab) AndAlso shown.Count > 0 AndAlso MyBase.TabPages.Contains(shown(0)) Then
                     MyBase.SelectedTab = shown(0)
                 End If
                 For Each p As TabPage In MyBase.TabPages.Cast(Of TabPage).ToArray()
@@ -188,7 +186,7 @@ Namespace DevExpress.XtraTab
             Finally
                 mSyncing = False
             End Try
-            If SelectedTabPage IsNot selected AndAlso Not mInitializing Then RaiseEvent SelectedPageChanged(Me, EventArgs.Empty)
+            If MyBase.SelectedTab IsNot selected AndAlso Not mInitializing Then RaiseEvent SelectedPageChanged(Me, EventArgs.Empty)
         End Sub
 
         Protected Overrides Sub OnControlAdded(ByVal e As ControlEventArgs)
