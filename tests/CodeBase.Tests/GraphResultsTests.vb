@@ -13,31 +13,12 @@ Public Class GraphResultsTests
         mSession = Session
     End Sub
 
-    ' Opens a test model (SimpleNetwork.psm unless named) as File > Open does, the last model
-    ' cleared first, and runs it as Analysis > Run Model does, leaving by View Graphs.
-    Private Sub OpenAndRun(Optional ByVal Model As String = "SimpleNetwork")
-        ' The main window as large as the screen, as it starts maximized (Mono, with no window manager,
-        ' leaves it small, and showing the graph pane again in it then never ends).
-        CodeBase.GlobalMod.FORMMDI.Bounds = New Drawing.Rectangle(0, 0, 1600, 1000)
-        CodeBase.WORKMOD.ClearModelObjects()
-        CodeBase.GRAPHICS.ClearOutputWindows(False, False, False, False, False)
-        CodeBase.WORKMOD.InitializeProjectObjects()
-        mSession.OpenModel(Model)
-        CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
-        CodeBase.GlobalMod.FORMIterate.Show()
-        Application.DoEvents()
-        Assert.True(CodeBase.GlobalMod.FORMIterate.BTN_ViewGraphs.Enabled, CodeBase.GlobalMod.FORMIterate.Text)
-        CodeBase.GlobalMod.FORMIterate.BTN_ViewGraphs.PerformClick()
-        CodeBase.GlobalMod.FORMIterate.Close()
-        CodeBase.OUTPUT.ArrangeFormOutput()
-    End Sub
-
     ' The first profile parameter along both pipes: one series, a point at each pipe end.
     <Fact>
     Public Sub AProfileAlongThePipesIsDrawnWithAPointAtEachPipeEnd()
         mSession.Run(
             Sub()
-                OpenAndRun()
+                mSession.OpenAndRun()
                 Dim DialogsBefore As Integer = mSession.DialogsShown.Count
                 CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
                 Application.DoEvents()
@@ -65,7 +46,7 @@ Public Class GraphResultsTests
     Public Sub AStaticPressureProfileIsDrawnAgainFromTheGraphsOwnPipes()
         mSession.Run(
             Sub()
-                OpenAndRun()
+                mSession.OpenAndRun()
                 CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
                 Application.DoEvents()
                 With CodeBase.GlobalMod.FORMGraphData
@@ -96,7 +77,7 @@ Public Class GraphResultsTests
     Public Sub TheGradelinesAreDrawnAlongThePipesTheAllButtonChecks()
         mSession.Run(
             Sub()
-                OpenAndRun()
+                mSession.OpenAndRun()
                 CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
                 Application.DoEvents()
                 With CodeBase.GlobalMod.FORMGraphData
@@ -118,7 +99,7 @@ Public Class GraphResultsTests
         mSession.Run(
             Sub()
                 For Each Model As String In {"SimpleNetwork", "PumpNetwork", "SimpleNetwork"}
-                    OpenAndRun(Model)
+                    mSession.OpenAndRun(Model)
                     CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
                     Application.DoEvents()
                     With CodeBase.GlobalMod.FORMGraphData
@@ -140,7 +121,7 @@ Public Class GraphResultsTests
     Public Sub TheVisualReportLabelsThePipesWithTheChosenOutput()
         mSession.Run(
             Sub()
-                OpenAndRun()
+                mSession.OpenAndRun()
                 Dim Grid As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRD_PipeOutput
                 Dim JGrid As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRDLST_JunctionOutput(0)
                 Dim Col As Integer = Enumerable.Range(0, Grid.Cols).First(Function(C) Grid.TextMatrix(0, C).StartsWith("dP Stag."))

@@ -15,17 +15,7 @@ Public Class OutputGraphReportTests
 
     ' Opens the model as File > Open does and runs it as Analysis > Run Model does.
     Private Sub OpenAndRun()
-        CodeBase.GlobalMod.FORMMDI.Bounds = New Drawing.Rectangle(0, 0, 1600, 1000)
-        CodeBase.WORKMOD.ClearModelObjects()
-        CodeBase.GRAPHICS.ClearOutputWindows(False, False, False, False, False)
-        CodeBase.WORKMOD.InitializeProjectObjects()
-        mSession.OpenModel("SimpleNetwork")
-        CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
-        CodeBase.GlobalMod.FORMIterate.Show()
-        Application.DoEvents()
-        CodeBase.GlobalMod.FORMIterate.BTN_ViewGraphs.PerformClick()
-        CodeBase.GlobalMod.FORMIterate.Close()
-        CodeBase.OUTPUT.ArrangeFormOutput()
+        mSession.OpenAndRun()
         CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
         Application.DoEvents()
     End Sub

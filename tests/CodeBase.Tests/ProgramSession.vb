@@ -80,6 +80,25 @@ Public Class ProgramSession
         CodeBase.Dialog.OpenNamedBuildFile()
     End Sub
 
+    ' Opens a test model (SimpleNetwork.psm unless named) as File > Open does, the last model
+    ' cleared first, and runs it as Analysis > Run Model does, leaving by View Graphs.
+    Public Sub OpenAndRun(Optional ByVal Model As String = "SimpleNetwork")
+        ' The main window as large as the screen, as it starts maximized (Mono, with no window manager,
+        ' leaves it small, and showing the graph pane again in it then never ends).
+        CodeBase.GlobalMod.FORMMDI.Bounds = New Drawing.Rectangle(0, 0, 1600, 1000)
+        CodeBase.WORKMOD.ClearModelObjects()
+        CodeBase.GRAPHICS.ClearOutputWindows(False, False, False, False, False)
+        CodeBase.WORKMOD.InitializeProjectObjects()
+        OpenModel(Model)
+        CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
+        CodeBase.GlobalMod.FORMIterate.Show()
+        Application.DoEvents()
+        Assert.True(CodeBase.GlobalMod.FORMIterate.BTN_ViewGraphs.Enabled, CodeBase.GlobalMod.FORMIterate.Text)
+        CodeBase.GlobalMod.FORMIterate.BTN_ViewGraphs.PerformClick()
+        CodeBase.GlobalMod.FORMIterate.Close()
+        CodeBase.OUTPUT.ArrangeFormOutput()
+    End Sub
+
     ' The kind of window a test is answering itself (SettingsWindowsTests.OpenWindow): left to it.
     Friend Shared Answering As Type
 
