@@ -80,7 +80,7 @@ Friend Class JunctionForm
     ''' MaxFlow.
     ''' </summary>
     Protected Sub AddCurveEntries(ByVal YCaption As String, ByVal C() As Single, ByVal MaxFlow As Single, ByVal FlowUnitType As Integer, ByVal FlowUnits As String, ByVal YUnitType As Integer, ByVal YUnits As String)
-        Dim Flows As String = "", Ys As String = ""
+        Dim Flows As String = ""
         Dim i, Order As Integer
         For i = 0 To UBound(C)
             If C(i) <> 0 Then Order = i
@@ -88,12 +88,21 @@ Friend Class JunctionForm
         For i = 0 To 4
             If MaxFlow <= 0 Then Exit For
             Flows = Flows & If(i > 0, ", ", "") & ToSTR(MaxFlow * i / 4)
-            Ys = Ys & If(i > 0, ", ", "") & ToSTR(GetPolyValue(MaxFlow * i / 4, C, UBound(C)))
         Next i
         AddCurveList("Curve Flows", Flows, FlowUnitType, FlowUnits)
-        AddCurveList(YCaption, Ys, YUnitType, YUnits)
+        AddCurveList(YCaption, CurvePoints(C, MaxFlow), YUnitType, YUnits)
         AddChoice("Curve Fit Order", {"1", "2", "3", "4"}, If(Order < 1, 2, Order), {1, 2, 3, 4})
     End Sub
+
+    ' The values of the curve of constants C at the five curve flows from no flow to MaxFlow,
+    ' separated by commas ("" without a largest flow).
+    Protected Function CurvePoints(ByVal C() As Single, ByVal MaxFlow As Single) As String
+        Dim i As Integer
+        CurvePoints = ""
+        For i = 0 To If(MaxFlow > 0, 4, -1)
+            CurvePoints = CurvePoints & If(i > 0, ", ", "") & ToSTR(GetPolyValue(MaxFlow * i / 4, C, UBound(C)))
+        Next i
+    End Function
 
     ' A list of numbers with units of UnitType, showing Units, else the preferred units (chosen
     ' once the list is on the window, which would reset it).

@@ -68,11 +68,8 @@ Friend Class PumpForm
                         For i = 0 To 4
                             EffParm(i) = .EffCurveFitConstant(i) : NPSHParm(i) = .NPSHCurveFitConstant(i)
                         Next i
-                        For i = 0 To 4
-                            If MaxFlow <= 0 Then Exit For
-                            If .EfficiencyDataExists Then Effs = Effs & If(i > 0, ", ", "") & ToSTR(GetPolyValue(MaxFlow * i / 4, EffParm, 4))
-                            If .NPSHDataExists Then NPSHs = NPSHs & If(i > 0, ", ", "") & ToSTR(GetPolyValue(MaxFlow * i / 4, NPSHParm, 4))
-                        Next i
+                        If .EfficiencyDataExists Then Effs = CurvePoints(EffParm, MaxFlow)
+                        If .NPSHDataExists Then NPSHs = CurvePoints(NPSHParm, MaxFlow)
                     End If
                 End With
             End If
