@@ -139,8 +139,8 @@ Friend Class PipeForm
                 .ClearAllLengthSegments()
                 .AddLengthSegment(EntryValue("Length"), EndElev)
             End If
-            .IDUnits = EntryUnits("Inner Diameter")
             .ID = EntryValue("Inner Diameter")
+            .IDUnits = EntryUnits("Inner Diameter")
             ' Roughness kept in other than length units is written back only when changed here.
             If EntryText("Roughness") <> OriginalRoughness Or (UnitsExist(OriginalRoughnessUnits) And EntryUnits("Roughness") <> OriginalRoughnessUnits) Then
                 .RoughnessUnits = EntryUnits("Roughness")

@@ -53,6 +53,30 @@ Public Class PipeWindowTests
             End Sub)
     End Sub
 
+    ' A pipe just drawn on a new model given a 2 inch inner diameter and no material keeps it
+    ' (1/6 ft) and shows it again.
+    <Fact>
+    Public Sub AnInnerDiameterEnteredWithoutAMaterialIsKeptAtTheFirstEntry()
+        mSession.Run(
+            Sub()
+                CodeBase.GlobalMod.ModelSavedFlag = True
+                CodeBase.GlobalMod.FORMMDI.MNU_FileNew()
+                GetType(CodeBase.WorkspaceForm).GetMethod("AddPipeFromToolbox", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(CodeBase.GlobalMod.FORMWorkspace, New Object() {New PointF(96, 288), New PointF(288, 288)})
+                Dim Shown As String = ""
+                OpenPipe(Sub(F)
+                             CodeBase.CommonControls.Change_ComboBox_ListIndex(JunctionWindowTests.UnitsOf(F, "Inner Diameter"), "inches")
+                             JunctionWindowTests.Entry(F, "Inner Diameter").Text = "2"
+                             F.BTN_OK.PerformClick()
+                         End Sub)
+                Assert.Equal(1 / 6, CodeBase.GlobalMod.PipeObj(1).IDFeet, 5)
+                OpenPipe(Sub(F)
+                             Shown = JunctionWindowTests.Entry(F, "Inner Diameter").Text & " " & JunctionWindowTests.UnitsOf(F, "Inner Diameter").Text
+                             F.BTN_Cancel.PerformClick()
+                         End Sub)
+                Assert.Equal("2 inches", Shown)
+            End Sub)
+    End Sub
+
     ' An additional K and a design alert set entered are kept in the pipe's loss list and alerts.
     <Fact>
     Public Sub AnAdditionalKAndADesignAlertSetAreKeptByThePipe()
