@@ -95,6 +95,19 @@ Partial Module COMMON
             If Startup.OPT_O1_Water.Checked Then
                 COMPDATA.SystemData.Temperature = CSingle(Startup.TXT_O1_Temperature.Text, False, False)
                 COMPDATA.SystemData.TemperatureUnits = Startup.CMB_O1_TemperatureUnits.Text
+                ' The standard water's properties at that temperature, in the preferred units, as
+                ' System Properties' OK keeps them.
+                With COMPDATA.SystemData
+                    CUSTOM.SetUpCustomFluidData(.ProjectFluid(1).FluidName, .ProjectFluid(1), 0, i)
+                    Dim T As Single = ConvertTemperature(.Temperature, .TemperatureUnits, .ProjectFluid(1).TemperatureUnits)
+                    .DensityUnits = COMPDATA.ParameterData.PreferredUnits(UnitTypeEnum.UnitType_Density)
+                    .Density = .ProjectFluid(1).GetDensityValue(T, False) * Convert_To_lbm_ft3(.ProjectFluid(1).DensityUnits) * Convert_From_lbm_ft3(.DensityUnits)
+                    .ViscosityUnits = COMPDATA.ParameterData.PreferredUnits(UnitTypeEnum.UnitType_Viscosity)
+                    .Viscosity = .ProjectFluid(1).GetViscosityValue(T, False) * Convert_To_lbm_p_sec_ft(.ProjectFluid(1).ViscosityUnits) * Convert_From_lbm_p_sec_ft(.ViscosityUnits)
+                    .VaporPressureUnits = COMPDATA.ParameterData.PreferredUnits(UnitTypeEnum.UnitType_Pressure)
+                    .VaporPressure = ConvertPressure(.ProjectFluid(1).GetVaporPressureValue(T), .ProjectFluid(1).VaporPressureUnits, .VaporPressureUnits, -1)
+                End With
+                FORMMDI(2) = FLUID.IsFluidAllDefined()
             End If
         ElseIf Len(Startup.FileToOpen) > 0 Then
             ProjectPathName = Startup.FileToOpen

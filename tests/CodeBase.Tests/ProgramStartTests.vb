@@ -22,4 +22,37 @@ Public Class ProgramStartTests
         Assert.Empty(mSession.StartDialogs)
     End Sub
 
+    ' The start-up dialog's standard water at 60 deg. F, US units: the fluid is defined (ticked in
+    ' the check list), by hand from the database's curves at 15.556 deg. C 999.00 kg/m3 =
+    ' 62.366 lbm/ft3, 1.1353 cP, 1.7758 kPa = 0.2576 psia.
+    <Fact>
+    Public Sub TheStartUpDialogsStandardWaterDefinesTheFluid()
+        mSession.Run(
+            Sub()
+                Try
+                    CodeBase.GlobalMod.ModelSavedFlag = True
+                    CodeBase.GlobalMod.FORMMDI.MNU_FileNew()
+                    CodeBase.COMPDATA.DatabaseObj(1).FileName = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(CodeBase.StartForm).Assembly.Location), "Fluids.dat")
+                    CodeBase.CUSTOM.ReadCustomFluids()
+                    CodeBase.COMPDATA.GeneralPref.ShowStartUpWindow = True
+                    SettingsWindowsTests.OpenWindow(Of CodeBase.PSIMStartupForm)(AddressOf CodeBase.COMMON.SetupPSIM,
+                        Sub(F)
+                            F.OPT_O1_UnitSystem_BothUS.Checked = True
+                            F.OPT_O1_Water.Checked = True
+                            F.TXT_O1_Temperature.Text = "60"
+                            F.BTN_O1_BuildModel.PerformClick()
+                        End Sub)
+                Finally
+                    CodeBase.COMPDATA.GeneralPref.ShowStartUpWindow = False
+                End Try
+                Assert.True(CodeBase.GlobalMod.FORMMDI.CheckList_Status(2))
+                With CodeBase.COMPDATA.SystemData
+                    Assert.Equal("lbm/ft3/cP/psia", .DensityUnits & "/" & .ViscosityUnits & "/" & .VaporPressureUnits)
+                    Assert.Equal(62.366, .Density, 3)
+                    Assert.Equal(1.1353, .Viscosity, 4)
+                    Assert.Equal(0.2576, .VaporPressure, 4)
+                End With
+            End Sub)
+    End Sub
+
 End Class
