@@ -1128,7 +1128,7 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum JuncSpecialConditionEnum
-        JuncFCV_FullyOpen = 0
+        JuncFCV_FullyOpen = 2
         JuncPRV_FullyClosed = 1
     End Enum
 

@@ -19,6 +19,7 @@ Friend Class PumpForm
             AddValue("Submerged Pump Pressure", .SubmergedPumpPressure, .SubmergedPumpPressureUnits, UnitTypeEnum.UnitType_Pressure)
             AddCheck("Integral Check Valve", .IntegralCheckValve)
         End With
+        EnableNominalEntries()
     End Sub
 
     ' Control types 1 and 2 set a volumetric or mass flow, 3 and 5 a head, 4 and 6 a pressure.
@@ -38,6 +39,16 @@ Friend Class PumpForm
 
     Private Sub PumpType_Changed(ByVal sender As Object, ByVal e As EventArgs)
         SetEntryUnitType("Design Flow or Fixed Value", FixedUnitType(EntryChoice("Pump Model")))
+        EnableNominalEntries()
+    End Sub
+
+    ' The nominal efficiency and NPSH required stand in for the curves of a pump that has none, so
+    ' they are offered for the pump models other than the pump curve.
+    Private Sub EnableNominalEntries()
+        For Each Caption As String In {"Nominal Efficiency", "Nominal NPSH Required"}
+            EntryEdit(Caption).Enabled = EntryChoice("Pump Model") <> 0
+            EntryUnitsCombo(Caption).Enabled = EntryChoice("Pump Model") <> 0
+        Next
     End Sub
 
     Private Sub Control_Changed(ByVal sender As Object, ByVal e As EventArgs)

@@ -37,6 +37,19 @@ Public Class PumpEfficiencyNpshTests
         Return F.TBL_Data.GetControlFromPosition(Col, F.TBL_Data.GetRow(Label))
     End Function
 
+    ' Runs the model as Analysis > Run Model and View Output do: the pump summary's value under a
+    ' heading.
+    Private Shared Function RunModel() As Func(Of String, Double)
+        CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
+        CodeBase.GlobalMod.FORMIterate.Show()
+        Application.DoEvents()
+        CodeBase.GlobalMod.FORMIterate.BTN_ViewOutput.PerformClick()
+        CodeBase.GlobalMod.FORMIterate.Close()
+        CodeBase.OUTPUT.ArrangeFormOutput()
+        Dim Pumps As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRDLST_Summary(CodeBase.OutputForm.summarygridEnum.summarygridPump)
+        Return Function(Header) CDbl(Pumps.TextMatrix(1, Enumerable.Range(0, Pumps.Cols).First(Function(C) Pumps.TextMatrix(0, C).StartsWith(Header))))
+    End Function
+
     ' PumpNetwork.psm's pump given its curve H = 120 - 0.005 Q^2 (feet, gal/min) again, the
     ' efficiency 1.6 Q - 0.008 Q^2 (percent) and the NPSH required 2 + 0.0004 Q^2 (feet) as four
     ' points each. It runs at 87.63 gal/min and 81.61 ft (see PumpSolveTests), so by hand:
@@ -61,14 +74,7 @@ Public Class PumpEfficiencyNpshTests
                 CodeBase.GlobalMod.ProjectPathName = FileName
                 CodeBase.Dialog.OpenNamedBuildFile()
 
-                CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
-                CodeBase.GlobalMod.FORMIterate.Show()
-                Application.DoEvents()
-                CodeBase.GlobalMod.FORMIterate.BTN_ViewOutput.PerformClick()
-                CodeBase.GlobalMod.FORMIterate.Close()
-                CodeBase.OUTPUT.ArrangeFormOutput()
-                Dim Pumps As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRDLST_Summary(CodeBase.OutputForm.summarygridEnum.summarygridPump)
-                Dim Cell As Func(Of String, Double) = Function(Header) CDbl(Pumps.TextMatrix(1, Enumerable.Range(0, Pumps.Cols).First(Function(C) Pumps.TextMatrix(0, C).StartsWith(Header))))
+                Dim Cell As Func(Of String, Double) = RunModel()
                 Assert.Equal(87.63, Cell("Vol." & vbCrLf & "Flow"), 0.05)
                 Assert.Equal(78.78, Cell("Overall" & vbCrLf & "Efficiency"), 0.02)
                 Assert.Equal(2.291, Cell("Overall" & vbCrLf & "Power"), 0.005)
@@ -80,6 +86,39 @@ Public Class PumpEfficiencyNpshTests
                              F.BTN_Cancel.PerformClick()
                          End Sub)
                 Assert.Equal("0, 48.75, 75, 78.75, 60 / 2, 2.5625, 4.25, 7.0625, 11", Shown)
+            End Sub)
+    End Sub
+
+    ' PumpNetwork.psm's pump made a fixed flow pump of 100 gal/min with a nominal efficiency of 65 %
+    ' and NPSH required of 10 ft. By hand: 13.881 lbm/s at 10.21 ft/s, Re 160,700, f 0.02095,
+    ' 20.372 ft lost in each pipe, so 50 + 40.744 = 90.744 ft of head and
+    ' 13.881 * 90.744 / 0.65 / 550 = 3.523 hp. They are offered for the fixed flow pump only, not
+    ' for the model's curve pump.
+    <Fact>
+    Public Sub AFixedFlowPumpsNominalEfficiencyAndNpshGiveItsPowerAndNpshRequired()
+        mSession.Run(
+            Sub()
+                mSession.OpenModel("PumpNetwork")
+                Dim Offered As String = ""
+                OpenPump(Sub(F)
+                             Offered = (Entry(F, "Nominal Efficiency").Enabled Or Entry(F, "Nominal NPSH Required", 2).Enabled) & "/"
+                             CType(Entry(F, "Pump Model"), ComboBox).SelectedIndex = 1
+                             Offered &= Entry(F, "Nominal Efficiency", 2).Enabled And Entry(F, "Nominal NPSH Required").Enabled
+                             CodeBase.CommonControls.Change_ComboBox_ListIndex(Entry(F, "Design Flow or Fixed Value", 2), "gal/min")
+                             Entry(F, "Design Flow or Fixed Value").Text = "100"
+                             CodeBase.CommonControls.Change_ComboBox_ListIndex(Entry(F, "Nominal Efficiency", 2), "Percent")
+                             Entry(F, "Nominal Efficiency").Text = "65"
+                             CodeBase.CommonControls.Change_ComboBox_ListIndex(Entry(F, "Nominal NPSH Required", 2), "feet")
+                             Entry(F, "Nominal NPSH Required").Text = "10"
+                             F.BTN_OK.PerformClick()
+                         End Sub)
+                Assert.Equal("False/True", Offered)
+                Dim Cell As Func(Of String, Double) = RunModel()
+                Assert.Equal(100.0, Cell("Vol." & vbCrLf & "Flow"), 0.01)
+                Assert.Equal(90.744, Cell("dH"), 0.03)
+                Assert.Equal(65.0, Cell("Overall" & vbCrLf & "Efficiency"), 0.01)
+                Assert.Equal(3.523, Cell("Overall" & vbCrLf & "Power"), 0.002)
+                Assert.Equal(10.0, Cell("NPSHR"), 0.001)
             End Sub)
     End Sub
 
