@@ -105,12 +105,13 @@ Friend Class JunctionForm
     End Function
 
     ' A list of numbers with units of UnitType, showing Units, else the preferred units (chosen
-    ' once the list is on the window, which would reset it).
+    ' once the list is on the window, which would reset it); a units change converts them.
     Protected Sub AddCurveList(ByVal Caption As String, ByVal Numbers As String, ByVal UnitType As Integer, ByVal Units As String)
         Dim Combo As New AFTComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
         LoadUnitsInCombo(Combo, UnitType)
         AddEntry(Caption, New TextBox With {.Text = Numbers}, Combo)
         If Not Change_ComboBox_ListIndex(Combo, Units) Then SelectPreferredUnits(Combo, UnitType)
+        ConvertWithUnits(Caption)
     End Sub
 
     ''' <summary>

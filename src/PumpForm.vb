@@ -88,6 +88,7 @@ Friend Class PumpForm
                             If(.PressureType = 1, UnitTypeEnum.UnitType_PressureLoss, UnitTypeEnum.UnitType_Length), .PressureUnits)
             AddCurveList("Curve Efficiencies", If(.PowerType = 0, Effs, ""), UnitTypeEnum.UnitType_Percent, .PowerUnits)
             AddText("Curve NPSH Required (head units)", NPSHs)
+            FollowUnits("Curve NPSH Required (head units)", "Curve Heads")
         End With
         Dim Graph As New Button With {.Text = "Show Curve"}
         AddHandler Graph.Click, AddressOf Graph_Click

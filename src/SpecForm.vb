@@ -23,6 +23,8 @@ Friend Class SpecForm
         Public Unset As Single
         Public Values() As Integer
         Public Numeric As Boolean
+        ' Lists of numbers kept in this entry's units (see FollowUnits).
+        Public Also As New List(Of Control)
     End Class
     Private Entries As New Dictionary(Of String, Entry)
 
@@ -76,23 +78,37 @@ Friend Class SpecForm
         If E.UnitsCombo IsNot Nothing Then
             If Not Change_ComboBox_ListIndex(E.UnitsCombo, Units) Then SelectPreferredUnits(E.UnitsCombo, UnitType)
             If UnitsExist(Units) Then E.Edit.Text = ToSTR(Value)
-            E.UnitsCombo.Tag = E.UnitsCombo.Text
-            AddHandler E.UnitsCombo.SelectedIndexChanged, Sub() ConvertEntry(E)
+            ConvertWithUnits(Caption)
         ElseIf Value <> Unset Then
             E.Edit.Text = ToSTR(Value)
         End If
     End Sub
 
-    ' A units change converts the number shown (the units list's Tag holds the units it is in),
-    ' as the program's own windows do; units of another kind leave it as it is.
+    ' A units change converts the numbers shown, one or a list separated by commas, and those of
+    ' the lists that follow its units (the units list's Tag holds the units they are in), as the
+    ' program's own windows do; units of another kind leave them as they are.
     Private Sub ConvertEntry(ByVal E As Entry)
         With E.UnitsCombo
-            If IsNumeric(E.Edit.Text) AndAlso UnitsExist(.Tag) AndAlso UnitsExist(.Text) AndAlso _
+            If UnitsExist(.Tag) AndAlso UnitsExist(.Text) AndAlso _
                GetUnitFamilyIndexFromUnitName(.Tag) = GetUnitFamilyIndexFromUnitName(.Text) Then
-                E.Edit.Text = ToSTR(CSng(ConvertValue(0, CDbl(E.Edit.Text), .Tag, .Text)))
+                For Each Edit As Control In E.Also.Prepend(E.Edit)
+                    Edit.Text = String.Join(", ", Split(Edit.Text, ",").Select(Function(N) If(IsNumeric(N), ToSTR(CSng(ConvertValue(0, CDbl(N), .Tag, .Text))), Trim(N))))
+                Next
             End If
             .Tag = .Text
         End With
+    End Sub
+
+    ' The numbers of entry Caption are converted when its units change.
+    Protected Sub ConvertWithUnits(ByVal Caption As String)
+        Dim E As Entry = Entries(Caption)
+        E.UnitsCombo.Tag = E.UnitsCombo.Text
+        AddHandler E.UnitsCombo.SelectedIndexChanged, Sub() ConvertEntry(E)
+    End Sub
+
+    ' The numbers of entry Caption are kept in the units of entry UnitsCaption and converted with its own.
+    Protected Sub FollowUnits(ByVal Caption As String, ByVal UnitsCaption As String)
+        Entries(UnitsCaption).Also.Add(Entries(Caption).Edit)
     End Sub
 
     ' A list of choices; Values gives each item's value (0, 1, 2 … when left out). Returns the

@@ -180,6 +180,31 @@ Public Class JunctionWindowTests
             End Sub)
     End Sub
 
+    ' Units chosen for curve points typed convert them: 0, 50, 100 gal/min are 0, 3000, 6000
+    ' gal/hr; 120, 70 ft of head are 36.576, 21.336 m, and the NPSH required, in head units, follows.
+    <Fact>
+    Public Sub CurvePointsTypedAreConvertedToTheUnitsChosen()
+        mSession.Run(
+            Sub()
+                CodeBase.GlobalMod.ModelSavedFlag = True
+                CodeBase.GlobalMod.FORMMDI.MNU_FileNew()
+                CodeBase.GlobalMod.FORMWorkspace.IMG_Toolbox(CodeBase.GlobalMod.JunctionTypeEnum.Pump).PerformClick()
+                Dim Shown As String = ""
+                OpenJct(Of CodeBase.PumpForm)(CodeBase.GlobalMod.MaxJctIndex, Sub(F)
+                                                                                  CodeBase.CommonControls.Change_ComboBox_ListIndex(UnitsOf(F, "Curve Flows"), "gal/min")
+                                                                                  CodeBase.CommonControls.Change_ComboBox_ListIndex(UnitsOf(F, "Curve Heads"), "feet")
+                                                                                  Entry(F, "Curve Flows").Text = "0, 50, 100"
+                                                                                  Entry(F, "Curve Heads").Text = "120, 70"
+                                                                                  Entry(F, "Curve NPSH Required (head units)").Text = "2,6"
+                                                                                  CodeBase.CommonControls.Change_ComboBox_ListIndex(UnitsOf(F, "Curve Flows"), "gal/hr")
+                                                                                  CodeBase.CommonControls.Change_ComboBox_ListIndex(UnitsOf(F, "Curve Heads"), "meters")
+                                                                                  Shown = Entry(F, "Curve Flows").Text & " / " & Entry(F, "Curve Heads").Text & " / " & Entry(F, "Curve NPSH Required (head units)").Text
+                                                                                  F.BTN_Cancel.PerformClick()
+                                                                              End Sub)
+                Assert.Equal("0, 3000, 6000 / 36.576, 21.336 / 0.6096, 1.8288", Shown)
+            End Sub)
+    End Sub
+
     ' The units list beside entry Caption.
     Friend Shared Function UnitsOf(ByVal F As CodeBase.SpecForm, ByVal Caption As String) As CodeBase.AFTComboBox
         Dim Label As System.Windows.Forms.Control = F.TBL_Data.Controls.Cast(Of System.Windows.Forms.Control).First(Function(C) C.Text = Caption)
