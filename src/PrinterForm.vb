@@ -132,10 +132,13 @@ Friend Class PrinterForm
         ApplySettings()
         If Diagram Is Nothing Or PrinterDoc Is Nothing Then Exit Sub
         Diagram.ResetPrintCounters()
+        Dim Controller As System.Drawing.Printing.PrintController = PrinterDoc.PrintController
         Using Preview As New PrintPreviewDialog
             Preview.Document = PrinterDoc
             Preview.ShowDialog(Me)
         End Using
+        ' The preview leaves its own print controller on the document; Print prints with the one before.
+        PrinterDoc.PrintController = Controller
     End Sub
 
     Private Sub BTN_Cancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTN_Cancel.Click
