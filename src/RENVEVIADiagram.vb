@@ -1265,6 +1265,11 @@ Imports AFTDiagramGlobal
         ' The form gets its diagram before ShowDialog, because printing reaches the page
         ' configuration through frmPrint.Diagram.
         PrinterDoc = pd
+        ' The print progress window goes when a print or preview ends.
+        AddHandler pd.EndPrint, Sub(s, e)
+                                    If Not PrinterCancel Is Nothing Then PrinterCancel.Close()
+                                    PrinterCancel = Nothing
+                                End Sub
         frmPrint.Diagram = Me
         frmPrint.Visible = False
         frmPrint.TopMost = False
