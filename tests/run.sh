@@ -1,9 +1,17 @@
 #!/usr/bin/env bash
-# Installs what is missing (Mono, Xvfb), builds the program, its stand-ins and the tests, and runs the tests.
+# Installs what is missing (Mono, Xvfb, a CUPS PDF printer), builds the program, its stand-ins and the tests, and runs the tests.
 set -euo pipefail
 cd "$(dirname "$0")/.."
 if ! command -v mono >/dev/null || ! command -v xvfb-run >/dev/null; then
   apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq mono-devel xvfb >/dev/null
+fi
+# The print tests print to a CUPS PDF printer (README, Known limits), set up here where there is none.
+if ! lpstat -p PDF >/dev/null 2>&1; then
+  [ -e /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd ] || { apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq cups printer-driver-cups-pdf >/dev/null; }
+  running() { lpstat -r 2>/dev/null | grep -qx "scheduler is running"; }
+  running || cupsd
+  for i in $(seq 20); do running && break; sleep 1; done
+  lpadmin -p PDF -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd -E 2>/dev/null && lpadmin -d PDF
 fi
 dotnet build tests/CodeBase.Tests/CodeBase.Tests.vbproj -nologo -v:q -clp:ErrorsOnly
 runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"

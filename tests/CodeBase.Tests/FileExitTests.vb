@@ -205,10 +205,11 @@ Public Class FileExitTests
             End Sub)
     End Sub
 
-    ' File > Print Preview of the Workspace of a new model reaches the page setup (here closed; with
-    ' no printer installed Mono stops there).
+    ' File > Print Preview of the Workspace of a new model, in the print window Preview (its progress window
+    ' cancelled meanwhile), Close, then Print: the page is printed, not previewed again, and no progress window stays.
     <Fact>
-    Public Sub ANewModelPrintsItsWorkspace()
+    Public Sub ANewModelPrintsItsWorkspaceAfterAPreview()
+        Dim Printed As New List(Of String)
         mSession.Run(
             Sub()
                 ' As at the program's start, before any model was opened.
@@ -216,10 +217,24 @@ Public Class FileExitTests
                 CodeBase.GlobalMod.ModelSavedFlag = True
                 CodeBase.GlobalMod.FORMMDI.MNU_FileNew()
                 CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMWorkspace)
-                Try
-                    CodeBase.GlobalMod.FORMMDI.MNU_FilePrint()
-                Catch ex As Drawing.Printing.InvalidPrinterException
-                End Try
+                SettingsWindowsTests.OpenWindow(Of CodeBase.PrinterForm)(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_FilePrint,
+                    Sub(F)
+                        ' The preview is closed here, once it has drawn its page.
+                        ProgramSession.Answering = GetType(Form)
+                        Dim Doc As Drawing.Printing.PrintDocument = CodeBase.PrinterMod.PrinterDoc
+                        AddHandler Doc.PrintPage, Sub(s, e)
+                                                      Printed.Add(If(e.Cancel, "cancelled", If(Doc.PrintController.IsPreview, "preview", "print")))
+                                                      If Not Doc.PrintController.IsPreview Then Exit Sub
+                                                      CodeBase.PrinterMod.PrinterCancel.BTN_Cancel.PerformClick()
+                                                      For Each Preview As Form In Application.OpenForms.OfType(Of PrintPreviewDialog)().ToList()
+                                                          Preview.BeginInvoke(New MethodInvoker(AddressOf Preview.Close))
+                                                      Next
+                                                  End Sub
+                        F.BTN_Preview.PerformClick()
+                        F.BTN_Print.PerformClick()
+                    End Sub)
+                Assert.Equal({"preview", "print"}, Printed)
+                Assert.DoesNotContain(Application.OpenForms.OfType(Of CodeBase.CancelForm)(), Function(C) C.Visible)
             End Sub)
     End Sub
 
