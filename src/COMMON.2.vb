@@ -139,6 +139,8 @@ Partial Module COMMON
         Try
             Dim Info As New ProcessStartInfo(Target)
             Info.UseShellExecute = True
+            ' Mono's shell start runs the target itself and no opener: on Unix the system's opener, xdg-open, gets it.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then Info = New ProcessStartInfo("xdg-open", """" & Target & """") With {.UseShellExecute = False}
             If Arguments IsNot Nothing Then Info.Arguments = Arguments
             Dim Proc As Process = Process.Start(Info)
             If Wait And Proc IsNot Nothing Then Proc.WaitForExit()

@@ -194,15 +194,27 @@ Public Class FileExitTests
             End Sub)
     End Sub
 
-    ' Help > Check for Latest Release hands the web address to the system's opener.
+    ' Help > Check for Latest Release hands the web address to the system's opener (here a command of the
+    ' test's own, first on the path, that writes down what it got).
     <Fact>
-    Public Sub TheLatestReleaseLinkIsOpenedAsAWebAddress()
-        mSession.Run(
-            Sub()
-                Dim DialogsBefore As Integer = mSession.DialogsShown.Count
-                CodeBase.GlobalMod.FORMMDI.MNU_HelpWebLatestRelease()
-                Assert.DoesNotContain(mSession.DialogsShown.Skip(DialogsBefore), Function(D) D.Contains("could not be found"))
-            End Sub)
+    Public Sub TheLatestReleaseLinkGoesToTheSystemsOpener()
+        Dim Got As String = IO.Path.Combine(mSession.TempDir, "opened.txt")
+        Dim Opener As String = IO.Path.Combine(mSession.TempDir, "xdg-open")
+        IO.File.WriteAllText(Opener, "#!/bin/sh" & vbLf & "echo ""$1"" > ""$0.txt"" && mv ""$0.txt"" """ & Got & """" & vbLf)
+        Process.Start("chmod", "+x """ & Opener & """").WaitForExit()
+        Dim Path As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", mSession.TempDir & ":" & Path)
+        Try
+            mSession.Run(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_HelpWebLatestRelease)
+            For i As Integer = 1 To 100
+                If IO.File.Exists(Got) Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Assert.True(IO.File.Exists(Got), "Nothing was started. Dialogs: " & String.Join(" | ", mSession.DialogsShown))
+            Assert.Equal("http://www.association.example/tools", IO.File.ReadAllText(Got).Trim())
+        Finally
+            Environment.SetEnvironmentVariable("PATH", Path)
+        End Try
     End Sub
 
     ' File > Print Preview of the Workspace of a new model, in the print window Preview (its progress window
