@@ -31,7 +31,9 @@ Friend Class UserOptionsForm
             .DefaultFolder = Trim(TXT_DefaultFolder.Text)
 
             With NFPA_Options
-                If Not .CHK_NFPAEnable.Checked Then
+                If Not .Created Then
+                    ' Not opened, the NFPA tab holds none of the settings (its Load fills it): they stay.
+                ElseIf Not .CHK_NFPAEnable.Checked Then
                     COMPDATA.GeneralPref.NFPAAccessMode = NFPAmodeEnum.NFPAmodeUnavailable
                 Else
                     COMPDATA.GeneralPref.NFPAAccessMode = If(.OPT_Exhaustive.Checked, NFPAmodeEnum.NFPAmodeExhaustive, NFPAmodeEnum.NFPAmodeQuickEasy)

@@ -31,8 +31,8 @@ Public Class OptionsLockUnitsTests
             End Sub)
     End Sub
 
-    ' NFPA enabled with Hazen-Williams 130: in force on OK (the NFPA Options item shows), and in
-    ' the settings file, read back as the program reads it at start.
+    ' NFPA enabled with Hazen-Williams 130 on the NFPA tab: in force on OK (the NFPA Options item shows), kept by
+    ' an OK on the General tab alone, and in the settings file, read back as the program reads it at start.
     <Fact>
     Public Sub NFPASettingsTakeEffectOnOKAndLastInTheSettingsFile()
         mSession.Run(
@@ -40,10 +40,12 @@ Public Class OptionsLockUnitsTests
                 Try
                     SettingsWindowsTests.OpenWindow(Of CodeBase.UserOptionsForm)(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_OptionsGeneral,
                         Sub(F)
+                            F.TAB_Options.SelectedTab = F.TAB_NFPA
                             F.NFPA_Options.CHK_NFPAEnable.Checked = True
                             F.NFPA_Options.TXT_HWValue.Text = "130"
                             F.BTN_OK.PerformClick()
                         End Sub)
+                    SettingsWindowsTests.OpenWindow(Of CodeBase.UserOptionsForm)(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_OptionsGeneral, Sub(F) F.BTN_OK.PerformClick())
                     Assert.Equal(CodeBase.GlobalMod.NFPAmodeEnum.NFPAmodeExhaustive, CodeBase.GlobalMod.FORMMDI.NFPAMode)
                     Assert.True(CodeBase.GlobalMod.FORMMenus.tb_Tools_NFPAOptions.Visible)
                     CodeBase.COMPDATA.GeneralPref.NFPAAccessMode = CodeBase.GlobalMod.NFPAmodeEnum.NFPAmodeUnavailable
