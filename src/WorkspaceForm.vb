@@ -267,10 +267,10 @@ Friend Class WorkspaceForm
     End Sub
 
     Public Sub ShowHints()
-        MsgBox("Drag or click a junction in the Toolbox to add it to the Workspace." & vbCrLf & _
+        MsgBox("Click a junction in the Toolbox to add it in the middle of the Workspace." & vbCrLf & _
                "Use the Pipe Drawing Tool to draw pipes between junctions." & vbCrLf & _
                "Double-click a pipe or junction, or select it and press Enter, to open its properties." & vbCrLf & _
-               "Use the zoom slider in the status bar, or the mouse wheel, to zoom.", MsgBoxStyle.Information, "Workspace Hints")
+               "Use the zoom slider in the status bar to zoom; the mouse wheel scrolls the Workspace (with Shift, sideways).", MsgBoxStyle.Information, "Workspace Hints")
     End Sub
 
 #End Region

@@ -95,6 +95,25 @@ Public Class WorkspaceTests
             End Sub)
     End Sub
 
+    ' The Workspace toolbar's Hints tell how to zoom and scroll as the program does: the zoom slider zooms, the mouse
+    ' wheel scrolls.
+    <Fact>
+    Public Sub TheWorkspaceHintsTellHowToZoomAndScroll()
+        mSession.Run(
+            Sub()
+                Dim Workspace As CodeBase.WorkspaceForm = CodeBase.GlobalMod.FORMWorkspace
+                Dim DialogsBefore As Integer = mSession.DialogsShown.Count
+                CType(CObj(CodeBase.GlobalMod.FORMMenus.tsb_Workspace), ToolStrip).Items.Cast(Of ToolStripItem)().First(Function(I) I.Text = "Hints").PerformClick()
+                Dim Hints As String = mSession.DialogsShown.Skip(DialogsBefore).Single()
+                Assert.Contains("zoom slider in the status bar to zoom", Hints)
+                Assert.Contains("mouse wheel scrolls the Workspace", Hints)
+                Dim Zoom As Integer = Workspace.tb_ZoomGlobalTrack.Value
+                Workspace.tb_ZoomGlobalTrack.Value = 150
+                Assert.Equal(1.5!, Workspace.DiagramWS.DocScale)
+                Workspace.tb_ZoomGlobalTrack.Value = Zoom
+            End Sub)
+    End Sub
+
     <Fact>
     Public Sub AMoveAfterAnUndoIsUndoneNext()
         mSession.Run(
