@@ -194,21 +194,34 @@ Public Class FileExitTests
             End Sub)
     End Sub
 
-    ' Help > Check for Latest Release hands the web address to the system's opener.
+    ' Help > Check for Latest Release hands the web address to the system's opener (here a command of the
+    ' test's own, first on the path, that writes down what it got).
     <Fact>
-    Public Sub TheLatestReleaseLinkIsOpenedAsAWebAddress()
-        mSession.Run(
-            Sub()
-                Dim DialogsBefore As Integer = mSession.DialogsShown.Count
-                CodeBase.GlobalMod.FORMMDI.MNU_HelpWebLatestRelease()
-                Assert.DoesNotContain(mSession.DialogsShown.Skip(DialogsBefore), Function(D) D.Contains("could not be found"))
-            End Sub)
+    Public Sub TheLatestReleaseLinkGoesToTheSystemsOpener()
+        Dim Got As String = IO.Path.Combine(mSession.TempDir, "opened.txt")
+        Dim Opener As String = IO.Path.Combine(mSession.TempDir, "xdg-open")
+        IO.File.WriteAllText(Opener, "#!/bin/sh" & vbLf & "echo ""$1"" > ""$0.txt"" && mv ""$0.txt"" """ & Got & """" & vbLf)
+        Process.Start("chmod", "+x """ & Opener & """").WaitForExit()
+        Dim Path As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", mSession.TempDir & ":" & Path)
+        Try
+            mSession.Run(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_HelpWebLatestRelease)
+            For i As Integer = 1 To 100
+                If IO.File.Exists(Got) Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Assert.True(IO.File.Exists(Got), "Nothing was started. Dialogs: " & String.Join(" | ", mSession.DialogsShown))
+            Assert.Equal("http://www.association.example/tools", IO.File.ReadAllText(Got).Trim())
+        Finally
+            Environment.SetEnvironmentVariable("PATH", Path)
+        End Try
     End Sub
 
-    ' File > Print Preview of the Workspace of a new model reaches the page setup (here closed; with
-    ' no printer installed Mono stops there).
+    ' File > Print Preview of the Workspace of a new model, in the print window Preview (its progress window
+    ' cancelled meanwhile), Close, then Print: the page is printed, not previewed again, and no progress window stays.
     <Fact>
-    Public Sub ANewModelPrintsItsWorkspace()
+    Public Sub ANewModelPrintsItsWorkspaceAfterAPreview()
+        Dim Printed As New List(Of String)
         mSession.Run(
             Sub()
                 ' As at the program's start, before any model was opened.
@@ -216,10 +229,24 @@ Public Class FileExitTests
                 CodeBase.GlobalMod.ModelSavedFlag = True
                 CodeBase.GlobalMod.FORMMDI.MNU_FileNew()
                 CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMWorkspace)
-                Try
-                    CodeBase.GlobalMod.FORMMDI.MNU_FilePrint()
-                Catch ex As Drawing.Printing.InvalidPrinterException
-                End Try
+                SettingsWindowsTests.OpenWindow(Of CodeBase.PrinterForm)(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_FilePrint,
+                    Sub(F)
+                        ' The preview is closed here, once it has drawn its page.
+                        ProgramSession.Answering = GetType(Form)
+                        Dim Doc As Drawing.Printing.PrintDocument = CodeBase.PrinterMod.PrinterDoc
+                        AddHandler Doc.PrintPage, Sub(s, e)
+                                                      Printed.Add(If(e.Cancel, "cancelled", If(Doc.PrintController.IsPreview, "preview", "print")))
+                                                      If Not Doc.PrintController.IsPreview Then Exit Sub
+                                                      CodeBase.PrinterMod.PrinterCancel.BTN_Cancel.PerformClick()
+                                                      For Each Preview As Form In Application.OpenForms.OfType(Of PrintPreviewDialog)().ToList()
+                                                          Preview.BeginInvoke(New MethodInvoker(AddressOf Preview.Close))
+                                                      Next
+                                                  End Sub
+                        F.BTN_Preview.PerformClick()
+                        F.BTN_Print.PerformClick()
+                    End Sub)
+                Assert.Equal({"preview", "print"}, Printed)
+                Assert.DoesNotContain(Application.OpenForms.OfType(Of CodeBase.CancelForm)(), Function(C) C.Visible)
             End Sub)
     End Sub
 
