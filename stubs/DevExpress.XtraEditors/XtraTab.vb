@@ -173,8 +173,13 @@ Namespace DevExpress.XtraTab
                 If MyBase.SelectedTab IsNot Nothing AndAlso Not shown.Contains(MyBase.SelectedTab) AndAlso shown.Count > 0 AndAlso MyBase.TabPages.Contains(shown(0)) Then
                     MyBase.SelectedTab = shown(0)
                 End If
+                ' Mono moves the focus out of a removed page before it mends its selected index (a paint
+                ' then reads a page past its last): the control takes the focus first.
+                Dim Holder As IContainerControl = GetContainerControl()
                 For Each p As TabPage In MyBase.TabPages.Cast(Of TabPage).ToArray()
-                    If Not shown.Contains(p) Then MyBase.TabPages.Remove(p)
+                    If shown.Contains(p) Then Continue For
+                    If Holder IsNot Nothing AndAlso p.Contains(Holder.ActiveControl) Then Me.Select()
+                    MyBase.TabPages.Remove(p)
                 Next
                 For i As Integer = 0 To shown.Count - 1
                     If MyBase.TabPages.IndexOf(shown(i)) <> i Then

@@ -40,4 +40,32 @@ Public Class GraphFocusTests
             End Sub)
     End Sub
 
+    ' Generate pressed (its button keeps the side pane's focus), the chart clicked, then the Output
+    ' tab: the side pane's pages give way to Output's page, with no fault in a paint between.
+    <Fact>
+    Public Sub TheOutputTabOpensAfterAGraphWasGenerated()
+        Dim Faults As New List(Of Exception)
+        Dim Record As Threading.ThreadExceptionEventHandler = Sub(s, e) Faults.Add(e.Exception)
+        mSession.Run(
+            Sub()
+                OpenAndRun()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_Gradeline
+                    .btn_GradelineSelectList_All.PerformClick()
+                    .btn_Apply.Select()
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                End With
+                CodeBase.GlobalMod.FORMGraph.GRA_Data.Select()
+                AddHandler Application.ThreadException, Record
+                Try
+                    CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMOutput)
+                    Application.DoEvents()
+                Finally
+                    RemoveHandler Application.ThreadException, Record
+                End Try
+                Assert.Empty(Faults)
+                Assert.Same(CodeBase.GlobalMod.FORMMDIControls.tbProperties, CodeBase.GlobalMod.FORMMDIControls.tabTop.SelectedTabPage)
+            End Sub)
+    End Sub
+
 End Class
