@@ -248,6 +248,18 @@ Namespace C1.Win.C1Command
             End Set
         End Property
 
+        ' A control that had its window when it was put on this page, before the page had one, keeps
+        ' that window outside (Mono places it only as its parent changes): it is placed on the page now.
+        Protected Overrides Sub OnHandleCreated(ByVal e As EventArgs)
+            MyBase.OnHandleCreated(e)
+            For Each c As Control In Controls.Cast(Of Control)().Where(Function(x) x.IsHandleCreated).ToArray()
+                Dim i As Integer = Controls.GetChildIndex(c)
+                Controls.Remove(c)
+                Controls.Add(c)
+                Controls.SetChildIndex(c, i)
+            Next
+        End Sub
+
         Friend ReadOnly Property Hiding() As Boolean
             Get
                 Return mHiding

@@ -48,6 +48,29 @@ Public Class OutputGraphReportTests
             End Sub)
     End Sub
 
+    ' Output > General after the model is run again: its list (tolerances, fluid) lies on its page, as after the first run.
+    <Fact>
+    Public Sub TheGeneralOutputShowsAfterEachRun()
+        mSession.Run(
+            Sub()
+                OpenAndRun()
+                CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMOutput)
+                Application.DoEvents()
+                ' Analysis > Run Model again, left by View Output.
+                CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
+                CodeBase.GlobalMod.FORMIterate.Show()
+                Application.DoEvents()
+                CodeBase.GlobalMod.FORMIterate.BTN_ViewOutput.PerformClick()
+                CodeBase.GlobalMod.FORMIterate.Close()
+                CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMOutput)
+                Application.DoEvents()
+                With CodeBase.GlobalMod.FORMOutput.LST_GeneralOutput
+                    Assert.Contains("Pressure/Head Tolerance= 0.0001 relative change", .Items.Cast(Of String))
+                    Assert.True(.Parent.RectangleToScreen(.Bounds).Contains(.PointToScreen(Drawing.Point.Empty)), .PointToScreen(Drawing.Point.Empty).ToString())
+                End With
+            End Sub)
+    End Sub
+
     ' A system curve at the reservoir (0 psig) and at the assigned pressure (10 psig) from 1 to 15
     ' lbm/sec passes through the solved operating point; an empty flow range gives the code's message.
     <Fact>
