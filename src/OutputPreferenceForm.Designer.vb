@@ -166,6 +166,7 @@ Partial Class OutputPreferenceForm
         Me.LST_PipeParams.Location = New System.Drawing.Point(428, 35)
         Me.LST_PipeParams.Size = New System.Drawing.Size(220, 190)
         Me.LST_PipeParams.Name = "LST_PipeParams"
+        Me.LST_PipeParams.CheckOnClick = True
         Me.LST_PipeParams.TabIndex = 11
         '
         'CMB_PipeUnits
@@ -188,6 +189,7 @@ Partial Class OutputPreferenceForm
         Me.LST_JctParams.Location = New System.Drawing.Point(656, 35)
         Me.LST_JctParams.Size = New System.Drawing.Size(220, 190)
         Me.LST_JctParams.Name = "LST_JctParams"
+        Me.LST_JctParams.CheckOnClick = True
         Me.LST_JctParams.TabIndex = 13
         '
         'CMB_JctUnits

@@ -55,8 +55,23 @@ Friend Class OutputPreferenceForm
         Combo.Items.Clear()
         Combo.Enabled = List.SelectedIndex >= 0 AndAlso Params(IDs(List.SelectedIndex)).UsesUnits
         If Not Combo.Enabled Then Exit Sub
+        ' The list's load selects the preferred units, which the units' handler keeps: the parameter's own are read first.
+        Dim Kept As String = UnitNames(List.SelectedIndex)
         UNITS.LoadUnitsInList(Combo, Params(IDs(List.SelectedIndex)).UnitType)
-        Combo.SelectedItem = UnitNames(List.SelectedIndex)
+        Combo.SelectedItem = Kept
+    End Sub
+
+    ' A click ticks or unticks a parameter on its check box only; on its name it selects it for its units.
+    Private mClickOnName As Boolean
+
+    Private Sub LST_Params_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles LST_PipeParams.MouseClick, LST_JctParams.MouseClick
+        Dim List As CheckedListBox = CType(sender, CheckedListBox)
+        mClickOnName = e.X > List.ItemHeight AndAlso List.IndexFromPoint(e.Location) >= 0
+    End Sub
+
+    Private Sub LST_Params_ItemCheck(ByVal sender As Object, ByVal e As ItemCheckEventArgs) Handles LST_PipeParams.ItemCheck, LST_JctParams.ItemCheck
+        If mClickOnName Then e.NewValue = e.CurrentValue
+        mClickOnName = False
     End Sub
 
     Private Sub LST_PipeParams_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LST_PipeParams.SelectedIndexChanged

@@ -20,8 +20,9 @@ Public Class OutputGraphReportTests
         Application.DoEvents()
     End Sub
 
-    ' Output Control: the pipe name unticked, the mass flow ticked, the volume flow shown in other
-    ' units and numbers with 8 significant digits; the output table follows on OK.
+    ' Output Control: the pipe name unticked (a click on its check box), the mass flow ticked, the
+    ' volume flow (a click on its name selects it, ticked still) shown in other units, which it keeps
+    ' when selected again, and numbers with 8 significant digits; the output table follows on OK.
     <Fact>
     Public Sub OutputControlChoosesTheParametersTheirUnitsAndDigits()
         mSession.Run(
@@ -30,13 +31,23 @@ Public Class OutputGraphReportTests
                 Dim Form As New CodeBase.OutputPreferenceForm
                 Form.Show()
                 Dim Used As Integer = CodeBase.COMPDATA.OutputData.NumPipeParamsUsed
+                ' A press and its release at X on a parameter, as a click of the mouse gives them.
+                Dim Click = Sub(Index As Integer, X As Integer)
+                                For Each Name As String In {"OnMouseDown", "OnMouseUp"}
+                                    GetType(Control).GetMethod(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Form.LST_PipeParams, {New MouseEventArgs(MouseButtons.Left, 1, X, Form.LST_PipeParams.GetItemRectangle(Index).Top + 2, 0)})
+                                Next
+                            End Sub
                 With Form.LST_PipeParams
                     Assert.Equal({"Name of Pipe", "Volumetric Flow Rate", "Mass Flow Rate"}, { .Items(0), .Items(1), .Items(Used)})
-                    .SetItemChecked(0, False)
+                    Click(0, 4)
                     .SetItemChecked(Used, True)
-                    .SelectedIndex = 1
+                    Click(1, 80)
+                    Assert.Equal({False, True, 1}, { .GetItemChecked(0), .GetItemChecked(1), .SelectedIndex})
                 End With
                 Form.CMB_PipeUnits.SelectedItem = "liters/hr"
+                Click(2, 80)
+                Click(1, 80)
+                Assert.Equal("liters/hr", Form.CMB_PipeUnits.Text)
                 Form.NUM_Digits.Value = 8
                 Form.BTN_OK.PerformClick()
                 Dim Grid As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRD_PipeOutput
