@@ -321,9 +321,12 @@ Partial Class CJctCommon
         Dim JctTypeID As Integer
         Dim SingleData As Single
 
-        ' The first field is read only to move StrPos. The second field is the type that selects
-        ' which fields follow.
+        ' The number is read only to move StrPos; then the stagnation temperature and pressure and
+        ' the model status, as ArchiveOutput writes them. The type selects which fields follow.
         GetIntegerData(ArchiveString, StrPos, SepType, JctTypeID, IsError)
+        GetDoubleData(ArchiveString, StrPos, SepType, OutputTemperatureStag, IsError)
+        GetDoubleData(ArchiveString, StrPos, SepType, OutputPressureStag, IsError)
+        GetIntegerData(ArchiveString, StrPos, SepType, mvarModelStatus, IsError)
 
         JctTypeID = 0
         GetIntegerData(ArchiveString, StrPos, SepType, JctTypeID, IsError)

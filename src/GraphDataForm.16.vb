@@ -637,6 +637,8 @@ CleanUp_Handler:
         ' Copy the TemporaryJctObj back to the JctObj structure.
         JctObj(SaveJct).CopyMeFrom(TemporaryJctObj, 5)
         TemporaryJctObj = Nothing
+        ' Its solver values (a reservoir's surface pressure) follow the input put back.
+        JctObj(SaveJct).SetupInitialSolverData(analysisTypeEnum.analysisTypeSteady, False)
 
         SortOutputByTag()
 

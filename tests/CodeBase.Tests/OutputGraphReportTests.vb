@@ -90,6 +90,9 @@ Public Class OutputGraphReportTests
             Sub()
                 OpenAndRun()
                 Dim Flow As Double = CodeBase.GlobalMod.PipeObj(1).OutputFlowPipe
+                ' The junctions' static and stagnation pressures at inlet and outlet.
+                Dim Pressures = Function() Enumerable.Range(1, CodeBase.GlobalMod.MaxJctIndex).SelectMany(Function(N) Enumerable.Range(1, 4).Select(Function(D) CodeBase.SolveMod.InOutJctPress(N, D))).ToList()
+                Dim Baseline = Pressures()
                 With CodeBase.GlobalMod.FORMGraphData
                     .tab_Specs.SelectedTabPage = .tab_SystemCurve
                     For Each J As Integer In {0, 1}
@@ -102,9 +105,10 @@ Public Class OutputGraphReportTests
                         Dim i As Integer = Curve.FindIndex(Function(P) P.NumericalArgument > Flow)
                         Dim Y As Double = Curve(i - 1).Values(0) + (Flow - Curve(i - 1).NumericalArgument) * (Curve(i).Values(0) - Curve(i - 1).Values(0)) / (Curve(i).NumericalArgument - Curve(i - 1).NumericalArgument)
                         Assert.Equal({0.0, 10.0}(J), Y, 1)
+                        ' The baseline output is put back after each curve.
+                        Assert.Equal(Flow, CodeBase.GlobalMod.PipeObj(1).OutputFlowPipe, 4)
+                        Assert.Equal(Baseline, Pressures())
                     Next
-                    ' The baseline output is put back after each curve.
-                    Assert.Equal(Flow, CodeBase.GlobalMod.PipeObj(1).OutputFlowPipe, 4)
                     .txt_SystemFlowStart.Text = ""
                     .Generate(False)
                     Assert.Equal("Numeric Value required", .ErrorProvider1.GetError(.txt_SystemFlowStart))
