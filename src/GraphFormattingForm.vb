@@ -76,6 +76,14 @@ Friend Class GraphFormattingForm
     End Sub
 
     Private Sub StoreFields()
+        ' A title not edited here takes the graph's own, which Format > Graph Title... and the axis
+        ' menus change on the graph itself after the pane read it.
+        Dim Shown As New CGraphSetFormat
+        Shown.SetProperties(mGraph)
+        If TXT_Title.Text = mFormat.TitleText Then TXT_Title.Text = Shown.TitleText
+        If TXT_XTitle.Text = mFormat.AxisXTitleText Then TXT_XTitle.Text = Shown.AxisXTitleText
+        If TXT_YTitle.Text = mFormat.AxisYTitleText Then TXT_YTitle.Text = Shown.AxisYTitleText
+        If TXT_Y2Title.Text = mFormat.AxisY2TitleText Then TXT_Y2Title.Text = Shown.AxisY2TitleText
         With mFormat
             .TitleText = TXT_Title.Text
             .AxisXTitleText = TXT_XTitle.Text

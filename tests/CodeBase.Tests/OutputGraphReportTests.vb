@@ -186,7 +186,7 @@ Public Class OutputGraphReportTests
     End Sub
 
     ' The graph formatting pane: every control within reach (the pane scrolls), and Apply puts a
-    ' title typed there on the graph; Format > Graph Title... edits it.
+    ' title typed there on the graph; Format > Graph Title... edits it, and the pane's Apply keeps that.
     <Fact>
     Public Sub TheFormattingPaneAppliesATitle()
         mSession.Run(
@@ -212,8 +212,13 @@ Public Class OutputGraphReportTests
                     Assert.Equal("My Gradelines", .txtGr.Text)
                     Assert.True(.pnlText.Visible)
                     Assert.False(.pnlScale.Visible)
+                    .txtGr.Text = "Edited Gradelines"
                     CType(GetType(C1.Win.C1Command.C1CommandMenu).GetField("mStrip", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(.cmGraphObject), ToolStripDropDown).Close()
                 End With
+                ' The title edited there stays when the pane's Apply is pressed for an axis change.
+                Pane.CHK_AutoScaleX.Checked = False
+                Pane.BTN_Apply.PerformClick()
+                Assert.Equal("Edited Gradelines", CodeBase.GlobalMod.FORMGraph.GraphHeader.Text)
             End Sub)
     End Sub
 
