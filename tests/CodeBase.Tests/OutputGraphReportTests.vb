@@ -20,8 +20,9 @@ Public Class OutputGraphReportTests
         Application.DoEvents()
     End Sub
 
-    ' Output Control: the pipe name unticked, the mass flow ticked, the volume flow shown in other
-    ' units and numbers with 8 significant digits; the output table follows on OK.
+    ' Output Control: the pipe name unticked (a click on its check box), the mass flow ticked, the
+    ' volume flow (a click on its name selects it, ticked still) shown in other units, which it keeps
+    ' when selected again, and numbers with 8 significant digits; the output table follows on OK.
     <Fact>
     Public Sub OutputControlChoosesTheParametersTheirUnitsAndDigits()
         mSession.Run(
@@ -30,13 +31,23 @@ Public Class OutputGraphReportTests
                 Dim Form As New CodeBase.OutputPreferenceForm
                 Form.Show()
                 Dim Used As Integer = CodeBase.COMPDATA.OutputData.NumPipeParamsUsed
+                ' A press and its release at X on a parameter, as a click of the mouse gives them.
+                Dim Click = Sub(Index As Integer, X As Integer)
+                                For Each Name As String In {"OnMouseDown", "OnMouseUp"}
+                                    GetType(Control).GetMethod(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Form.LST_PipeParams, {New MouseEventArgs(MouseButtons.Left, 1, X, Form.LST_PipeParams.GetItemRectangle(Index).Top + 2, 0)})
+                                Next
+                            End Sub
                 With Form.LST_PipeParams
                     Assert.Equal({"Name of Pipe", "Volumetric Flow Rate", "Mass Flow Rate"}, { .Items(0), .Items(1), .Items(Used)})
-                    .SetItemChecked(0, False)
+                    Click(0, 4)
                     .SetItemChecked(Used, True)
-                    .SelectedIndex = 1
+                    Click(1, 80)
+                    Assert.Equal({False, True, 1}, { .GetItemChecked(0), .GetItemChecked(1), .SelectedIndex})
                 End With
                 Form.CMB_PipeUnits.SelectedItem = "liters/hr"
+                Click(2, 80)
+                Click(1, 80)
+                Assert.Equal("liters/hr", Form.CMB_PipeUnits.Text)
                 Form.NUM_Digits.Value = 8
                 Form.BTN_OK.PerformClick()
                 Dim Grid As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRD_PipeOutput
@@ -48,6 +59,29 @@ Public Class OutputGraphReportTests
             End Sub)
     End Sub
 
+    ' Output > General after the model is run again: its list (tolerances, fluid) lies on its page, as after the first run.
+    <Fact>
+    Public Sub TheGeneralOutputShowsAfterEachRun()
+        mSession.Run(
+            Sub()
+                OpenAndRun()
+                CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMOutput)
+                Application.DoEvents()
+                ' Analysis > Run Model again, left by View Output.
+                CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
+                CodeBase.GlobalMod.FORMIterate.Show()
+                Application.DoEvents()
+                CodeBase.GlobalMod.FORMIterate.BTN_ViewOutput.PerformClick()
+                CodeBase.GlobalMod.FORMIterate.Close()
+                CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMOutput)
+                Application.DoEvents()
+                With CodeBase.GlobalMod.FORMOutput.LST_GeneralOutput
+                    Assert.Contains("Pressure/Head Tolerance= 0.0001 relative change", .Items.Cast(Of String))
+                    Assert.True(.Parent.RectangleToScreen(.Bounds).Contains(.PointToScreen(Drawing.Point.Empty)), .PointToScreen(Drawing.Point.Empty).ToString())
+                End With
+            End Sub)
+    End Sub
+
     ' A system curve at the reservoir (0 psig) and at the assigned pressure (10 psig) from 1 to 15
     ' lbm/sec passes through the solved operating point; an empty flow range gives the code's message.
     <Fact>
@@ -56,6 +90,9 @@ Public Class OutputGraphReportTests
             Sub()
                 OpenAndRun()
                 Dim Flow As Double = CodeBase.GlobalMod.PipeObj(1).OutputFlowPipe
+                ' The junctions' static and stagnation pressures at inlet and outlet.
+                Dim Pressures = Function() Enumerable.Range(1, CodeBase.GlobalMod.MaxJctIndex).SelectMany(Function(N) Enumerable.Range(1, 4).Select(Function(D) CodeBase.SolveMod.InOutJctPress(N, D))).ToList()
+                Dim Baseline = Pressures()
                 With CodeBase.GlobalMod.FORMGraphData
                     .tab_Specs.SelectedTabPage = .tab_SystemCurve
                     For Each J As Integer In {0, 1}
@@ -68,9 +105,10 @@ Public Class OutputGraphReportTests
                         Dim i As Integer = Curve.FindIndex(Function(P) P.NumericalArgument > Flow)
                         Dim Y As Double = Curve(i - 1).Values(0) + (Flow - Curve(i - 1).NumericalArgument) * (Curve(i).Values(0) - Curve(i - 1).Values(0)) / (Curve(i).NumericalArgument - Curve(i - 1).NumericalArgument)
                         Assert.Equal({0.0, 10.0}(J), Y, 1)
+                        ' The baseline output is put back after each curve.
+                        Assert.Equal(Flow, CodeBase.GlobalMod.PipeObj(1).OutputFlowPipe, 4)
+                        Assert.Equal(Baseline, Pressures())
                     Next
-                    ' The baseline output is put back after each curve.
-                    Assert.Equal(Flow, CodeBase.GlobalMod.PipeObj(1).OutputFlowPipe, 4)
                     .txt_SystemFlowStart.Text = ""
                     .Generate(False)
                     Assert.Equal("Numeric Value required", .ErrorProvider1.GetError(.txt_SystemFlowStart))
@@ -148,7 +186,7 @@ Public Class OutputGraphReportTests
     End Sub
 
     ' The graph formatting pane: every control within reach (the pane scrolls), and Apply puts a
-    ' title typed there on the graph; Format > Graph Title... edits it.
+    ' title typed there on the graph; Format > Graph Title... edits it, and the pane's Apply keeps that.
     <Fact>
     Public Sub TheFormattingPaneAppliesATitle()
         mSession.Run(
@@ -174,8 +212,13 @@ Public Class OutputGraphReportTests
                     Assert.Equal("My Gradelines", .txtGr.Text)
                     Assert.True(.pnlText.Visible)
                     Assert.False(.pnlScale.Visible)
+                    .txtGr.Text = "Edited Gradelines"
                     CType(GetType(C1.Win.C1Command.C1CommandMenu).GetField("mStrip", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(.cmGraphObject), ToolStripDropDown).Close()
                 End With
+                ' The title edited there stays when the pane's Apply is pressed for an axis change.
+                Pane.CHK_AutoScaleX.Checked = False
+                Pane.BTN_Apply.PerformClick()
+                Assert.Equal("Edited Gradelines", CodeBase.GlobalMod.FORMGraph.GraphHeader.Text)
             End Sub)
     End Sub
 
