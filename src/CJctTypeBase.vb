@@ -570,6 +570,11 @@ Friend MustInherit Class CJctTypeBase
 #End Region
 
 #Region "Solver"
+    ' CJctCommon calls this once it has set the base area. The kinds on this base keep no loss
+    ' worked out from it: LossValue and LossMultiplierValue read the pipes when asked.
+    Public Sub UpdateLossFactor(Optional ByRef diaChangeType As diaChangeEnum = diaChangeEnum.diaInput)
+    End Sub
+
     Public Overridable Function GetSolverValueInUserUnits(ByRef solverValueType As solverValueTypeEnum, Optional ByRef GSCParameter As Integer = 0, Optional ByRef ReturnUnits As String = "", Optional ByRef SolverValue As Single = 0) As Single
         ReturnUnits = ""
     End Function
