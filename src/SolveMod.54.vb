@@ -63,6 +63,14 @@ Partial Module SolveMod
                         ' Dividing by BaseAreaRatio squared rebases the loss to the base area.
                         ' Example: a loss of 2 with a ratio of 0.5 gives 2 / 0.25 = 8.
                         JctConstant(J, 0) = .JAreaChange(GlobalMod.diaChangeEnum.diaSolver) / .BaseAreaRatio() ^ 2
+                    Case 6
+                        ' Bends of types 0 to 2 take the loss their geometry gives at the solver
+                        ' diameter (UpdateLossFactor), the others the loss entered.
+                        If .JElbow.ElbowType < 3 Then
+                            JctConstant(J, 0) = .JElbow.LossValue(GlobalMod.diaChangeEnum.diaSolver) / .BaseAreaRatio() ^ 2 * .JElbow.LossMultiplierValue
+                        Else
+                            JctConstant(J, 0) = .JElbow.LossValue(GlobalMod.diaChangeEnum.diaInput) / .BaseAreaRatio() ^ 2 * .JElbow.LossMultiplierValue
+                        End If
                     Case 1
                         If SetAll Then
                             SetPipeSpecificJctKValues(J)

@@ -120,12 +120,13 @@ Public Class PumpSolveTests
     ' its window. By hand, with the junction's loss K rho V^2 / 2 gc beside the pipes' (80.53
     ' gal/min without it): K 5 73.40 gal/min; Cd 0.6 through 1 in2 of the pipe's 3.1416 in2,
     ' K = (1 - 0.3183^2) / (0.6 * 0.3183)^2 = 24.64, 56.99; K 3 76.02; the curve 0/50/100 gal/min
-    ' against 0/2.5/10 ft (0.001 Q^2 ft) 72.00.
+    ' against 0/2.5/10 ft (0.001 Q^2 ft) 72.00; a bend of K 1.5 entered 78.18.
     <Theory>
     <InlineData("AreaChangeNetwork", 73.4)>
     <InlineData("OrificeNetwork", 56.99)>
     <InlineData("HeatExchangerNetwork", 76.02)>
     <InlineData("GeneralComponentNetwork", 72.0)>
+    <InlineData("BendNetwork", 78.18)>
     Public Sub AJunctionsLossTakesTheFlowDownToTheHandFigure(ByVal Model As String, ByVal GalPerMin As Double)
         mSession.Run(
             Sub()
