@@ -2230,9 +2230,11 @@ Partial Module GlobalMod
         statClosed = 4
         statOpen = 5
         statReverseFlow = 6
-        NoFlowStatus = 7
-        ClosedStatus = 8
-        ValidStatus = 9
+        ' The model status a junction's special condition gives it (JctChangeEffect), as the solver
+        ' reads ModelStatus: 0 open as specified, 1 closed, 2 open without constraint.
+        NoFlowStatus = 0
+        ClosedStatus = 1
+        ValidStatus = 2
     End Enum
 
     Public Enum SystemPropertiesEnum

@@ -19,6 +19,8 @@ Friend Class SprayForm
         With FormJctObj.JSpray
             .FlowAreaUnits = EntryUnits("Flow Area") : .FlowArea = EntryValue("Flow Area")
             .SpargerHoles = CInt(EntryValue("Number of Holes"))
+            ' The flow area is each hole's: more than one hole makes a sparger (type 1), one a nozzle.
+            .SprayType = If(.SpargerHoles > 1, 1, 0)
             .LossValue = EntryValue("Loss Value")
             .ExitPressureUnits = EntryUnits("Exit Pressure") : .ExitPressure = EntryValue("Exit Pressure")
             .ExitTemperatureUnits = EntryUnits("Exit Temperature") : .ExitTemperature = EntryValue("Exit Temperature")

@@ -27,11 +27,12 @@ Public Class PumpSolveTests
         CodeBase.WORKMOD.InitializeProjectObjects()
     End Sub
 
-    ' Opens the model from its file as File > Open does (the last model cleared first) and
-    ' solves it as Analysis > Run Model and View Output do (see SolveTests).
-    Private Sub OpenAndSolve(ByVal Model As String)
+    ' Opens the model from its file as File > Open does (the last model cleared first), runs
+    ' BeforeRun, and solves it as Analysis > Run Model and View Output do (see SolveTests).
+    Private Sub OpenAndSolve(ByVal Model As String, Optional ByVal BeforeRun As Action = Nothing)
         ClearModel()
         mSession.OpenModel(Model)
+        If BeforeRun IsNot Nothing Then BeforeRun()
         Dim DialogsBefore As Integer = mSession.DialogsShown.Count
         CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
         CodeBase.GlobalMod.FORMIterate.Show()
@@ -133,6 +134,27 @@ Public Class PumpSolveTests
                 OpenAndSolve(Model)
                 Dim Jcts As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRDLST_JunctionOutput(0)
                 Assert.Equal(GalPerMin, CDbl(Cell(Jcts, 2, "Vol. Flow")), 0.05)
+            End Sub)
+    End Sub
+
+    ' SprayNetwork.psm: the reservoir of SimpleNetwork.psm, one pipe and a spray of 0.1 in2 holes
+    ' of Cd 0.9 discharging at 0 psig, moved on the workspace. Two holes entered in its window make
+    ' CdA 0.18 in2; by hand 21.632 psi = (m / CdA)^2 / (2 rho gc) + the pipe's loss at 4.3176
+    ' lbm/s, 31.10 gal/min.
+    <Fact>
+    Public Sub ASprayMovedDischargesThroughAllTheHolesEnteredInItsWindow()
+        mSession.Run(
+            Sub()
+                OpenAndSolve("SprayNetwork", Sub()
+                                                 CodeBase.GlobalMod.FORMWorkspace.DiagramWS.Selection.Select(CodeBase.GlobalMod.JctObj(2).GoJunction)
+                                                 CodeBase.WORKMOD.SelectionMoved(CodeBase.GlobalMod.FORMWorkspace.DiagramWS)
+                                                 JunctionWindowTests.OpenJct(Of CodeBase.SprayForm)(2, Sub(F)
+                                                                                                          JunctionWindowTests.Entry(F, "Number of Holes").Text = "2"
+                                                                                                          F.BTN_OK.PerformClick()
+                                                                                                      End Sub)
+                                             End Sub)
+                Dim Jcts As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRDLST_JunctionOutput(0)
+                Assert.Equal(31.1, CDbl(Cell(Jcts, 2, "Vol. Flow")), 0.05)
             End Sub)
     End Sub
 
