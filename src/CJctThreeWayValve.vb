@@ -201,6 +201,11 @@ Friend Class CJctThreeWayValve
         End If
         Cv1Solver = Loss1
         Cv2Solver = Loss2
+        ' The solver reads each port's loss as a Cv.
+        If LossType = eThreeWayValveLossType.ThreeWayValveLossTypeKvConstant Then
+            Cv1Solver = Kv_To_Cv(Loss1)
+            Cv2Solver = Kv_To_Cv(Loss2)
+        End If
         Kv1Solver = Loss1
         Kv2Solver = Loss2
         OutputVolFlowAcc1 = 0

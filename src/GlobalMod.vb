@@ -743,8 +743,8 @@ Partial Module GlobalMod
     Public Enum eSpecialConditions
         SpecialConditionNone = 0
         SpecialConditionClosed = 1
-        SpecialConditionOneWay = 2
-        SpecialConditionOneWayReverse = 3
+        SpecialConditionOneWay = 3
+        SpecialConditionOneWayReverse = 4
     End Enum
 
     Public Enum eSpecialOuputVariables
@@ -1331,11 +1331,12 @@ Partial Module GlobalMod
         lossModelKConstant = 6
     End Enum
 
-    ' The callers that pass numbers check a minimum with 1 (not below) or 0 (above only), and a
-    ' maximum with 2 for none: valueCheckGE and valueCheckNone stand for the same checks.
+    ' The callers that pass numbers give a bound a value may equal with 0 and one it must pass with
+    ' 1 (an open percentage 0, 0, 100, 0 takes 0 to 100; a density 0, 1 must be above 0), and no
+    ' maximum with 2: valueCheckGE and valueCheckNone stand for the same checks.
     Public Enum magnitudeValueTypeEnum
-        magnitudeGreaterThan = 0
-        magnitudeGreaterThanOrEqualTo = 1
+        magnitudeGreaterThanOrEqualTo = 0
+        magnitudeGreaterThan = 1
         valueCheckGE = 1
         valueCheckNone = 2
         valueGreaterThanOrEqualto = 3
@@ -1767,8 +1768,8 @@ Partial Module GlobalMod
 
     Public Enum pipeSpecialConditionSolverEnum
         SolverVoid = 1
-        SolverThreeWayValveOpen = 1
-        SolverThreeWayValveClosed = 2
+        SolverThreeWayValveOpen = 3
+        SolverThreeWayValveClosed = 4
     End Enum
 
     Public Enum PipeStatusEnum

@@ -98,7 +98,7 @@ Partial Module SolveMod
                 ' into Pipe. Most component types are charged only on this outflow side.
                 If PipeObj(Pipe).UpstreamJctIndex = jct Then
                     Select Case JctObj(jct).JctType
-                    Case 1, 2, 4, 24
+                    Case 1, 2, 4, 24, 27
                         Kfac = (KLJ_UpJctFlowPositive(Pipe) * GetKCorrectForNonnewtonian(jct, PipeNum, 1, TimeStep, , False))
                     Case 28 'Var Area
                         Kfac = 0
@@ -181,7 +181,7 @@ Partial Module SolveMod
                     '---------------------------------------------------
 
                     Select Case JctObj(jct).JctType
-                    Case 1, 2, 4, 24
+                    Case 1, 2, 4, 24, 27
 
                         Kfac = (KLJ_DownJctFlowPositive(Pipe) * GetKCorrectForNonnewtonian(jct, PipeNum, 1, TimeStep, , False))
                     Case 16
@@ -225,7 +225,7 @@ Partial Module SolveMod
                     '   Set the loss coefficients for negative flows
                     '--------------------------------------------------
                     Select Case JctObj(jct).JctType
-                    Case 1, 2, 4, 24
+                    Case 1, 2, 4, 24, 27
                         Kfac = (KLJ_UpJctFlowNegative(Pipe) * GetKCorrectForNonnewtonian(jct, PipeNum, 1, TimeStep, , False))
                     Case 28
                         Kfac = 0
@@ -254,7 +254,7 @@ Partial Module SolveMod
                     End Select
 
                     Select Case JctObj(jct).JctType
-                    Case 1, 2, 4, 24
+                    Case 1, 2, 4, 24, 27
                         Kfac = (KLJ_DownJctFlowNegative(Pipe) * GetKCorrectForNonnewtonian(jct, PipeNum, 1, TimeStep, , False))
                     Case 28   'Var Area
                         Kfac = 0

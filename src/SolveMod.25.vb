@@ -361,6 +361,7 @@ Partial Friend Module SolveMod
         If EXE_Mode = True Then On Error Resume Next
 
         Dim i, Pipeindex As Integer
+        Dim K As Single
 
         With JctObj(JctIndex)
             Select Case .JctType
@@ -376,6 +377,20 @@ Partial Friend Module SolveMod
                         Else
                             KLJ_UpJctFlowPositive(Pipeindex) = .SpecificJunctionType.K_In(i)
                             KLJ_UpJctFlowNegative(Pipeindex) = .SpecificJunctionType.K_Out(i)
+                        End If
+                    Next i
+                Case 27
+                    ' A three-way valve's ports, pipes 2 and 3, take the K of their Cv either way
+                    ' the flow goes; the combined pipe takes none.
+                    For i = 2 To 3
+                        Pipeindex = JctObj(JctIndex).PipeIndex(i)
+                        K = Solver3.K_From_Cv_Fathom(Pipeindex, IIf(i = 2, .JThreeWayValve.Cv1Solver, .JThreeWayValve.Cv2Solver))
+                        If JctObj(JctIndex).PipeIndexSigned(i) > 0 Then
+                            KLJ_DownJctFlowPositive(Pipeindex) = K
+                            KLJ_DownJctFlowNegative(Pipeindex) = K
+                        Else
+                            KLJ_UpJctFlowPositive(Pipeindex) = K
+                            KLJ_UpJctFlowNegative(Pipeindex) = K
                         End If
                     Next i
             End Select

@@ -281,6 +281,9 @@ Partial Module SolveMod
                         Spray = Nothing
                     Case 7
                     Case 27
+                        If SetAll Then
+                            SetPipeSpecificJctKValues(J)
+                        End If
                     Case 25
                     Case 8
                         Dim Valve As CJctValve = .JValve

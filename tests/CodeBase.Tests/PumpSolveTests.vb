@@ -158,4 +158,31 @@ Public Class PumpSolveTests
             End Sub)
     End Sub
 
+    ' Types Text into a cell of a grid as a user does: the grid's check runs as the edit ends.
+    Private Shared Sub TypeIn(ByVal Grid As Object, ByVal Row As Integer, ByVal Col As Integer, ByVal Text As String)
+        Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Grid.GetType().GetMethod("StartEditing", Flags).Invoke(Grid, New Object() {Row, Col, Text})
+        Grid.GetType().GetMethod("FinishEditing", Flags).Invoke(Grid, New Object() {True})
+    End Sub
+
+    ' ThreeWayNetwork.psm: SimpleNetwork.psm with a three-way valve for the branch, its second port
+    ' feeding another 100 ft of the same pipe to a second 10 psig assigned pressure. With Cv 30 and
+    ' 20 at 100% open entered in its table, each port loses K = 891 d^4 / Cv^2 (15.83 and 35.61)
+    ' of its pipe's velocity head: by hand 86.71 gal/min in, 49.02 and 37.70 gal/min out.
+    <Fact>
+    Public Sub AThreeWayValveSplitsTheFlowByTheCvOfEachPort()
+        mSession.Run(
+            Sub()
+                OpenAndSolve("ThreeWayNetwork", Sub() JunctionWindowTests.OpenJct(Of CodeBase.ThreeWayForm)(2, Sub(F)
+                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 1, "100")
+                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 2, "30")
+                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 4, "20")
+                                                                                                                 F.CMB_PctOpen.Text = "100"
+                                                                                                                 F.BTN_OK.PerformClick()
+                                                                                                             End Sub))
+                Dim Pipes As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRD_PipeOutput
+                Assert.Equal(49.02, CDbl(Cell(Pipes, 2, "Vol." & vbCrLf & "Flow Rate")), 0.05)
+            End Sub)
+    End Sub
+
 End Class

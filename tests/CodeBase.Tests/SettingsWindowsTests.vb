@@ -168,8 +168,8 @@ Public Class SettingsWindowsTests
             End Sub)
     End Sub
 
-    ' The number checks as the settings windows call them: a minimum kept with 1 (0 allowed) or
-    ' 0 (0 refused), no maximum with 2.
+    ' The number checks as the settings windows call them: a bound a value must pass with 1 (a
+    ' density 0, 1 refuses 0), one it may equal with 0, no maximum with 2.
     <Fact>
     Public Sub TheNumberChecksTakeTheKindsTheWindowsPass()
         mSession.Run(
@@ -182,9 +182,9 @@ Public Class SettingsWindowsTests
                                 Return Failed
                             End Function
                 Assert.False(Check("4000", 1, 1, 2))
-                Assert.False(Check("0", 1, 0, 2))
+                Assert.True(Check("0", 1, 0, 2))
                 Assert.True(Check("-1", 1, 0, 2))
-                Assert.True(Check("0", 0, 0, 2))
+                Assert.False(Check("0", 0, 0, 2))
                 Assert.False(Check("2300", 1, 4000, 1))
                 Assert.True(Check("5000", 1, 4000, 1))
             End Sub)
