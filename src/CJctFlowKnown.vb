@@ -37,11 +37,12 @@ Friend Class CJctFlowKnown
         JctSupportsReferencePressure = True
     End Sub
 
-    ' Mass flow is set here; volumetric flow needs the pipe density and is set by the solver.
+    ' The flow as mass flow; a volumetric one through the junction's density, as a branch's.
     Public Overrides Sub SetupInitialSolverData(ByRef SolverType As analysisTypeEnum)
         SlurryFlowMultiplier = 1
         FlowSolver = 0
         If FlowType = 1 And UnitsExist(FlowUnits) Then FlowSolver = Flow * Convert_To_lbm_s(FlowUnits)
+        If FlowType = 0 And UnitsExist(FlowUnits) Then FlowSolver = Flow * Convert_To_CFS(FlowUnits) * JctObj(ParentJctIndex).rho
         TemperatureSolver = 0
         If UnitsExist(TemperatureUnits) Then TemperatureSolver = ConvertTemperature(Temperature, TemperatureUnits, "")
     End Sub

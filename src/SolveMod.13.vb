@@ -63,7 +63,8 @@ Partial Friend Module SolveMod
                     And Not (ReliefValveType(JctIndex) = 2 _
                                And JctObj(JctIndex).GetJctState = jctstatusEnum.jctstatusOpen) _
                     And Not (Is_Exit_Type(JctIndex)) _
-                    And Not IsSubmergedPump(JctIndex) Then
+                    And Not IsSubmergedPump(JctIndex) _
+                    And JctObj(JctIndex).NumberOfPipes > 1 Then
 
                 'Find flow leaving the junction (Pstag-hydrostatic) and pressure
                 'drop between a pipe entering the junction and the incoming pipe
@@ -155,6 +156,7 @@ Partial Friend Module SolveMod
                     Or JctObj(JctIndex).JctType = JctTypeEnum.jctTwoWayValve _
                     Or JctObj(JctIndex).JctType = JctTypeEnum.jctFourWayCross _
                     Or JctObj(JctIndex).JctType = JctTypeEnum.jctVariableGeometry _
+                    Or JctObj(JctIndex).JctType = JctTypeEnum.FlowKnown _
                     Or JctObj(JctIndex).JctType = JctTypeEnum.jctFogNozzle) _
                     And JctObj(JctIndex).NumberOfPipes = 1 Then
                 UpPipeIndex = JctObj(JctIndex).PipeIndex(1)

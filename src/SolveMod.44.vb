@@ -409,7 +409,7 @@ Partial Module SolveMod
                             SolverLegObj(Leg).LegType = CLegObject.legtypeEnum.legtypeSet
                         End If
                     End If
-                ElseIf JctIsFlowPump(JctIndex) Then
+                ElseIf JctIsFlowPump(JctIndex) Or JctObj(JctIndex).JctType = JctTypeEnum.FlowKnown Then
                     If (SolverLegObj(Leg).LegType <> CLegObject.legtypeEnum.legtypeClosed) Then
                         SolverLegObj(Leg).LegType = CLegObject.legtypeEnum.legtypeSet
                     End If

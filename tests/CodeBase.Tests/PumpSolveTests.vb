@@ -158,6 +158,19 @@ Public Class PumpSolveTests
             End Sub)
     End Sub
 
+    ' AssignedFlowNetwork.psm: SprayNetwork.psm with an assigned flow of -50 gal/min (out of the
+    ' system) in place of the spray. By hand the pipe carries 6.940 lbm/s and loses 2.351 psi (see
+    ' the flow control valve above), so the junction shows 36.328 - 2.351 = 33.977 psia.
+    <Fact>
+    Public Sub AnAssignedFlowAtAPipesEndDrawsItsFlowAndItsPressureShows()
+        mSession.Run(
+            Sub()
+                OpenAndSolve("AssignedFlowNetwork")
+                Dim Jcts As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRDLST_JunctionOutput(0)
+                Assert.Equal(33.977, CDbl(Cell(Jcts, 2, "P Stag." & vbCrLf & "In")), 0.01)
+            End Sub)
+    End Sub
+
     ' Types Text into a cell of a grid as a user does: the grid's check runs as the edit ends.
     Private Shared Sub TypeIn(ByVal Grid As Object, ByVal Row As Integer, ByVal Col As Integer, ByVal Text As String)
         Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
