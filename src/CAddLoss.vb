@@ -109,10 +109,11 @@ Friend Class CAddLoss
         Return Name
     End Function
 
-    ' K of the loss in the pipe: a 3-K loss is K1/Re + Ki (1 + Kd / D^0.3), D in inches.
-    Public Function CalcLossForItem(ByVal PipeIndex As Integer, Optional ByVal Reynolds As Double = 0, Optional ByVal Unused As Double = 0) As Single
+    ' K of the loss in the pipe: a 3-K loss is K1/Re + Ki (1 + Kd / D^0.3), D in inches (Diameter
+    ' in feet, else the pipe's).
+    Public Function CalcLossForItem(ByVal PipeIndex As Integer, Optional ByVal Reynolds As Double = 0, Optional ByVal Diameter As Double = 0) As Single
         If Not IsDynamicK Then Return LossValue
-        Dim DiamIn As Double = Math.Sqrt(4 * PipeObj(PipeIndex).Area(diaChangeEnum.diaSolverReduced) / Math.PI) * 12
+        Dim DiamIn As Double = If(Diameter > 0, Diameter, Math.Sqrt(4 * PipeObj(PipeIndex).Area(diaChangeEnum.diaSolverReduced) / Math.PI)) * 12
         Dim K As Double = 0
         If Reynolds > 0 Then K = LossValue / Reynolds
         If DiamIn > 0 Then K = K + LossValue2 * (1 + LossValue3 / DiamIn ^ 0.3)

@@ -158,19 +158,19 @@ Module AdditionalLossClass
             Return CSng(SpecialK(Index - 1))
         End Function
 
-        ' The sum of quantity times K; DynamicOnly sums only the losses that depend on the flow
-        ' (3-K), a loss missing from the manager's list adds MissingK.
-        Public Function CalcTotalK(ByVal DynamicOnly As Boolean, ByVal PipeIndex As Integer, Optional ByVal Reynolds As Double = 0, Optional ByVal MissingK As Single = 0) As Single
+        ' The sum of quantity times K: with ConstantKOnly that of the losses of a set K (the added K,
+        ' the area changes and the fittings of one K), which the solver takes apart from the 3-K ones
+        ' (CalcPipe3KLoss); else all of them, the 3-K ones at Diameter (feet, the pipe's when 0) and
+        ' fully turbulent, whatever Velocity the callers give.
+        Public Function CalcTotalK(ByVal ConstantKOnly As Boolean, ByVal PipeIndex As Integer, Optional ByVal Diameter As Single = 0, Optional ByVal Velocity As Double = 0) As Single
             Dim Total As Double = 0
             For i As Integer = 0 To mvarLossID.Count - 1
                 If COMPDATA.AddLossMgr.GetAddLossCatFromRef(mvarLossID(i)) = CAddLoss.addlossCatEnum.addlossCatSpecial Then
-                    If Not DynamicOnly Then Total = Total + mvarQuantity(i) * SpecialK(i)
+                    Total = Total + mvarQuantity(i) * SpecialK(i)
                 Else
                     Dim Item As CAddLoss = COMPDATA.AddLossMgr.AddLossItem(COMPDATA.AddLossMgr.GetAddLossIndex(mvarLossID(i)))
-                    If Item Is Nothing Then
-                        If Not DynamicOnly Then Total = Total + mvarQuantity(i) * MissingK
-                    ElseIf Item.IsDynamicK Or Not DynamicOnly Then
-                        Total = Total + mvarQuantity(i) * Item.CalcLossForItem(PipeIndex, Reynolds, 0)
+                    If Item IsNot Nothing AndAlso Not (ConstantKOnly And Item.IsDynamicK) Then
+                        Total = Total + mvarQuantity(i) * Item.CalcLossForItem(PipeIndex, 0, Diameter)
                     End If
                 End If
             Next i
@@ -178,7 +178,7 @@ Module AdditionalLossClass
         End Function
 
         Public Function CalcPipe3KLoss(ByVal PipeIndex As Integer, Optional ByVal Reynolds As Double = 0, Optional ByVal BackVelocity As Double = 0) As Single
-            Return CalcTotalK(True, PipeIndex, Reynolds, 0)
+            Return CalcTotalK(False, PipeIndex) - CalcTotalK(True, PipeIndex)
         End Function
 
     End Class

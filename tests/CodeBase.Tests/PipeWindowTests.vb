@@ -12,7 +12,7 @@ Public Class PipeWindowTests
     End Sub
 
     ' Opens the window of pipe 1 as a double-click on the workspace does.
-    Private Shared Sub OpenPipe(ByVal Answer As Action(Of CodeBase.PipeForm))
+    Friend Shared Sub OpenPipe(ByVal Answer As Action(Of CodeBase.PipeForm))
         SettingsWindowsTests.OpenWindow(Of CodeBase.PipeForm)(Sub()
                                                                   CodeBase.GlobalMod.FORMWorkspace.WorkspacePipeIndex = 1
                                                                   CodeBase.WORKMOD.OpenSpecWindow(0, 0)

@@ -198,4 +198,19 @@ Public Class PumpSolveTests
             End Sub)
     End Sub
 
+    ' SimpleNetwork.psm with an additional K of 10 entered in the window of its first pipe: by hand
+    ' the pipes' friction and K rho V^2 / 2 gc take the 11.632 psi at 9.4258 lbm/s, 67.91 gal/min.
+    <Fact>
+    Public Sub AnAdditionalKEnteredInThePipeWindowTakesItsLossInTheRun()
+        mSession.Run(
+            Sub()
+                OpenAndSolve("SimpleNetwork", Sub() PipeWindowTests.OpenPipe(Sub(F)
+                                                                                  JunctionWindowTests.Entry(F, "Additional K").Text = "10"
+                                                                                  F.BTN_OK.PerformClick()
+                                                                              End Sub))
+                Dim Pipes As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRD_PipeOutput
+                Assert.Equal(67.91, CDbl(Cell(Pipes, 1, "Vol." & vbCrLf & "Flow Rate")), 0.05)
+            End Sub)
+    End Sub
+
 End Class
