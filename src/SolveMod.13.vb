@@ -713,7 +713,7 @@ Partial Friend Module SolveMod
 
         Select Case JctObj(JctIndex).JctType
             Case JctTypeEnum.jctPipeExpandContract, JctTypeEnum.jctTeeFlowSplit, JctTypeEnum.jctTeeBranchFlowCombining,
-                 JctTypeEnum.jctPump, JctTypeEnum.jctSprayNozzle, JctTypeEnum.jctFourWayCross
+                 JctTypeEnum.jctPump, JctTypeEnum.jctSprayNozzle, JctTypeEnum.jctFourWayCross, JctTypeEnum.JctTypeThreeWayValve
                 If AllZeroK(JctIndex) Then
                     K = 0
                     FinalKFactor = K

@@ -195,6 +195,8 @@ Public Class PumpSolveTests
                                                                                                              End Sub))
                 Dim Pipes As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRD_PipeOutput
                 Assert.Equal(49.02, CDbl(Cell(Pipes, 2, "Vol." & vbCrLf & "Flow Rate")), 0.05)
+                ' A K for each port, none for the valve as a whole.
+                Assert.Equal("See Losses", Cell(CodeBase.GlobalMod.FORMOutput.GRDLST_JunctionOutput(0), 2, "Loss"))
             End Sub)
     End Sub
 
