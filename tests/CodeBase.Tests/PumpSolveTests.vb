@@ -27,11 +27,12 @@ Public Class PumpSolveTests
         CodeBase.WORKMOD.InitializeProjectObjects()
     End Sub
 
-    ' Opens the model from its file as File > Open does (the last model cleared first) and
-    ' solves it as Analysis > Run Model and View Output do (see SolveTests).
-    Private Sub OpenAndSolve(ByVal Model As String)
+    ' Opens the model from its file as File > Open does (the last model cleared first), runs
+    ' BeforeRun, and solves it as Analysis > Run Model and View Output do (see SolveTests).
+    Private Sub OpenAndSolve(ByVal Model As String, Optional ByVal BeforeRun As Action = Nothing)
         ClearModel()
         mSession.OpenModel(Model)
+        If BeforeRun IsNot Nothing Then BeforeRun()
         Dim DialogsBefore As Integer = mSession.DialogsShown.Count
         CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
         CodeBase.GlobalMod.FORMIterate.Show()
@@ -113,6 +114,104 @@ Public Class PumpSolveTests
                 Assert.Equal(6.8673, CodeBase.GlobalMod.PipeObj(1).OutputFlowPipe, 0.002)
                 Assert.Equal(27.0, CodeBase.GlobalMod.PipeObj(2).OutputPressureStag(1), 0.005)
                 Assert.Equal(34.024, CodeBase.GlobalMod.PipeObj(1).OutputPressureStag(2), 0.01)
+            End Sub)
+    End Sub
+
+    ' SimpleNetwork.psm with the branch replaced by a junction of another kind, its loss entered in
+    ' its window. By hand, with the junction's loss K rho V^2 / 2 gc beside the pipes' (80.53
+    ' gal/min without it): K 5 73.40 gal/min; Cd 0.6 through 1 in2 of the pipe's 3.1416 in2,
+    ' K = (1 - 0.3183^2) / (0.6 * 0.3183)^2 = 24.64, 56.99; K 3 76.02; the curve 0/50/100 gal/min
+    ' against 0/2.5/10 ft (0.001 Q^2 ft) 72.00; a bend of K 1.5 entered 78.18.
+    <Theory>
+    <InlineData("AreaChangeNetwork", 73.4)>
+    <InlineData("OrificeNetwork", 56.99)>
+    <InlineData("HeatExchangerNetwork", 76.02)>
+    <InlineData("GeneralComponentNetwork", 72.0)>
+    <InlineData("BendNetwork", 78.18)>
+    Public Sub AJunctionsLossTakesTheFlowDownToTheHandFigure(ByVal Model As String, ByVal GalPerMin As Double)
+        mSession.Run(
+            Sub()
+                OpenAndSolve(Model)
+                Dim Jcts As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRDLST_JunctionOutput(0)
+                Assert.Equal(GalPerMin, CDbl(Cell(Jcts, 2, "Vol. Flow")), 0.05)
+            End Sub)
+    End Sub
+
+    ' SprayNetwork.psm: the reservoir of SimpleNetwork.psm, one pipe and a spray of 0.1 in2 holes
+    ' of Cd 0.9 discharging at 0 psig, moved on the workspace. Two holes entered in its window make
+    ' CdA 0.18 in2; by hand 21.632 psi = (m / CdA)^2 / (2 rho gc) + the pipe's loss at 4.3176
+    ' lbm/s, 31.10 gal/min.
+    <Fact>
+    Public Sub ASprayMovedDischargesThroughAllTheHolesEnteredInItsWindow()
+        mSession.Run(
+            Sub()
+                OpenAndSolve("SprayNetwork", Sub()
+                                                 CodeBase.GlobalMod.FORMWorkspace.DiagramWS.Selection.Select(CodeBase.GlobalMod.JctObj(2).GoJunction)
+                                                 CodeBase.WORKMOD.SelectionMoved(CodeBase.GlobalMod.FORMWorkspace.DiagramWS)
+                                                 JunctionWindowTests.OpenJct(Of CodeBase.SprayForm)(2, Sub(F)
+                                                                                                          JunctionWindowTests.Entry(F, "Number of Holes").Text = "2"
+                                                                                                          F.BTN_OK.PerformClick()
+                                                                                                      End Sub)
+                                             End Sub)
+                Dim Jcts As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRDLST_JunctionOutput(0)
+                Assert.Equal(31.1, CDbl(Cell(Jcts, 2, "Vol. Flow")), 0.05)
+            End Sub)
+    End Sub
+
+    ' AssignedFlowNetwork.psm: SprayNetwork.psm with an assigned flow of -50 gal/min (out of the
+    ' system) in place of the spray. By hand the pipe carries 6.940 lbm/s and loses 2.351 psi (see
+    ' the flow control valve above), so the junction shows 36.328 - 2.351 = 33.977 psia.
+    <Fact>
+    Public Sub AnAssignedFlowAtAPipesEndDrawsItsFlowAndItsPressureShows()
+        mSession.Run(
+            Sub()
+                OpenAndSolve("AssignedFlowNetwork")
+                Dim Jcts As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRDLST_JunctionOutput(0)
+                Assert.Equal(33.977, CDbl(Cell(Jcts, 2, "P Stag." & vbCrLf & "In")), 0.01)
+            End Sub)
+    End Sub
+
+    ' Types Text into a cell of a grid as a user does: the grid's check runs as the edit ends.
+    Private Shared Sub TypeIn(ByVal Grid As Object, ByVal Row As Integer, ByVal Col As Integer, ByVal Text As String)
+        Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Grid.GetType().GetMethod("StartEditing", Flags).Invoke(Grid, New Object() {Row, Col, Text})
+        Grid.GetType().GetMethod("FinishEditing", Flags).Invoke(Grid, New Object() {True})
+    End Sub
+
+    ' ThreeWayNetwork.psm: SimpleNetwork.psm with a three-way valve for the branch, its second port
+    ' feeding another 100 ft of the same pipe to a second 10 psig assigned pressure. With Cv 30 and
+    ' 20 at 100% open entered in its table, each port loses K = 891 d^4 / Cv^2 (15.83 and 35.61)
+    ' of its pipe's velocity head: by hand 86.71 gal/min in, 49.02 and 37.70 gal/min out.
+    <Fact>
+    Public Sub AThreeWayValveSplitsTheFlowByTheCvOfEachPort()
+        mSession.Run(
+            Sub()
+                OpenAndSolve("ThreeWayNetwork", Sub() JunctionWindowTests.OpenJct(Of CodeBase.ThreeWayForm)(2, Sub(F)
+                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 1, "100")
+                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 2, "30")
+                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 4, "20")
+                                                                                                                 F.CMB_PctOpen.Text = "100"
+                                                                                                                 F.BTN_OK.PerformClick()
+                                                                                                             End Sub))
+                Dim Pipes As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRD_PipeOutput
+                Assert.Equal(49.02, CDbl(Cell(Pipes, 2, "Vol." & vbCrLf & "Flow Rate")), 0.05)
+                ' A K for each port, none for the valve as a whole.
+                Assert.Equal("See Losses", Cell(CodeBase.GlobalMod.FORMOutput.GRDLST_JunctionOutput(0), 2, "Loss"))
+            End Sub)
+    End Sub
+
+    ' SimpleNetwork.psm with an additional K of 10 entered in the window of its first pipe: by hand
+    ' the pipes' friction and K rho V^2 / 2 gc take the 11.632 psi at 9.4258 lbm/s, 67.91 gal/min.
+    <Fact>
+    Public Sub AnAdditionalKEnteredInThePipeWindowTakesItsLossInTheRun()
+        mSession.Run(
+            Sub()
+                OpenAndSolve("SimpleNetwork", Sub() PipeWindowTests.OpenPipe(Sub(F)
+                                                                                  JunctionWindowTests.Entry(F, "Additional K").Text = "10"
+                                                                                  F.BTN_OK.PerformClick()
+                                                                              End Sub))
+                Dim Pipes As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRD_PipeOutput
+                Assert.Equal(67.91, CDbl(Cell(Pipes, 1, "Vol." & vbCrLf & "Flow Rate")), 0.05)
             End Sub)
     End Sub
 
