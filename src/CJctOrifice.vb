@@ -5,7 +5,7 @@ Option Compare Text
 Friend Class CJctOrifice
     Inherits CJctCurveLossBase
 
-    Public OrificeType As Integer       ' 0/1 loss factor, 2 sized by its flow area
+    Public OrificeType As Integer       ' 0/1 loss factor, 2 its loss model (a Cd through its flow area)
     Public ExitType As Integer          ' -1 exit to the back pressure, 0 in line
     Public FlowArea As Single
     Public FlowAreaUnits As String
@@ -100,7 +100,8 @@ Friend Class CJctOrifice
 
     Protected Overrides Function TypePropertiesOK(ByRef Parent As CJctCommon, ByVal AllowExtendedResults As Boolean) As Boolean
         TypePropertiesOK = LossPropertiesOK(AllowExtendedResults)
-        If OrificeType = 2 Then
+        ' Of the loss models of an orifice of type 2 only the Cd reads the flow area.
+        If OrificeType = 2 And LossType = 0 Then
             AddPropDef("Flow Area", FlowArea > 0 And UnitsExist(FlowAreaUnits))
             If Not (FlowArea > 0 And UnitsExist(FlowAreaUnits)) Then TypePropertiesOK = False
         End If

@@ -18,7 +18,7 @@ Friend Class OrificeForm
     Protected Overrides Function SaveTypeData() As Boolean
         If Not SaveLossEntries(FormJctObj.JOrifice) Then Return False
         With FormJctObj.JOrifice
-            ' A Cd or curve is read for an orifice sized by its flow area.
+            ' A Cd or curve is read for an orifice of type 2.
             If .LossType <> 1 Then .OrificeType = 2
             .FlowAreaUnits = EntryUnits("Flow Area") : .FlowArea = EntryValue("Flow Area")
             .ExitType = If(EntryChecked("Exit Orifice"), -1, 0)

@@ -96,7 +96,7 @@ Public Class PipeWindowTests
     End Sub
 
     ' DP = 2 + 0.001 Q^2 (feet, gal/min) entered as points with the curve model: the orifice keeps
-    ' the model and the fitted curve, which it reads through its flow area.
+    ' the model and the fitted curve, which it reads as an orifice of type 2.
     <Fact>
     Public Sub ALossCurveChosenInTheOrificeWindowIsFitted()
         mSession.Run(

@@ -137,6 +137,28 @@ Public Class PumpSolveTests
             End Sub)
     End Sub
 
+    ' OrificeNetwork.psm with the curve above chosen in the orifice's window and its flow area
+    ' emptied: a curve reads no area, so the orifice is defined and takes the curve's 72.00 gal/min.
+    <Fact>
+    Public Sub AnOrificeOfAPressureDropCurveIsDefinedWithoutAFlowArea()
+        mSession.Run(
+            Sub()
+                OpenAndSolve("OrificeNetwork", Sub()
+                                                   JunctionWindowTests.OpenJct(Of CodeBase.OrificeForm)(2, Sub(F)
+                                                                                                             CType(JunctionWindowTests.Entry(F, "Loss Model"), ComboBox).SelectedItem = "Pressure Drop Curve"
+                                                                                                             JunctionWindowTests.Entry(F, "Curve Flows").Text = "0, 50, 100"
+                                                                                                             JunctionWindowTests.Entry(F, "Curve Pressure Drops").Text = "0, 2.5, 10"
+                                                                                                             CodeBase.CommonControls.Change_ComboBox_ListIndex(JunctionWindowTests.UnitsOf(F, "Curve Flows"), "gal/min")
+                                                                                                             CodeBase.CommonControls.Change_ComboBox_ListIndex(JunctionWindowTests.UnitsOf(F, "Curve Pressure Drops"), "feet")
+                                                                                                             JunctionWindowTests.Entry(F, "Flow Area").Text = ""
+                                                                                                             F.BTN_OK.PerformClick()
+                                                                                                         End Sub)
+                                                   Assert.Equal(-1, CodeBase.GlobalMod.JctObj(2).IsJctDefined(False, False))
+                                               End Sub)
+                Assert.Equal(72.0, CDbl(Cell(CodeBase.GlobalMod.FORMOutput.GRDLST_JunctionOutput(0), 2, "Vol. Flow")), 0.05)
+            End Sub)
+    End Sub
+
     ' SprayNetwork.psm: the reservoir of SimpleNetwork.psm, one pipe and a spray of 0.1 in2 holes
     ' of Cd 0.9 discharging at 0 psig, moved on the workspace. Two holes entered in its window make
     ' CdA 0.18 in2; by hand 21.632 psi = (m / CdA)^2 / (2 rho gc) + the pipe's loss at 4.3176
