@@ -283,18 +283,20 @@ Partial Module GlobalMod
 
     Public Enum AppNum
         Pipeline = 0
-        Tower = 1
+        Tower = 9
     End Enum
 
+    ' App 1 is read as Fathom (CPipe, CJctTank), 6 as the compressor/fan program (GraphDataForm);
+    ' this program has a number that none of them reads.
     Public Enum appNumbers
-        appNumberImpulse = 1
-        appNumberFathom = 2
+        appNumberImpulse = 2
+        appNumberFathom = 1
         appNumberArrow = 3
         appNumberMercury = 4
         appNumberTitan = 5
-        appNumberPSIM = 6
+        appNumberPSIM = 8
         appNumberXStream = 7
-        appNumberCurrent = 6
+        appNumberCurrent = 8
     End Enum
 
     Public Enum aps_ans_sizingmodeEnum
