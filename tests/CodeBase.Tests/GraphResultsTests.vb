@@ -114,6 +114,29 @@ Public Class GraphResultsTests
             End Sub)
     End Sub
 
+    ' Pump vs. System on PumpNetwork.psm's pump, in the volumetric flow and head it offers: the
+    ' pump's curve is labelled a pump curve, and the system curve starts near the 50 ft static lift
+    ' between the reservoirs. The System Curve page offers volumetric flow and head too.
+    <Fact>
+    Public Sub ThePumpCurveIsLabelledAPumpsAndTheSystemCurveIsInFlowAndHead()
+        mSession.Run(
+            Sub()
+                mSession.OpenAndRun("PumpNetwork")
+                CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
+                Application.DoEvents()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_PvS
+                    Assert.Equal({"Volumetric", "Head"}, {.cmb_PVSFlowType.Text, .cmb_PvSPressureType.Text})
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                    Dim Drawn = CodeBase.GlobalMod.FORMGraph.GRA_Data.Series.Cast(Of DevExpress.XtraCharts.Series).ToList()
+                    Assert.Equal({"Pump Curve (1)", "System Curve"}, Drawn.Select(Function(S) S.LegendText))
+                    Assert.Equal(50.0, Drawn(1).Points(0).Values(0), 0)
+                    .tab_Specs.SelectedTabPage = .tab_SystemCurve
+                    Assert.Equal({"Volumetric", "Head"}, {.cmb_SystemFlowType.Text, .cmb_SystemPressureType.Text})
+                End With
+            End Sub)
+    End Sub
+
     ' The Visual Report, drawn from its control dialog, labels each pipe and junction with the
     ' output values checked in the dialog's lists: here the pipes' stagnation pressure drop and the
     ' junctions' inlet static pressure, as the output tables show them, after each its report text.
