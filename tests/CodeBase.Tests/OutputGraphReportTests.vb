@@ -83,7 +83,8 @@ Public Class OutputGraphReportTests
     End Sub
 
     ' A system curve at the reservoir (0 psig) and at the assigned pressure (10 psig) from 1 to 15
-    ' lbm/sec passes through the solved operating point; an empty flow range gives the code's message.
+    ' lbm/sec (mass flow and pressure chosen in the page's type lists) passes through the solved
+    ' operating point; an empty flow range gives the code's message.
     <Fact>
     Public Sub TheSystemCurvePassesThroughTheOperatingPoint()
         mSession.Run(
@@ -95,6 +96,8 @@ Public Class OutputGraphReportTests
                 Dim Baseline = Pressures()
                 With CodeBase.GlobalMod.FORMGraphData
                     .tab_Specs.SelectedTabPage = .tab_SystemCurve
+                    .cmb_SystemFlowType.SelectedIndex = 1
+                    .cmb_SystemPressureType.SelectedIndex = 1
                     For Each J As Integer In {0, 1}
                         .cmb_SystemJunctions.SelectedIndex = J
                         .txt_SystemFlowStart.Text = "1"
