@@ -82,14 +82,14 @@ Partial Module JUNCTION
     End Function
 
     ''' <summary>
-    ''' The name of a pump or system pressure quantity: 0 static, 1 stagnation. Kind 2 is a
-    ''' pressure, any other kind a head rise (Form 1, a legend label, without the pressure type);
-    ''' NPSH gives the NPSH required instead.
+    ''' The name of a pump or system pressure quantity: 0 static, 1 stagnation. Kind 2 is a graph's
+    ''' axis, whose type list gives 0 head, 1 pressure; any other kind a head rise (Form 1, a legend
+    ''' label, without the pressure type); NPSH gives the NPSH required instead.
     ''' </summary>
     Public Function PressureParameterText(ByVal PressureType As Integer, ByVal Kind As Integer, ByVal Form As Integer, ByVal NPSH As Boolean) As String
         Dim TypeText As String = If(PressureType = 1, "Stagnation", "Static")
         If NPSH Then Return "NPSH Required"
-        If Kind = 2 Then Return TypeText & " Pressure"
+        If Kind = 2 Then Return If(PressureType = 0, "Head", "Pressure")
         If Form = 1 Then Return "Head Rise"
         Return TypeText & " Head Rise"
     End Function

@@ -130,6 +130,7 @@ Public Class GraphResultsTests
                     Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
                     Dim Drawn = CodeBase.GlobalMod.FORMGraph.GRA_Data.Series.Cast(Of DevExpress.XtraCharts.Series).ToList()
                     Assert.Equal({"Pump Curve (1)", "System Curve"}, Drawn.Select(Function(S) S.LegendText))
+                    Assert.Equal("Head (feet)", CodeBase.GlobalMod.FORMGraph.GraphAxisY.Title.Text)
                     Assert.Equal(50.0, Drawn(1).Points(0).Values(0), 0)
                     .tab_Specs.SelectedTabPage = .tab_SystemCurve
                     Assert.Equal({"Volumetric", "Head"}, {.cmb_SystemFlowType.Text, .cmb_SystemPressureType.Text})
