@@ -81,7 +81,7 @@ Partial Friend Class GraphDataForm
 
                 For Each E In DataGraphSet.Parameters
                     Try
-                        Me.chklst_GradelineParameters.SetItemChecked(Me.chklst_GradelineParameters.AFTListGetIndex(E), True)
+                        Me.chklst_GradelineParameters.SetItemChecked(Me.chklst_GradelineParameters.AFTListGetIndex(CInt(E)), True)
                     Catch ex As Exception
                     End Try
                 Next

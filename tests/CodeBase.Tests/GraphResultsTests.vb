@@ -92,6 +92,31 @@ Public Class GraphResultsTests
             End Sub)
     End Sub
 
+    ' Two gradeline parameters ticked and drawn, the Output tab and back: the same two come back
+    ' ticked (by their values, 0 and 3), and Generate draws them again.
+    <Fact>
+    Public Sub TheGradelineParametersTickedComeBackAfterTheOutputTab()
+        mSession.Run(
+            Sub()
+                mSession.OpenAndRun()
+                CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
+                Application.DoEvents()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_Gradeline
+                    .btn_GradelineSelectList_All.PerformClick()
+                    .chklst_GradelineParameters.SetItemChecked(2, False)
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                    CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMOutput)
+                    Application.DoEvents()
+                    CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
+                    Application.DoEvents()
+                    Assert.Equal({0, 3}, .chklst_GradelineParameters.CheckedItems.Cast(Of CodeBase.AFTListItem).Select(Function(I) I.Value))
+                    Assert.True(CBool(.Generate(True)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                End With
+                Assert.Equal(2, CodeBase.GlobalMod.FORMGraph.GRA_Data.Series.Cast(Of DevExpress.XtraCharts.Series).Count(Function(S) S.Name <> "Junctions"))
+            End Sub)
+    End Sub
+
     ' The graph pane follows the model opened: the pump vs. system page with the pump of
     ' PumpNetwork.psm after the plain model was graphed, and no such page once that is back.
     <Fact>
