@@ -402,9 +402,9 @@ Partial Friend Class GraphDataForm
 
                 For Each E In DataGraphSet.Parameters
                     Try
-                        Me.chklst_SolutionsParameters.SetItemChecked(Me.chklst_SolutionsParameters.AFTListGetIndex(E), True)
+                        Me.chklst_SolutionsParameters.SetItemChecked(Me.chklst_SolutionsParameters.AFTListGetIndex(CInt(E)), True)
                         ' The selected item ends up on the last saved parameter found.
-                        Me.chklst_SolutionsParameters.SelectedIndex = Me.chklst_SolutionsParameters.AFTListGetIndex(E)
+                        Me.chklst_SolutionsParameters.SelectedIndex = Me.chklst_SolutionsParameters.AFTListGetIndex(CInt(E))
                     Catch ex As Exception
                     End Try
                 Next

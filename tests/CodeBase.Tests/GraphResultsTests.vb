@@ -117,6 +117,29 @@ Public Class GraphResultsTests
             End Sub)
     End Sub
 
+    ' The same on the Solutions page: the parameter ticked there comes back after the Output tab.
+    <Fact>
+    Public Sub TheSolutionsParameterTickedComesBackAfterTheOutputTab()
+        mSession.Run(
+            Sub()
+                mSession.OpenAndRun()
+                CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
+                Application.DoEvents()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_Solutions
+                    .chklst_SolutionsComponents.SetItemChecked(0, True)
+                    .chklst_SolutionsParameters.SetItemChecked(1, True)
+                    Dim Ticked = .chklst_SolutionsParameters.CheckedItems.Cast(Of CodeBase.AFTListItem).Select(Function(I) I.Value).ToList()
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                    CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMOutput)
+                    Application.DoEvents()
+                    CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
+                    Application.DoEvents()
+                    Assert.Equal(Ticked, .chklst_SolutionsParameters.CheckedItems.Cast(Of CodeBase.AFTListItem).Select(Function(I) I.Value))
+                End With
+            End Sub)
+    End Sub
+
     ' The graph pane follows the model opened: the pump vs. system page with the pump of
     ' PumpNetwork.psm after the plain model was graphed, and no such page once that is back.
     <Fact>
