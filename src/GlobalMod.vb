@@ -1773,8 +1773,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum PipeStatusEnum
-        psFixedFlowPipe = 0
-        psComputedFlowPipe = 1
+        psFixedFlowPipe = 1
+        psComputedFlowPipe = 0
     End Enum
 
     Public Enum PipeValueTypeEnum

@@ -296,6 +296,9 @@ Partial Friend Module SolveMod
                         'Surge tank
                         IsBranchType = True
                     End If
+                Case 27
+                    'Three-way valve
+                    IsBranchType = True
             End Select
         End With
     End Function

@@ -427,7 +427,7 @@ Partial Module SolveMod
                         'UPGRADE_WARNING: Couldn't resolve default property of object JctObj().LegsAtJct. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                         LegIndex = JctObj(JctIndex).LegsAtJct(J)
                         If (Leg <> LegIndex) Then
-                            If SolverLegObj(Leg).LegType <> CLegObject.legtypeEnum.legtypeClosed Then
+                            If SolverLegObj(LegIndex).LegType <> CLegObject.legtypeEnum.legtypeClosed Then
                                 Execute = False
                                 Exit For
                             End If

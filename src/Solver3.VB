@@ -515,7 +515,12 @@ Module Solver3
         Next jct
     End Sub
     Function ThreeWayValveCanPassPressure(ByRef Leg As Integer, ByRef OtherLeg As Integer, ByRef JctIndex As Integer) As Boolean
-
+        'special condition 3 closes the port of pipe 2, 4 that of pipe 3; the other two legs stay joined
+        Dim ClosedLeg As Integer
+        With JctObj(JctIndex)
+            ClosedLeg = PipeObj(IIf(.SpecialConditionSolver = 3, .PipeIndex(2), .PipeIndex(3))).PipeInWhichLeg
+        End With
+        ThreeWayValveCanPassPressure = (Leg <> ClosedLeg And OtherLeg <> ClosedLeg)
     End Function
     Function AddStringToBatchErrorArray(ByRef NewErrorString As String) As String
         NumBatchErrorArray = NumBatchErrorArray + 1
