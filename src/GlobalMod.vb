@@ -2156,8 +2156,8 @@ Partial Module GlobalMod
         statOpenAtCV = 3
         statFailedClosed = 4
         statOpen = 2
-        statClosedAtTWPrimaryPort = 6
-        statClosedAtTWSecondaryPort = 7
+        statClosedAtTWPrimaryPort = 3
+        statClosedAtTWSecondaryPort = 4
     End Enum
 
     Public Enum SPECIALCONDEnum

@@ -200,6 +200,34 @@ Public Class PumpSolveTests
             End Sub)
     End Sub
 
+    ' The same with the reservoir at 100 ft and Cv 0 at the second port: that port passes nothing
+    ' and the first takes it all, by hand 107.79 gal/min through K 15.83 (10.18 psi lost in each
+    ' pipe, 12.90 at the valve); the valve summary shows the second port closed.
+    <Fact>
+    Public Sub AThreeWayValvePortOfCvZeroIsClosedAndTheOtherTakesTheFlow()
+        mSession.Run(
+            Sub()
+                OpenAndSolve("ThreeWayNetwork", Sub()
+                                                    JunctionWindowTests.OpenJct(Of CodeBase.TankForm)(1, Sub(F)
+                                                                                                             F.TXT_LiquidElevation.Text = "100"
+                                                                                                             F.BTN_OK.PerformClick()
+                                                                                                         End Sub)
+                                                    JunctionWindowTests.OpenJct(Of CodeBase.ThreeWayForm)(2, Sub(F)
+                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 1, "100")
+                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 2, "30")
+                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 4, "0")
+                                                                                                                 F.CMB_PctOpen.Text = "100"
+                                                                                                                 F.BTN_OK.PerformClick()
+                                                                                                             End Sub)
+                                                End Sub)
+                Dim Pipes As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRD_PipeOutput
+                Assert.Equal(107.79, CDbl(Cell(Pipes, 1, "Vol." & vbCrLf & "Flow Rate")), 0.05)
+                Assert.Equal(107.79, CDbl(Cell(Pipes, 2, "Vol." & vbCrLf & "Flow Rate")), 0.05)
+                Assert.Equal(0, CDbl(Cell(Pipes, 3, "Vol." & vbCrLf & "Flow Rate")), 0.05)
+                Assert.Equal("Closed By User", Cell(CodeBase.GlobalMod.FORMOutput.GRDLST_Summary(3), 2, "Valve State"))
+            End Sub)
+    End Sub
+
     ' SimpleNetwork.psm with an additional K of 10 entered in the window of its first pipe: by hand
     ' the pipes' friction and K rho V^2 / 2 gc take the 11.632 psi at 9.4258 lbm/s, 67.91 gal/min.
     <Fact>
