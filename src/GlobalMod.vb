@@ -1775,8 +1775,8 @@ Partial Module GlobalMod
     End Enum
 
     Public Enum PipeStatusEnum
-        psFixedFlowPipe = 0
-        psComputedFlowPipe = 1
+        psFixedFlowPipe = 1
+        psComputedFlowPipe = 0
     End Enum
 
     Public Enum PipeValueTypeEnum
@@ -2158,8 +2158,8 @@ Partial Module GlobalMod
         statOpenAtCV = 3
         statFailedClosed = 4
         statOpen = 2
-        statClosedAtTWPrimaryPort = 6
-        statClosedAtTWSecondaryPort = 7
+        statClosedAtTWPrimaryPort = 3
+        statClosedAtTWSecondaryPort = 4
     End Enum
 
     Public Enum SPECIALCONDEnum
