@@ -120,6 +120,9 @@ OutOfSetModelStatus:
                     .ModelStatus = JCT_CLOSED
                 ElseIf .SpecialCondition = JCT_CLOSED And .JctType <> DEADEND Then
                     .ModelStatus = JCT_CLOSED
+                    ' Its legs close too, as for a junction the solver closes below
+                    WhichLeg = UNDEFINED
+                    Kount = JCT_CLOSED
                 ElseIf .SpecialConditionSolver = JCT_CLOSED Or .ModelStatus = JCT_FILLED Or .ModelStatus = PIPE_CLOSED Then
                     'Junction special conditions
                     ' Close all of the pipes

@@ -250,6 +250,34 @@ Public Class PumpSolveTests
             End Sub)
     End Sub
 
+    ' The same with Cv 0 at both ports: the valve is closed, so no pipe carries flow; the first
+    ' stands at the reservoir's static 100 ft of water, 14.70 + 43.26 = 57.96 psia, the others at
+    ' their assigned 24.70 psia.
+    <Fact>
+    Public Sub AThreeWayValveOfCvZeroAtBothPortsIsClosedAndNoPipeCarriesFlow()
+        mSession.Run(
+            Sub()
+                OpenAndSolve("ThreeWayNetwork", Sub()
+                                                    JunctionWindowTests.OpenJct(Of CodeBase.TankForm)(1, Sub(F)
+                                                                                                             F.TXT_LiquidElevation.Text = "100"
+                                                                                                             F.BTN_OK.PerformClick()
+                                                                                                         End Sub)
+                                                    JunctionWindowTests.OpenJct(Of CodeBase.ThreeWayForm)(2, Sub(F)
+                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 1, "100")
+                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 2, "0")
+                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 4, "0")
+                                                                                                                 F.CMB_PctOpen.Text = "100"
+                                                                                                                 F.BTN_OK.PerformClick()
+                                                                                                             End Sub)
+                                                End Sub)
+                Dim Pipes As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRD_PipeOutput
+                For Pipe As Integer = 1 To 3
+                    Assert.Equal(0, CDbl(Cell(Pipes, Pipe, "Vol." & vbCrLf & "Flow Rate")), 0.005)
+                    Assert.Equal(If(Pipe = 1, 57.96, 24.7), CDbl(Cell(Pipes, Pipe, "P Static" & vbCrLf & "Out")), 0.01)
+                Next
+            End Sub)
+    End Sub
+
     ' SimpleNetwork.psm with an additional K of 10 entered in the window of its first pipe: by hand
     ' the pipes' friction and K rho V^2 / 2 gc take the 11.632 psi at 9.4258 lbm/s, 67.91 gal/min.
     <Fact>
