@@ -136,6 +136,8 @@ ResetSolver:
                 End If
             End If
 
+            ' As for a graph run below, so a junction opened again since the last run is open.
+            Call ClearModelStatus(True)
             Call SetupModelToRun(True, True, True)
             ' When ErrorTrap is off, a setup error does not stop the run and SolverError keeps its
             ' value.

@@ -33,6 +33,10 @@ Public Class PumpSolveTests
         ClearModel()
         mSession.OpenModel(Model)
         If BeforeRun IsNot Nothing Then BeforeRun()
+        Solve()
+    End Sub
+
+    Private Sub Solve()
         Dim DialogsBefore As Integer = mSession.DialogsShown.Count
         CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
         CodeBase.GlobalMod.FORMIterate.Show()
@@ -275,6 +279,13 @@ Public Class PumpSolveTests
                     Assert.Equal(0, CDbl(Cell(Pipes, Pipe, "Vol." & vbCrLf & "Flow Rate")), 0.005)
                     Assert.Equal(If(Pipe = 1, 57.96, 24.7), CDbl(Cell(Pipes, Pipe, "P Static" & vbCrLf & "Out")), 0.01)
                 Next
+                ' Opened again at its first port, it passes that port's 107.79 gal/min.
+                JunctionWindowTests.OpenJct(Of CodeBase.ThreeWayForm)(2, Sub(F)
+                                                                             TypeIn(F.GRD_PctOpen, 1, 2, "30")
+                                                                             F.BTN_OK.PerformClick()
+                                                                         End Sub)
+                Solve()
+                Assert.Equal(107.79, CDbl(Cell(Pipes, 2, "Vol." & vbCrLf & "Flow Rate")), 0.05)
             End Sub)
     End Sub
 
