@@ -258,7 +258,7 @@ Public Class PumpSolveTests
     ' stands at the reservoir's static 100 ft of water, 14.70 + 43.26 = 57.96 psia, the others at
     ' their assigned 24.70 psia.
     <Fact>
-    Public Sub AThreeWayValveOfCvZeroAtBothPortsIsClosedAndNoPipeCarriesFlow()
+    Public Sub AThreeWayValveOfCvZeroAtBothPortsIsClosedAndOpensAgainWithACv()
         mSession.Run(
             Sub()
                 OpenAndSolve("ThreeWayNetwork", Sub()
