@@ -33,6 +33,10 @@ Public Class PumpSolveTests
         ClearModel()
         mSession.OpenModel(Model)
         If BeforeRun IsNot Nothing Then BeforeRun()
+        Solve()
+    End Sub
+
+    Private Sub Solve()
         Dim DialogsBefore As Integer = mSession.DialogsShown.Count
         CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
         CodeBase.GlobalMod.FORMIterate.Show()
@@ -247,6 +251,41 @@ Public Class PumpSolveTests
                 Assert.Equal(107.79, CDbl(Cell(Pipes, 2, "Vol." & vbCrLf & "Flow Rate")), 0.05)
                 Assert.Equal(0, CDbl(Cell(Pipes, 3, "Vol." & vbCrLf & "Flow Rate")), 0.05)
                 Assert.Equal("Closed By User", Cell(CodeBase.GlobalMod.FORMOutput.GRDLST_Summary(3), 2, "Valve State"))
+            End Sub)
+    End Sub
+
+    ' The same with Cv 0 at both ports: the valve is closed, so no pipe carries flow; the first
+    ' stands at the reservoir's static 100 ft of water, 14.70 + 43.26 = 57.96 psia, the others at
+    ' their assigned 24.70 psia.
+    <Fact>
+    Public Sub AThreeWayValveOfCvZeroAtBothPortsIsClosedAndOpensAgainWithACv()
+        mSession.Run(
+            Sub()
+                OpenAndSolve("ThreeWayNetwork", Sub()
+                                                    JunctionWindowTests.OpenJct(Of CodeBase.TankForm)(1, Sub(F)
+                                                                                                             F.TXT_LiquidElevation.Text = "100"
+                                                                                                             F.BTN_OK.PerformClick()
+                                                                                                         End Sub)
+                                                    JunctionWindowTests.OpenJct(Of CodeBase.ThreeWayForm)(2, Sub(F)
+                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 1, "100")
+                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 2, "0")
+                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 4, "0")
+                                                                                                                 F.CMB_PctOpen.Text = "100"
+                                                                                                                 F.BTN_OK.PerformClick()
+                                                                                                             End Sub)
+                                                End Sub)
+                Dim Pipes As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRD_PipeOutput
+                For Pipe As Integer = 1 To 3
+                    Assert.Equal(0, CDbl(Cell(Pipes, Pipe, "Vol." & vbCrLf & "Flow Rate")), 0.005)
+                    Assert.Equal(If(Pipe = 1, 57.96, 24.7), CDbl(Cell(Pipes, Pipe, "P Static" & vbCrLf & "Out")), 0.01)
+                Next
+                ' Opened again at its first port, it passes that port's 107.79 gal/min.
+                JunctionWindowTests.OpenJct(Of CodeBase.ThreeWayForm)(2, Sub(F)
+                                                                             TypeIn(F.GRD_PctOpen, 1, 2, "30")
+                                                                             F.BTN_OK.PerformClick()
+                                                                         End Sub)
+                Solve()
+                Assert.Equal(107.79, CDbl(Cell(Pipes, 2, "Vol." & vbCrLf & "Flow Rate")), 0.05)
             End Sub)
     End Sub
 
