@@ -286,7 +286,7 @@ Partial Module GlobalMod
         Tower = 9
     End Enum
 
-    ' App 1 is read as Fathom (CPipe, CJctTank), 6 as the compressor/fan program (GraphDataForm);
+    ' App 1 is read as appNumberFathom (CPipe, CJctTank), 6 as the compressor/fan program (GraphDataForm);
     ' this program has a number that none of them reads.
     Public Enum appNumbers
         appNumberImpulse = 2
