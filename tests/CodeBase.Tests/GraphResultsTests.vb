@@ -106,15 +106,20 @@ Public Class GraphResultsTests
                     .btn_GradelineSelectList_All.PerformClick()
                     .chklst_GradelineParameters.SetItemChecked(2, False)
                     Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
-                    CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMOutput)
-                    Application.DoEvents()
-                    CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
-                    Application.DoEvents()
+                    ToTheOutputTabAndBack()
                     Assert.Equal({0, 3}, .chklst_GradelineParameters.CheckedItems.Cast(Of CodeBase.AFTListItem).Select(Function(I) I.Value))
                     Assert.True(CBool(.Generate(True)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
                 End With
                 Assert.Equal(2, CodeBase.GlobalMod.FORMGraph.GRA_Data.Series.Cast(Of DevExpress.XtraCharts.Series).Count(Function(S) S.Name <> "Junctions"))
             End Sub)
+    End Sub
+
+    ' As a user goes to the Output tab and back to Graph Results.
+    Private Shared Sub ToTheOutputTabAndBack()
+        CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMOutput)
+        Application.DoEvents()
+        CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
+        Application.DoEvents()
     End Sub
 
     ' The same on the Solutions page: the parameter ticked there comes back after the Output tab.
@@ -131,10 +136,7 @@ Public Class GraphResultsTests
                     .chklst_SolutionsParameters.SetItemChecked(1, True)
                     Dim Ticked = .chklst_SolutionsParameters.CheckedItems.Cast(Of CodeBase.AFTListItem).Select(Function(I) I.Value).ToList()
                     Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
-                    CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMOutput)
-                    Application.DoEvents()
-                    CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
-                    Application.DoEvents()
+                    ToTheOutputTabAndBack()
                     Assert.Equal(Ticked, .chklst_SolutionsParameters.CheckedItems.Cast(Of CodeBase.AFTListItem).Select(Function(I) I.Value))
                 End With
             End Sub)

@@ -212,18 +212,34 @@ Public Class PumpSolveTests
     Public Sub AThreeWayValveSplitsTheFlowByTheCvOfEachPort()
         mSession.Run(
             Sub()
-                OpenAndSolve("ThreeWayNetwork", Sub() JunctionWindowTests.OpenJct(Of CodeBase.ThreeWayForm)(2, Sub(F)
-                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 1, "100")
-                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 2, "30")
-                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 4, "20")
-                                                                                                                 F.CMB_PctOpen.Text = "100"
-                                                                                                                 F.BTN_OK.PerformClick()
-                                                                                                             End Sub))
+                OpenAndSolve("ThreeWayNetwork", Sub() EnterThreeWayCvs("30", "20"))
                 Dim Pipes As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRD_PipeOutput
                 Assert.Equal(49.02, CDbl(Cell(Pipes, 2, "Vol." & vbCrLf & "Flow Rate")), 0.05)
                 ' A K for each port, none for the valve as a whole.
                 Assert.Equal("See Losses", Cell(CodeBase.GlobalMod.FORMOutput.GRDLST_JunctionOutput(0), 2, "Loss"))
             End Sub)
+    End Sub
+
+    ' The three-way valve's table of ThreeWayNetwork.psm: Cv1 and Cv2 at 100% open, the valve at 100%.
+    Private Shared Sub EnterThreeWayCvs(ByVal Cv1 As String, ByVal Cv2 As String)
+        JunctionWindowTests.OpenJct(Of CodeBase.ThreeWayForm)(2, Sub(F)
+                                                                     TypeIn(F.GRD_PctOpen, 1, 1, "100")
+                                                                     TypeIn(F.GRD_PctOpen, 1, 2, Cv1)
+                                                                     TypeIn(F.GRD_PctOpen, 1, 4, Cv2)
+                                                                     F.CMB_PctOpen.Text = "100"
+                                                                     F.BTN_OK.PerformClick()
+                                                                 End Sub)
+    End Sub
+
+    ' ThreeWayNetwork.psm with its reservoir at 100 ft and those Cvs, solved.
+    Private Sub SolveThreeWayFrom100Ft(ByVal Cv1 As String, ByVal Cv2 As String)
+        OpenAndSolve("ThreeWayNetwork", Sub()
+                                            JunctionWindowTests.OpenJct(Of CodeBase.TankForm)(1, Sub(F)
+                                                                                                     F.TXT_LiquidElevation.Text = "100"
+                                                                                                     F.BTN_OK.PerformClick()
+                                                                                                 End Sub)
+                                            EnterThreeWayCvs(Cv1, Cv2)
+                                        End Sub)
     End Sub
 
     ' The same with the reservoir at 100 ft and Cv 0 at the second port: that port passes nothing
@@ -233,19 +249,7 @@ Public Class PumpSolveTests
     Public Sub AThreeWayValvePortOfCvZeroIsClosedAndTheOtherTakesTheFlow()
         mSession.Run(
             Sub()
-                OpenAndSolve("ThreeWayNetwork", Sub()
-                                                    JunctionWindowTests.OpenJct(Of CodeBase.TankForm)(1, Sub(F)
-                                                                                                             F.TXT_LiquidElevation.Text = "100"
-                                                                                                             F.BTN_OK.PerformClick()
-                                                                                                         End Sub)
-                                                    JunctionWindowTests.OpenJct(Of CodeBase.ThreeWayForm)(2, Sub(F)
-                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 1, "100")
-                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 2, "30")
-                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 4, "0")
-                                                                                                                 F.CMB_PctOpen.Text = "100"
-                                                                                                                 F.BTN_OK.PerformClick()
-                                                                                                             End Sub)
-                                                End Sub)
+                SolveThreeWayFrom100Ft("30", "0")
                 Dim Pipes As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRD_PipeOutput
                 Assert.Equal(107.79, CDbl(Cell(Pipes, 1, "Vol." & vbCrLf & "Flow Rate")), 0.05)
                 Assert.Equal(107.79, CDbl(Cell(Pipes, 2, "Vol." & vbCrLf & "Flow Rate")), 0.05)
@@ -261,19 +265,7 @@ Public Class PumpSolveTests
     Public Sub AThreeWayValveOfCvZeroAtBothPortsIsClosedAndOpensAgainWithACv()
         mSession.Run(
             Sub()
-                OpenAndSolve("ThreeWayNetwork", Sub()
-                                                    JunctionWindowTests.OpenJct(Of CodeBase.TankForm)(1, Sub(F)
-                                                                                                             F.TXT_LiquidElevation.Text = "100"
-                                                                                                             F.BTN_OK.PerformClick()
-                                                                                                         End Sub)
-                                                    JunctionWindowTests.OpenJct(Of CodeBase.ThreeWayForm)(2, Sub(F)
-                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 1, "100")
-                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 2, "0")
-                                                                                                                 TypeIn(F.GRD_PctOpen, 1, 4, "0")
-                                                                                                                 F.CMB_PctOpen.Text = "100"
-                                                                                                                 F.BTN_OK.PerformClick()
-                                                                                                             End Sub)
-                                                End Sub)
+                SolveThreeWayFrom100Ft("0", "0")
                 Dim Pipes As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRD_PipeOutput
                 For Pipe As Integer = 1 To 3
                     Assert.Equal(0, CDbl(Cell(Pipes, Pipe, "Vol." & vbCrLf & "Flow Rate")), 0.005)
