@@ -206,8 +206,9 @@ Partial Module SolveMod
 
     Private Const jcttypeBRANCH_NODE As Integer = BOUNDARY_FLOW
 
-    ' Pressure of one inch of water (psi) and the gravitational constant (lbm-ft/lbf-s2)
-    Private Const PSIperINCHH2O As Double = 0.036127292
+    ' Psi per lbf/ft2 (1/144), which turns AvgJctDynPress's rho v^2 / 2 gc into psi, and the
+    ' gravitational constant (lbm-ft/lbf-s2)
+    Private Const PSIperINCHH2O As Double = 1 / 144
     Private Const gc As Double = 32.17404
 
     ' CPipe.InitialFlowType

@@ -242,6 +242,20 @@ Public Class PumpSolveTests
                                         End Sub)
     End Sub
 
+    ' The reservoir at 100 ft and Cv 30 and 20: by hand 148.85, 84.28 and 64.57 gal/min (15.20,
+    ' 8.61 and 6.59 ft/s) and the valve, a junction of three pipes, at 38.93 psia stagnation; its
+    ' static is that less rho v^2 / 2 gc / 144 of the pipes' mean velocity, 0.69: 38.24 psia.
+    <Fact>
+    Public Sub AThreeWayValvesStaticPressureIsItsStagnationLessTheMeanVelocitysDynamicPressure()
+        mSession.Run(
+            Sub()
+                SolveThreeWayFrom100Ft("30", "20")
+                Dim Jcts As CodeBase.AFTGrid = CodeBase.GlobalMod.FORMOutput.GRDLST_JunctionOutput(0)
+                Assert.Equal(38.93, CDbl(Cell(Jcts, 2, "P Stag." & vbCrLf & "In")), 0.01)
+                Assert.Equal(38.24, CDbl(Cell(Jcts, 2, "P Static" & vbCrLf & "In")), 0.01)
+            End Sub)
+    End Sub
+
     ' The same with the reservoir at 100 ft and Cv 0 at the second port: that port passes nothing
     ' and the first takes it all, by hand 107.79 gal/min through K 15.83 (10.18 psi lost in each
     ' pipe, 12.90 at the valve); the valve summary shows the second port closed.
