@@ -8,6 +8,7 @@ Partial Module JUNCTION
     ''' </summary>
     Public Sub DoFinalJctSpecXfer(ByVal JctIndex As Integer)
         If JctIndex < 1 Or JctIndex > MaxJctIndex Then Exit Sub
+        Call JctObj(JctIndex).IsJctDefined(False, True)
         Call UpdateWorkspaceLabels(JctIndex)
         Call RefreshObjectStatus()
     End Sub

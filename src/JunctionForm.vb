@@ -191,6 +191,7 @@ Friend Class JunctionForm
         FormJctObj.Notes = TXT_Notes.Text
         If Not SaveTypeData() Then Return False
         JctObj(CurrentJctIndex).CopyMeFrom(FormJctObj, 2)
+        If FormUsage = GlobalMod.specwinUsageEnum.specwinUsageNormal Then Call DoFinalJctSpecXfer(CurrentJctIndex)
         SaveData = True
     End Function
 

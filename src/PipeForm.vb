@@ -161,7 +161,9 @@ Friend Class PipeForm
         With PipeObj(CurrentPipeIndex)
             .ChkPipeMSTConsistency(0, 0, ErrFlag, "")
             .UpdatePipeOnMSTAndIDChange()
+            Call .IsPipeDefined(True)
         End With
+        Call RefreshObjectStatus()
         SaveData = True
     End Function
 

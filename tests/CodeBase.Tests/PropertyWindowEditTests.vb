@@ -75,6 +75,29 @@ Public Class PropertyWindowEditTests
             End Sub)
     End Sub
 
+    ' OrificeNetwork.psm, ready to run: the orifice's flow area emptied, then (the model opened
+    ' again) a pipe's length emptied, and OK leaves the model not ready, as Run reads it.
+    <Fact>
+    Public Sub AnEntryEmptiedInAWindowLeavesTheModelNotReady()
+        mSession.Run(
+            Sub()
+                mSession.OpenModel("OrificeNetwork")
+                Assert.True(CodeBase.GlobalMod.FORMMDI.ModelReady)
+                OpenJct(Of CodeBase.OrificeForm)(2, Sub(F)
+                                                       Cell(F, "Flow Area", 1).Text = ""
+                                                       F.BTN_OK.PerformClick()
+                                                   End Sub)
+                Assert.False(CodeBase.GlobalMod.FORMMDI.ModelReady)
+                mSession.OpenModel("OrificeNetwork")
+                Assert.True(CodeBase.GlobalMod.FORMMDI.ModelReady)
+                PipeWindowTests.OpenPipe(Sub(F)
+                                             Cell(F, "Length", 1).Text = ""
+                                             F.BTN_OK.PerformClick()
+                                         End Sub)
+                Assert.False(CodeBase.GlobalMod.FORMMDI.ModelReady)
+            End Sub)
+    End Sub
+
     <Fact>
     Public Sub ADoubleClickOnAJunctionRowOpensItsWindowAndTheRowShowsItsOK()
         mSession.Run(
