@@ -157,6 +157,7 @@ Partial Friend Module SolveMod
                     Or JctObj(JctIndex).JctType = JctTypeEnum.jctFourWayCross _
                     Or JctObj(JctIndex).JctType = JctTypeEnum.jctVariableGeometry _
                     Or JctObj(JctIndex).JctType = JctTypeEnum.FlowKnown _
+                    Or JctObj(JctIndex).JctType = JctTypeEnum.PressureKnown _
                     Or JctObj(JctIndex).JctType = JctTypeEnum.jctFogNozzle) _
                     And JctObj(JctIndex).NumberOfPipes = 1 Then
                 UpPipeIndex = JctObj(JctIndex).PipeIndex(1)

@@ -269,6 +269,8 @@ Public Class PumpSolveTests
                 Assert.Equal(107.79, CDbl(Cell(Pipes, 2, "Vol." & vbCrLf & "Flow Rate")), 0.05)
                 Assert.Equal(0, CDbl(Cell(Pipes, 3, "Vol." & vbCrLf & "Flow Rate")), 0.05)
                 Assert.Equal("Closed By User", Cell(CodeBase.GlobalMod.FORMOutput.GRDLST_Summary(3), 2, "Valve State"))
+                ' The assigned pressure at the closed port's pipe takes no flow, so its inlet is at its 24.70 psia.
+                Assert.Equal(24.7, CDbl(Cell(CodeBase.GlobalMod.FORMOutput.GRDLST_JunctionOutput(0), 4, "P Static" & vbCrLf & "In")), 0.01)
             End Sub)
     End Sub
 
