@@ -1405,6 +1405,11 @@ Namespace C1.Win.C1FlexGrid
             Return MyBase.IsInputKey(keyData)
         End Function
 
+        ' A character typed into an editable cell starts the editor (OnKeyPress), not the form's mnemonics.
+        Protected Overrides Function IsInputChar(ByVal charCode As Char) As Boolean
+            Return (Not Char.IsControl(charCode) AndAlso CanEdit(mRow, mCol)) OrElse MyBase.IsInputChar(charCode)
+        End Function
+
         Friend mTabCells As Boolean
 
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)

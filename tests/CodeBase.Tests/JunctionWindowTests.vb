@@ -104,6 +104,32 @@ Public Class JunctionWindowTests
             End Sub)
     End Sub
 
+    ' A letter typed into a cell of the three-way valve's table starts its editor, as a digit does,
+    ' and the table's check refuses it; the window's mnemonic "c" (Copy Data From J&ct) doesn't take it.
+    <Fact>
+    Public Sub ALetterTypedIntoTheThreeWayValveTableIsRefusedByItsCheck()
+        mSession.Run(
+            Sub()
+                mSession.OpenModel("ThreeWayNetwork")
+                Dim Before As Integer = mSession.DialogsShown.Count
+                OpenJct(Of CodeBase.ThreeWayForm)(2, Sub(F)
+                                                         Dim Grid = F.GRD_PctOpen
+                                                         Grid.Focus()
+                                                         Grid.Row = 1
+                                                         Grid.Col = 1
+                                                         ' "c" typed, as the message loop hands it on: the window's mnemonics first, then the grid.
+                                                         Dim Key As System.Windows.Forms.Message = System.Windows.Forms.Message.Create(Grid.Handle, &H102, New IntPtr(AscW("c"c)), IntPtr.Zero)
+                                                         Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                                                         If Grid.PreProcessControlMessage(Key) <> System.Windows.Forms.PreProcessControlState.MessageProcessed Then
+                                                             GetType(System.Windows.Forms.Control).GetMethod("WndProc", Flags).Invoke(Grid, New Object() {Key})
+                                                         End If
+                                                         Grid.GetType().GetMethod("FinishEditing", Flags).Invoke(Grid, New Object() {True})
+                                                         F.BTN_Cancel.PerformClick()
+                                                     End Sub)
+                Assert.Contains(mSession.DialogsShown.Skip(Before), Function(D) D.Contains("Only real numbers are allowed."))
+            End Sub)
+    End Sub
+
     <Fact>
     Public Sub TheStaticPressureChosenInTheAssignedPressureWindowIsKeptAsStatic()
         mSession.Run(
