@@ -20,8 +20,7 @@ Public Class GraphResultsTests
             Sub()
                 mSession.OpenAndRun()
                 Dim DialogsBefore As Integer = mSession.DialogsShown.Count
-                CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
-                Application.DoEvents()
+                ToGraphResults()
                 With CodeBase.GlobalMod.FORMGraphData
                     .tab_Specs.SelectedTabPage = .tab_Profile
                     .cmb_ProfilePathType.SelectedIndex = 0
@@ -32,7 +31,7 @@ Public Class GraphResultsTests
                     Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
                 End With
                 Assert.Empty(mSession.DialogsShown.Skip(DialogsBefore))
-                Dim Drawn = CodeBase.GlobalMod.FORMGraph.GRA_Data.Series.Cast(Of DevExpress.XtraCharts.Series).Where(Function(S) S.Name <> "Junctions").ToList()
+                Dim Drawn = DrawnSeries()
                 Assert.Single(Drawn)
                 Assert.Equal(4, Drawn(0).Points.Count)
                 Assert.Equal(200.0, Drawn(0).Points(3).NumericalArgument, 1)
@@ -47,8 +46,7 @@ Public Class GraphResultsTests
         mSession.Run(
             Sub()
                 mSession.OpenAndRun()
-                CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
-                Application.DoEvents()
+                ToGraphResults()
                 With CodeBase.GlobalMod.FORMGraphData
                     .tab_Specs.SelectedTabPage = .tab_Profile
                     .cmb_ProfilePathType.SelectedIndex = 0
@@ -62,7 +60,7 @@ Public Class GraphResultsTests
                     Assert.Equal(2, .chklst_ProfilePipes.CheckedItems.Count)
                     Assert.True(CBool(.Generate(True)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
                 End With
-                Dim Drawn = CodeBase.GlobalMod.FORMGraph.GRA_Data.Series.Cast(Of DevExpress.XtraCharts.Series).Where(Function(S) S.Name <> "Junctions").ToList()
+                Dim Drawn = DrawnSeries()
                 Assert.Single(Drawn)
                 Dim First As Integer = 1
                 Dim Last As Integer = 2
@@ -78,15 +76,14 @@ Public Class GraphResultsTests
         mSession.Run(
             Sub()
                 mSession.OpenAndRun()
-                CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
-                Application.DoEvents()
+                ToGraphResults()
                 With CodeBase.GlobalMod.FORMGraphData
                     .tab_Specs.SelectedTabPage = .tab_Gradeline
                     .btn_GradelineSelectList_All.PerformClick()
                     Assert.Equal(2, .chklst_GradelinePipes.CheckedItems.Count)
                     Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
                 End With
-                Dim Drawn = CodeBase.GlobalMod.FORMGraph.GRA_Data.Series.Cast(Of DevExpress.XtraCharts.Series).Where(Function(S) S.Name <> "Junctions").ToList()
+                Dim Drawn = DrawnSeries()
                 Assert.Equal(3, Drawn.Count)
                 Assert.All(Drawn, Sub(S) Assert.Equal(200.0, S.Points(S.Points.Count - 1).NumericalArgument, 1))
             End Sub)
@@ -99,8 +96,7 @@ Public Class GraphResultsTests
         mSession.Run(
             Sub()
                 mSession.OpenAndRun()
-                CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
-                Application.DoEvents()
+                ToGraphResults()
                 With CodeBase.GlobalMod.FORMGraphData
                     .tab_Specs.SelectedTabPage = .tab_Gradeline
                     .btn_GradelineSelectList_All.PerformClick()
@@ -110,7 +106,7 @@ Public Class GraphResultsTests
                     Assert.Equal({0, 3}, .chklst_GradelineParameters.CheckedItems.Cast(Of CodeBase.AFTListItem).Select(Function(I) I.Value))
                     Assert.True(CBool(.Generate(True)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
                 End With
-                Assert.Equal(2, CodeBase.GlobalMod.FORMGraph.GRA_Data.Series.Cast(Of DevExpress.XtraCharts.Series).Count(Function(S) S.Name <> "Junctions"))
+                Assert.Equal(2, DrawnSeries().Count)
             End Sub)
     End Sub
 
@@ -118,9 +114,19 @@ Public Class GraphResultsTests
     Private Shared Sub ToTheOutputTabAndBack()
         CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMOutput)
         Application.DoEvents()
+        ToGraphResults()
+    End Sub
+
+    ' As a user goes to the Graph Results tab.
+    Private Shared Sub ToGraphResults()
         CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
         Application.DoEvents()
     End Sub
+
+    ' The series drawn for the graph's parameters, without the junction markers.
+    Private Shared Function DrawnSeries() As List(Of DevExpress.XtraCharts.Series)
+        Return CodeBase.GlobalMod.FORMGraph.GRA_Data.Series.Cast(Of DevExpress.XtraCharts.Series).Where(Function(S) S.Name <> "Junctions").ToList()
+    End Function
 
     ' The same on the Solutions page: the parameter ticked there comes back after the Output tab.
     <Fact>
@@ -128,8 +134,7 @@ Public Class GraphResultsTests
         mSession.Run(
             Sub()
                 mSession.OpenAndRun()
-                CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
-                Application.DoEvents()
+                ToGraphResults()
                 With CodeBase.GlobalMod.FORMGraphData
                     .tab_Specs.SelectedTabPage = .tab_Solutions
                     .chklst_SolutionsComponents.SetItemChecked(0, True)
@@ -150,8 +155,7 @@ Public Class GraphResultsTests
             Sub()
                 For Each Model As String In {"SimpleNetwork", "PumpNetwork", "SimpleNetwork"}
                     mSession.OpenAndRun(Model)
-                    CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
-                    Application.DoEvents()
+                    ToGraphResults()
                     With CodeBase.GlobalMod.FORMGraphData
                         Assert.Equal(Model = "PumpNetwork", .tab_PvS.PageVisible)
                         If Model = "PumpNetwork" Then
@@ -172,8 +176,7 @@ Public Class GraphResultsTests
         mSession.Run(
             Sub()
                 mSession.OpenAndRun("PumpNetwork")
-                CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FormGraphTabber)
-                Application.DoEvents()
+                ToGraphResults()
                 With CodeBase.GlobalMod.FORMGraphData
                     .tab_Specs.SelectedTabPage = .tab_PvS
                     Assert.Equal({"Volumetric", "Head"}, {.cmb_PVSFlowType.Text, .cmb_PvSPressureType.Text})
