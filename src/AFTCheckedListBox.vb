@@ -183,10 +183,10 @@ Public Class AFTCheckedListBox
         With Me
             For i = 0 To .SelectedItems.Count - 1
                 If DirectCast(.SelectedItems(i), AFTListItem).Value = Item1 Then
-                    Return AFTListItemDataIsSelected
+                    Return True
                 End If
             Next
-            Return Not AFTListItemDataIsSelected
+            Return False
         End With
     End Function
 
@@ -255,7 +255,7 @@ Public Class AFTCheckedListBox
         ' Remove from the highest index down so the lower indices still point at the same entries.
         ' For indices {1, 3}, removing 3 and then 1 removes both intended entries.
         For lid As Integer = tList.Length - 1 To 0 Step -1
-            Items.RemoveAt(tList(lid))
+            AFTList.RemoveAt(tList(lid))
         Next
         Me.BindEnd()
     End Sub
@@ -266,7 +266,7 @@ Public Class AFTCheckedListBox
         Dim tList As Integer() = New Integer((Me.CheckedIndices.Count - 1)) {}
         Me.CheckedIndices.CopyTo(tList, 0)
         For lid As Integer = tList.Length - 1 To 0 Step -1
-            Items.RemoveAt(tList(lid))
+            AFTList.RemoveAt(tList(lid))
         Next
         Me.BindEnd()
     End Sub
