@@ -28,15 +28,15 @@ Friend Class AFTDiagramAnnotation
         End Set
     End Property
     ''' <summary>
-    ''' The setter replaces the whole Pen with one in the current PenColor. The integer is applied
-    ''' directly as a DashStyle value.
+    ''' The setter replaces the whole Pen with one in the current PenColor and PenWidth. The
+    ''' integer is applied directly as a DashStyle value.
     ''' </summary>
     Public Property LineStyle() As Integer
         Get
             Return Line.Pen.DashStyle
         End Get
         Set(ByVal value As Integer)
-            Dim pn As New Pen(Line.PenColor)
+            Dim pn As New Pen(Line.PenColor, Line.PenWidth)
             pn.DashStyle = value
             Line.Pen = pn
         End Set
@@ -451,7 +451,7 @@ Friend Class AFTDiagramAnnotation
 
         Dim delta As Single = CSng((1 - 1 / Math.Sqrt(2)))
         Dim dw As Single = CSng((2 / Math.Sqrt(2)))
-        Dim ellipseRect As New RectangleF(halfW * delta + x + borderWidth / 2, halfH * delta + y + borderWidth / 2, halfW * dw - borderWidth / 2, halfH * dw - borderWidth / 2)
+        Dim ellipseRect As New RectangleF(halfW * delta + x + borderWidth / 2, halfH * delta + y + borderWidth / 2, halfW * dw - borderWidth, halfH * dw - borderWidth)
         Return ellipseRect
     End Function
     Protected Overrides Sub OnBoundsChanged(ByVal old As RectangleF)
