@@ -168,8 +168,10 @@ Imports Northwoods.Go
                     ' The prefix is measured so that it ends exactly at the label's left edge
                     ' and does not overlap the label text.
                     Dim ll As SizeF = g.MeasureString(SCLabelText, Font)
-                    g.DrawString(SCLabelText, Font, New SolidBrush(SCLabelColor), _
-                                 New PointF(Left - ll.Width, Top - 1))
+                    Using br As New SolidBrush(SCLabelColor)
+                        g.DrawString(SCLabelText, Font, br, _
+                                     New PointF(Left - ll.Width, Top - 1))
+                    End Using
                 End If
                 MyBase.Paint(g, view)
             End If
@@ -337,8 +339,7 @@ Friend Class AFTDiagramHexLink
     End Sub
 
     Public Overrides Sub Paint(ByVal g As Drawing.Graphics, ByVal view As GoView)
-        Dim pnCsx1 As New Pen(System.Drawing.Brushes.SkyBlue)
-        Dim pnCsx2 As New Pen(System.Drawing.Brushes.Tomato)
+        Using pnCsx1 As New Pen(System.Drawing.Brushes.SkyBlue), pnCsx2 As New Pen(System.Drawing.Brushes.Tomato)
         g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
         pnCsx1.Width = 3 * view.DocScale
         pnCsx2.Width = 3 * view.DocScale
@@ -360,6 +361,7 @@ Friend Class AFTDiagramHexLink
             g.DrawLine(pnCsx1, GetPoint(0), GetPoint(1))
             g.DrawLine(pnCsx2, GetPoint(0), GetPoint(1))
         End If
+        End Using
     End Sub
 
 
