@@ -38,6 +38,7 @@ Imports Northwoods.Go
           p.DashStyle = System.Drawing.Drawing2D.DashStyle.Dash
           p.DashPattern = New Single() {5, 5}
           g.DrawRectangle(p, Me.AFTCornerRectangle.X, Me.AFTCornerRectangle.Y, Me.AFTCornerRectangle.Width, Me.AFTCornerRectangle.Height)
+          p.Dispose()
         End If
       End If
       If FORMWorkspace.DiagramWS.RENVEVIAPipeDrawStyle = RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Isometric Then
@@ -71,7 +72,9 @@ Imports Northwoods.Go
           ' Every segment gets its own arrowhead, except segments no longer than the arrowhead
           ' itself.
           If Distance(pt1, pt2) > ToArrowLength Then
-            Me.DrawArrowhead(g, view, New Pen(Pen.Color), New SolidBrush(Pen.Color), True, 0, 0, myPoly)
+            Using arrowPen As New Pen(Pen.Color), arrowBrush As New SolidBrush(Pen.Color)
+              Me.DrawArrowhead(g, view, arrowPen, arrowBrush, True, 0, 0, myPoly)
+            End Using
           End If
         End If
 
@@ -153,6 +156,7 @@ Imports Northwoods.Go
         g.DrawLine(p, pt2, isopt)
       End If
     Next
+    p.Dispose()
   End Sub
 
   Public Function PointCloseToISOPoint(ByVal p As PointF) As Boolean
@@ -288,7 +292,7 @@ Imports Northwoods.Go
         If FORMWorkspace.DiagramWS.Selection.Count = 1 And FORMWorkspace.DiagramWS.Selection.Contains(Me.Parent) Then
           '  Me.Document.Name:                1 = is a Real Pipe
 
-          If i > 0 And i < Me.PointsCount Then
+          If i > 0 And i < Me.PointsCount - 1 Then
             Dim pt1 As PointF
             Dim pt2 As PointF
             pt1 = Me.GetPoint(i - 1)
@@ -309,6 +313,8 @@ Imports Northwoods.Go
               ' P is closer to (pt2.X, pt1.Y)
               MyBase.SetPoint(i, New PointF(pt2.X, pt1.Y))
             End If
+          Else
+            MyBase.SetPoint(i, p)
           End If
         End If
       Catch ex As Exception
@@ -382,11 +388,12 @@ Imports Northwoods.Go
           ElseIf i = Me.PointsCount - 2 And Me.PointsCount > 3 Then
             Dim previousPoint2 As PointF = GetPoint(Me.PointsCount - 3)
             Dim nextpoint2 As PointF = GetPoint(Me.PointsCount - 1)
-            ' When the last segment is vertical, the point keeps the position set above. When it
+            ' When the last segment is vertical, this point and the one before it both take p.Y. When it
             ' is horizontal, this point and the one before it both take p.X, so both bends stay
             ' square.
             If myPointF.X = nextpoint2.X Then
-              ' the last point is vertical to the last point - do nothing
+              MyBase.SetPoint(Me.PointsCount - 3, New PointF(previousPoint2.X, p.Y))
+              MyBase.SetPoint(Me.PointsCount - 2, New PointF(nextpoint2.X, p.Y))
             ElseIf myPointF.Y = nextpoint2.Y Then
               MyBase.SetPoint(Me.PointsCount - 3, New PointF(p.X, previousPoint2.Y))
               MyBase.SetPoint(Me.PointsCount - 2, New PointF(p.X, nextpoint2.Y))
@@ -424,7 +431,7 @@ Imports Northwoods.Go
       End If
     Next
     ' ptClosest is the candidate nearest ComparePt. The full candidate list is still returned.
-    ptClosest = iposslines(iClosest)
+    If iClosest >= 0 Then ptClosest = iposslines(iClosest)
     Return iposslines
   End Function
 

@@ -114,6 +114,31 @@ Public Class WorkspaceTests
             End Sub)
     End Sub
 
+    ' Pipes drawn square (the orthogonal style): P1 of SimpleNetwork.psm laid as a U whose last leg
+    ' runs down to J2, and its last bend dragged a little off that leg: the bend stays on the leg and
+    ' the bend before it follows, so every leg stays square.
+    <Fact>
+    Public Sub ABendDraggedNextToAPipesEndKeepsThePipeSquare()
+        mSession.Run(
+            Sub()
+                mSession.OpenModel("SimpleNetwork")
+                Dim Diagram As CodeBase.RENVEVIADiagram = CodeBase.GlobalMod.FORMWorkspace.DiagramWS
+                Dim Style As CodeBase.RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum = Diagram.RENVEVIAPipeDrawStyle
+                Diagram.RENVEVIAPipeDrawStyle = CodeBase.RENVEVIADiagram.RENVEVIAPipeDrawStyleEnum.Orthogonal
+                Try
+                    Dim Link As Northwoods.Go.GoStroke = CodeBase.GlobalMod.PipeObj(1).GoPipe.RealLink
+                    Dim First As PointF = Link.GetPoint(0)
+                    Dim Last As PointF = Link.GetPoint(Link.PointsCount - 1)
+                    Link.SetPoints({First, New PointF(First.X, First.Y - 50), New PointF(Last.X, First.Y - 50), Last})
+                    Link.SetPoint(2, New PointF(Last.X + 7, First.Y - 80))
+                    Dim Points = Enumerable.Range(0, Link.PointsCount).Select(Function(I) Link.GetPoint(I)).ToList()
+                    Assert.Equal({First, New PointF(First.X, First.Y - 80), New PointF(Last.X, First.Y - 80), Last}, Points)
+                Finally
+                    Diagram.RENVEVIAPipeDrawStyle = Style
+                End Try
+            End Sub)
+    End Sub
+
     <Fact>
     Public Sub AMoveAfterAnUndoIsUndoneNext()
         mSession.Run(
