@@ -56,6 +56,8 @@ Public Class AFTGrid
     Dim BorderPen As New Pen(Color.Black)
     Dim BorderBrush As New SolidBrush(Color.Black)
     Dim BorderWidth As Integer = 1
+    Private Shared RadioTrueImage As Image = My.Resources.aft16_GridImageRadioTrue
+    Private Shared RadioFalseImage As Image = My.Resources.aft16_GridImageRadioFalse
 
     Dim mvarMouseDownCol As Integer
     Dim mvarMouseDownRow As Integer
@@ -479,6 +481,10 @@ Public Class AFTGrid
                 BrushColor = Nothing
             End If
 
+            If AFTFontDefined Then
+                NewFont.Dispose()
+            End If
+
             ' The grid's own border lines are drawn after the text and before the custom bands, so
             ' the custom borders are painted over them.
             If e.Row < Me.FixedRows Or e.Col < Me.FixedCols Then
@@ -576,11 +582,11 @@ Public Class AFTGrid
             Select Case TempCellDataStruct.RadioButtonState
 
                 Case Classic.CellCheckedSettings.flexChecked
-                    e.Image = My.Resources.aft16_GridImageRadioTrue
+                    e.Image = RadioTrueImage
                     e.DrawCell(C1.Win.C1FlexGrid.DrawCellFlags.Content)
 
                 Case Classic.CellCheckedSettings.flexUnchecked
-                    e.Image = My.Resources.aft16_GridImageRadioFalse
+                    e.Image = RadioFalseImage
                     e.DrawCell(C1.Win.C1FlexGrid.DrawCellFlags.Content)
                 Case Else
                     'Do Nothing
