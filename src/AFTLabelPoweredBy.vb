@@ -40,6 +40,9 @@ Public Class AFTLabelPoweredBy
 		' One pixel above the other text and in a 6 pt font, so the mark reads as superscript.
 		p.Y -= 1
 		e.Graphics.DrawString("TM", superscriptFont, Brushes.Black, p)
+		sf.Dispose()
+		upperFont.Dispose()
+		superscriptFont.Dispose()
 
 	End Sub
 
