@@ -219,10 +219,10 @@ Public Class AFTListBox
         With Me
             For i = 0 To .SelectedItems.Count - 1
                 If DirectCast(.SelectedItems(i), AFTListItem).Value = Item1 Then
-                    Return AFTListItemDataIsSelected
+                    Return True
                 End If
             Next
-            Return Not AFTListItemDataIsSelected
+            Return False
         End With
     End Function
 
