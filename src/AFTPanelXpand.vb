@@ -312,6 +312,7 @@ Public Property BorderColor() As System.Drawing.Color
     End Property
     '
     Private mExpandedHeight As Integer
+    Private mViewExpanded As Boolean
     <System.ComponentModel.Category("_AFT")> _
     Public Property ExpandedHeight() As Integer
         Get
@@ -326,23 +327,25 @@ Public Property BorderColor() As System.Drawing.Color
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         MyBase.OnPaint(e)
         'PERIMETER Rectangle
+        Using borderPen As New System.Drawing.Pen(BorderColor)
         If BorderTop Then
-            e.Graphics.DrawLine(New System.Drawing.Pen(BorderColor), 0, 0, Me.Width, 0)
+            e.Graphics.DrawLine(borderPen, 0, 0, Me.Width, 0)
         End If
         If BorderLeft Then
-            e.Graphics.DrawLine(New System.Drawing.Pen(BorderColor), 0, 0, 0, Me.Height)
+            e.Graphics.DrawLine(borderPen, 0, 0, 0, Me.Height)
         End If
         If BorderRight Then
             ' Pixel columns run from 0 to Width - 1, so the right edge is drawn at Width - 1 to
             ' stay visible. The bottom edge likewise uses Height - 1.
-            e.Graphics.DrawLine(New System.Drawing.Pen(BorderColor), Me.Width - 1, 0, Me.Width - 1, Me.Height)
+            e.Graphics.DrawLine(borderPen, Me.Width - 1, 0, Me.Width - 1, Me.Height)
         End If
         ' The bottom border is drawn only while expanded.
         If mIsExpanded = True Then
             If BorderBottom Then
-                e.Graphics.DrawLine(New System.Drawing.Pen(BorderColor), 0, Me.Height - 1, Me.Width, Me.Height - 1)
+                e.Graphics.DrawLine(borderPen, 0, Me.Height - 1, Me.Width, Me.Height - 1)
             End If
         End If
+        End Using
     End Sub
 
     Private Sub CommandClick(ByVal sender As System.Object, ByVal e As C1.Win.C1Command.ClickEventArgs)
@@ -354,6 +357,7 @@ Public Property BorderColor() As System.Drawing.Color
     End Sub
 
     Protected Overrides Sub OnSizeChanged(ByVal e As System.EventArgs)
+        MyBase.OnSizeChanged(e)
         If mIsExpanded = True Then
             ' Every resize made while expanded becomes the height that expansion returns to.
             mExpandedHeight = Me.Height
@@ -375,7 +379,7 @@ Public Property BorderColor() As System.Drawing.Color
     Private Sub ChangeView()
         If IsExpanded = False Then
             'Remember current height
-            mExpandedHeight = Me.Height
+            If mViewExpanded Then mExpandedHeight = Me.Height
             ' MinimumSize height drops to 0 so the collapse to HeaderHeight is not blocked by
             ' HeightMin.
             Me.MinimumSize = New Size(Me.MinimumSize.Width, 0)
@@ -400,6 +404,7 @@ Public Property BorderColor() As System.Drawing.Color
             End If
             RaiseEvent PanelExpanded(Me)
         End If
+        mViewExpanded = mIsExpanded
         SetHeader(mHasHeader)
         Invalidate()
     End Sub
