@@ -61,11 +61,17 @@ Public Class AFTScreenRecorder
 
 
     Public Sub New()
-        'On Start, kill all ffmpeg.exe processes
+        'On Start, kill ffmpeg.exe processes run from the application folder
         Dim foundProcesses As Process() = Process.GetProcessesByName("ffmpeg")
-        ' This kills every process named ffmpeg, not only ones this class started.
+        ' This kills only processes named ffmpeg whose image is the application folder's ffmpeg.exe.
         For Each p As Process In foundProcesses
-            p.Kill()
+            Try
+                If String.Equals(p.MainModule.FileName, My.Application.Info.DirectoryPath & "\ffmpeg.exe", StringComparison.OrdinalIgnoreCase) Then
+                    p.Kill()
+                End If
+            Catch ex As Exception
+
+            End Try
         Next
 
         ' Spins until 333040 ticks of 100 ns, about 33 ms, have passed.
@@ -134,11 +140,11 @@ Public Class AFTScreenRecorder
     Private proc As Process = New Process()
 
     ''' <summary>
-    ''' WriteAllBytes appends because the last argument is True, so an existing file grows instead
-    ''' of being replaced. file must convert to a Byte array.
+    ''' WriteAllBytes replaces an existing file because the last argument is False. file must
+    ''' convert to a Byte array.
     ''' </summary>
     Public Sub savefromresources(ByVal filepath As String, ByVal file As Object)
-        My.Computer.FileSystem.WriteAllBytes(filepath, file, True)
+        My.Computer.FileSystem.WriteAllBytes(filepath, file, False)
     End Sub
     Friend Event RecorderStatusUpdate(ByVal status As String, ByVal time As String)
     Dim stopwatch1 As New System.Diagnostics.Stopwatch
@@ -163,9 +169,8 @@ Public Class AFTScreenRecorder
             If FFMPEGAvailable Then
                 ShowRectangle = bShowRectangle
 
-                ' hh is a 12-hour clock, so recordings twelve hours apart on one day get the same
-                ' name. The -y option makes ffmpeg overwrite it.
-                FileName = "Temp-" & Format(Now, "yyyy-MM-dd-hh-mm-ss") & ".mp4"
+                ' HH is a 24-hour clock. The -y option makes ffmpeg overwrite an existing file.
+                FileName = "Temp-" & Format(Now, "yyyy-MM-dd-HH-mm-ss") & ".mp4"
                 FileDir = My.Computer.FileSystem.SpecialDirectories.Temp & "\AFTMovie"
                 FileDirName = System.IO.Path.Combine(FileDir, FileName)
 
@@ -179,7 +184,7 @@ Public Class AFTScreenRecorder
                 MH = Screen.PrimaryScreen.Bounds.Height
 
                 fps = 12
-                CLoop = 400000
+                CLoop = 833333
 
 
                 ' Only rect's size and position are used for capture.
@@ -208,6 +213,7 @@ Public Class AFTScreenRecorder
                 Kill(FileDirName)
 
                 stopwatch2.Reset()
+                fcounter = 1
 
                 proc.StartInfo.FileName = My.Application.Info.DirectoryPath & "\ffmpeg.exe"
 
@@ -336,6 +342,10 @@ Public Class AFTScreenRecorder
             BW1.CancelAsync()
             Stopped = True
             MsgBox("An error occurred while trying to record the animation: " & vbCrLf & vbCrLf & ex.ToString, MsgBoxStyle.OkOnly, AFTAppName)
+        Finally
+            If stream IsNot Nothing Then
+                stream.Close()
+            End If
         End Try
     End Sub
 
@@ -355,6 +365,7 @@ Public Class AFTScreenRecorder
             g = System.Drawing.Graphics.FromHwnd(System.IntPtr.Zero)
             g.DrawRectangle(System.Drawing.Pens.Red, x)
             g.DrawRectangle(System.Drawing.Pens.Red, x)
+            g.Dispose()
         End If
     End Sub
 
