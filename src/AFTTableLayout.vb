@@ -157,9 +157,10 @@ Public Class AFTTableLayout : Inherits TableLayoutPanel
         Dim ColLeft As ColumnStyle = ColumnStyles(0)
         Dim ColRight As ColumnStyle = ColumnStyles(1)
 
-        If e.Button = Windows.Forms.MouseButtons.Left Then
-            ColLeft.Width = e.X
-            ColRight.Width = Me.Width - e.X
+        If e.Button = Windows.Forms.MouseButtons.Left AndAlso StartSplit <> Point.Empty Then
+            Dim splitX As Integer = Math.Max(0, Math.Min(e.X, Me.Width))
+            ColLeft.Width = splitX
+            ColRight.Width = Me.Width - splitX
         ElseIf e.Button = Windows.Forms.MouseButtons.None Then
             ' With no button pressed, the cursor becomes a splitter within 2 px either side of the
             ' column-0 edge. Dragging with the left button puts the divider at the mouse X and
@@ -177,6 +178,8 @@ Public Class AFTTableLayout : Inherits TableLayoutPanel
         MyBase.OnMouseDown(e)
         If Me.Cursor = Cursors.VSplit Then
             StartSplit = e.Location
+        Else
+            StartSplit = Point.Empty
         End If
     End Sub
 End Class
