@@ -153,7 +153,7 @@ Public Class AFTTableLayoutLabelWithButton
                 If AFTCollapseControlRight IsNot Nothing Then
                     AFTCollapseControlRight.Visible = True
                 End If
-                Me.Text = Me.AFTExpandText
+                Call UpdateText()
             End If
 
 
