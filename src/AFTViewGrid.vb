@@ -420,6 +420,9 @@ Public Class AFTViewGrid
 		Dim Black As New Pen(linecolor, 2)
 		Dim Gray As New Pen(linecolor, 0)
 		Dim GrayLight As New Pen(ControlPaint.LightLight(linecolor), 0)
+		Black.DashStyle = dashstyle
+		Gray.DashStyle = dashstyle
+		GrayLight.DashStyle = dashstyle
 
 		graphicsobject.SmoothingMode = SmoothingMode.AntiAlias
 		With graphicsobject
@@ -447,6 +450,9 @@ Public Class AFTViewGrid
 				graphicsobject.DrawLine(Gray, sideB_points(y), sideD_points(y))
 			End If
 		Next
+		Black.Dispose()
+		Gray.Dispose()
+		GrayLight.Dispose()
 	End Sub
 
 End Class
