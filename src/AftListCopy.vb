@@ -82,7 +82,7 @@ Imports System.Collections
     ''' Ctrl+A selects all and Ctrl+C copies; every other key release is marked handled.
     ''' </summary>
     Private Sub KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs)
-        If Not Me.Enabled Then Exit Sub
+        If Not Me.Enabled OrElse Not GetAFTListCopyEnabled(CType(sender, Control)) Then Exit Sub
         If (e.KeyCode = System.Windows.Forms.Keys.A Or e.KeyCode = Windows.Forms.Keys.C) And e.Control Then
             If e.KeyCode = Windows.Forms.Keys.A Then
                 CurrentControl = CType(sender, Control)
@@ -100,11 +100,11 @@ Imports System.Collections
     ''' While enabled, every typed character is marked handled, so none reaches the list box.
     ''' </summary>
     Private Sub KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
-        If Not Me.Enabled Then Exit Sub
+        If Not Me.Enabled OrElse Not GetAFTListCopyEnabled(CType(sender, Control)) Then Exit Sub
         e.Handled = True
     End Sub
     Private Sub ControlClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        If Not Me.Enabled Then Exit Sub
+        If Not Me.Enabled OrElse Not GetAFTListCopyEnabled(CType(sender, Control)) Then Exit Sub
         If e.Button = MouseButtons.Right Then
             CurrentControl = CType(sender, Control)
             ' Cursor.Position is in screen coordinates, but the menu needs a point relative to the
