@@ -257,6 +257,7 @@ Friend Class CCustomFluid
 
         ' One line is read per listed item, so a short file fails inside LineInput rather than
         ' ending the loop.
+        If Not EXE_Mode Then On Error GoTo CloseFileOnError
         For DBLineCount = 1 To DBNumOfItems
             nCount = 1
 
@@ -316,6 +317,10 @@ Friend Class CCustomFluid
         ' No line matched CustomName. The fields read before are kept, and ErrFlag 1 reports the
         ' miss.
         ErrFlag = 1
+        Exit Sub
+CloseFileOnError:
+        FileClose(FileNum)
+        Throw Err.GetException()
     End Sub
 
     'Initialize custom Fluid when class is intialized
