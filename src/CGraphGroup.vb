@@ -158,7 +158,7 @@ Friend Class CGraphGroup
             ' this will add a default graph group
             GS2 = New CGraphGroup("")
             GS2.DisplayName = "My Graphs"
-            Graph.CurrentGraphGroups.Add("", New CGraphGroup(""))
+            Graph.CurrentGraphGroups.Add("", GS2)
         End If
 
     End Sub
