@@ -1476,7 +1476,7 @@ Friend Class CGraphSet
                 End Try
 
             Case "TAB_EGLProfile".ToUpper
-                GraphType = GraphDataForm.formusageEnum.formusageGraphProfile
+                GraphType = GraphDataForm.formusageEnum.formusageGraphGradeline
                 Try
                     XUnits = GetConvertString(hash("CMB_XUnits_Gradeline"))
                 Catch
