@@ -1973,14 +1973,14 @@ Friend Class CGraphSetFormat
 
             Try
                 If strlist.Length >= 1 Then
-                    Tag = strlist(0).Replace(Chr(20), ":")
+                    Tag = strlist(0).Replace(Chr(20), ":").Replace(Chr(21), ";")
                 End If
             Catch
 
             End Try
             Try
                 If strlist.Length >= 2 Then
-                    Text = strlist(1).Replace(Chr(20), ":")
+                    Text = strlist(1).Replace(Chr(20), ":").Replace(Chr(21), ";")
                 End If
             Catch
 
@@ -2222,7 +2222,7 @@ Friend Class CGraphSetFormat
             ' everything after it.
             strlist = st.Split(":")
             Try
-                Text = strlist(0).Replace(Chr(20), ":")
+                Text = strlist(0).Replace(Chr(20), ":").Replace(Chr(21), ";")
             Catch
 
             End Try

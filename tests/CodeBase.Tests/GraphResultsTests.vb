@@ -110,6 +110,30 @@ Public Class GraphResultsTests
             End Sub)
     End Sub
 
+    ' A note put on the gradelines whose text holds a semicolon: the graph's format, written and read
+    ' back as the model file keeps it, gives the note its text again.
+    <Fact>
+    Public Sub ANoteWithASemicolonKeepsItsTextInTheGraphsFormat()
+        mSession.Run(
+            Sub()
+                mSession.OpenAndRun()
+                ToGraphResults()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_Gradeline
+                    .btn_GradelineSelectList_All.PerformClick()
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                End With
+                Dim Note = CodeBase.GlobalMod.FORMGraph.GRA_Data.Annotations.AddTextAnnotation("A0", "Peak; see J2")
+                Note.AnchorPoint = New DevExpress.XtraCharts.PaneAnchorPoint
+                Note.ShapePosition = New DevExpress.XtraCharts.RelativePosition
+                Dim Written As New CodeBase.CGraphSetFormat
+                Written.SetProperties(CodeBase.GlobalMod.FORMGraph)
+                Dim Read As New CodeBase.CGraphSetFormat
+                Read.SetProperties(Written.GetProperties())
+                Assert.Equal("Peak; see J2", Read.Annotations.Single().Text)
+            End Sub)
+    End Sub
+
     ' As a user goes to the Output tab and back to Graph Results.
     Private Shared Sub ToTheOutputTabAndBack()
         CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMOutput)
