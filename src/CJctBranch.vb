@@ -612,7 +612,7 @@ Friend Class CJctBranch
 
         ' First change elevation to elevation and delete excess elevation values
         With GEGrid
-            For NewRowNum = 0 To .Rows - 1
+            For NewRowNum = .Rows - 1 To 0 Step -1
                 If .Cell(CellPropertySettings.flexcpText, NewRowNum, 3) = "Inlet Elevation" Then
                     .TextMatrix(NewRowNum, 3) = "Elevation"
                 ElseIf .Cell(CellPropertySettings.flexcpText, NewRowNum, 3) = "Outlet Elevation" Then
@@ -1027,7 +1027,7 @@ Friend Class CJctBranch
                     Exit For
                 End If
             Else
-                If DefNum = mvarNumPropDefs Then
+                If DefNum = mvarNumPropDefs And PrevLineNumber >= 0 Then
                     PrevLineNumber = 0
                     DefinedString = ""
                 End If
@@ -1400,6 +1400,9 @@ Friend Class CJctBranch
                 Else
                     ClipString = ClipString & ControlChars.Tab & "None"
                 End If
+
+            Case jctbranchlistItems.jctbranchlistCostDBDesc
+                ClipString = ClipString & ControlChars.Tab & Trim$(Me.JctCostDBDesc)
 
         End Select
 
