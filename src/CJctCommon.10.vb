@@ -64,6 +64,10 @@ Partial Friend Class CJctCommon
 
         With OtherJct
 
+            ' Only levels 0 and 1 move pipes. This junction's own pipes are cleared while it still
+            ' has its own type, before the other junction's pipes are added, so the two sets never mix.
+            If CopyLevel < 2 Then RemoveAllPipes()
+
             ' Level 4 keeps its own type, Defined and SpecialCondition.
             If CopyLevel <> 4 Then JctType = .JctType 'CopyLevel does not imply change in type
 
@@ -85,9 +89,6 @@ Partial Friend Class CJctCommon
                     Direction = 0
                 End If
 
-                ' This junction's own pipes are cleared before the other junction's pipes are
-                ' added, so the two sets never mix.
-                RemoveAllPipes()
 
                 ' Type 7 always walks slots 1 to 3 and ignores NumberOfPipes, so an empty slot
                 ' passes a zero PipeNumber to AddPipe.
