@@ -620,7 +620,7 @@ ProcessOK:
             ' plus half the image size. At 96 DPI, 1500 twips is 100 px, so a 32 px wide image
             ' gives CenterX = 116. ImageSize is already set by this point.
             CenterX = VB6.TwipsToPixelsX(loadsng) + GoJunction.Image.Image.Size.Width / 2.0#
-            CenterY = VB6.TwipsToPixelsX(loadsng2) + GoJunction.Image.Image.Size.Height / 2.0#
+            CenterY = VB6.TwipsToPixelsY(loadsng2) + GoJunction.Image.Image.Size.Height / 2.0#
 
             ' For old files the Value/Report label was stored relative to the junction's top-left
             ' corner, so it is shifted to absolute here. This has to come after the centre is set.
