@@ -587,7 +587,7 @@ Partial Friend Class CJctCommon
         ReDim mvarPropDefString(mvarNumPropDefs)
         ReDim mvarPropDefStatus(mvarNumPropDefs)
         'UPGRADE_WARNING: Couldn't resolve default property of object mvarInternalType.GetPropertyDefinedString(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-        mvarInternalType.GetPropertyDefinedString(-2, 0, False, "")
+        If Not mvarInternalType Is Nothing Then mvarInternalType.GetPropertyDefinedString(-2, 0, False, "")
         ' Tanks have no elevation, so their list starts empty.
         If JctType <> 2 Then
             mvarPropDefString(mvarNumPropDefs) = "Elevation"
