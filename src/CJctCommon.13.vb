@@ -327,6 +327,7 @@ Partial Friend Class CJctCommon
         Dim ReturnJctValue As Integer
         Dim ReturnValue As Integer
         Dim PipeIndex As Integer
+        Dim CheckSlot As Integer
         If EXE_Mode Then On Error Resume Next
         ReturnValue = 0
         AllDefined = False
@@ -357,6 +358,7 @@ Partial Friend Class CJctCommon
             ' Slots are compacted: once the pipe is found, every later slot moves down one, along
             ' with its index and any per-pipe values, so slots 1 to the count stay filled.
             For PipeLoop = 1 To mvarNumberOfPipes
+                CheckSlot = PipeLoop
                 If System.Math.Abs(mvarPipeNumber(PipeLoop)) = System.Math.Abs(PipeTag) And EndOften = False Then
                     thispipeindex = PipeIndexFromTag(System.Math.Abs(mvarPipeNumber(PipeLoop)))
                     If thispipeindex > 0 Then
@@ -372,6 +374,7 @@ Partial Friend Class CJctCommon
                     End If
                     EndOften = True
                 ElseIf EndOften = True Then
+                    CheckSlot = PipeLoop - 1
                     mvarPipeNumber(PipeLoop - 1) = mvarPipeNumber(PipeLoop)
                     mvarPipeNumber(PipeLoop) = 0
                     mvarPipeIndex(PipeLoop - 1) = mvarPipeIndex(PipeLoop)
@@ -381,7 +384,7 @@ Partial Friend Class CJctCommon
                     End If
                 End If
                 If JctType = JunctionTypeEnum.PSIMJunction Then
-                    If System.Math.Abs(mvarPipeNumber(PipeLoop)) = System.Math.Abs(PipeTag) Or mvarPipeNumber(PipeLoop) = 0 Then
+                    If System.Math.Abs(mvarPipeNumber(CheckSlot)) = System.Math.Abs(PipeTag) Or mvarPipeNumber(CheckSlot) = 0 Then
                     Else
                         ' After a shift the pipe being examined has already moved to the previous
                         ' slot.
@@ -424,8 +427,8 @@ Partial Friend Class CJctCommon
         ScenarioMgr.Scenario(ScenarioMgr.CurrentNumber).ChangeScenarioJctPipe(1, 0, vdata, mvarName, JctType)
         ScenarioMgr.ChangeChildrenTags(1, ScenarioMgr.CurrentPathName, 0, vdata, mvarName, JctType)
         GraphicsChange = True
-        UpdateJctLabel()
         mvarNumber = vdata
+        UpdateJctLabel()
     End Sub
 
     Public Function SetConnectedPipes(Optional ByRef FastCheck As Boolean = True) As Integer
