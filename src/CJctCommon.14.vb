@@ -205,9 +205,9 @@ Partial Class CJctCommon
                 Next LastPipeIndex
             End If
 
-            ' Whenever the old tag was attached here, the result is -1, the same as for a new tag
-            ' already in use. Only 0 means neither tag is attached.
-            ChangePipeTag = -1
+            ' Whenever the old tag was attached here, the result is 1. -1 is kept for a new tag
+            ' already in use, and 0 means neither tag is attached.
+            ChangePipeTag = 1
         End If
 
     End Function
