@@ -481,6 +481,7 @@ Partial Friend Class CJctCommon
             Next PipeCount
 
             'Find out if this junction is a part of an event
+            SigPh = mvarNumber
             For OperLoop = 1 To MaxJctIndex
                 'Check all objects that might be part of an event to see if this junction is an event
                 With JctObj(OperLoop).SpecificJunctionType
