@@ -105,6 +105,7 @@ Partial Class CJctCommon
             .AutoSizeCols(2, 2, 20)
             .AutoSizeCols(3, .Cols - 1, 5)
         End With
+        FillEditGrid = SuccessFlag
 
     End Function
 
