@@ -393,8 +393,8 @@ Partial Friend Class CJctControlValve
                         ' Pressure/Head Control
                         If ControlType = 0 Then
                             'Multiply coefficient to go from feet to pressure units
-                            PressureControlSolver = (ValueToSet - JctObj(ParentJctIndex).JctElevation(1)) * GetHtoP()
-                            PressureControlSolver = PressureControlSolver + GetPAmbientAt(PressureAmbientLocationEnum.UseElevation, 0, 0, JctObj(ParentJctIndex).JctElevation(1), 0)
+                            PressureControlSolver = (ValueToSet - JctObj(ParentJctIndex).JctElevation(If(ValveType = 0, 2, 1))) * GetHtoP()
+                            PressureControlSolver = PressureControlSolver + GetPAmbientAt(PressureAmbientLocationEnum.UseElevation, 0, 0, JctObj(ParentJctIndex).JctElevation(If(ValveType = 0, 2, 1)), 0)
                         ElseIf ControlType = 1 Then
                             PressureControlSolver = ValueToSet
                         End If
