@@ -738,7 +738,7 @@ Partial Friend Class CJctControlValve
                     Exit For
                 End If
 
-            ElseIf LineIndex = mvarNumPropDefs Then
+            ElseIf LineIndex = mvarNumPropDefs And PrevLineNumber >= 0 Then
                 ' reached the end - return 0 and exit
                 PrevLineNumber = 0
                 DefinedString = ""
