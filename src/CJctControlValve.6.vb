@@ -116,6 +116,20 @@ Partial Friend Class CJctControlValve
         End If
         If DataStringVersion >= 4 Then
             Call GetIntegerData(DataString, IPos, SepType, CvKvFromTable, ErrFlag)
+            'user defined closing and opening rates
+            Call GetBooleanData(DataString, IPos, SepType, ApplyClosingRate, ErrFlag)
+            Call GetBooleanData(DataString, IPos, SepType, ApplyOpeningRate, ErrFlag)
+            Call GetIntegerData(DataString, IPos, SepType, NumberofRateDataPoints, ErrFlag)
+            ReDim FromRatePercent(NumberofRateDataPoints)
+            ReDim ToRatePercent(NumberofRateDataPoints)
+            ReDim MaxUserClosingRate(NumberofRateDataPoints)
+            ReDim MaxUserOpeningRate(NumberofRateDataPoints)
+            For i = 1 To NumberofRateDataPoints
+                Call GetSingleData(DataString, IPos, SepType, FromRatePercent(i), ErrFlag)
+                Call GetSingleData(DataString, IPos, SepType, ToRatePercent(i), ErrFlag)
+                Call GetSingleData(DataString, IPos, SepType, MaxUserClosingRate(i), ErrFlag)
+                Call GetSingleData(DataString, IPos, SepType, MaxUserOpeningRate(i), ErrFlag)
+            Next i
         End If
         ' Velocity-head (0) or DVI/SVI (7) losses with a zero full-open loss become -1, the same
         ' as the new-valve default.

@@ -49,6 +49,22 @@ Public Class ModelFileTests
             End Sub)
     End Sub
 
+    ' ControlValveNetwork.psm's valve given a closing rate (the file holds its rate settings),
+    ' saved and opened again: the rate settings are read back, not reset.
+    <Fact>
+    Public Sub AControlValvesClosingRateIsReadBackAfterSaveAndOpen()
+        mSession.Run(
+            Sub()
+                mSession.OpenModel("ControlValveNetwork")
+                CodeBase.GlobalMod.JctObj(2).JControlValve.ApplyClosingRate = True
+                CodeBase.GlobalMod.JctObj(2).JControlValve.MaxUserClosingRate(1) = 5
+                CodeBase.Dialog.SaveBuildFile(0, 0, True)
+                CodeBase.Dialog.OpenNamedBuildFile()
+                Assert.True(CodeBase.GlobalMod.JctObj(2).JControlValve.ApplyClosingRate)
+                Assert.Equal(5.0F, CodeBase.GlobalMod.JctObj(2).JControlValve.MaxUserClosingRate(1))
+            End Sub)
+    End Sub
+
     <Fact>
     Public Sub AFileThatIsNotAModelIsRefused()
         mSession.Run(
