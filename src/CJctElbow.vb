@@ -563,6 +563,8 @@ Friend Class CJctElbow
                 RetVal = AddGEGridRow(GEGrid, "Bend Type", "User Specified", 0, jctelbowlistItems.jctelbowlistElbowType, "")
             Case 4
                 RetVal = AddGEGridRow(GEGrid, "Bend Type", "3-K (Darby)", 0, jctelbowlistItems.jctelbowlistElbowType, "")
+            Case 5
+                RetVal = AddGEGridRow(GEGrid, "Bend Type", "Equivalent Length", 0, jctelbowlistItems.jctelbowlistElbowType, "")
         End Select
         '
         If ElbowType <> 4 Then
@@ -1268,6 +1270,8 @@ Friend Class CJctElbow
                     Next index
                     ClipString = ClipString + vbTab & AllConstraints
                 End If
+            Case jctelbowlistItems.jctelbowlistCostDBDesc
+                ClipString = ClipString + vbTab & JctCostDBDesc
             Case Else
                 'not fully implemented
         End Select
