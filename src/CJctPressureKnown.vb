@@ -23,8 +23,8 @@ Friend Class CJctPressureKnown
     Private mvarK_Out() As Single
     Private mvarElevationDelta() As Single
     ''' <summary>
-    ''' The edit grid shows 0 as stagnation and any other value as static, while the pop-up and
-    ''' clipboard text test against ConstStagnation. ParseJctTypeData turns any negative value read
+    ''' The edit grid, the pop-up and the clipboard text all test against ConstStagnation.
+    ''' ParseJctTypeData turns any negative value read
     ''' from a file into 1.
     ''' </summary>
     Public Stagnation As Integer
@@ -371,7 +371,7 @@ Friend Class CJctPressureKnown
         'Remove inlet/outlet elevation - not relevant here.
         RowValue = "Unspecified"
         With GEGrid
-            For iRow = 0 To .Rows - 1
+            For iRow = .Rows - 1 To 0 Step -1
                 If .Cell(CellPropertySettings.flexcpText, iRow, 3) = "Inlet Elevation" Then
                     .TextMatrix(iRow, 3) = "Elevation"
                 ElseIf .Cell(CellPropertySettings.flexcpText, iRow, 3) = "Outlet Elevation" Then
@@ -385,7 +385,7 @@ Friend Class CJctPressureKnown
         ' A pressure without units is still listed, as "Unspecified", because JctPropertiesOK
         ' always requires pressure units.
         If UnitsExist(PressureUnits) Then
-            If Stagnation = 0 Then
+            If Stagnation = ConstStagnation Then
                 RReturn = AddGEGridRow(GEGrid, "Pressure", ToSTR(Pressure) & " " & PressureUnits & " (stagnation)", 0, jctpresknownlistItems.jctpresknownPressure, "")
             Else
                 RReturn = AddGEGridRow(GEGrid, "Pressure", ToSTR(Pressure) & " " & PressureUnits & " (static)", 0, jctpresknownlistItems.jctpresknownPressure, "")
@@ -630,7 +630,7 @@ Friend Class CJctPressureKnown
                     For nt = 1 To mvarTransientData(tk).NumDataPoints
                         tstring = tstring & vbCrLf & vbTab & ToSTR(mvarTransientData(tk).XValue(nt)) & vbTab & ToSTR(mvarTransientData(tk).YValue(nt, 1))
                     Next nt
-                    If mvarRepeatTransient(tk) = True Then
+                    If mvarRepeatTransient(tk) <> 0 Then
                         tstring = tstring & vbCrLf & vbTab & "Repeat data at end"
                     End If
                 End If
@@ -803,8 +803,8 @@ Friend Class CJctPressureKnown
             ' See if starting transient times are different
             If AbsoluteTime = 0 Then
                 checkTime = TransientControl.StartTimeSeconds * GetConversionFactor(24, "seconds", ParameterData.PreferredUnits(24))
-                If checkTime <> mvarTransientData(0).XValue(0) And checkTime <> 0 Then
-                    ErrorMessage = ErrorMessage & vbCrLf & "Note: The junction transient start time (" & mvarTransientData(0).XValue(0).ToString & " " & ParameterData.PreferredUnits(24) & ") is different than simulation start time (" & checkTime.ToString & " " & ParameterData.PreferredUnits(24) & ")."
+                If checkTime <> mvarTransientData(0).XValue(1) And checkTime <> 0 Then
+                    ErrorMessage = ErrorMessage & vbCrLf & "Note: The junction transient start time (" & mvarTransientData(0).XValue(1).ToString & " " & ParameterData.PreferredUnits(24) & ") is different than simulation start time (" & checkTime.ToString & " " & ParameterData.PreferredUnits(24) & ")."
                 End If
             End If
             ' If selected, repeat transient flag set to yes, and time dependent event, illegal
@@ -1477,6 +1477,8 @@ NoCrit:
                             ClipString = ClipString & vbTab & "None"
                         Case 1
                             ClipString = ClipString & vbTab & "Ignore Transient"
+                        Case 2
+                            ClipString = ClipString & vbTab & "No Reflections"
                     End Select
                 End If
             Case jctpresknownlistItems.jctpresknownRepeatTransient
@@ -1547,6 +1549,19 @@ NoCrit:
                     ClipString = ClipString & vbTab & "Cost Report Only"
                 Else
                     ClipString = ClipString & vbTab & "None"
+                End If
+            Case jctpresknownlistItems.jctpresknownBaseArea
+                If UnitsExist(BaseAreaUnits) Then
+                    ClipString = ClipString & vbTab & ToSTR(BaseAreaValue)
+                    ClipString = ClipString & vbTab & Trim(BaseAreaUnits)
+                Else
+                    ClipString = ClipString & vbTab & vbTab
+                End If
+            Case jctpresknownlistItems.jctpresknownlistCostDBDesc
+                If Not EmptyString(JctCostDBDesc) Then
+                    ClipString = ClipString & vbTab & Trim(JctCostDBDesc)
+                Else
+                    ClipString = ClipString & vbTab
                 End If
         End Select
     End Sub
