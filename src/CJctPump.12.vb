@@ -373,7 +373,7 @@ Partial Friend Class CJctPump
             If (TypeFlag = 2 And MinPumpSpeed > 0) Then
                 NumDisItems = NumDisItems + 1
                 DisPointer(NumDisItems) = 180
-                If Speed > 0 Then
+                If MinPumpSpeed > 0 Then
                     ' MinPumpSpeed is a fraction, so 0.3 shows as "Minimum Speed= 30%".
                     TempList(NumDisItems) = "Minimum Speed= " & ToSTR(100 * MinPumpSpeed) & "%"
                 Else
@@ -464,9 +464,9 @@ Partial Friend Class CJctPump
             End If
         End If
 
-		' NumPumps 0 shows the parallel count only in full mode. Full mode always takes the
-		' parallel branch below, so the series line is reached only in other modes with NumPumps
-		' below -1.
+		' NumPumps 0 shows the parallel count only in full mode. Full mode takes the parallel
+		' branch below for a positive NumPumps and the series branch for a negative one; other
+		' modes show the series line only with NumPumps below -1.
 		If NumPumps = 0 Then
 			If TypeFlag = 2 Then
                 NumDisItems = NumDisItems + 1
@@ -474,7 +474,7 @@ Partial Friend Class CJctPump
 
                 TempList(NumDisItems) = "Number Of Parallel Pumps= " & ToSTR(NumberParallelPumps)
 			End If
-		ElseIf NumPumps > 1 Or TypeFlag = 2 Then
+		ElseIf NumPumps > 1 Or (TypeFlag = 2 And NumPumps > 0) Then
             NumDisItems = NumDisItems + 1
             DisPointer(NumDisItems) = 140
 
