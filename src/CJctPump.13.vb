@@ -53,6 +53,7 @@ Partial Friend Class CJctPump
                 End If
                 ' A configuration-specific copy always ends here, whether or not anything was
                 ' copied; the full copy below never runs for it.
+                LoadFlag = FullCopy
                 Exit Sub
             End If
 
@@ -498,7 +499,7 @@ Trap1:
                 mvarPropDefStatus(mvarNumPropDefs) = 1
             End If
 
-            If IsHeatTransferModeled() Then
+            If IsHeatTransferModeled() And mvarPropDefStatus(mvarNumPropDefs) = 1 Then
                 If Not UnitsExist(Me.SubmergedPumpTemperatureUnits) Then
                     RetVal = False
                     mvarPropDefStatus(mvarNumPropDefs) = 0
