@@ -847,6 +847,7 @@ Skip:
             With PumpConfig(CurrentConfigNum)
                 'Get the efficiency constants.
                 If .EffCurveFitType = 2 Then
+                    RawDataKey = RawDataManager.GetDataSetIndex(.RawDataFileName)
                     If Not RawDataManager.Item(RawDataKey) Is Nothing Then
                         ' Raw efficiency data needs at least two valid points at index 3 of the
                         ' data set.
