@@ -196,7 +196,7 @@ Partial Friend Class CJctPump
 
                 Select Case PressureType
                     Case 0 'the curve is given as head; convert it to pressure
-                        PressureRise = PressureRise / (Density * 0.0069444438888889)
+                        PressureRise = PressureRise * (Density * LocalG * 0.0069444438888889)
                 End Select
             End With
         End If
