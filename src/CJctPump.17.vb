@@ -429,7 +429,7 @@ Partial Friend Class CJctPump
                             PumpDP2 = PumpDP2 + PumpConfig.CurveFitConstantSolver(ImpellerArrayCounter) * mdot_pump ^ ImpellerArrayCounter
                         Next ImpellerArrayCounter
                     Else
-                        mdot_pump = mdot_pump / PumpCQ
+                        mdot_pump = mdot / NumberParallelPumps / PumpCQ
                         PumpDP2 = mvarRawDataAdjusted(ImpArrayPtr2).GetInterpolatedValueSolverUnits(mdot_pump, 1, True, 0, False, False, False)
                     End If
 
@@ -558,7 +558,7 @@ Partial Friend Class CJctPump
                     'What we call CONST_IMP in the solver
 
                     ImpellerArrayCounter = 1
-                    Do Until ImpellerSizeSolver >= mvarPumpConfigAdjusted(ImpellerArrayCounter).ImpellerDiaSolver
+                    Do Until ImpellerSizeSolver < mvarPumpConfigAdjusted(ImpellerArrayCounter + 1).ImpellerDiaSolver
                         ImpellerArrayCounter = ImpellerArrayCounter + 1
                     Loop
 
@@ -681,7 +681,7 @@ Partial Friend Class CJctPump
                 If mvarPumpConfigAdjusted(ImpArrayPtr1).CurveFitType = 1 Then
                     PumpConfig = mvarPumpConfigAdjusted(ImpArrayPtr1)
                     NPSH1 = 0
-                    For ImpellerArrayCounter = 0 To PumpConfig.NumNPSHCurveFitConsts
+                    For ImpellerArrayCounter = 0 To PumpConfig.NumNPSHCurveFitConsts - 1
                         NPSH1 = NPSH1 + PumpConfig.NPSHCurveFitConstantSolver(ImpellerArrayCounter) * mdot_pump ^ ImpellerArrayCounter
                     Next ImpellerArrayCounter
                 Else
@@ -692,7 +692,7 @@ Partial Friend Class CJctPump
                 If mvarPumpConfigAdjusted(ImpArrayPtr2).CurveFitType = 1 Then
                     PumpConfig = mvarPumpConfigAdjusted(ImpArrayPtr2)
                     NPSH2 = 0
-                    For ImpellerArrayCounter = 0 To PumpConfig.NumNPSHCurveFitConsts
+                    For ImpellerArrayCounter = 0 To PumpConfig.NumNPSHCurveFitConsts - 1
                         NPSH2 = NPSH2 + PumpConfig.NPSHCurveFitConstantSolver(ImpellerArrayCounter) * mdot_pump ^ ImpellerArrayCounter
                     Next ImpellerArrayCounter
                 Else
@@ -823,7 +823,7 @@ Partial Friend Class CJctPump
                     If mvarPumpConfigAdjusted(ImpArrayPtr1).CurveFitType = 1 Then
                         PumpConfig = mvarPumpConfigAdjusted(ImpArrayPtr1)
                         Eff1 = 0
-                        For ImpellerArrayCounter = 0 To PumpConfig.NumEffCurveFitConsts
+                        For ImpellerArrayCounter = 0 To PumpConfig.NumEffCurveFitConsts - 1
                             Eff1 = Eff1 + PumpConfig.EffCurveFitConstantSolver(ImpellerArrayCounter) * mdot_pump ^ ImpellerArrayCounter
                         Next ImpellerArrayCounter
                     Else
@@ -833,7 +833,7 @@ Partial Friend Class CJctPump
                     If mvarPumpConfigAdjusted(ImpArrayPtr2).CurveFitType = 1 Then
                         PumpConfig = mvarPumpConfigAdjusted(ImpArrayPtr2)
                         Eff2 = 0
-                        For ImpellerArrayCounter = 0 To PumpConfig.NumEffCurveFitConsts
+                        For ImpellerArrayCounter = 0 To PumpConfig.NumEffCurveFitConsts - 1
                             Eff2 = Eff2 + PumpConfig.EffCurveFitConstantSolver(ImpellerArrayCounter) * mdot_pump ^ ImpellerArrayCounter
                         Next ImpellerArrayCounter
                     Else
@@ -841,7 +841,9 @@ Partial Friend Class CJctPump
                         Eff2 = mvarRawDataAdjusted(ImpArrayPtr2).GetInterpolatedValueSolverUnits(mdot_pump, 3, True, 0, False, False, False)
                     End If
                     'Interpolate between the two determined values
-                    CEff = Avg_S(Eff1, Eff2)
+                    AvgEff = Avg_S(Eff1, Eff2)
+                    ImpellerDiameter1 = CSng(mvarPumpConfigAdjusted(ImpArrayPtr1).ImpellerDiaSolver + 0.25 * (mvarPumpConfigAdjusted(ImpArrayPtr2).ImpellerDiaSolver - mvarPumpConfigAdjusted(ImpArrayPtr1).ImpellerDiaSolver))
+                    CEff = CSng(Interpolate_Quadratic(ImpellerSizeSolver, mvarPumpConfigAdjusted(ImpArrayPtr1).ImpellerDiaSolver, ImpellerDiameter1, mvarPumpConfigAdjusted(ImpArrayPtr2).ImpellerDiaSolver, Eff1, AvgEff, Eff2))
 
                 End If
 
