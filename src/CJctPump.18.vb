@@ -107,7 +107,7 @@ Partial Friend Class CJctPump
                     If Me.mvarPumpConfigAdjusted(LowerBound).CurveFitType = CurveFitTypeEnum.CONSTANT Then
                         With Me.mvarPumpConfigAdjusted(LowerBound)
                             CurvePower = 0
-                            For i = 0 To .NumEffCurveFitConsts
+                            For i = 0 To .NumEffCurveFitConsts - 1
                                 CurvePower = CurvePower + .EffCurveFitConstantSolver(i) * mdot_I ^ i
                             Next i
                         End With
@@ -120,12 +120,12 @@ Partial Friend Class CJctPump
                     If Me.mvarPumpConfigAdjusted(UpperBound).CurveFitType = CurveFitTypeEnum.CONSTANT Then
                         With Me.mvarPumpConfigAdjusted(UpperBound)
                             HighRefFlow = 0
-                            For i = 0 To .NumEffCurveFitConsts
+                            For i = 0 To .NumEffCurveFitConsts - 1
                                 HighRefFlow = HighRefFlow + .EffCurveFitConstantSolver(i) * mdot_I ^ i
                             Next i
                         End With
                     Else
-                        mdot_I = mdot_I / Me.PumpCQ
+                        mdot_I = mdot / Me.NumberParallelPumps / Me.PumpCQ
                         With Me.mvarRawDataAdjusted(UpperBound)
                             HighRefFlow = .GetInterpolatedValueSolverUnits(mdot_I, CommonConstants.ComputedParamEnum.PEFF, True, CommonConstants.TransientParamEnum.DIMENSIONLESS_FLOW, False, False, False)
                         End With
