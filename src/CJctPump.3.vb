@@ -125,7 +125,7 @@ Partial Friend Class CJctPump
                 ' ImpellerRatio is held as a fraction, so 0.9 shows as "90 percent".
                 Success = AddGEGridRow(GEGrid, "Impeller Ratio", ToSTR(100 * ImpellerRatio) & " percent", 0, 141, "")
             Case 2
-                If CurrentConfig >= 0 Then
+                If CurrentConfig > 0 Then
                     ' Units come from the current configuration; without one, the size is followed
                     ' by "Unspecified".
                     Success = AddGEGridRow(GEGrid, "Impeller Size", ToSTR(ImpellerSize) & " " & PumpConfig(CurrentConfig).ImpellerDiaUnits, 0, 141, "")
