@@ -464,8 +464,8 @@ Partial Friend Class CJctPump
                             ' nonzero and differs from the first time in the data.
                             SteadyTime = TransientControl.StartTimeSeconds * GetConversionFactor(ptSeconds, "seconds", ParameterData.PreferredUnits(ptSeconds))
                             'Compare start times. These should be equal.
-                            If SteadyTime <> TransientData(0).XValue(0) And SteadyTime <> 0 Then
-                                ErrorMessage = ErrorMessage & vbCrLf & "Note: The pump transient start time (" & TransientData(0).XValue(0).ToString & " " & ParameterData.PreferredUnits(ptSeconds) & ") is different than simulation start time (" & SteadyTime.ToString & " " & ParameterData.PreferredUnits(ptSeconds) & ")."
+                            If SteadyTime <> TransientData(0).XValue(1) And SteadyTime <> 0 Then
+                                ErrorMessage = ErrorMessage & vbCrLf & "Note: The pump transient start time (" & TransientData(0).XValue(1).ToString & " " & ParameterData.PreferredUnits(ptSeconds) & ") is different than simulation start time (" & SteadyTime.ToString & " " & ParameterData.PreferredUnits(ptSeconds) & ")."
                             End If
                         End If
                     Else
