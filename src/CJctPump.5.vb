@@ -867,7 +867,7 @@ Partial Class CJctPump
                     PrevLineNumber = i
                     Exit For
                 End If
-            ElseIf i = mvarNumPropDefs Then
+            ElseIf i = mvarNumPropDefs And PrevLineNumber >= 0 Then
                 PrevLineNumber = 0
                 DefinedString = ""
             End If
