@@ -49,7 +49,7 @@ Partial Class CJctPump
                         If PressureType = 0 Then DH = DH * UNITS.Convert_To_Feet(PressureUnits)
 
                         ' Example: DH 100, MassFlow 10, Efficiency 50 gives 20.
-                        Power = DH * MassFlow / Efficiency
+                        If Efficiency <> 0 Then Power = DH * MassFlow / Efficiency
 
                     Case 1
                         Select Case .EffCurveFitType
