@@ -117,7 +117,7 @@ Partial Class CJctPump
                         ' NumNPSHCurveFitConsts is the highest index written.
                         For i = 0 To 4
                             If i <= NPSHConfig.NumNPSHCurveFitConsts Then
-                                ClipString = ClipString & vbTab & CommonStrings.ToSTR(NPSHConfig(i))
+                                ClipString = ClipString & vbTab & CommonStrings.ToSTR(NPSHConfig.NPSHCurveFitConstant(i))
                             Else
                                 ClipString = ClipString & vbTab & CommonStrings.ToSTR(0)
                             End If
