@@ -1047,6 +1047,7 @@ Partial Friend Class CJctPump
 		mvarNumConstraints = mvarNumConstraints - 1
 		' ReDim Preserve keeps entries 0 to the new count and drops the last slot.
 		ReDim Preserve mvarConstraintName(mvarNumConstraints)
+		RemoveConstraint = True
 		
 	End Function
 	
