@@ -28,8 +28,8 @@ Partial Friend Class CJctSpray
         'Remove inlet elevation entry
         With GEGrid
             ' Inlet Elevation is relabelled as plain Elevation, and Outlet Elevation is dropped
-            ' because a spray has no outlet. The upper bound is fixed when the loop starts.
-            For rowIndex = 0 To .Rows - 1 Step 1
+            ' because a spray has no outlet. Rows are visited from last to first.
+            For rowIndex = .Rows - 1 To 0 Step -1
                 'Retain any other entries found under the Elevation category
                 If .Cell(C1.Win.C1FlexGrid.Classic.CellPropertySettings.flexcpText, rowIndex, 3) = "Inlet Elevation" Then
                     .TextMatrix(rowIndex, 3) = "Elevation"
