@@ -69,20 +69,20 @@ Partial Friend Class CJctSpray
                     Select Case EventParameterType(mvarEventParameter(ISet))
                         Case -1
                             result = result & vbNewLine & vbTab & "Event Location: Pipe " & ToSTR(mvarEventFirstObject(ISet))
-                            If mvarEventFirstLocation(0) = 1 Then
+                            If mvarEventFirstLocation(ISet) = 1 Then
                                 result = result & " inlet"
                             Else
                                 result = result & " outlet"
                             End If
                         Case -2
                             result = result & vbNewLine & vbTab & "Event First Location: Pipe " & ToSTR(mvarEventFirstObject(ISet))
-                            If mvarEventFirstLocation(0) = 1 Then
+                            If mvarEventFirstLocation(ISet) = 1 Then
                                 result = result & " inlet"
                             Else
                                 result = result & " outlet"
                             End If
                             result = result & vbNewLine & vbTab & "Event Second Location: Pipe " & ToSTR(mvarEventSecondObject(ISet))
-                            If mvarEventSecondLocation(0) = 0 Then
+                            If mvarEventSecondLocation(ISet) = 0 Then
                                 result = result & " inlet"
                             Else
                                 result = result & " outlet"
@@ -416,9 +416,9 @@ Partial Friend Class CJctSpray
 
                     If AbsoluteTime = 0 Then
                         StartTime = COMPDATA.TransientControl.StartTimeSeconds * GetConversionFactor(24, "seconds", COMPDATA.ParameterData.PreferredUnits(24))
-                        If StartTime <> mvarTransientData(0).XValue(0) And StartTime <> 0 Then
+                        If StartTime <> mvarTransientData(0).XValue(1) And StartTime <> 0 Then
                             ErrorMessage = ErrorMessage & vbNewLine & "Note: The junction transient start time (" &
-                                mvarTransientData(0).XValue(0).ToString & " " & COMPDATA.ParameterData.PreferredUnits(24) &
+                                mvarTransientData(0).XValue(1).ToString & " " & COMPDATA.ParameterData.PreferredUnits(24) &
                                 ") is different than simulation start time (" & StartTime.ToString & " " & COMPDATA.ParameterData.PreferredUnits(24) & ")."
                         End If
                     End If
