@@ -331,7 +331,7 @@ ErrorHandler:
                     Exit Sub 'WE ARE DONE
                 End If
             Else 'see if we are at end of list and reset or advance
-                If i = mvarNumPropDefs Then
+                If i = mvarNumPropDefs And PrevLineNumber >= 0 Then
                     PrevLineNumber = 0
                     DefinedString = ""
                 Else
