@@ -1414,7 +1414,7 @@ Partial Friend Class CJctTank
                     Exit For
                 End If
             Else
-                If LineCount = mvarNumPropDefs Then
+                If LineCount = mvarNumPropDefs And PrevLineNumber >= 0 Then
                     'No more statuses are found
                     PrevLineNumber = 0
                     DefinedString = ""
