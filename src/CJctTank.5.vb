@@ -137,6 +137,11 @@ Partial Friend Class CJctTank
             ClearAllTransientData(1)
             mvarTransientData(1).ParseDataSetData(DataString, IPos, True)
 
+            GetSingleData(DataString, IPos, SepType, PressureMax, ErrFlag)
+            GetStringData(DataString, IPos, SepType, PressureMaxUnits, ErrFlag, True)
+            GetSingleData(DataString, IPos, SepType, PressureMin, ErrFlag)
+            GetStringData(DataString, IPos, SepType, PressureMinUnits, ErrFlag, True)
+
             ' With PctDependentValues = 0, the Y units of each loaded series that has points are
             ' overwritten from the tank's unit fields. Which field is used depends on TankType and
             ' TransientModel.
@@ -163,12 +168,6 @@ Partial Friend Class CJctTank
 
         End If
 
-        If Not CustomJctDataOnly Then
-            GetSingleData(DataString, IPos, SepType, PressureMax, ErrFlag)
-            GetStringData(DataString, IPos, SepType, PressureMaxUnits, ErrFlag, True)
-            GetSingleData(DataString, IPos, SepType, PressureMin, ErrFlag)
-            GetStringData(DataString, IPos, SepType, PressureMinUnits, ErrFlag, True)
-        End If
         ' When the file came from the application marked by OrigFileAppNum and GetAppNumber is not
         ' 1, the tank is forced to atmospheric.
         If OrigFileAppNum = GlobalMod.appNumbers.appNumberFathom AndAlso (GetAppNumber() <> 1) Then
