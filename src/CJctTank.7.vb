@@ -213,8 +213,10 @@ Partial Friend Class CJctTank
         ' 1 or more) and at least one event is set. A negative event parameter means the event is
         ' not set.
         If TypeFlag = 2 Or (AbsoluteTime >= 1 And (mvarEventParameter(0) >= 0 Or mvarEventParameter(1) >= 0)) Then
-            LineCounter = LineCounter + 1
-            LineNumber(LineCounter) = 128
+            If TypeFlag = 2 Or mvarEventParameter(0) >= 0 Then
+                LineCounter = LineCounter + 1
+                LineNumber(LineCounter) = 128
+            End If
             If mvarEventParameter(0) < 0 Then
                 If TypeFlag = 2 Then JunctionParameter(LineCounter) = "First Event Undefined"
             Else
@@ -222,8 +224,10 @@ Partial Friend Class CJctTank
             End If
             ' A second event applies only to the dual-event initiations, AbsoluteTime 2 and 3.
             If AbsoluteTime >= 2 Or TypeFlag = 2 Then
-                LineCounter = LineCounter + 1
-                LineNumber(LineCounter) = 129
+                If TypeFlag = 2 Or mvarEventParameter(1) >= 0 Then
+                    LineCounter = LineCounter + 1
+                    LineNumber(LineCounter) = 129
+                End If
                 If mvarEventParameter(1) < 0 Then
                     If TypeFlag = 2 Then JunctionParameter(LineCounter) = "Second Event Undefined"
                 Else
