@@ -212,6 +212,7 @@ Partial Class CJctTank
         'temporary variable), or set the solver value with a class value
 
         'There are two possibilities.  Either must set the same thing or restore the old value
+        Dim storedElevation As Boolean = False, storedPressure As Boolean = False
 
         If solverValueType = solverValueTypeEnum.solverValueTypeAll Or solverValueType = solverValueTypeEnum.solverValueTypeXTS Then
             If TransientExists Then
@@ -219,6 +220,7 @@ Partial Class CJctTank
                 If TransientModel = 1 Then
                     If ResetFlag = False Then
                         mvarStoredLiquidElevation = LiquidElevation
+                        storedElevation = True
                         LiquidElevation = GetSolverValueInUserUnits(solverValueTypeEnum.solverValueTypeXTS)
                     Else
                         LiquidElevation = mvarStoredLiquidElevation
@@ -227,6 +229,7 @@ Partial Class CJctTank
                 ElseIf TransientModel = 2 Then
                     If ResetFlag = False Then
                         mvarStoredSurfacePressure = SurfacePressure
+                        storedPressure = True
                         SurfacePressure = GetSolverValueInUserUnits(solverValueTypeEnum.solverValueTypeXTS)
                     Else
                         SurfacePressure = mvarStoredSurfacePressure
@@ -242,6 +245,7 @@ Partial Class CJctTank
                         If LiquidSurfaceType = 0 Then
                             If ResetFlag = False Then
                                 mvarStoredLiquidElevation = LiquidElevation
+                                storedElevation = True
                                 LiquidElevation = mvarLiquidElevationFt * Convert_From_Feet(LiquidElevationUnits)
                             Else
                                 LiquidElevation = mvarStoredLiquidElevation
@@ -249,6 +253,7 @@ Partial Class CJctTank
                         ElseIf LiquidSurfaceType = 1 Then
                             If ResetFlag = False Then
                                 mvarStoredLiquidElevation = LiquidElevation
+                                storedElevation = True
                                 LiquidElevation = mvarLiquidHeightFt * Convert_From_Feet(LiquidElevationUnits)
                             Else
                                 LiquidElevation = mvarStoredLiquidElevation
@@ -259,20 +264,20 @@ Partial Class CJctTank
         End If
 
         ' This block also runs for solverValueTypeAll, after the transient block above. Both
-        ' blocks save into the same stored fields, so the order of the two blocks decides which
-        ' value a later reset brings back.
+        ' blocks save into the same stored fields, so a field the block above already saved is
+        ' not saved again, and a later reset brings back the user's value.
         If solverValueType = solverValueTypeEnum.solverValueTypeAll Or solverValueType = solverValueTypeEnum.solverValueTypeGSC Then
             Select Case GSCParameter
                 Case 0
                     If ResetFlag = False Then
-                        mvarStoredLiquidElevation = LiquidElevation
+                        If Not storedElevation Then mvarStoredLiquidElevation = LiquidElevation
                         LiquidElevation = GetSolverValueInUserUnits(solverValueTypeEnum.solverValueTypeGSC, GSCParameter)
                     Else
                         LiquidElevation = mvarStoredLiquidElevation
                     End If
                 Case 1
                     If ResetFlag = False Then
-                        mvarStoredSurfacePressure = SurfacePressure
+                        If Not storedPressure Then mvarStoredSurfacePressure = SurfacePressure
                         SurfacePressure = GetSolverValueInUserUnits(solverValueTypeEnum.solverValueTypeGSC, GSCParameter)
                     Else
                         SurfacePressure = mvarStoredSurfacePressure
@@ -620,7 +625,8 @@ Partial Class CJctTank
                         ErrorMessage = ErrorMessage & vbNewLine & "The first data point is " & FormatStandard(startTimeTransientSeconds, True) & "."
                         ErrorMessage = ErrorMessage & vbNewLine & "The last data point is " & FormatStandard(EndTimeTransientSeconds, True) & "."
                     End If
-                ElseIf RepeatTransient(1) And AbsoluteTime >= 2 Then
+                End If
+                If Not inconsistentInput And RepeatTransient(1) And AbsoluteTime >= 2 Then
                     startTimeTransientSeconds = Me(1).YValue(1, 1)
                     Dim EndTimeTransientSeconds As Single
                     EndTimeTransientSeconds = Me(1).YValue(Me(1).NumDataPoints, 1)
