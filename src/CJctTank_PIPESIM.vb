@@ -559,7 +559,7 @@ Partial Class CJctTank
                 End If
             Next ScenarioSlot
             'Write the tank volume data to the string
-            SCount = 53
+            SCount = 29
             ScenarioValue = COMPDATA.ScenarioMgr.BuildRawDataScenarioData(ActionType, IPos, ScenarioString, ParentPos, ParentString, SepType, DataSource, JctTypeDataSource, ScenarioName)
             BuildJctTypeScenarioData &= ScenarioValue
             If ActionType = 4 And DataSource = datasourceEnum.datasourceScenario Then SetDataOrigin(SCount, ScenarioName)
