@@ -138,7 +138,7 @@ Partial Friend Class CJctValve
                         End If
                     End If
 
-                    If LossType = 3 Then
+                    If LossType = 0 Or LossType = 7 Then
                         mvarNumPropDefs = mvarNumPropDefs + 1
                         mvarPropDefString(mvarNumPropDefs) = "Reference Density"
                         Select Case RefDensityType
