@@ -98,7 +98,7 @@ Partial Class CJctValve
                         If (mvarUserLossValue = -1) Then
                             rc = AddGEGridRow(GEGrid, "Equivalent Length (Modified)", InitString, 0, 103, "")
                         Else
-                            rc = AddGEGridRow(GEGrid, "Equivalent Length (Modified)", ToSTR(mvarUserLossValue2), 0, 103, "")
+                            rc = AddGEGridRow(GEGrid, "Equivalent Length (Modified)", ToSTR(mvarUserLossValue), 0, 103, "")
                         End If
 
                     Else
