@@ -43,6 +43,7 @@ EndOfRemoveConstr:
         ' constraint.
         mvarNumConstraints = mvarNumConstraints - 1
         ReDim Preserve mvarConstraintName(mvarNumConstraints)
+        RemoveConstraint = True
 
     End Function
     Public Sub TransferSolverValuesToUser(ByRef solverValueType As solverValueTypeEnum, Optional ByRef GSCParameter As Integer = 0, Optional ByRef ResetFlag As Boolean = False)
