@@ -92,7 +92,7 @@ Partial Friend Class CJctValve
                     PrevLineNumber = LineNumber
                     Exit For
                 End If
-            ElseIf LineNumber = mvarNumPropDefs Then
+            ElseIf LineNumber = mvarNumPropDefs And PrevLineNumber >= 0 Then
                 PrevLineNumber = 0
                 DefinedString = ""
             End If
@@ -498,6 +498,8 @@ Partial Friend Class CJctValve
                         ClipString = ClipString & vbTab & "User Specified"
                     Case valveSourceEnum.valveSourceDarby3K
                         ClipString = ClipString & vbTab & "3-K (Darby)"
+                    Case valveSourceEnum.valveSourceEquivLength
+                        ClipString = ClipString & vbTab & "Equivalent Length"
                 End Select
             Case 116
                 ' When transient features are hidden, cases 116 to 123 append no cell at all.
