@@ -81,8 +81,6 @@ Skip4:
 
                 Case alternateLossMethodEnum.alternateLossMethodEquivLength_English, alternateLossMethodEnum.alternateLossMethodEquivLength_Metric
                     InsertLineNum += 1
-                    .AFTListInsert(InsertLineNum, "Loss Factor", 103)
-                    InsertLineNum += 1
                     .AFTListInsert(InsertLineNum, "Adjusted Loss Factor", 135)
                     InsertLineNum += 1
                     .AFTListInsert(InsertLineNum, "Loss Factor Units", 136)
