@@ -199,6 +199,10 @@ Partial Friend Class CJctValve
                                 NewModelText = "Kv Constant"
                             ElseIf SrcValve.LossType = 1 Then
                                 NewModelText = "K Constant"
+                            ElseIf SrcValve.LossType = 2 Then
+                                NewModelText = "K Variable"
+                            ElseIf SrcValve.LossType = 3 Then
+                                NewModelText = "Resistance Curve"
                             End If
                             ' The error text names the parent junction by number, e.g. junction 12
                             ' gives "Junction J12 - New Valve transient Loss Model ...".
@@ -238,6 +242,10 @@ Partial Friend Class CJctValve
                                 NewModelText = "Kv Constant"
                             ElseIf SrcValve.LossType = 1 Then
                                 NewModelText = "K Constant"
+                            ElseIf SrcValve.LossType = 2 Then
+                                NewModelText = "K Variable"
+                            ElseIf SrcValve.LossType = 3 Then
+                                NewModelText = "Resistance Curve"
                             End If
                             JctObj(ParentJctIndex).AddStringToErrorArray("Junction J" & ToSTR(JctObj(ParentJctIndex).Number) & " - New Valve transient Loss Model (" & NewModelText & ") does not match original Valve Loss Model (" & OrigModelText & ").")
                             JctObj(ParentJctIndex).AddStringToErrorArray("  -- Set the transient Loss Model for J" & ToSTR(JctObj(ParentJctIndex).Number) & " by selecting the correct Valve Loss Model")
