@@ -408,8 +408,7 @@ Partial Friend Class CJctValve
         ' for any type.
         If OtherJct.JctType = 8 Then
             With OtherJct.JValve
-                ' CopyLevel 6 copies only the curve, units and reference density fields, then
-                ' returns.
+                ' CopyLevel 6 copies only the curve, units and reference density fields.
                 If CopyLevel = 6 Then
                     'Only copy type specific info for copying between solved engine model and Net
                     Me.PressureType = .PressureType
@@ -430,7 +429,6 @@ Partial Friend Class CJctValve
                     Me.RefDensityType = .RefDensityType
                     Me.RefDensityUserValue = .RefDensityUserValue
                     Me.RefDensityUserUnits = .RefDensityUserUnits
-                    Exit Sub
                 Else
                     mvarExitType = .ExitType
                     Me.LossType = .LossType
