@@ -3911,9 +3911,9 @@ Module COMPDATA
                         GlobalMod.JctObj(JctIndex).GoJunction.Document.Remove(GlobalMod.JctObj(JctIndex).GoJunction.AFTLabel)
                         GlobalMod.JctObj(JctIndex).GoJunction.Document.Remove(GlobalMod.JctObj(JctIndex).GoJunction)
                     End If
-                End If
 
-                GlobalMod.JctObj(JctIndex).GoJunction.Image.Image.Dispose() 'Fix Memory issue TFS 227804
+                    GlobalMod.JctObj(JctIndex).GoJunction.Image.Image.Dispose() 'Fix Memory issue TFS 227804
+                End If
 
             Next
         Catch ex As Exception
@@ -3925,7 +3925,7 @@ Module COMPDATA
                     For JctIndex = NumberOfSuchType To 1 Step -1
                         JctAreaChange(JctIndex) = Nothing
                     Next JctIndex
-                    JctBranch = Nothing
+                    JctAreaChange = Nothing
                 Case JunctionTypeEnum.BRANCH
                     For JctIndex = NumberOfSuchType To 1 Step -1
                         JctBranch(JctIndex) = Nothing
@@ -4229,7 +4229,7 @@ Module COMPDATA
                             Exit Sub
                         Else
                             If .OptChosen = 0 Then
-                                OverwriteOption = RAW_DATA_REPLACE_ALL
+                                OverwriteOption = RAW_DATA_AS_IS
                             ElseIf .OptChosen = 1 Then
                                 OverwriteOption = RAW_DATA_REPLACE_ONLY_CHILD_ONLY ' RAW_DATA_REPLACE_ONLY_CHILD
                             End If
