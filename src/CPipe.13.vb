@@ -296,7 +296,7 @@ Partial Friend Class CPipe
         ' The count written next must equal the number of layers the following loop emits, so the
         ' conditions in the two loops have to be kept in step. Only slots 1 to 6 are examined.
         For HTIndex = 1 To 6
-            If mvarHTResistance(HTIndex).Thickness > 0 Or mvarHTResistance(HTIndex).ConvectionCoeff <> 0 Or mvarHTResistance(HTIndex).ConductivitySourceType = 1 Then
+            If mvarHTResistance(HTIndex).Thickness <> 0 Or mvarHTResistance(HTIndex).ConvectionCoeff <> 0 Or mvarHTResistance(HTIndex).ConductivitySourceType = 1 Then
                 HTCt = HTCt + 1
             End If
         Next HTIndex
