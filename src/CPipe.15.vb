@@ -777,6 +777,7 @@ Partial Friend Class CPipe
 
                             If Me(MidIndex) < Me(1) Then
                                 'move mid segment above
+                                LabelX = Me(MidIndex)
                                 LabelY = mvarY(MidIndex) - PathHeight
                             Else 'move mid segment to the right
                                 LabelX = Me(MidIndex) + DistOffset 'the coordnate frame is flipped
