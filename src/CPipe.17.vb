@@ -76,12 +76,15 @@ Partial Friend Class CPipe
                 ' pipe's points rather than being appended.
                 Call DirectCast(Me.mGoPipe.RealLink, GoStroke).ClearPoints()
                 Me.VertexType = .VertexType
-                ' ReDim without Preserve clears these arrays. Index 0 is unused, so positions 1 to
-                ' NumVerticies match vertex numbers.
-                ReDim mvarXactual(0 To .NumVerticies)  'index of 0 is dummy; index = Pipe.vertex#
-                ReDim mvarYactual(0 To .NumVerticies)  'same notes as above
-                ReDim mvarZactual(0 To .NumVerticies)  ' same as above
+                ' ReDim without Preserve clears these arrays. Vertex I is held at index I - 1, as
+                ' ParseData reads and BuildData writes them.
+                ReDim mvarXactual(0 To .NumVerticies)
+                ReDim mvarYactual(0 To .NumVerticies)
+                ReDim mvarZactual(0 To .NumVerticies)
                 For I = 1 To .NumVerticies
+                    mvarXactual(I - 1) = OtherPipe.mvarXactual(I - 1)
+                    mvarYactual(I - 1) = OtherPipe.mvarYactual(I - 1)
+                    mvarZactual(I - 1) = OtherPipe.mvarZactual(I - 1)
                     DirectCast(Me.mGoPipe.RealLink, GoStroke).AddPoint(New PointF(OtherPipe.Xwksp(I), OtherPipe.Ywksp(I)))
                 Next
             End If

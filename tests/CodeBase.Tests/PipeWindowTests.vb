@@ -95,6 +95,24 @@ Public Class PipeWindowTests
             End Sub)
     End Sub
 
+    ' A pipe whose bends also carry their actual places (vertex type 1), as a model file may give
+    ' them, keeps them through its window's OK and the save.
+    <Fact>
+    Public Sub ThePipesActualVertexPlacesAreSavedAfterItsWindow()
+        mSession.Run(
+            Sub()
+                Dim FileName As String = IO.Path.Combine(mSession.TempDir, "ActualVertices.psm")
+                Dim Line As String = "1,Pipe,feet,feet,0,1,100,0,1,2,96,96,0,10,20,5,288,96,0,210,20,5,feet,"
+                IO.File.WriteAllText(FileName, IO.File.ReadAllText(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(ProgramSession).Assembly.Location), "SimpleNetwork.psm")).Replace("1,Pipe,feet,feet,0,1,100,0,0,2,100,100,0,300,100,0,None,", Line))
+                CodeBase.GlobalMod.ProjectPathName = FileName
+                CodeBase.GlobalMod.ProjectName = "ActualVertices.psm"
+                CodeBase.Dialog.OpenNamedBuildFile()
+                OpenPipe(Sub(F) F.BTN_OK.PerformClick())
+                CodeBase.Dialog.SaveProjectDialog(False)
+                Assert.Contains(vbLf & Line, IO.File.ReadAllText(FileName))
+            End Sub)
+    End Sub
+
     ' DP = 2 + 0.001 Q^2 (feet, gal/min) entered as points with the curve model: the orifice keeps
     ' the model and the fitted curve, which it reads as an orifice of type 2.
     <Fact>
