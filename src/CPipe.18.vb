@@ -448,7 +448,7 @@ Partial Friend Class CPipe
             If UnitsExist(Me.FluidTemperatureUnits) And COMPDATA.SystemData.VariableProperties = 1 Then
                 PipeNum = PipeNum + 1
                 PopUpItems(PipeNum) = "Temperature = " & ToSTR(Me.FluidTemperature) & " " & Me.FluidTemperatureUnits
-                ListItemData(PipeNum) = 14
+                ListItemData(PipeNum) = 16
             End If
             If UnitsExist(Me.FluidDensityUnits) And COMPDATA.SystemData.VariableProperties = 1 And Not COMPDATA.SystemData.ConstantDensity Then
                 PipeNum = PipeNum + 1
