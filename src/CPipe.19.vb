@@ -120,15 +120,16 @@ Partial Class CPipe
         ' The vertex number must lie in 1 to npoints, and a two-point link is left as it is.
         If VertexNum <= 0 Or VertexNum > npoints Or npoints = 2 Then Exit Sub
         ' Entries above VertexNum move down one place. For example, with 4 points and vertex 2,
-        ' entry 3 goes to 2 and entry 4 goes to 3.
+        ' entry 3 goes to 2, entry 4 goes to 3 and point 4 is dropped.
         For i = VertexNum To npoints - 1
             Me(i) = Me(i + 1)
             mvarY(i) = mvarY(i + 1)
             mvarZ(i) = mvarZ(i + 1)
         Next i
-        ReDim Preserve mvarXactual(npoints)
-        ReDim Preserve mvarYactual(npoints)
-        ReDim Preserve mvarZactual(npoints)
+        CType(mGoPipe.RealLink, Northwoods.Go.GoStroke).RemovePoint(npoints - 1)
+        ReDim Preserve mvarXactual(npoints - 1)
+        ReDim Preserve mvarYactual(npoints - 1)
+        ReDim Preserve mvarZactual(npoints - 1)
     End Sub
 
     Public Sub ReverseFlow()

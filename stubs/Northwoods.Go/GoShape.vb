@@ -263,6 +263,12 @@ Namespace Northwoods.Go
             ReplacePoints(pts.ToArray())
         End Sub
 
+        Public Overridable Sub RemovePoint(ByVal i As Integer)
+            Dim pts As New List(Of PointF)(mPoints)
+            pts.RemoveAt(i)
+            ReplacePoints(pts.ToArray())
+        End Sub
+
         Public Overridable Sub ClearPoints()
             ReplacePoints(New PointF() {})
         End Sub
