@@ -60,7 +60,7 @@ Partial Friend Class CPipe
 		If FrictionIndex = 0 Then
 			'The user hand-entered a database and material name that didn't exist.
 			FrictionDatabase = PipeTypePtr.FrictionDataSetDefault
-			FrictionIndex = PipeTypePtr.FrictionDataSetIndex(RoughnessDB, -1)
+			FrictionIndex = PipeTypePtr.FrictionDataSetIndex(FrictionDatabase, -1)
 		Else
 			FrictionDatabase = MaterialDataName
 		End If
@@ -298,7 +298,7 @@ NextObject:
 		End Select
 
 		Dim ConversionFactor As Single
-		ConversionFactor = UNITS.Convert_To_Btu_p_hr_ft2_R(mvarU_Units)
+		ConversionFactor = 1 / UNITS.Convert_To_Btu_p_hr_ft2_R(mvarU_Units)
 
 		' Index 0 updates both coefficients; 1 updates only the inner fluid coefficient (layer 1),
 		' and 6 only the ambient one (layer 6). The stored layer value is multiplied by the factor
