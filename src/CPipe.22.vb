@@ -62,11 +62,13 @@ Partial Friend Class CPipe
                                 mvarRoughnessDB = Unspecified
                                 mvarRoughness = epsSolver / IDFeet(diaChangeEnum.diaInput)
                             Case 3
+                                mvarStoredDesignFactor = DesignFactor(diaChangeEnum.diaInput)
+                                mvarStoredRoughness = mvarRoughness
                                 mvarRoughnessDB = Unspecified
-                                ' The exponent equals 1/0.54, the inverse of the 0.54 power used
-                                ' in GetSolverValueInUserUnits. Example: roughness 100 with a
-                                ' solver design factor of 2 becomes 100 * 0.5^1.852, about 27.7.
-                                mvarRoughness = mvarRoughness * (1 / DesignFactorSolver) ^ 1.8518518518518516
+                                ' The exponent is the same 0.54 power used in
+                                ' GetSolverValueInUserUnits. Example: roughness 100 with a
+                                ' solver design factor of 2 becomes 100 * 0.5^0.54, about 68.8.
+                                mvarRoughness = mvarRoughness * (1 / DesignFactorSolver) ^ 0.54
                             Case 4
                                 ' The input design factor is saved before the roughness is
                                 ' rescaled so a reset can restore it. Example: roughness 100,
@@ -78,15 +80,15 @@ Partial Friend Class CPipe
                                 mvarStoredRoughness = mvareps
                                 mvareps = epsSolver
                                 mvarRoughnessDB = Unspecified
-                                mvarRoughness = epsSolver * Convert_To_s2_ft5(mvarSolverRoughnessUnits)
+                                mvarRoughness = epsSolver * Convert_From_s2_ft5(RoughnessUnits)
                         End Select
                     Else
-                        mvareps = mvarStoredRoughness
                         Select Case mvarRoughnessType
                             Case 0, 1, 10
                                 mvareps = mvarStoredRoughness
                             Case 3
                                 mvarDesignFactor = mvarStoredDesignFactor
+                                mvarRoughness = mvarStoredRoughness
                             Case 4
                                 mvarDesignFactor = mvarStoredDesignFactor
 
@@ -184,11 +186,6 @@ Partial Friend Class CPipe
                                 Else
                                     GetSolverValueInUserUnits = RoughnessSelect(diaChangeEnum.diaInput)
                                 End If
-                                ' This overwrites the solver design factor with the input value,
-                                ' so a second call for roughness type 3 or 4 finds a different
-                                ' solver value. SolverValue still returns the value read before
-                                ' the overwrite.
-                                DesignFactorSolver = DesignFactor(diaChangeEnum.diaInput)
                                 ReturnUnits = "None"
 
                             Case 4
@@ -200,7 +197,6 @@ Partial Friend Class CPipe
                                 Else
                                     GetSolverValueInUserUnits = RoughnessSelect(diaChangeEnum.diaInput)
                                 End If
-                                DesignFactorSolver = DesignFactor(diaChangeEnum.diaInput)
                                 ReturnUnits = "None"
 
                             Case 10
