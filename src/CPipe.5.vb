@@ -119,7 +119,7 @@ Partial Class CPipe
                     Case 3
 
                         'Hydraulic Diamter (use mvarID for now)
-                        If UnitsExist(NonCylinderDimension1Units) Then
+                        If UnitsExist(mvarIDUnits) Then
                             RowAdded = AddGEGridRow(GEGrid, "Hydraulic Diameter", ToSTR(mvarID) & " " & _
                                                     mvarIDUnits, , 9)
                         Else
