@@ -450,11 +450,11 @@ Partial Friend Class CPipe
                                 ' Otherwise the loss is written as one ID 800 entry with
                                 ' colon-separated fields. It is then parsed back so AddLossObj
                                 ' agrees with Losses.
-                                PipeLossString = ToSTR(800) & ":" & "1" & ":" & CDecimalWrite(ToSTR(NewSingleParam)) & ":" & "-1"
+                                PipeLossString = ToSTR(800) & ":" & "1" & ":" & CDecimalWrite(ToSTR(temp_single_param)) & ":" & "-1"
                             End If
 
                             Call AddLossObj.ParseLossString(PipeLossString, False)
-                            Losses = NewSingleParam
+                            Losses = temp_single_param
                             'this syncs the mvarLosses with the addlossobj...
                         Else
                             ChangeObjErrors = ChangeObjErrorEnum.chngerrParamValueInvalid
