@@ -366,7 +366,7 @@ Partial Class CPipe
                     End If
                 Else
                     AreaOld = 0
-                    mvarIDFeet = 0
+                    PresetIDFeet = 0
                 End If
                 PresetIDFeetReduced = PresetIDFeet
                 PresetAreaRadiusFt = AreaOld
