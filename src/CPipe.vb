@@ -972,7 +972,7 @@ Partial Class CPipe
                 ' gives Mixed, and the loop stops there since nothing turns Mixed back.
                 If CommonNumbers.NearRealNumbers(FromElev, ToElev, 0.99999) And (PipeOrientation = pipeorientationEnum.pipeorientationHorizontal Or i = 1) Then
                     PipeOrientation = pipeorientationEnum.pipeorientationHorizontal
-                ElseIf CommonNumbers.NearRealNumbers(System.Math.Abs(FromElev - ToElev), mvarLengthSegmentLengthFeet(1), 0.99999) And (PipeOrientation = pipeorientationEnum.pipeorientationVertical Or i = 1) Then
+                ElseIf CommonNumbers.NearRealNumbers(System.Math.Abs(FromElev - ToElev), mvarLengthSegmentLengthFeet(i), 0.99999) And (PipeOrientation = pipeorientationEnum.pipeorientationVertical Or i = 1) Then
                     PipeOrientation = pipeorientationEnum.pipeorientationVertical
                 ElseIf PipeOrientation = pipeorientationEnum.pipeorientationAngled Or i = 1 Then
                     PipeOrientation = pipeorientationEnum.pipeorientationAngled
