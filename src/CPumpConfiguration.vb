@@ -612,11 +612,11 @@ Friend Class CPumpConfiguration
         Next 'I
         ReDim mvarNPSHCurveFitConstantSolver(NumNPSHCurveFitConsts)
         For i = 0 To NumNPSHCurveFitConsts - 1
-            mvarNPSHCurveFitConstantSolver(i) = Me.NPSHCurveFitConstantSolver(i)
+            mvarNPSHCurveFitConstantSolver(i) = mvarNPSHCurveFitConstant(i)
         Next 'I
         ReDim mvarEffCurveFitConstantSolver(NumEffCurveFitConsts)
         For i = 0 To NumEffCurveFitConsts - 1
-            mvarEffCurveFitConstantSolver(i) = Me.EffCurveFitConstantSolver(i)
+            mvarEffCurveFitConstantSolver(i) = mvarEffCurveFitConstant(i)
         Next 'I
         DeltaDensity = JPump.getDensity(0)
         ' Each constant multiplies Q^i, so converting the flow unit by a factor f scales it by
