@@ -94,9 +94,9 @@ Partial Friend Class CScenario
             mvarVRDataLine(linecount) = ShowLine
         End If
 
-        ' Unlike the settings below, AutoRefresh ignores Force. It is recorded only when it
-        ' differs from the parent's value.
-        If ScenarioVRData.AutoRefresh <> mvarParentVRData.AutoRefresh Then
+        ' Like the settings below, AutoRefresh is recorded when it differs from the parent's
+        ' value or when Force is set.
+        If ScenarioVRData.AutoRefresh <> mvarParentVRData.AutoRefresh Or Force Then
             linecount = linecount + 1
             ReDim Preserve mvarVRDataName(linecount)
             ReDim Preserve mvarVRDataLine(linecount)
@@ -168,10 +168,10 @@ Partial Friend Class CScenario
         End If
 
 
-        ' Only colour maps 0 and 1 are checked. HasVRColorMapChanged does not look at Force, so a
-        ' map is written only when it differs from the parent's, even on a full build.
+        ' Only colour maps 0 and 1 are checked. HasVRColorMapChanged does not look at Force, so
+        ' Force is checked here to write every map on a full build.
         For n = 0 To 1
-            If HasVRColorMapChanged(n) Then
+            If HasVRColorMapChanged(n) Or Force Then
 
                 linecount = linecount + 1
                 ReDim Preserve mvarVRDataName(linecount)
