@@ -653,7 +653,7 @@ Partial Friend Class CScenario
 
 
 		'Scenario data has not yet been saved
-		ScenarioDataSavedFlag = True
+		ScenarioDataSavedFlag = False
 		
 		'Initially set the run in batch indication to false -- as this
 		'goes into the batch INI file users must want to set it to
