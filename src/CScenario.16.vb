@@ -111,7 +111,7 @@ Partial Friend Class CScenario
 							ProjFluidData = ToUpperAFT(SystemData.ProjectFluid(i).BuildData(True, True))
 							SystemData.ProjectFluid(i).FluidNameAlias = FluidTempAlias
 							If ProjFluidData <> DBFluidData Then
-								sMsg = SystemData.ProjectFluid(i).FluidName
+								sMsg = sMsg & If(Len(sMsg) > 0, ControlChars.NewLine, "") & SystemData.ProjectFluid(i).FluidName
 								ReplaceFluidStatus(i) = FluidIndex
 							End If
 						End If
@@ -260,6 +260,7 @@ Partial Friend Class CScenario
 					CheckProjectFluids = -1
 				End If
 			End With
+			GenOptionsFm.Dispose()
 
 			If GlobalMessageOn Then
 				FormGlobalMesssage.Visible = True
