@@ -339,7 +339,7 @@ Partial Friend Class CScenario
 
                 Case 7
                     GetScenarioOptDataText = ToSTR(ScenarioCostSettings.InterestRate) & " " & ScenarioCostSettings.RatePerPeriod
-                    GetScenarioOptDataText = ToSTR(ScenarioCostSettings.InflationRate) & " " & ScenarioCostSettings.RatePerPeriod
+                    GetScenarioOptDataText += "; " & ToSTR(ScenarioCostSettings.InflationRate) & " " & ScenarioCostSettings.RatePerPeriod
 
                 Case 8
                     GetScenarioOptDataText = ToSTR(ScenarioCostSettings.MaxInitialCost) & " " & ScenarioCostSettings.MaxInitialCostUnits
