@@ -267,8 +267,8 @@ Partial Friend Class CScenario
             ReDim Preserve mvarGeneralDataArchive(mvarNumArchiveSets)
             ReDim Preserve mvarSpecialValveChange(mvarNumArchiveSets)
             ReDim Preserve mvarGenOptDataArchive(mvarNumArchiveSets)
-            ReDim Preserve mvarTransientMessageArchive(mvarNumArchiveSets, NumElements)
-            ReDim Preserve mvarTransientMessageArchiveJctTag(1, NumElements)
+            ResizeKeep(mvarTransientMessageArchive, mvarNumArchiveSets, NumElements)
+            ResizeKeep(mvarTransientMessageArchiveJctTag, mvarNumArchiveSets, NumElements)
             ReDim Preserve mvarTransientMessageArchiveNumber(mvarNumArchiveSets)
             ReDim Preserve mvarTransientJctExtrapolation(mvarNumArchiveSets)
             If IsAutomatedSizingUsedAny() Then
@@ -288,15 +288,15 @@ Partial Friend Class CScenario
             ReDim Preserve mvarSpecialValveChange(mvarNumArchiveSets)
             ReDim Preserve mvarGenOptDataArchive(mvarNumArchiveSets)
             ReDim Preserve mvarTransientMessageArchive(mvarNumArchiveSets, NumElements)
-            ReDim Preserve mvarTransientMessageArchiveJctTag(1, NumElements)
+            ResizeKeep(mvarTransientMessageArchiveJctTag, mvarNumArchiveSets, NumElements)
             ReDim Preserve mvarTransientMessageArchiveNumber(mvarNumArchiveSets)
             ReDim Preserve mvarTransientJctExtrapolation(mvarNumArchiveSets)
             If IsAutomatedSizingUsedAny() Then
                 ReDim mvarOptJctArchiveData(MaxJctIndex, mvarNumArchiveSets)
                 ReDim mvarOptPipeArchiveData(MaxPipeIndex, mvarNumArchiveSets)
             End If
-            ReDim mvarCostJctArchiveData(MaxJctIndex, 1)
-            ReDim mvarCostPipeArchiveData(MaxPipeIndex, 1)
+            ReDim mvarCostJctArchiveData(MaxJctIndex, mvarNumArchiveSets)
+            ReDim mvarCostPipeArchiveData(MaxPipeIndex, mvarNumArchiveSets)
             ReDim mvarGSCVariableArchiveData(1, 1)
             ReDim mvarGSCGoalArchiveData(1, 1)
         End If
@@ -381,6 +381,18 @@ Partial Friend Class CScenario
             Next n
         End If
         ArchiveInfo = Nothing
+    End Sub
+
+    Private Shared Sub ResizeKeep(Of T)(ByRef Arr(,) As T, ByVal Bound1 As Int32, ByVal Bound2 As Int32)
+        Dim Temp(Bound1, Bound2) As T
+        If Arr IsNot Nothing Then
+            For i As Int32 = 0 To Math.Min(Bound1, Arr.GetUpperBound(0))
+                For j As Int32 = 0 To Math.Min(Bound2, Arr.GetUpperBound(1))
+                    Temp(i, j) = Arr(i, j)
+                Next j
+            Next i
+        End If
+        Arr = Temp
     End Sub
 
     ''' <summary>
