@@ -263,7 +263,10 @@ Partial Friend Class CScenario
                                         FileCopy(DBObject.FileName & "-new", DBObject.FileName)
                                     End If
                                 Else
-                                    DBObject.ResetParentConnectionOnConvert(MatInfo.ToString.Trim & ".dat", MatInfo.ToString().Trim())
+                                    retVal = GetPrivateProfileString("GENERAL", "EngDataDescription", "NONE", MatInfo, MatInfo.Capacity, strINIFile)
+                                    If MatInfo.ToString().Trim() <> "NONE" Then
+                                        DBObject.ResetParentConnectionOnConvert(MatInfo.ToString.Trim & ".dat", MatInfo.ToString().Trim())
+                                    End If
                                 End If
                                 ' The connection line is rebuilt for every line whose parent is
                                 ' the default internal database, whether or not its file was
