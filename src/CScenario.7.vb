@@ -70,7 +70,7 @@ Partial Friend Class CScenario
                 ReDim mvarTransientMessageArchive(mvarNumArchiveSets, 1)
                 ReDim mvarTransientMessageArchiveJctTag(mvarNumArchiveSets, 1)
             End If
-            For LoopCounter = 1 To mvarNumArchiveSets
+            For LoopCounter = mvarNumArchiveSets To mvarNumArchiveSets
                 For index = 1 To mvarTransientMessageArchiveNumber(mvarNumArchiveSets)
                     LineString = NewLineInput(FileNum)
                     ' The cursor is reset for every line because GetLongData moves it past the
