@@ -537,6 +537,8 @@ Partial Class CScenario
                 ' the losses. Any other response keeps them and lets loading go on.
                 If Response = 0 Then
                     CheckCustomFittingsLosses = -1
+                    If AFormWasVisible Then FormGlobalMesssage.Visible = True
+                    Msg.Dispose()
                     Exit Function
                 ElseIf Response = MsgBoxResult.Yes Then
                     For iPipe = 1 To MaxPipeIndex
@@ -555,10 +557,9 @@ Partial Class CScenario
                                 For iLoss = 1 To .NumAddLosses
 
                                     If .LossIndex(iLoss) = 0 Then
-                                        ' Only entries with a zero LossIndex and a nonzero Id are
-                                        ' removed here. A loss with Id 0, forced or not, is never
-                                        ' passed to RemoveLoss.
-                                        If Not .Id(iLoss) = 0 Then
+                                        ' Entries with a zero LossIndex are removed here unless
+                                        ' they have Id 0 and a forced type, as in the scan above.
+                                        If Not .Id(iLoss) = 0 OrElse Not IsForcedPipeLoss(.LossID(iLoss)) Then
                                             'this is a invalid custom loss - remove it
                                             .RemoveLoss(iLoss)
                                             'it is not possible to leave an old PipeLossString because TransferPipeAddLossQuantityData
@@ -685,6 +686,8 @@ Partial Class CScenario
 
             If Response = 0 Then
                 CheckCustomFittingsLosses = -1
+                If AFormWasVisible Then FormGlobalMesssage.Visible = True
+                Msg.Dispose()
                 Exit Function
             ElseIf Response = MsgBoxResult.Yes Then
 
@@ -718,6 +721,15 @@ Partial Class CScenario
 
         End If
 
+        Msg.Dispose()
+    End Function
+
+    Private Function IsForcedPipeLoss(ByVal LossID As Integer) As Boolean
+        Select Case LossID
+            Case AddLossPipeTypeEnum.pipeForced_DH, AddLossPipeTypeEnum.pipeForceHeadGain, AddLossPipeTypeEnum.pipeForceFlowRate, AddLossPipeTypeEnum.pipeForceHeadGainTransient, AddLossPipeTypeEnum.pipeForceHeadGainKappaTrans
+                Return True
+        End Select
+        Return False
     End Function
 
     '*****************************************************************************
