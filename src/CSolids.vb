@@ -206,26 +206,18 @@ Friend Class CSolids
                 Case 0
                     If Index >= 0 And Index < mvarNumDensityCurveFitConstants Then
                         mvarDensityConstant(Index) = Value
-                    Else
-                        mvarDensityConstant(Index) = 0
                     End If
                 Case 1
                     If Index >= 0 And Index < mvarNumSpecificHeatCurveFitConstants Then
                         mvarSpecificHeatConstant(Index) = Value
-                    Else
-                        mvarSpecificHeatConstant(Index) = 0
                     End If
                 Case 2
                     If Index >= 0 And Index < mvarNumThermalConductivityCurveFitConstants Then
                         mvarThermalConductivityConstant(Index) = Value
-                    Else
-                        mvarThermalConductivityConstant(Index) = 0
                     End If
                 Case 7
                     If Index >= 0 And Index < mvarNumBulkModulusCurveFitConstants Then
                         mvarBulkModulusConstant(Index) = Value
-                    Else
-                        mvarBulkModulusConstant(Index) = 0
                     End If
             End Select
         End Set
