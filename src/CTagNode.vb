@@ -102,8 +102,9 @@ Friend Class CTagNode
 
         If Not Marked Then
             NewScenario = "*!" & ScenarioPathName
+            ScenarioLoopIndex = mvarNumScenarios
             AddScenario(NewScenario)
-            mvarNumDeleted = mvarNumDeleted + 1
+            If mvarNumScenarios > ScenarioLoopIndex Then mvarNumDeleted = mvarNumDeleted + 1
         End If
 
     End Sub
