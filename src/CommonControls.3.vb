@@ -270,10 +270,10 @@ Partial Module CommonControls
             ElseIf TypeOf SourceContainer.Controls(cntr) Is GroupBox Then
                 ' Group boxes and docking tabs are handled recursively, so their nested controls
                 ' get the same treatment.
-                EnableControlsInContainer(SourceForm, CType(SourceContainer.Controls(cntr), Object), ActionFlag, ClearText, True)
+                EnableControlsInContainer(SourceForm, CType(SourceContainer.Controls(cntr), Object), ActionFlag, False, ClearText)
 
             ElseIf TypeOf SourceContainer.Controls(cntr) Is C1.Win.C1Command.C1DockingTab Then
-                EnableControlsInContainer(SourceForm, CType(SourceContainer.Controls(cntr), Object), ActionFlag, ClearText, True)
+                EnableControlsInContainer(SourceForm, CType(SourceContainer.Controls(cntr), Object), ActionFlag, False, ClearText)
 
             ElseIf TypeOf SourceContainer.Controls(cntr) Is C1.Win.C1FlexGrid.Classic.C1FlexGridClassic Then
                 EnableGrid(CType(SourceContainer.Controls(cntr), C1.Win.C1FlexGrid.Classic.C1FlexGridClassic), ActionFlag, ClearText)
