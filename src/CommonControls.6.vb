@@ -441,7 +441,7 @@ getout:
         ' Scaled only after the children. A child that inherits the form's font is given its own
         ' explicit font in the pass above. If the form were shrunk first, those children would
         ' read the already reduced size and shrink twice.
-        frm.Font = New Font(frm.Font.FontFamily.Name, (frm.Font.SizeInPoints * 96.0F) / CurrentDPI)
+        frm.Font = New Font(frm.Font.FontFamily.Name, (frm.Font.SizeInPoints * 96.0F) / CurrentDPI, frm.Font.Style)
     End Sub
 
 
@@ -463,7 +463,7 @@ getout:
                     TypeOf ctl Is AFTGrid, TypeOf ctl Is C1FlexGridClassic
                     ' Example: a 10 pt font at 120 dpi becomes 10 * 96 / 120 = 8 pt. A 9 pt font
                     ' at 144 dpi becomes 6 pt, which the floor below then raises to 6.5 pt.
-                    ctl.Font = New Font(ctl.Font.FontFamily, (ctl.Font.SizeInPoints * 96.0F) / CurrentDPI)
+                    ctl.Font = New Font(ctl.Font.FontFamily, (ctl.Font.SizeInPoints * 96.0F) / CurrentDPI, ctl.Font.Style)
             End Select
 
             ' This floor applies to every control visited, including types not listed above whose
