@@ -520,7 +520,7 @@ Partial Module CommonControls
                 Else
                     ' A partial match applies only to children, never to the node passed in or to
                     ' the top-level roots. Example: target 12 matches a child tagged 3120.
-                    If PartialMatch And ChildNode.Tag.ToString.Contains(TargetTag) Then
+                    If PartialMatch AndAlso ChildNode.Tag.ToString.Contains(TargetTag) Then
                         FindTreeNodebyTag_Recursive = ChildNode
                         Return FindTreeNodebyTag_Recursive
                     Else
@@ -553,7 +553,7 @@ Partial Module CommonControls
                 Else
                     ' A partial match applies only to children. Example: target "12" matches a
                     ' child tagged "Pipe12".
-                    If PartialMatch And ChildNode.Tag.ToString.Contains(TargetTag) Then
+                    If PartialMatch AndAlso ChildNode.Tag.ToString.Contains(TargetTag) Then
                         FindTreeNodebyTag_Recursive = ChildNode
                         Return FindTreeNodebyTag_Recursive
                     Else
@@ -619,7 +619,7 @@ Partial Module CommonControls
         Dim LocalAtLeast As Boolean
         Dim PreviousOutlineLevel As Integer
 
-        If MyCurrentRow > LocalGrid.Rows Then
+        If MyCurrentRow >= LocalGrid.Rows Then
             Exit Sub
         End If
 
