@@ -87,6 +87,7 @@ Module CommonFiles
     ' True if file cannot be opened.
     Dim F As Integer
 
+    On Error Resume Next
     Err.Clear()
 
     FileName = Trim(FileName)
@@ -96,7 +97,7 @@ Module CommonFiles
 
     FileOpen(F, FileName, OpenMode.Input, , OpenShare.Shared)
 
-    If Err.Number = 55 Then
+    If Err.Number <> 0 Then
       FileOpen_Renamed = True
     Else
       FileOpen_Renamed = False
@@ -143,7 +144,7 @@ Module CommonFiles
 
 ErrorHandler:
 
-    FileClose(SourceFileID)
+    If SourceNum = 0 Then FileClose(SourceFileID)
 
   End Sub
 
@@ -173,17 +174,17 @@ ErrorHandler:
     End If
 
     ' A trailing "\" is dropped first, so "C:\A\B\" is treated like "C:\A\B".
-    If Mid(Path1, Len(Path1), 1) = "\" Then Path1 = Left(Path1, Len(Path1) - 1)
+    If Len(Path1) > 0 AndAlso Mid(Path1, Len(Path1), 1) = "\" Then Path1 = Left(Path1, Len(Path1) - 1)
 
     Start = Len(Path1)
 
     ' Scans back for the last "\". If none is found past position 1, the result is "\".
-    Do While Not Mid(Path1, Start, 1) = "\"
+    Do While Start > 1 AndAlso Not Mid(Path1, Start, 1) = "\"
       Start = Start - 1
       If Start = 1 Then Exit Do
     Loop
 
-    If Start = 1 Then
+    If Start <= 1 Then
       Path1 = "\"
     Else
       ' Example with StripDrive False: "C:\A\B.txt" has its last "\" at 5, giving "C:\A".
@@ -257,7 +258,7 @@ ErrorHandler:
           NoError = True
         Else
           'make sure there is only one '\' on the end of the drive and server
-          DriveOrServer = LeftSlashSlash & Left(InputNoDrive, SearchOffset)
+          DriveOrServer = LeftSlashSlash & Left(InputNoDrive, SearchOffset - 1)
           InputNoDrive = RightX(InputNoDrive, SearchOffset)
         End If
       Else
@@ -596,6 +597,7 @@ ErrorHandler:
     Exit Sub
 
 ErrorHandler:
+    If IsClose = True Then FileClose(FileNum)
 
   End Sub
   Friend Property LogErrorWarning() As Boolean
