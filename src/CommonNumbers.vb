@@ -751,7 +751,7 @@ End Function
         Dim N As Integer
         Sum = Sum
         For N = 2 To CurveOrder
-            Sum = Sum + Factorial(N - 1) * LocalConstant(N) * XVal ^ (N - 2)
+            Sum = Sum + N * (N - 1) * LocalConstant(N) * XVal ^ (N - 2)
         Next N
         'Solves for the value of the curve at pos. XVal on the y-axis
 
@@ -767,7 +767,7 @@ End Function
         Dim N As Integer
         Sum = Sum
         For N = 2 To CurveOrder
-            Sum = Sum + Factorial(N - 1) * LocalConstant(N) * XVal ^ (N - 2)
+            Sum = Sum + N * (N - 1) * LocalConstant(N) * XVal ^ (N - 2)
         Next N
         'Solves for the value of the curve at pos. XVal on the y-axis
 
@@ -1463,7 +1463,7 @@ End Function
         'Find the remainder
         '************************
         RawAnswer = Param1 / Param2
-        IntAnswer = CInt(RawAnswer - 0.5)
+        IntAnswer = CInt(Math.Floor(RawAnswer))
         Remainder = (RawAnswer - IntAnswer) * Param2
     End Function
     ''' <summary>
@@ -1706,6 +1706,7 @@ End Function
                     Next Z
                     NumLongArray = NumLongArray - 1
                     ReDim Preserve LongArray(NumLongArray)
+                    Exit For
                 End If
             Next J
         Next I
