@@ -340,12 +340,12 @@ Module CommonSort
 			Flag = False
 			For J = Size To I + 1 Step -1
 				If sortType = sortEnum.sortDescending Then
-					If A(J) < A(J - 1) Then
+					If A(J) > A(J - 1) Then
 						SwapLongs(A(J), A(J - 1))
 						Flag = True
 					End If
 				Else
-					If A(J) > A(J - 1) Then
+					If A(J) < A(J - 1) Then
 						SwapLongs(A(J), A(J - 1))
 						Flag = True
 					End If
@@ -612,6 +612,8 @@ Module CommonSort
 									End If
 								Next I
 							End If
+						Else
+							NumObjects = 0
 						End If
 					Case sortsetEnum.sortsetTagRegistry
 						With JctTagRegister
