@@ -254,14 +254,14 @@ MessageError:
             IsExactNumberFoundInStr = False
         Else
             'Check leading character - only return true if previous character is not numeric
-            If InStrNum > 1 Then If IsNumeric(Mid(InString, InStrNum - 1, 1)) = True Then IsExactNumberFoundInStr = False 'Leading is numeric, so don't match
+            If InStrNum > 1 Then If IsNumeric(Mid(InString, InStrNum - 1, 1)) = True Or Mid(InString, InStrNum - 1, 1) = "." Then IsExactNumberFoundInStr = False 'Leading is numeric, so don't match
 
             ' InStrNum now points just past the match. A match at the very end has no following
             ' character to test.
             InStrNum = InStrNum + Len(CheckNum) 'Point to next character
 
             'Check next character - only return true if next character is not numeric
-            If InStrNum <= Len(InString) Then If IsNumeric(Mid(InString, InStrNum, 1)) = True Then IsExactNumberFoundInStr = False 'Next is numeric, so don't match
+            If InStrNum <= Len(InString) Then If IsNumeric(Mid(InString, InStrNum, 1)) = True Or Mid(InString, InStrNum, 1) = "." Then IsExactNumberFoundInStr = False 'Next is numeric, so don't match
         End If
 
         Exit Function
@@ -490,7 +490,7 @@ MessageError:
                 InsertChar = InsertChar & Mid(LocalString, IPos, RightOffset)
             End If
         Else
-            InsertChar = LeadingChars & Mid(LocalString, IPos - LeftOffset, LeftOffset) & " **** error: beyond of string - length =" & ToSTR(StrLen) & " pos = " & ToSTR(IPos)
+            InsertChar = LeadingChars & Mid(LocalString, System.Math.Max(1, IPos - LeftOffset), System.Math.Max(0, LeftOffset)) & " **** error: beyond of string - length =" & ToSTR(StrLen) & " pos = " & ToSTR(IPos)
         End If
     End Sub
 
@@ -929,6 +929,8 @@ MessageError:
             LastLoc = CommonNumbers.Minimum(LastLoc, ILoc2) - 1
         ElseIf ILoc2 > 0 Then
             LastLoc = ILoc2 - 1
+        ElseIf LastLoc > 1 Then
+            LastLoc = LastLoc - 1
         End If
 
         ' If a lastloc of 0 was returned, there is a single word. Therefore
@@ -2365,11 +2367,11 @@ RoutineError:
         LocAfterMax = OutputName.IndexOf(MaxString)
 
         If (LocAfterAvg > 1) Then
-            StripAvgMaxMinWords = OutputName.Substring(0, LocAfterAvg - 2)
+            StripAvgMaxMinWords = OutputName.Substring(0, LocAfterAvg)
         ElseIf (LocAfterMin > 1) Then
-            StripAvgMaxMinWords = OutputName.Substring(0, LocAfterMin - 2)
+            StripAvgMaxMinWords = OutputName.Substring(0, LocAfterMin)
         ElseIf (LocAfterMax > 1) Then
-            StripAvgMaxMinWords = OutputName.Substring(0, LocAfterMax - 2)
+            StripAvgMaxMinWords = OutputName.Substring(0, LocAfterMax)
         Else
             StripAvgMaxMinWords = OutputName
         End If
