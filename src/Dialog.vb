@@ -69,7 +69,7 @@ Module Dialog
                 .MaxSize = 42
                 If LocalFont.Bold Then LocalFontStyleBold = FontStyle.Bold
                 If LocalFont.Italic Then LocalFontStyleItalic = FontStyle.Italic
-                .Font = New Font(LocalFont.Name, LocalFont.Size, LocalFontStyleBold And LocalFontStyleItalic)
+                .Font = New Font(LocalFont.Name, LocalFont.Size, LocalFontStyleBold Or LocalFontStyleItalic)
                 DialogResult = .ShowDialog()
                 If DialogResult = Windows.Forms.DialogResult.OK Then LocalFont = .Font
             End With
@@ -343,7 +343,7 @@ Module Dialog
             .MaxSize = 42
             If PrintFontBold Then LocalFontStyleBold = FontStyle.Bold
             If PrintFontItalic Then LocalFontStyleItalic = FontStyle.Italic
-            .Font = New Font(PrintFontName, PrintFontSize, LocalFontStyleBold And LocalFontStyleItalic)
+            .Font = New Font(PrintFontName, PrintFontSize, LocalFontStyleBold Or LocalFontStyleItalic)
             DialogResult = .ShowDialog()
             If DialogResult = Windows.Forms.DialogResult.Cancel Then Exit Sub
             If Err.Number <> 0 Then
@@ -481,7 +481,7 @@ Module Dialog
                     Dim frm As New GeneralOptionsForm
                     ' The user name comes from the last "User: " line of the lock text. Any domain
                     ' prefix up to the last backslash is dropped.
-                    Dim username As String = tempstr.Substring(tempstr.LastIndexOf("User: ") + 7)
+                    Dim username As String = tempstr.Substring(tempstr.LastIndexOf("User: ") + 6)
                     If username.Contains("\") Then username = username.Substring(username.LastIndexOf("\") + 1)
                     username = username.Trim
 
@@ -2202,7 +2202,7 @@ NextGeneralInfo:
 
         'Show the custom print form
         Try
-            Dim LocalPrinterform As New PrinterForm
+            Dim LocalPrinterform As PrinterForm = My.Forms.PrinterForm
             LocalPrinterform.PrimaryWindow = PrimaryWindowEnum.WORKSPACE_WINDOW
             SetBasicPrinterProperties(PrimaryWindowEnum.WORKSPACE_WINDOW)
             PrintReport(CType(-1, ExportEnum))
@@ -2280,6 +2280,7 @@ NextGeneralInfo:
             Catch ex As System.Exception
 
                 MsgBox("Failed to open file (may be read-only): " & ProjectPathName, MsgBoxStyle.OkOnly, AFTAppName)
+                Exit Sub
             End Try
         End If
 
@@ -2528,7 +2529,7 @@ NextGeneralInfo:
     Public Sub SaveOutputList(ByVal FileNum As Integer, ByVal List1 As AFTListBox)
         Dim Index As Long
         With List1
-            For Index = 0 To .AFTList.Count
+            For Index = 0 To .AFTList.Count - 1
                 Print(FileNum, .AFTList(Index))
             Next
             Print(FileNum, "")

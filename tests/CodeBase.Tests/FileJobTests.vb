@@ -107,4 +107,42 @@ Public Class FileJobTests
         End Try
     End Sub
 
+    ' A model saved where its file can't be opened (its folder gone): the message says so, the
+    ' save stops there, and the model still counts as unsaved.
+    <Fact>
+    Public Sub ASaveThatCannotOpenTheFileLeavesTheModelUnsaved()
+        mSession.Run(
+            Sub()
+                CodeBase.GlobalMod.ModelSavedFlag = True
+                CodeBase.GlobalMod.FORMMDI.MNU_FileNew()
+                CodeBase.GlobalMod.FORMWorkspace.IMG_Toolbox(6).PerformClick()
+                CodeBase.GlobalMod.ModelSavedFlag = False
+                CodeBase.GlobalMod.ProjectPathName = IO.Path.Combine(mSession.TempDir, "Gone", "Unsaved.psm")
+                CodeBase.GlobalMod.ProjectName = "Unsaved.psm"
+                Dim DialogsBefore As Integer = mSession.DialogsShown.Count
+                CodeBase.Dialog.SaveProjectDialog(False)
+                Assert.Contains("Failed to open file", String.Join(" | ", mSession.DialogsShown.Skip(DialogsBefore)))
+                Assert.False(CodeBase.GlobalMod.ModelSavedFlag)
+            End Sub)
+    End Sub
+
+    ' A model another user has open (its lock file beside it, as the program writes it): opening it
+    ' warns that the changes of that user, named whole, will be lost if the lock is removed.
+    <Fact>
+    Public Sub OpeningALockedModelNamesTheUserWhoLockedIt()
+        mSession.Run(
+            Sub()
+                Dim FileName As String = IO.Path.Combine(mSession.TempDir, "Locked.psm")
+                IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(ProgramSession).Assembly.Location), "SimpleNetwork.psm"), FileName, True)
+                IO.File.WriteAllText(CodeBase.Dialog.ProjectPathNameLocked(FileName), "     Date: 1/2/2026" & vbCrLf & "     Time: 9:00 AM" & vbCrLf & "     Computer: PC2" & vbCrLf & "     User: alice" & vbCrLf)
+                CodeBase.GlobalMod.ModelSavedFlag = True
+                CodeBase.GlobalMod.FORMMDI.MNU_FileNew()
+                CodeBase.GlobalMod.ProjectPathName = FileName
+                CodeBase.GlobalMod.ProjectName = "Locked.psm"
+                Dim DialogsBefore As Integer = mSession.DialogsShown.Count
+                CodeBase.Dialog.OpenNamedBuildFile()
+                Assert.Contains("Changes made by alice will be lost", String.Join(" | ", mSession.DialogsShown.Skip(DialogsBefore)))
+            End Sub)
+    End Sub
+
 End Class
