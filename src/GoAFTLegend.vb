@@ -14,6 +14,9 @@ Friend Class GoAFTLegend
 	Public Property BorderColor As Color = Color.Black
 	Public Property MapColorSize As Integer = 16
 	Public Sub ClearText()
+		For Each sec As GoAFTLegendTextSection In TextSections
+			sec.textfont.Dispose()
+		Next
 		TextSections.Clear()
 		Me.Height = 10
 	End Sub
@@ -31,6 +34,7 @@ Friend Class GoAFTLegend
 		Dim g As Drawing.Graphics = FORMVisual.DiagramVR.CreateGraphics
 
 		Dim sectionsize As SizeF = g.MeasureString(text, sectionfont, New SizeF(Me.Width - pad.Left - pad.Right, 2000))
+		g.Dispose()
 
 		If mapcolor.IsEmpty Then
 			Me.Height += sectionsize.Height + pad.Top + pad.Bottom
@@ -78,7 +82,9 @@ Friend Class GoAFTLegend
 					If sectionsize.Width + sec.Pad.Left + sec.Pad.Right > legendWidth Then
 						legendWidth = sectionsize.Width + sec.Pad.Left + sec.Pad.Right
 					End If
-					g.DrawString(sec.text, sec.textfont, New SolidBrush(sec.textColor), New Rectangle(CInt(textleft + sec.Pad.Left), CInt(texttop + sec.Pad.Top), CInt((Me.Width - sec.Pad.Right - sec.Pad.Left)), CInt(Me.Bottom - texttop - sec.Pad.Top - sec.Pad.Bottom)), sf)
+					Using textBrush As New SolidBrush(sec.textColor)
+						g.DrawString(sec.text, sec.textfont, textBrush, New Rectangle(CInt(textleft + sec.Pad.Left), CInt(texttop + sec.Pad.Top), CInt((Me.Width - sec.Pad.Right - sec.Pad.Left)), CInt(Me.Bottom - texttop - sec.Pad.Top - sec.Pad.Bottom)), sf)
+					End Using
 
 					texttop += sectionsize.Height + sec.Pad.Top + sec.Pad.Bottom
 				Else
@@ -89,18 +95,23 @@ Friend Class GoAFTLegend
 					End If
 					' The swatch is centred on the measured text height. For example, with a
 					' height of 20 and a size of 16, its top sits 2 pixels below texttop.
-					g.FillRectangle(New SolidBrush(sec.mapColor), textleft + sec.Pad.Left, texttop + sectionsize.Height / 2 - MapColorSize \ 2, MapColorSize, MapColorSize)
+					Using mapBrush As New SolidBrush(sec.mapColor)
+						g.FillRectangle(mapBrush, textleft + sec.Pad.Left, texttop + sectionsize.Height / 2 - MapColorSize \ 2, MapColorSize, MapColorSize)
+					End Using
 
-					g.DrawString(sec.text, sec.textfont, New SolidBrush(sec.textColor), New Rectangle(CInt(textleft + sec.Pad.Left + MapColorSize + 4), CInt(texttop + sec.Pad.Top), CInt(Me.Width - sec.Pad.Right - sec.Pad.Left - MapColorSize - 4), CInt(Me.Bottom - texttop - sec.Pad.Top - sec.Pad.Bottom)), sf)
+					Using textBrush As New SolidBrush(sec.textColor)
+						g.DrawString(sec.text, sec.textfont, textBrush, New Rectangle(CInt(textleft + sec.Pad.Left + MapColorSize + 4), CInt(texttop + sec.Pad.Top), CInt(Me.Width - sec.Pad.Right - sec.Pad.Left - MapColorSize - 4), CInt(Me.Bottom - texttop - sec.Pad.Top - sec.Pad.Bottom)), sf)
+					End Using
 
 					' The row advances by whichever is taller, the text or the swatch plus its
 					' 4-pixel gap.
-					If sectionsize.Height > (MapColorSize + 4 + sec.Pad.Top + sec.Pad.Bottom) Then
+					If sectionsize.Height > (MapColorSize + 4) Then
 						texttop += sectionsize.Height + sec.Pad.Top + sec.Pad.Bottom
 					Else
 						texttop += MapColorSize + 4 + sec.Pad.Top + sec.Pad.Bottom
 					End If
 				End If
+				sf.Dispose()
 
 			Next
 			
@@ -118,7 +129,9 @@ Friend Class GoAFTLegend
 
 		If Me.BorderShow Then
 			' Subtracting 1 keeps the border pen inside the node bounds.
-			g.DrawRectangle(New Pen(Me.BorderColor, 1), Me.Left, Me.Top, Me.Width - 1, Me.Height - 1)
+			Using borderPen As New Pen(Me.BorderColor, 1)
+				g.DrawRectangle(borderPen, Me.Left, Me.Top, Me.Width - 1, Me.Height - 1)
+			End Using
 		End If
 	End Sub
 	
