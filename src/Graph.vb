@@ -272,7 +272,7 @@ Module Graph
                 Dim gfx As GraphForm = gfs(gfCount)
                 gfx.lblFormat.Visible = False
                 gfx.GRA_Data.BorderOptions.Thickness = 3
-                gf.GRA_Data.BorderOptions.Visibility = DevExpress.Utils.DefaultBoolean.False
+                gfx.GRA_Data.BorderOptions.Visibility = DevExpress.Utils.DefaultBoolean.False
 
                 If gfCount = 0 Then
                     ' Numbers count down from the bottom. With 3 graphs, index 0 is "Stacked Graph
@@ -373,7 +373,7 @@ Module Graph
                 ' "AB000007CD". Entries shorter than 8 characters throw and are left as they are.
                 SurgeRadius = list(ln).Substring(0, 2)
                 val = list(ln).Substring(2, 6)
-                If list(ln).Length > 8 Then NodeRadius = list(ln).Substring(8)
+                If list(ln).Length > 8 Then NodeRadius = list(ln).Substring(8) Else NodeRadius = ""
                 If CInt(val) = oldval Then
                     ' PadLeft does not truncate, so a tag above 999999 makes the field longer than
                     ' six characters.
