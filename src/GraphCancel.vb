@@ -27,14 +27,13 @@ Partial Public Class GraphCancel
             scr = Screen.FromControl(FORMMDI)
             position = New Point(scr.Bounds.Left, scr.Bounds.Top)
             position.X = position.X + scr.Bounds.Width / 2 - Me.Width / 2
-            ' This Y is replaced after Show, using the primary screen rather than the screen
-            ' holding FORMMDI.
+            ' This Y is replaced after Show, using the screen holding FORMMDI.
             position.Y = position.Y + scr.Bounds.Height / 2
             Me.Location = position
 
             Me.Show()
-            ' Example: a 1080-pixel-high screen and a 120-pixel form give Top 440.
-            Me.Top = Screen.PrimaryScreen.Bounds.Height / 2 - Me.Height / 2 - 40
+            ' Example: a 1080-pixel-high screen at Top 0 and a 120-pixel form give Top 440.
+            Me.Top = scr.Bounds.Top + scr.Bounds.Height / 2 - Me.Height / 2 - 40
         End If
         Me.BringToFront()
         'insert information
