@@ -527,6 +527,8 @@ Partial Friend Class GraphDataForm
 
         End If
 
+        On Error GoTo ErrHandler
+
         ' These pump edits change the live junction, and the copy in TheJunction undoes them
         ' afterwards.
         With GlobalMod.JctObj(JctIndex).JPump
@@ -649,6 +651,7 @@ Partial Friend Class GraphDataForm
         End If
 
         ' All done ...reset data as was done before
+        On Error GoTo 0
         FormGraphCancel.DisplayStatus("", True)
 
         With GlobalMod.JctObj(JctIndex)
@@ -714,6 +717,7 @@ Partial Friend Class GraphDataForm
         Return DrawSeries
 
 Quitloop:
+        On Error GoTo 0
         Status = "Please wait for data to be reset."
         FormGraphCancel.DisplayStatus("", True)
 
