@@ -453,9 +453,9 @@ errhand:
             ' This is the runout flow in chart units: the configured runout divided by the unit
             ' factor, times speed, times impeller ratio. For example, runout 10 with factor 0.5
             ' gives 20, and at speed 0.9 with ratio 1 it gives 18. The pump's own Speed is used
-            ' when it is not 1; otherwise SpeedUsed is used.
+            ' when it is not 1 and the full-speed curve is not requested; otherwise SpeedUsed is used.
             CorrectedPumpPoint = JctObj(IndexToUse).JPump.PumpConfig(JctObj(IndexToUse).JPump.CurrentConfig).RunoutFlow / RunoutFlow * SpeedUsed * JctObj(IndexToUse).JPump.ImpellerRatio
-            If JctObj(IndexToUse).JPump.Speed <> 1 Then
+            If JctObj(IndexToUse).JPump.Speed <> 1 And Not Show100Percent Then
                 CorrectedPumpPoint = JctObj(IndexToUse).JPump.PumpConfig(JctObj(IndexToUse).JPump.CurrentConfig).RunoutFlow / RunoutFlow * JctObj(IndexToUse).JPump.Speed * JctObj(IndexToUse).JPump.ImpellerRatio
             Else
                 CorrectedPumpPoint = JctObj(IndexToUse).JPump.PumpConfig(JctObj(IndexToUse).JPump.CurrentConfig).RunoutFlow / RunoutFlow * SpeedUsed * JctObj(IndexToUse).JPump.ImpellerRatio
