@@ -116,6 +116,8 @@ Partial Friend Class GraphDataForm
             End With
         Next
 
+        On Error GoTo ErrHandler
+
         PressureOrHead = cmb_PvSXUnits.Text
         YUnits = cmb_PvSYUnits.Text
 
@@ -506,6 +508,7 @@ Partial Friend Class GraphDataForm
 ' Same restore steps as the normal path. Legends and the form usage change are skipped, and the
 ' returned list is empty.
 CancelGraph:
+        On Error GoTo 0
         runmsg = "Please wait for data to be reset."
         Graph.FormGraphCancel.DisplayStatus("", True)
 
