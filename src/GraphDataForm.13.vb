@@ -310,7 +310,7 @@ Partial Friend Class GraphDataForm
                 ' that product lbm/s.
                 Select Case XGraphType
                     Case 0 'volume
-                        Qc(CountOfPointsGraphed) = Convert_To_CFS(cmb_PvSXUnits.Text) * Density
+                        Qc(CountOfPointsGraphed) = Convert_To_CFS(cmb_PvSXUnits.Text) * (SpeedFactorRatio(CountOfPointsGraphed) / (CompData.SystemData.Gravity * 0.0069444438888889))
                     Case 1 'mass
                         Qc(CountOfPointsGraphed) = Convert_To_lbm_s(cmb_PvSXUnits.Text)
                 End Select
