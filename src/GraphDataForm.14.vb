@@ -380,6 +380,8 @@ Partial Friend Class GraphDataForm
 		'THIS SHOULD BE ANALOGOUS TO WHAT THE USER WOULD DO IN PLOTTING THE SYSTEM CURVE BY FIXING PUMP SPEED
 		'AND VARYING THE FLOW.
 
+		On Error GoTo ErrorHandler
+
 		'Set pumps to Fixed flow
 		If NumberParallelPumps = 1 Then
 			For i = 1 To NumberPumpsInComposite
@@ -661,6 +663,7 @@ Partial Friend Class GraphDataForm
 				End With
 			End If
 		Next PointIndex
+		On Error GoTo 0
 
 		' Series are added only after every point has solved.
 		If ShowOriginalCurves Then
@@ -703,6 +706,7 @@ Partial Friend Class GraphDataForm
 ' The same restore runs here, because after a solver failure the pumps and valves still hold their
 ' curve settings.
 Overpressurized:
+		On Error GoTo 0
 		CompositePumpCurveData = Nothing
 		Graph.FormGraphCancel.DisplayStatus("", True)
 		'Restore the original modeling conditions to all pumps and valves
@@ -728,6 +732,7 @@ Overpressurized:
 		ErrorFlag = True
 		Return ListOfSeries
 
+ErrorHandler:
 		CompositePumpCurveData = Nothing
 		ErrorFlag = True
 		MsgBoxtoErrorMsg(Err.Description, MsgBoxStyle.Exclamation, AFTAppName)
