@@ -46,6 +46,7 @@ Partial Friend Class GraphDataForm
         Dim PumpSpeed() As Single
         Dim PumpHeadLoss() As Single
         Dim EffectiveDensity() As Single
+        Dim PumpDensity() As Single
         Dim CorrectPressure() As Single
         Dim HeadDrop() As Single
         Dim XValue() As Single
@@ -85,6 +86,7 @@ Partial Friend Class GraphDataForm
         ReDim JctIndex(NumPumps)
         ReDim PumpHeadLoss(NumPumps)
         ReDim EffectiveDensity(NumPumps)
+        ReDim PumpDensity(NumPumps)
         ReDim CorrectPressure(NumPumps)
         ReDim PumpSpeed(NumPumps)
         ReDim HeadDrop(NumPumps)
@@ -143,6 +145,7 @@ Partial Friend Class GraphDataForm
                 ' taken at the first connected pipe.
                 Density = GetRhoAtJct(JctIndex(I), Math.Abs(JctObj(JctIndex(I)).PipeIndex(1)))
             End If
+            PumpDensity(I) = Density
             EffectiveDensity(I) = CSng(Density * SystemData.Gravity * 0.0069444438888889)
             'Find the current pump speed
             PumpSpeed(I) = GetPumpSpeedLocal(JctIndex(I), False)
@@ -217,6 +220,7 @@ Partial Friend Class GraphDataForm
 
         'determine how the data are entered and convert the input data to CFS for curve drawing
         For I = 1 To NumPumps
+            Density = PumpDensity(I)
 
             With CComp(I).JPump
                 Select Case (.FlowType)
@@ -238,8 +242,7 @@ Partial Friend Class GraphDataForm
 
                 Select Case FlowType
                     Case 0
-                        ' Density still holds the value set for the last pump of the density loop,
-                        ' not for pump I.
+                        ' Density holds the value set for pump I at the top of this loop.
                         Qo(I) = Convert_To_CFS(cmb_PvSXUnits.Text) * Density
                     Case 1
                         Qo(I) = Convert_To_lbm_s(cmb_PvSXUnits.Text)
