@@ -125,6 +125,7 @@ Partial Friend Class GraphDataForm
         TemporaryJctObj.InitializeJctType(JctObj(SaveJct).JctType)
         TemporaryJctObj.ThisIsATempObj = True
         TemporaryJctObj.CopyMeFrom(JctObj(SaveJct), 5)
+        On Error GoTo DrawSystemError_Handler
 
         ' Set some local parameters for the system curve plot.
         UnitStr = cmb_SystemXUnits.Text    ' Unit for x axis variable
@@ -454,7 +455,7 @@ Partial Friend Class GraphDataForm
                     ' Iterate between the bounds to converge on the pressure at the target flow.
                     LowFlowIter = 0
                     TerminationDelta = 1
-                    While Not (TerminationDelta < FlowTolerance Or LowFlowIter > MaxIter)
+                    While Not (TerminationDelta < FlowTolerance Or LowTerminationDelta < FlowTol Or LowFlowIter > MaxIter)
                         LowFlowIter = LowFlowIter + 1
                         OldPresValue = BoundPres
                         BoundPres = Interpolate_Y(CurrentFlowX, PumpFlowHigh, PumpFlowLow, PumpHeadHigh, PumpHeadLow)
@@ -631,6 +632,7 @@ Partial Friend Class GraphDataForm
 ' Every exit after input validation lands here, including cancel, solver errors and bracket
 ' failures. The junction, baseline output, initial guess and flow relaxation are all put back.
 CleanUp_Handler:
+        On Error GoTo 0
 
         ScenarioStr = "Please wait for data to be reset. "
         Graph.FormGraphCancel.DisplayStatus("", True)
