@@ -109,7 +109,7 @@ Partial Friend Class GraphDataForm
                     ' uncorrected curves.
                     If SkippedCorrectedCurve = 0 Then SkippedCorrectedCurve = System.Math.Abs(CorrectedInteger)
                     If CurrentCompositeCorrectedCurve <> CorrectedTag Then
-                        CurrentCompositeCorrectedCurve = SkippedCorrectedCurve
+                        CurrentCompositeCorrectedCurve = CorrectedTag
                         NumCorrectedPumpsSpecifiedByComposite += 1
                     End If
                     Dim CompositeCorrectedSpeed = " @ " & Format(SolveMod.GetPumpSpeed(WORKMOD.JctIndexFromTag(CorrectedTag), False) * 100, "00") & "%"
