@@ -382,12 +382,12 @@ Partial Friend Class GraphDataForm
                     End With
 
                     If MaxDesignAlertExistsY2 And MinDesignAlertExistsY2 Then
-                        NumSetTitles(GroupCount) = MaxDesignAlertDescriptionY2
-                        NumSetTitles(GroupCount + 1) = MinDesignAlertDescriptionY2
+                        NumSetTitles(GroupCount + 1) = MaxDesignAlertDescriptionY2
+                        NumSetTitles(GroupCount + 2) = MinDesignAlertDescriptionY2
                         GroupCount = GroupCount + 1
                     Else
                         If MaxDesignAlertExistsY2 Then
-                            NumSetTitles(GroupCount) = MaxDesignAlertDescriptionY2
+                            NumSetTitles(GroupCount + 1) = MaxDesignAlertDescriptionY2
                         End If
                         If MinDesignAlertExistsY2 Then
                             NumSetTitles(GroupCount + 1) = MinDesignAlertDescriptionY2
