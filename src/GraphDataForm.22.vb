@@ -130,6 +130,7 @@ Partial Friend Class GraphDataForm
                     For PipeIndx = 1 To NumPipesOnPath
                         FORMGraph.GraphGrTransObj(0).AddPipe(ActualPipeArray(PipeIndx))
                     Next
+                    NumPipesOnActualPath = NumPipesOnPath
                     ' The common tag of the flow-path group is the first pipe on the path.
                     FORMGraph.GraphGrTransObj(0).PipeTagCommon = ActualPipeArray(1)
                     ' A path of N pipes has N + 1 junctions, so NodeArray is read from 1 to
@@ -205,7 +206,7 @@ Partial Friend Class GraphDataForm
                     ' ProfilePlots entries added below. Index 0 means no max/min plot.
                     If cmb_ProfileMaxMin.SelectedIndex > 0 Then
                         Select Case cmb_ProfileMaxMin.SelectedIndex
-                            Case 0
+                            Case 1
                                 NumPlotsOnGraph = NumPlotsOnGraph + 2
                                 FORMGraph.GraphGrTransObj.NumProfilePlots = NumPlotsOnGraph
                                 For PipeIndx = 1 To NumPlotsOnGraph
@@ -299,7 +300,7 @@ Partial Friend Class GraphDataForm
 
                     If cmb_ProfileMaxMin.SelectedIndex > 0 Then
                         Select Case cmb_ProfileMaxMin.SelectedIndex
-                            Case 0
+                            Case 1
                                 ' Each group gets two plots, Max and Min, at plot indices 2k-1 and
                                 ' 2k. For example, checked rows 2 and 5 map plots 1 and 2 to row
                                 ' 2, and plots 3 and 4 to row 5.
@@ -391,6 +392,7 @@ Partial Friend Class GraphDataForm
             ' SkippedData records whether this profile was thinned (SkipFactor > 1).
             FORMGraph.GraphGrTransObj.SkipData = SkipFactor
 
+            On Error GoTo ERROR_HANDLER
             'Open Binary file
             Call TransOutFile.OpenFile(False, -1, False)
 
@@ -439,15 +441,11 @@ Partial Friend Class GraphDataForm
                     ErrorFlag = True
                     ErrMsg = "You need to select a Parameter (Max/Min, Animation, Steady-State) to show a graph."
                     MsgBoxtoErrorMsg(ErrMsg, vbExclamation, AFTAppName)
-                    If CalcNumPlotsOnly = False Then
-                        GoTo EXIT_SUB
-                    Else
-                        Exit Sub
-                    End If
+                    GoTo EXIT_SUB
                 End If
 
                 If CalcNumPlotsOnly = True Then
-                    Exit Sub
+                    GoTo EXIT_SUB
                 Else
                     .GraphGrTransObj.PlotProfile(0, 0, True)
                     Call SetDefaultLegend(ErrorFlag)
