@@ -614,7 +614,7 @@ Partial Friend Class GraphDataForm
                     If NearRealNumbers(Dp, 0.0#, 0.99999) And NearRealNumbers(FlowGuess, 0.01, 0.99999) Then
 
                         'Try again starting from the pump's current output flow
-                        CurrentFlow = PipeObj(JctObj(JctIndex).PipeIndex(2)).OutputFlowPipe
+                        CurrentFlow = PipeObj(Math.Abs(JctObj(JctIndex).PipeIndex(2))).OutputFlowPipe
 
                         FlowP = CurrentFlow * 1.1
                         FlowM = CurrentFlow * 0.9
@@ -630,8 +630,8 @@ Partial Friend Class GraphDataForm
                         Dp = (SubT - TempDpM) / (FlowP - FlowM)
                     End If
 
-                    ' The user is told about the flat region and ErrFlag is set, but the iteration
-                    ' carries on.
+                    ' The user is told about the flat region, ErrFlag is set and the starting guess
+                    ' is returned.
                     If (NearRealNumbers(Dp, 0.0#, 0.99999)) Then
 
                         ErrMsg = "Error calculating composite pump curve for " & JctObj(JctIndex).NumberAndName(True, 1, True) & "."
@@ -639,6 +639,8 @@ Partial Friend Class GraphDataForm
                         ErrMsg = ErrMsg & " If you change the pump data slghtly to make it sloped it may resolve this error."
                         MsgBoxtoErrorMsg(ErrMsg, MsgBoxStyle.Exclamation, AFTAppName)
                         ErrFlag = True
+                        FindPumpFlowForGivenDP = FlowGuess
+                        Exit Function
                     End If
                 End If
 
