@@ -83,7 +83,7 @@ Partial Friend Class GraphDataForm
 	End Sub
 	
 	Private Sub BTN_SelectListGradeline_All_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_GradelineSelectList_All.Click
-        Select Case cmb_ProfilePathType.SelectedIndex
+        Select Case cmb_GradelinePathType.SelectedIndex
             Case ProfilePathTypeIndex.SinglePath
                 If Not DirtySet Then CommonControls.StoreListSelections(chklst_GradelinePipes, NumSelectedObjects, SelectedObjects)
                 SelectList(SelectListRangeEnum.rangeAll, chklst_GradelinePipes, False)
@@ -102,7 +102,7 @@ Partial Friend Class GraphDataForm
 
 	Private Sub BTN_SelectListGradeline_Invert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_GradelineSelectList_Invert.Click
         Dim row As Integer
-        Select Case cmb_ProfilePathType.SelectedIndex
+        Select Case cmb_GradelinePathType.SelectedIndex
             Case ProfilePathTypeIndex.SinglePath
                 If Not DirtySet Then CommonControls.StoreListSelections(chklst_GradelinePipes, NumSelectedObjects, SelectedObjects)
                 SelectList(SelectListRangeEnum.rangeInvert, chklst_GradelinePipes, False)
@@ -127,7 +127,7 @@ Partial Friend Class GraphDataForm
     End Sub
 
 	Private Sub BTN_SelectListGradeline_None_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_GradelineSelectList_None.Click
-        Select Case cmb_ProfilePathType.SelectedIndex
+        Select Case cmb_GradelinePathType.SelectedIndex
             Case ProfilePathTypeIndex.SinglePath
                 If Not DirtySet Then CommonControls.StoreListSelections(chklst_GradelinePipes, NumSelectedObjects, SelectedObjects)
                 SelectList(SelectListRangeEnum.rangeNone, chklst_GradelinePipes, False)
@@ -143,7 +143,7 @@ Partial Friend Class GraphDataForm
     End Sub
 
 	Private Sub BTN_SelectListGradeline_Special_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_GradelineSelectList_Special.Click
-        Select Case cmb_ProfilePathType.SelectedIndex
+        Select Case cmb_GradelinePathType.SelectedIndex
             Case ProfilePathTypeIndex.SinglePath
                 If Not DirtySet Then CommonControls.StoreListSelections(chklst_GradelinePipes, NumSelectedObjects, SelectedObjects)
                 SelectList(SelectListRangeEnum.rangeSpecial, chklst_GradelinePipes, False)
@@ -157,7 +157,7 @@ Partial Friend Class GraphDataForm
     End Sub
 	
 	Private Sub BTN_SelectListGradeline_Workspace_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_GradelineSelectList_Workspace.Click
-        Select Case cmb_ProfilePathType.SelectedIndex
+        Select Case cmb_GradelinePathType.SelectedIndex
             Case ProfilePathTypeIndex.SinglePath
                 If Not DirtySet Then CommonControls.StoreListSelections(chklst_GradelinePipes, NumSelectedObjects, SelectedObjects)
                 SelectList(SelectListRangeEnum.rangeWorkspace, chklst_GradelinePipes, False)

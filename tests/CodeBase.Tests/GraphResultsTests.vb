@@ -89,6 +89,24 @@ Public Class GraphResultsTests
             End Sub)
     End Sub
 
+    ' The gradeline page's All button with the profile page set to groups: the gradeline page's
+    ' own path type, a single path, decides, so both pipes in its list are checked.
+    <Fact>
+    Public Sub TheGradelineAllButtonFollowsTheGradelinePathType()
+        mSession.Run(
+            Sub()
+                mSession.OpenAndRun()
+                ToGraphResults()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .cmb_ProfilePathType.SelectedIndex = 1
+                    .tab_Specs.SelectedTabPage = .tab_Gradeline
+                    Assert.Equal(0, .cmb_GradelinePathType.SelectedIndex)
+                    .btn_GradelineSelectList_All.PerformClick()
+                    Assert.Equal(2, .chklst_GradelinePipes.CheckedItems.Count)
+                End With
+            End Sub)
+    End Sub
+
     ' Two gradeline parameters ticked and drawn, the Output tab and back: the same two come back
     ' ticked (by their values, 0 and 3), and Generate draws them again.
     <Fact>
