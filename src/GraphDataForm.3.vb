@@ -240,7 +240,7 @@ Partial Friend Class GraphDataForm
                 If ErrorFlag = False Then
                     If cmb_YUnits_ForcesY2.AFTListSelectedValue <> -1 Then Show_TransientForceData(ErrorFlag, True)
                 End If
-                SetDefaultLegend(ErrorFlag)
+                If ErrorFlag = False Then SetDefaultLegend(ErrorFlag)
             Case formusageEnum.formusagePFA
                 Show_PFAData(ErrorFlag)
         End Select
@@ -573,8 +573,8 @@ Partial Friend Class GraphDataForm
         ValidateMe()
     End Sub
     ''' <summary>
-    ''' Acts only while no junction has been added yet. If the first available entry has a negative
-    ''' Value, the selection is cleared. Note that the test reads Items(0), not the selected item.
+    ''' Acts only while no junction has been added yet. If nothing is selected or the selected entry
+    ''' has a negative Value, the selection is cleared.
     ''' </summary>
     Private Sub LST_Junctions_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles lst_TransientJunctionsSelect.SelectedIndexChanged
         ' Enable add button
@@ -583,7 +583,7 @@ Partial Friend Class GraphDataForm
                 ' this will constantly be enabled if there is no junction ... so better check if there is a junction listed 
                 ' Allow add junction when the first junction is a junction with index > 0
                 ' disableing add junction only when selecting a boundary junction.
-                If .Items.Count > 0 AndAlso lst_TransientJunctionsSelect.Items(0).Value < 0 Then
+                If .Items.Count > 0 AndAlso (.SelectedIndex < 0 OrElse .SelectedItem.Value < 0) Then
                     .SelectedIndex = -1
                 Else
                     ' Otherwise Add is enabled, and Remove stays off because the added list is
