@@ -762,7 +762,10 @@ Partial Friend Class GraphDataForm
                 Next
                 Dim C As String
                 For Each C In DataGraphSet.List1
-                    Me.chklst_XTSObjects.SetItemChecked(Me.chklst_XTSObjects.AFTListGetIndex(C), True)
+                    Try
+                        Me.chklst_XTSObjects.SetItemChecked(Me.chklst_XTSObjects.AFTListGetIndex(C), True)
+                    Catch ex As Exception
+                    End Try
                 Next
                 If DataGraphSet.FlowRateAuto Then
                     Me.opt_XTSTimeRange_AllTimes.Checked = True
