@@ -16,7 +16,7 @@ Partial Friend Class GraphDataForm
         'DRAW TEXT VERTICALLY
         Dim sf As New StringFormat
         sf.FormatFlags = StringFormatFlags.DirectionVertical
-        e.Graphics.DrawString("Graphs", Me.Font, Brushes.Black, e.ClipRectangle, sf)
+        e.Graphics.DrawString("Graphs", Me.Font, Brushes.Black, CType(sender, Control).ClientRectangle, sf)
 
     End Sub
     Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -178,7 +178,7 @@ Partial Friend Class GraphDataForm
                             If OldGraphs(i).GraphAxisY.Title.Tag.ToString <> OldGraphs(i).GraphAxisY.Title.Text Then FormatSet.FormatChildList(i - 1).KeepY = OldGraphs(i).GraphAxisY.Title.Text
                             If OldGraphs(i).GraphAxisY2.Title.Tag Is Nothing Then
                             Else
-                                If OldGraphs(i).GraphAxisY2.Title.Tag.ToString <> FORMGraph.GraphAxisY2.Title.Text Then FormatSet.FormatChildList(i - 1).KeepY2 = OldGraphs(i).GraphAxisY2.Title.Text
+                                If OldGraphs(i).GraphAxisY2.Title.Tag.ToString <> OldGraphs(i).GraphAxisY2.Title.Text Then FormatSet.FormatChildList(i - 1).KeepY2 = OldGraphs(i).GraphAxisY2.Title.Text
                             End If
                         End If
                     End If
@@ -384,7 +384,7 @@ Partial Friend Class GraphDataForm
         ' graph, another for a changed format, and the normal highlight otherwise. Only panels
         ' whose color differs are set.
         If Modal Then
-            e.Graphics.FillRectangle(New SolidBrush(SystemColors.Control), e.Graphics.ClipBounds)
+            e.Graphics.FillRectangle(SystemBrushes.Control, e.Graphics.ClipBounds)
             For Each ChildControl In ParentControl.Controls
                 If TypeOf ChildControl Is Panel Then
                     If ChildControl.BackColor.Equals(SystemColors.Control) Then Continue For
