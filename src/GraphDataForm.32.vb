@@ -60,7 +60,7 @@ Partial Friend Class GraphDataForm
 
                 Dim iHeight As Integer
                 If pnl_Add Is Nothing Then
-                    iWidth = pnlBottom.Top
+                    iWidth = Me.Width + 6
                     ' Two pixels taller than the space above the 42-pixel strip, so the tab
                     ' overlaps the bottom panel slightly.
                     iHeight = Me.Height - 42 + 2
@@ -239,6 +239,7 @@ Partial Friend Class GraphDataForm
                 Load_HeadGradient_Units(cmb_SlurryYUnits)
                 chk_SlurryShowPumpCurve.CheckState = CheckState.Unchecked
                 chk_SlurryShowPumpCurve.Enabled = False
+                chk_SlurryShowWaterCurve.Enabled = True
             Case "Pressure Frictional"
                 Load_PressureDifferential_Units(cmb_SlurryYUnits)
                 chk_SlurryShowPumpCurve.CheckState = CheckState.Unchecked
@@ -451,7 +452,7 @@ Partial Friend Class GraphDataForm
         Else
             frmF.Top = chklst_Forces.PointToScreen(New Point(0, 0)).Y - 160 - 8
             ' Right-aligned with this form, 5 pixels in from its right edge.
-            frmF.Left = PointToScreen(Me.Location).X + Me.Width - frmF.Width - 5
+            frmF.Left = PointToScreen(New Point(0, 0)).X + Me.Width - frmF.Width - 5
 
         End If
         ' Added on each show and removed in frmFLostFocus.
