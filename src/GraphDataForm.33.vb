@@ -63,11 +63,11 @@ Partial Friend Class GraphDataForm
 
         'Disable the add button for transient result nodes. 
         If Strings.Left(e.Node.Tag, 2) = "px" Then
-            btn_TransientPipeSelectAddPipe.Enabled = False
+            btn_PFAPipeStationSelectAdd.Enabled = False
             'Or for pump station nodes WITHOUT transient results
         ElseIf Strings.Left(e.Node.Tag, 2) = "po" And Len(e.Node.Tag) <= 6 Then
             ' A "po" tag of six characters or fewer turns the add button off. Longer "po" tags and
-            ' all other tags, except "px", turn it on. A "px" tag leaves this button as it was.
+            ' all other tags, except "px", turn it on. A "px" tag turns this button off as well.
             btn_PFAPipeStationSelectAdd.Enabled = False
         Else
             btn_PFAPipeStationSelectAdd.Enabled = True
@@ -133,6 +133,7 @@ Partial Friend Class GraphDataForm
     Private Sub btn_PFAPipeStationSelectRemoveAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_PFAPipeStationSelectRemoveAll.Click
 
         lst_PFAPipeStationSelected.AFTList.Clear()
+        DirtyLegend = True
 
         ' disable remove button
         btn_PFAPipeStationSelectRemove.Enabled = False
