@@ -138,7 +138,7 @@ Partial Friend Class GraphDataForm
 			Case Else
 				With List1
 					' check inconsistencies
-					CompNumber = List1.CheckedItems(List1.CheckedItems.Count - 1).Value
+					CompNumber = List1.Items(.SelectedIndex).Value
 					ListItemUnitType = (COMPDATA.PipeOutputParams(GRAPHICS.PipeProfileParameters(CompNumber).InletPipeOutputType).UnitType)
 
 					' remove inconsistent selected items
