@@ -290,7 +290,7 @@ Partial Friend Class GraphDataForm
 				ReturnMessage = ReturnMessage & ToSTR(ConnPipes(1)) & " and " & ToSTR(ConnPipes(2)) & ")."
 				ReturnMessage = ReturnMessage & " The proper flow direction cannot be resolved so the"
 				ReturnMessage = ReturnMessage & " graph cannot be created."
-			ElseIf PipeObj(dotUstrm).DownstreamJctLabel = ConnJcts(1) And dotFlow < 0 And (PipeObj(dotUstrm2).UpstreamJctLabel = ConnJcts(2) And dotFlow2 > 0) Then 
+			ElseIf (PipeObj(dotUstrm).DownstreamJctLabel = ConnJcts(1) And dotFlow < 0 And (PipeObj(dotUstrm2).UpstreamJctLabel = ConnJcts(2) And dotFlow2 > 0)) Or (PipeObj(dotUstrm).UpstreamJctLabel = ConnJcts(1) And dotFlow > 0 And (PipeObj(dotUstrm2).DownstreamJctLabel = ConnJcts(2) And dotFlow2 < 0)) Then 
 				ReturnMessage = "The selected pipes form a continuous path, but"
 				ReturnMessage = ReturnMessage & " the flow apparently is inward at both ends (Pipes "
 				ReturnMessage = ReturnMessage & ToSTR(ConnPipes(1)) & " and " & ToSTR(ConnPipes(2)) & ")."
