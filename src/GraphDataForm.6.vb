@@ -215,12 +215,12 @@ Partial Friend Class GraphDataForm
                     errorflag = True
                 End If
                 ' The range test runs only if the junction and both flows passed. This also keeps
-                ' Val away from blank or text entries.
+                ' CDbl away from blank or text entries.
                 If errorflag = True Then
                 Else
                     ' Equal values fail: start 50 and end 50 gives the error, and end must be
                     ' strictly greater.
-                    If Val(txt_SystemFlowEnd.Text) <= Val(txt_SystemFlowStart.Text) Then
+                    If CDbl(txt_SystemFlowEnd.Text) <= CDbl(txt_SystemFlowStart.Text) Then
                         ErrorProvider1SetError(txt_SystemFlowEnd, "Value must be greater than Start Flow")
                         errorflag = True
                     End If
@@ -560,13 +560,13 @@ Partial Friend Class GraphDataForm
 
 
             Dim p1 As C1.Win.C1Command.C1DockingTabPage
+            TransientDataExists = False
             For Each p1 In FORMOutput.TAB_PipeOutput.TabPages
                 If p1.Name = "Transient_MaxMin_Table" Then
                     TransientDataExists = True
                     Exit For
                 End If
             Next
-            TransientDataExists = True
 
             Me.ForeColor = SystemColors.WindowText
 

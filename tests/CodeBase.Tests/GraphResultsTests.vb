@@ -233,6 +233,26 @@ Public Class GraphResultsTests
             End Sub)
     End Sub
 
+    ' A system curve at the reservoir of SimpleNetwork.psm over 100 to 1,200 gal/min, the end flow
+    ' typed with a thousands separator: the range is taken, and the curve ends at 1200 gal/min.
+    <Fact>
+    Public Sub ASystemCurveTakesAnEndFlowWithAThousandsSeparator()
+        mSession.Run(
+            Sub()
+                mSession.OpenAndRun()
+                ToGraphResults()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_SystemCurve
+                    .cmb_SystemJunctions.SelectedIndex = 0
+                    .txt_SystemFlowStart.Text = "100"
+                    .txt_SystemFlowEnd.Text = "1,200"
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                End With
+                Dim Curve As DevExpress.XtraCharts.Series = CodeBase.GlobalMod.FORMGraph.GRA_Data.Series(0)
+                Assert.Equal(1200.0, Curve.Points(Curve.Points.Count - 1).NumericalArgument, 0)
+            End Sub)
+    End Sub
+
     ' The Visual Report, drawn from its control dialog, labels each pipe and junction with the
     ' output values checked in the dialog's lists: here the pipes' stagnation pressure drop and the
     ' junctions' inlet static pressure, as the output tables show them, after each its report text.
