@@ -81,8 +81,8 @@ Partial Friend Class GraphDataForm
                     chk_PvSShowIndividualPumpCurvesEnabled(False)
                     chk_PvSShowIndividualPumpCurves.CheckState = System.Windows.Forms.CheckState.Unchecked
                 End If
-                ' This case counts selected items, while case 1 counts checked items.
-                If (chklst_PvSMultiplePumps.SelectedItems.Count > 2) And _
+                ' This case counts checked items, as case 1 does.
+                If (chklst_PvSMultiplePumps.CheckedItems.Count > 2) And _
                    (chk_PvSShowIndividualPumpCurves.CheckState = System.Windows.Forms.CheckState.Checked) Then
                     If CheckPumpCurvesIdentical() Then
                         chk_PvSShowCompositePumpCurvesEnabled(True)
@@ -325,6 +325,7 @@ LoadDone:
             param_unittype = JctTransGraphOutputParams(param).UnitType
             If param_unittype = -1 Then
                 cmbUnits.BindStart()
+                cmbUnits.BindEnd()
                 Exit Sub
             End If
             Dim OutputParam_UnitType As Integer = JctTransGraphOutputParams(param).UnitType
@@ -382,7 +383,7 @@ LoadDone:
                     cmb2.AFTList.Clear()
                 Else
                     Dim OutputParam_UnitType As Integer = PipeTransOutputParams(param).UnitType
-                    new_ptypeUnits = PipeTransOutputParams(param).HeaderNoUnits
+                    If OutputParam_UnitType >= 0 Then new_ptypeUnits = ParameterData.PreferredUnits(OutputParam_UnitType) Else new_ptypeUnits = "None"
 
                     If OutputParam_UnitType = -1 Then
                         cmb2.AFTList.Clear()
