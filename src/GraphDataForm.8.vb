@@ -594,7 +594,7 @@ Partial Friend Class GraphDataForm
 
 
 					Else
-						If (flowpath.PipeTagCommon = GRD_ProfilePipes.TextMatrix(eventArgs.Row, eventArgs.Col)) Then
+						If (flowpath.PipeTagCommon <> GRD_ProfilePipes.TextMatrix(eventArgs.Row, eventArgs.Col)) Then
 							If (flowpath.PipeTagFirst = flowpath.PipeTagCommon) Then
 								flowpath.PipeTagCommon = flowpath.PipeTagLast
 							Else
@@ -738,7 +738,7 @@ Partial Friend Class GraphDataForm
 
 
 						Else
-							If (flowpath.PipeTagCommon = GRD_GradelinePipes.TextMatrix(eventArgs.Row, eventArgs.Col)) Then
+							If (flowpath.PipeTagCommon <> GRD_GradelinePipes.TextMatrix(eventArgs.Row, eventArgs.Col)) Then
 								If (flowpath.PipeTagFirst = flowpath.PipeTagCommon) Then
 									flowpath.PipeTagCommon = flowpath.PipeTagLast
 								Else
