@@ -369,7 +369,9 @@ Partial Friend Class GraphDataForm
         Next
         CommonControls.SetGridColAlignment(GRD_ForcesGraphData, C1.Win.C1FlexGrid.TextAlignEnum.LeftCenter, 2, 1, C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
         CommonControls.SetGridColAlignment(GRD_ForcesGraphData, C1.Win.C1FlexGrid.TextAlignEnum.LeftBottom, 1, 1, C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
-        GRD_ForcesGraphData.AutoSize(i)
+        For i = 0 To 9
+            GRD_ForcesGraphData.AutoSize(i)
+        Next
     End Sub
 
     Private Sub SetupPumpData()
