@@ -26,6 +26,7 @@ Partial Friend Class GraphDataForm
         Dim EndOfPumpCurve() As Single
         Dim DischargePressureVals() As Single
         Dim PumpSpecificWeight() As Single
+        Dim PumpDensity() As Single
         'dummy variables
         Dim i As Integer, L As Integer, Max As Integer, rmin As Single, rmax As Single
         Dim j As Integer
@@ -61,6 +62,8 @@ Partial Friend Class GraphDataForm
         Dim CorrectedNum As Integer
         Dim SeriesNum As Integer
 
+        On Error GoTo end_process
+
         'first count the number of active pumps in the list selected
         With chklst_PvSMultiplePumps
             NumPumps = .CheckedItems.Count
@@ -71,7 +74,7 @@ Partial Friend Class GraphDataForm
         End With
 
         ' All per-pump arrays are one-based. Index 0 is allocated but never used.
-        ReDim PumpFlow_Adjust(NumPumps), PumpPressure_Adjust(NumPumps), LocalPumpList(NumPumps), PumpSpecificWeight(NumPumps), _
+        ReDim PumpFlow_Adjust(NumPumps), PumpPressure_Adjust(NumPumps), LocalPumpList(NumPumps), PumpSpecificWeight(NumPumps), PumpDensity(NumPumps), _
                     PumpFlow_cfs(NumPumps), PumpPressure(NumPumps), PumpHead(NumPumps), SpeedFlows(NumPumps), _
                     DatapointY_cfs(NumPumps), DischargePressureVals(NumPumps), PumpFlowRatios(NumPumps), PumpStationIndex(NumPumps), _
                     JctPump_Y_Data(NumPumps), JctPump_X_Data(NumPumps), EndOfPumpCurve(NumPumps), PumpP(NumPumps), PumpProcessed(NumPumps)
@@ -134,6 +137,7 @@ Partial Friend Class GraphDataForm
             ' per-square-inch. For example, a density of 62.4 lbm/ft3 with Gravity 1.0 gives about
             ' 0.433 pressure units per foot of head.
             PumpSpecificWeight(i) = CSng(ltemp1 * COMPDATA.SystemData.Gravity * 0.0069444438888889)
+            PumpDensity(i) = ltemp1
 
             SpeedFlows(i) = GetPumpSpeedLocal(LocalPumpList(i), False)
 
@@ -217,9 +221,8 @@ Partial Friend Class GraphDataForm
                     Case 0
                         ' This factor turns a display-axis flow into the flow passed to PumpDP. In
                         ' both branches that flow ends up in lbm/s: the volumetric branch
-                        ' multiplies ft3/s by density. ltemp1 here still holds the density from
-                        ' the last pass of the specific-weight loop.
-                        PumpFlow_cfs(i) = UNITS.Convert_To_CFS(cmb_PvSXUnits.Text) * ltemp1
+                        ' multiplies ft3/s by the pump's own density.
+                        PumpFlow_cfs(i) = UNITS.Convert_To_CFS(cmb_PvSXUnits.Text) * PumpDensity(i)
                     Case 1
                         PumpFlow_cfs(i) = UNITS.Convert_To_lbm_s(cmb_PvSXUnits.Text)
                 End Select
@@ -353,10 +356,8 @@ Partial Friend Class GraphDataForm
                     SeriesIndex = 0
                     If CompositePumpH_N_values = True Then
                         ' For identical pumps, series i-1 shows i pumps combined. Curve type 1
-                        ' adds flows (X times i) and type 0 adds pressures (Y times i). With one
-                        ' checked pump this loop runs zero times. The last PumpSeries entry is
-                        ' never filled, so it is dropped at the legend step.
-                        For i = 1 To NumPumps - 1
+                        ' adds flows (X times i) and type 0 adds pressures (Y times i).
+                        For i = 1 To NumPumps
                             If i = 1 Or chk_PvSShowCompositePumpCurves.CheckState = CheckState.Checked Then 'we want to see the sum of the pumps
                                 Select Case PvSCurveType
                                     Case 1
@@ -406,8 +407,8 @@ Partial Friend Class GraphDataForm
                         For i = 1 To NumPumps
                             If FlowOfOnepump <= rmax * NumPumps Then
                                 ' The comparison is strict, so each pump's curve stops before its
-                                ' own end of curve. A pump whose end of curve is 0 gets no points.
-                                If FlowOfOnepump < EndOfPumpCurve(i) Then
+                                ' own end of curve. An end of curve of 0 means no clamp.
+                                If FlowOfOnepump < EndOfPumpCurve(i) Or EndOfPumpCurve(i) <= 0.0! Then
                                     PointX = FlowOfOnepump
                                     Flow = DatapointY_cfs(i)
                                     JctPump_X_Data(i) = FlowOfOnepump
@@ -436,8 +437,8 @@ Partial Friend Class GraphDataForm
                 Next
 
                 SeriesNum = 1
-                ' SeriesNum advances only for non-empty series. The pump number in each legend
-                ' follows the order of non-empty series, not the list position.
+                ' SeriesNum advances for every series. The pump number in each legend
+                ' follows the list position.
                 For Each tempSeries In PumpSeries
                     If tempSeries.Points.Count > 0 Then
                         If Show100Percent Then
@@ -447,8 +448,8 @@ Partial Friend Class GraphDataForm
                             tempSeries.LegendText = CStr(GlobalMod.JctObj(LocalPumpList(SeriesNum)).Number)
                         End If
                         DataSeriesList.Add(tempSeries)
-                        SeriesNum += 1
                     End If
+                    SeriesNum += 1
                 Next
 
                 'now the Corrected curves
@@ -463,8 +464,8 @@ Partial Friend Class GraphDataForm
                             End If
 
                             DataSeriesList.Add(tempCorrectedSeries)
-                            SeriesNum += 1
                         End If
+                        SeriesNum += 1
                     Next
                 End If
 
