@@ -890,7 +890,7 @@ Partial Friend Class GraphDataForm
 
                 Dim d As Integer = 1
 
-                ' Only series with points are returned. d counts only the added series. The pump
+                ' Only series with points are returned. d counts every series, added or not. The pump
                 ' number is negated in the legend for 100 percent curves to keep them apart from
                 ' the normal ones.
                 For Each mySery As Series In PumpSeries
@@ -903,8 +903,8 @@ Partial Friend Class GraphDataForm
                         End If
 
                         SeriesList.Add(mySery)
-                        d += 1
                     End If
+                    d += 1
                 Next
 
             End With
@@ -918,16 +918,16 @@ Partial Friend Class GraphDataForm
 
                 Case CheckState.Checked
                     myEFF = GlobalMod.FORMGraph.GraphSeriesSwiftNew()
-                    ' When individual curves were not drawn, OOT is filled here with the raw
-                    ' end-of-curve value, not divided by Mp. Otherwise the values from above are
+                    ' When individual curves were not drawn, OOT is filled here with the
+                    ' end-of-curve value divided by Mp. Otherwise the values from above are
                     ' kept.
                     If chk_PvSShowIndividualPumpCurves.CheckState = CheckState.Unchecked Then
                         If PumpCurvesIdentical Then
                             i = 1
-                            OOT(i) = JctObj(Jt(i)).JPump.GetEndOfCurveAdjusted()
+                            OOT(i) = JctObj(Jt(i)).JPump.GetEndOfCurveAdjusted() / Mp(i)
                         Else
                             For i = 1 To n
-                                OOT(i) = JctObj(Jt(i)).JPump.GetEndOfCurveAdjusted()
+                                OOT(i) = JctObj(Jt(i)).JPump.GetEndOfCurveAdjusted() / Mp(i)
                             Next i
                         End If
                     End If
