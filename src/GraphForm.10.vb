@@ -64,7 +64,7 @@ Partial Friend Class GraphForm
                 recorder.RecordStop()
             End If
         Catch ex As Exception
-
+            RecordAnimation = False
         End Try
 
         ' Play starts whether or not recording began, since any exception above is swallowed.
@@ -188,6 +188,11 @@ Partial Friend Class GraphForm
 
     Public Sub SetupTimeSlider()
         Dim TotalSteps As Integer
+        If AnimationType = paramValEnum.paramValAnimateOutfile Then
+            TotalSteps = COMPDATA.TransientControl.TotalTimeSteps \ COMPDATA.TransientControl.Frequency
+        Else
+            TotalSteps = COMPDATA.TransientControl.TotalTimeSteps
+        End If
         With Me.sld_AnimateTime
             If TotalSteps > 0 Then
                 .Maximum = TotalSteps
