@@ -229,11 +229,11 @@ Friend Partial Class GraphForm
                                     ' Only the last point of each series is considered.
                                     spoint = CLng(.Points(.Points.Count - 1).NumericalArgument)
                                     If spoint > spointxMax Then spointxMax = spoint
-                                    If spoint < spointxMin Then spointxMin = xMinLength
+                                    If spoint < spointxMin Then spointxMin = spoint
 
                                     spoint = CLng(.Points(.Points.Count - 1).Values(0))
                                     If spoint > spointyMax Then spointyMax = spoint
-                                    If spoint < spointyMin Then spointyMin = xMinLength
+                                    If spoint < spointyMin Then spointyMin = spoint
                                 End If
                             End With
                         Catch ex As Exception
@@ -250,8 +250,8 @@ Friend Partial Class GraphForm
                     For index As Integer = 0 To Me.GRA_Data.Series.Count - 1
                         With Me.GRA_Data.Series(index)
                             If .Name = "Junctions" Or Not .Visible Then
-                                ' scount counts every series, hidden ones included, and is
-                                ' compared with the saved index.
+                                ' scount counts every series, hidden ones included; seriescount
+                                ' counts the added nodes and is compared with the saved index.
                                 scount += 1
                                 Continue For
                             End If
@@ -278,10 +278,10 @@ Friend Partial Class GraphForm
                                 ' The node keeps the chart point so a selection maps back to it.
                                 snode.Tag = .Points.Item(jindex)
                                 series.Nodes.Add(snode)
-                                If scount = startseries And pcount = startPointIndex Then StartNode = snode
+                                If seriescount = startseries And pcount = startPointIndex Then StartNode = snode
                                 pcount += 1
                             Next
-                            If StartNode Is Nothing And scount = startseries Then StartNode = series
+                            If StartNode Is Nothing And seriescount = startseries Then StartNode = series
                             seriescount += 1
                             pcount = 0
                             Me.lstData.Nodes.Add(series)

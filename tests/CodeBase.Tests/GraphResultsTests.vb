@@ -152,6 +152,33 @@ Public Class GraphResultsTests
             End Sub)
     End Sub
 
+    ' The first gradeline hidden (as the plot lines dialog's Visible box does) and the data list
+    ' shown: the second line listed, once picked, is still the one picked when the list is built
+    ' again.
+    <Fact>
+    Public Sub TheLinePickedInTheDataListStaysPickedBehindAHiddenOne()
+        mSession.Run(
+            Sub()
+                mSession.OpenAndRun()
+                ToGraphResults()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_Gradeline
+                    .btn_GradelineSelectList_All.PerformClick()
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                End With
+                Dim Drawn = DrawnSeries()
+                Drawn(0).Visible = False
+                With CodeBase.GlobalMod.FORMGraph
+                    .tb_gr_ShowData.Checked = True
+                    .ShowDataPointData(True)
+                    Assert.Equal(2, .lstData.Nodes.Count)
+                    .lstData.SelectedNode = .lstData.Nodes(1)
+                    .ShowDataPointData(True)
+                    Assert.Same(Drawn(2), .lstData.SelectedNode.Tag)
+                End With
+            End Sub)
+    End Sub
+
     ' As a user goes to the Output tab and back to Graph Results.
     Private Shared Sub ToTheOutputTabAndBack()
         CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMOutput)
