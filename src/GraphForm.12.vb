@@ -482,8 +482,8 @@ Partial Friend Class GraphForm
                         maxTick = 2
                     End If
 
-                ElseIf Math.Abs(minVal) > Math.Abs(maxVal) And maxVal > 0 Then
-                    ' The negative side is larger, so it is rounded first and then mirrored to
+                ElseIf Math.Abs(minVal) >= Math.Abs(maxVal) And maxVal > 0 Then
+                    ' The negative side is at least as large, so it is rounded first and then mirrored to
                     ' set the top: -70..30 gives LVal -80 and RVal 80.
                     ratioTemp = Math.Abs(minVal / LBase)
 
@@ -536,8 +536,8 @@ Partial Friend Class GraphForm
                         maxTick = 2
                     End If
                 Else
-                    ' Reached when maxVal is at or below zero, or when minVal is exactly
-                    ' -maxVal. LVal rounds away from zero and RVal toward zero.
+                    ' Reached when maxVal is at or below zero. LVal rounds away from zero and
+                    ' RVal toward zero.
                     ratioTemp = Math.Abs(minVal / LBase)
 
                     'determine and set minor tick values
