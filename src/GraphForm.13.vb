@@ -184,6 +184,7 @@ Partial Class GraphForm
         ' image.
         g2.CopyFromScreen(screenPoint.X, screenPoint.Y, 0, 0, r.Size, Drawing.CopyPixelOperation.SourceCopy)
 
+        g2.Dispose()
         Return CType(grImage, Image)
     End Function
 
@@ -195,10 +196,10 @@ Partial Class GraphForm
         Dim stackedPic As Bitmap
         Dim runningHeight As Integer
 
-        ' The canvas is as tall as all images added together and as wide as the widest one.
-        ' Narrower images leave white on their right.
+        ' The canvas is as tall as all images added together, plus a one-pixel gap per image, and
+        ' as wide as the widest one. Narrower images leave white on their right.
         For Each img In images.Values
-            height = img.Height + height
+            height = img.Height + height + 1
             If width < img.Width Then width = img.Width
         Next
 
@@ -216,6 +217,8 @@ Partial Class GraphForm
 
         Next
 
+        brush.Dispose()
+        g.Dispose()
         Return stackedPic
 
     End Function
@@ -334,7 +337,7 @@ Partial Class GraphForm
         ' During print preview or animation playback the panel is filled white with no border.
         If PrintPReview = True Then
             e.Graphics.FillRectangle(Brushes.White, e.ClipRectangle)
-        ElseIf docGraphTiler.ControllerGraph Is Nothing Then
+        ElseIf docGraphTiler Is Nothing OrElse docGraphTiler.ControllerGraph Is Nothing Then
             DrawBorder(e)
         Else
             If docGraphTiler.ControllerGraph.AnimationMode = AnimationModeEnum.AnimationModePlay Then
@@ -375,8 +378,8 @@ Partial Class GraphForm
 
             'Fill Rectangle White
             e.Graphics.FillRectangle(Brushes.White, 4, 4,
-                                        e.ClipRectangle.Width - 8,
-                                        e.ClipRectangle.Height - 8)
+                                        pnlMultiGraph.ClientSize.Width - 8,
+                                        pnlMultiGraph.ClientSize.Height - 8)
         Else
             ' Only FORMGraph gets a colored border. Other panels are plain white.
             e.Graphics.FillRectangle(Brushes.White, e.ClipRectangle)
@@ -420,7 +423,7 @@ Partial Class GraphForm
             'If the selected point is that displayed already, then don't re-draw it
             'Else clear the current gridline annotations
             If CurrentPointAnnotation.Tag Is e.Node.Tag Then Exit Sub
-            GRA_Data.Annotations.Remove(CurrentPointAnnotation)
+            CType(CurrentPointAnnotation.Tag, SeriesPoint).Annotations.Remove(CurrentPointAnnotation)
             CurrentPointAnnotation = Nothing
         End If
 
