@@ -65,6 +65,8 @@ Partial Friend Class GraphForm
                 ' The label text is split on "|" as x title, x value, y title, y value; a label
                 ' with fewer than four fields throws and the catch below ends the whole redraw.
                 Dim c0() As String = el.LabelElement.Text.Split("|".ToCharArray())
+                FromVal = 0
+                ToVal = 0
                 If IsNumeric(c0(1)) Then FromVal = CDouble(c0(1), False, False)
                 If IsNumeric(c0(3)) Then ToVal = CDouble(c0(3), False, False)
                 Dim HighVal As Long
@@ -78,8 +80,8 @@ Partial Friend Class GraphForm
                     HighVal = CLng(ToVal)
                     LowVal = CLng(FromVal)
                 End If
-                c0(1) = FormattedNumber(FromVal, HighVal, LowVal, OutputData.Digits)
-                c0(3) = FormattedNumber(ToVal, HighVal, LowVal, OutputData.Digits)
+                If IsNumeric(c0(1)) Then c0(1) = FormattedNumber(FromVal, HighVal, LowVal, OutputData.Digits)
+                If IsNumeric(c0(3)) Then c0(3) = FormattedNumber(ToVal, HighVal, LowVal, OutputData.Digits)
                 el.LabelElement.Text = FormatAnnotText(c0(0).Trim, c0(2).Trim, "", "", c0(1), c0(3))
                 ' A monospaced font keeps the padded columns aligned.
                 el.LabelElement.Font = New Font("Consolas", 9, FontStyle.Regular)
