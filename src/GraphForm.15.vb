@@ -177,7 +177,7 @@ Partial Friend Class GraphForm
                     GraphSetFonts(GraphAreaEnum.XAxis, New System.Drawing.Font(fontDlg.Font.FontFamily.Name, GraphAxisX.Title.Font.Size, fontDlg.Font.Style))
                     GraphSetFonts(GraphAreaEnum.YAxis, New System.Drawing.Font(fontDlg.Font.FontFamily.Name, GraphAxisY.Title.Font.Size, fontDlg.Font.Style))
                     GraphSetFonts(GraphAreaEnum.YAxis2, New System.Drawing.Font(fontDlg.Font.FontFamily.Name, GraphAxisY2.Title.Font.Size, fontDlg.Font.Style))
-                    GraphSetFonts(GraphAreaEnum.Legend, New System.Drawing.Font(fontDlg.Font.FontFamily.Name, GraphAxisY2.Title.Font.Size, fontDlg.Font.Style))
+                    GraphSetFonts(GraphAreaEnum.Legend, New System.Drawing.Font(fontDlg.Font.FontFamily.Name, GRA_Data.Legend.Font.Size, fontDlg.Font.Style))
                 End If
 
             ' These names match but do nothing, so they only get the shared refresh.
