@@ -64,7 +64,7 @@ Partial Friend Class GraphForm
             Dim DeltaX As Double = GraphAxisX.VisualRange.MaxValue - GraphAxisX.VisualRange.MinValue
             Dim deltaY As Double = GraphAxisY.VisualRange.MaxValue - GraphAxisY.VisualRange.MinValue
             ' calculate the annotation position 
-            If CurrentLocation.NumericalArgument < DeltaX / 2 Then
+            If CurrentLocation.NumericalArgument < GraphAxisX.VisualRange.MaxValue - DeltaX / 2 Then
                 ' MaxValue - deltaY / 2 is the vertical middle of the visible range, e.g. 0..200
                 ' gives 100. Points below it get an upward angle, points above it a downward one.
                 If CurrentLocation.Values(0) < GraphAxisY.VisualRange.MaxValue - deltaY / 2 Then
@@ -127,6 +127,7 @@ Partial Friend Class GraphForm
         docGraphTiler.GraphTilerMainUC1.ZoomStackedGraphs(Me)
     End Sub
     Private Sub tb_gr_ShowHeader_Click(sender As Object, e As C1.Win.C1Command.ClickEventArgs) Handles tb_gr_ShowHeader.Click
+        If docGraphTiler Is Nothing Then Exit Sub
         docGraphTiler.ShowHeader = Not docGraphTiler.ShowHeader
         FormatStackedGraphs()
     End Sub
