@@ -59,7 +59,7 @@ Partial Friend Class GraphForm
             ' edge when the secondary axis has a title, and the bottom edge. The right band still
             ' zooms the primary Y axis.
             Case Else
-                If e.X < GRA_Data.Left + 100 Then
+                If e.X < 100 Then
                     AxisHitInfo = "Y"
                 ElseIf e.X > GRA_Data.Width - 100 And GraphAxisY2.Title.Text <> "" Then
                     AxisHitInfo = "Y"
@@ -211,7 +211,7 @@ Partial Friend Class GraphForm
     Private Sub tb_gr_GenerationDetails_Click(ByVal sender As System.Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles tb_gr_GenerationDetails.Click
         'scenario data for this window
         Dim frm As New InfoForm
-        Dim DetailLines() As String = GenerationDetails.split(vbCrLf)
+        Dim DetailLines() As String = GenerationDetails.Split(New String() {vbCrLf}, StringSplitOptions.None)
         With frm
             .Text = "Graph Data Generation Details"
             .BTN_Help.Visible = False
@@ -241,13 +241,17 @@ Partial Friend Class GraphForm
     Private Sub GRA_Data_CustomDrawSeries(sender As Object, e As CustomDrawSeriesEventArgs) Handles GRA_Data.CustomDrawSeries
         If GraphGraphset.GraphType = -1 Then
             Dim seriesTag As String = e.Series.Tag.ToString
+            If GRA_Data.Series.IndexOf(e.Series) = 0 Then
+                CurrentScenario = ""
+                CurrentScenarioIndex = 0
+            End If
             ' Option Compare Text makes this comparison case-insensitive, so scenarios differing
             ' only in case share a colour.
             If CurrentScenario = seriesTag.Substring(0, seriesTag.IndexOf(" - ")) Then
             Else
                 CurrentScenario = seriesTag.Substring(0, seriesTag.IndexOf(" - "))
-                ' The index and last scenario persist between calls, so colours depend on the
-                ' order series are drawn in and on earlier draws.
+                ' The index and last scenario are reset at the first series, so colours depend on
+                ' the order series are drawn in.
                 CurrentScenarioIndex += 1
             End If
 
