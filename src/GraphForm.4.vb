@@ -35,6 +35,7 @@ Partial Friend Class GraphForm
         lblAnimation.Top = TimeLabelLocY
         tb_gr_TimeShow.Checked = TimeLabelShow
         lblAnimation.Visible = TimeLabelShow
+        AnimtaionTimeUnits = TimeLabelUnits
         ' Runs after the decimals, font and position are applied, so the label is redrawn with
         ' them.
         UpdateTime()
@@ -265,6 +266,8 @@ Partial Friend Class GraphForm
         ' The old toolbar is removed from the dock before a new one is added, so only one toolbar
         ' is docked.
         C1CommandDockTop.Controls.Clear()
+        tsb_Graph_Results.CommandLinks.Clear()
+        tsb_Graph_Results.Dispose()
         tsb_Graph_Results = New C1ToolBar()
         tsb_Graph_Results.AccessibleName = "Tool Bar"
         tsb_Graph_Results.Border.BottomEdge = False
