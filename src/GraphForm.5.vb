@@ -273,7 +273,7 @@ Partial Friend Class GraphForm
             tb_GR_SelectGraphData.Enabled = False
             'copy format
             Dim node As TreeNode = FORMMDI.GraphList.lst_Current.SelectedNode
-            If node.Level = 0 Then
+            If node IsNot Nothing AndAlso node.Level = 0 Then
                 Dim group As CGraphGroup = CType(node.Tag, CGraphGroup)
                 group.Format.SetProperties(Me)
             End If
