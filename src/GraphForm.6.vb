@@ -384,9 +384,9 @@ Partial Friend Class GraphForm
         End If
 
         ' This picks one of four connector angles. The side depends on whether the argument is
-        ' below half the visible X span, and on whether the value is below the midpoint of the
-        ' visible Y range.
-        If pt.NumericalArgument < ptRadius / 2 Then
+        ' below the midpoint of the visible X range, and on whether the value is below the midpoint
+        ' of the visible Y range.
+        If pt.NumericalArgument < GraphAxisX.VisualRange.MaxValue - ptRadius / 2 Then
             If pt.Values(0) < GraphAxisY.VisualRange.MaxValue - ptRadius_y / 2 Then
                 relpos.Angle = 35
             Else
