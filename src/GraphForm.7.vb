@@ -71,10 +71,12 @@ Partial Friend Class GraphForm
         ' as they are. It expects Tag to hold the same four-value array.
         If area = GraphAreaEnum.XAxisScale Then
             Dim lminmax() As Double = CType(GraphAxisX.WholeRange.Tag, Double())
-            GraphAxisX.WholeRange.MinValue = lminmax(0)
-            GraphAxisX.WholeRange.MaxValue = lminmax(1)
-            CType(GraphAxisX.NumericScaleOptions, ScaleOptionsBase).GridSpacing = lminmax(2)
-            GraphAxisTickCountSet(GraphAreaEnum.XAxis, CInt(lminmax(3)))
+            If Not lminmax Is Nothing Then
+                GraphAxisX.WholeRange.MinValue = lminmax(0)
+                GraphAxisX.WholeRange.MaxValue = lminmax(1)
+                CType(GraphAxisX.NumericScaleOptions, ScaleOptionsBase).GridSpacing = lminmax(2)
+                GraphAxisTickCountSet(GraphAreaEnum.XAxis, CInt(lminmax(3)))
+            End If
         End If
 
         'Y Axis
@@ -95,10 +97,12 @@ Partial Friend Class GraphForm
 
         If area = GraphAreaEnum.YAxisScale Then
             Dim lminmax() As Double = CType(GraphAxisY.WholeRange.Tag, Double())
-            GraphAxisY.WholeRange.MinValue = lminmax(0)
-            GraphAxisY.WholeRange.MaxValue = lminmax(1)
-            CType(GraphAxisY.NumericScaleOptions, ScaleOptionsBase).GridSpacing = lminmax(2)
-            GraphAxisTickCountSet(GraphAreaEnum.YAxis, CInt(lminmax(3)))
+            If Not lminmax Is Nothing Then
+                GraphAxisY.WholeRange.MinValue = lminmax(0)
+                GraphAxisY.WholeRange.MaxValue = lminmax(1)
+                CType(GraphAxisY.NumericScaleOptions, ScaleOptionsBase).GridSpacing = lminmax(2)
+                GraphAxisTickCountSet(GraphAreaEnum.YAxis, CInt(lminmax(3)))
+            End If
         End If
 
         'Y2 Axis
@@ -306,19 +310,19 @@ Partial Friend Class GraphForm
             ' When the stored default title contains "(", the axis Tag is appended after the typed
             ' text. For example, typed " Flow " with axis Tag "(x)" gives "Flow (x)", because the
             ' typed text is trimmed first.
-            If GraphAxisX.Title.Tag.ToString.Contains("(") Then
+            If GraphAxisX.Title.Tag IsNot Nothing AndAlso GraphAxisX.Title.Tag.ToString.Contains("(") Then
                 GraphAxisX.Title.Text = (txtGr.Text).Trim & " " & GraphAxisX.Tag.ToString
             Else
                 GraphAxisX.Title.Text = (txtGr.Text).Trim
             End If
         ElseIf txt = "AxisY" Then
-            If GraphAxisY.Title.Tag.ToString.Contains("(") Then
+            If GraphAxisY.Title.Tag IsNot Nothing AndAlso GraphAxisY.Title.Tag.ToString.Contains("(") Then
                 GraphAxisY.Title.Text = (txtGr.Text).Trim & " " & GraphAxisY.Tag.ToString
             Else
                 GraphAxisY.Title.Text = (txtGr.Text).Trim
             End If
         ElseIf txt = "AxisY2" Then
-            If GraphAxisY2.Title.Tag.ToString.Contains("(") Then
+            If GraphAxisY2.Title.Tag IsNot Nothing AndAlso GraphAxisY2.Title.Tag.ToString.Contains("(") Then
                 GraphAxisY2.Title.Text = (txtGr.Text).Trim & " " & GraphAxisY2.Tag.ToString
             Else
                 GraphAxisY2.Title.Text = (txtGr.Text).Trim

@@ -179,6 +179,29 @@ Public Class GraphResultsTests
             End Sub)
     End Sub
 
+    ' The format menu's X axis and then its Y axis on the drawn gradelines: with auto scale on, as
+    ' a new graph has it, the scale panel shows each axis's own range.
+    <Fact>
+    Public Sub TheFormatMenuShowsTheRangeOfEachAxis()
+        mSession.Run(
+            Sub()
+                mSession.OpenAndRun()
+                ToGraphResults()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_Gradeline
+                    .btn_GradelineSelectList_All.PerformClick()
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                End With
+                With CodeBase.GlobalMod.FORMGraph
+                    .SetupFormatMenu(CodeBase.GraphForm.GraphAreaEnum.XAxis)
+                    Assert.True(.chkAutoScale.Checked)
+                    Assert.Equal(CStr(.GraphAxisX.WholeRange.MaxValue), .txtMax.Text)
+                    .SetupFormatMenu(CodeBase.GraphForm.GraphAreaEnum.YAxis)
+                    Assert.Equal(CStr(.GraphAxisY.WholeRange.MaxValue), .txtMax.Text)
+                End With
+            End Sub)
+    End Sub
+
     ' As a user goes to the Output tab and back to Graph Results.
     Private Shared Sub ToTheOutputTabAndBack()
         CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMOutput)
