@@ -176,9 +176,10 @@ Partial Class GraphForm
     End Sub
 
     Public Sub MenuFormatEasy()
-        Dim f As New GraphFormattingForm
-        f.StartPosition = FormStartPosition.CenterScreen
-        f.ShowDialog()
+        Using f As New GraphFormattingForm
+            f.StartPosition = FormStartPosition.CenterScreen
+            f.ShowDialog()
+        End Using
     End Sub
 
     Private Sub Timrefresh_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimRefresh.Tick
