@@ -83,8 +83,7 @@ Partial Friend Class GraphForm
                     sFormat = New System.Drawing.StringFormat
                     sFormat.Alignment = StringAlignment.Center
                     sFormat.LineAlignment = StringAlignment.Center
-                    Dim crosshairPen As New Pen(crosshairColor)
-                    Dim crosshairBrush As New SolidBrush(crosshairColor)
+                    Using crosshairPen As New Pen(crosshairColor), crosshairBrush As New SolidBrush(crosshairColor)
 
                     ' The cursor is read again here without clamping. The Y test further on can
                     ' then hide the horizontal line while the vertical one still shows.
@@ -165,6 +164,7 @@ Partial Friend Class GraphForm
                         Catch ex As Exception
                         End Try
                     End If
+                    End Using
                 End If
             Catch
             End Try
@@ -224,8 +224,7 @@ Partial Friend Class GraphForm
             sFormat.Alignment = StringAlignment.Center
             sFormat.LineAlignment = StringAlignment.Center
 
-            Dim crosshairPen As New Pen(lineColor)
-            Dim crosshairBrush As New SolidBrush(lineColor)
+            Using crosshairPen As New Pen(lineColor), crosshairBrush As New SolidBrush(lineColor)
 
             Dim gtmp As Double = ShowTimeValue
             Dim s As String = FormattedNumber(gtmp, gtmp, gtmp, COMPDATA.OutputData.Digits)
@@ -242,11 +241,16 @@ Partial Friend Class GraphForm
                 ElseIf (shiftString = ">") Then
                     ' ">" is drawn in bold to the right of the line near the pane bottom. "<" is
                     ' drawn to its left.
-                    e.Graphics.DrawString(s, New System.Drawing.Font(Me.Font.FontFamily.Name, 8, FontStyle.Bold), crosshairBrush, New Point(thisPoint.X + padding, CInt(rbase.Top + rbase.Height - rectdimActual.Height - 1 + padding)))
+                    Using boldFont As New System.Drawing.Font(Me.Font.FontFamily.Name, 8, FontStyle.Bold)
+                        e.Graphics.DrawString(s, boldFont, crosshairBrush, New Point(thisPoint.X + padding, CInt(rbase.Top + rbase.Height - rectdimActual.Height - 1 + padding)))
+                    End Using
                 Else
-                    e.Graphics.DrawString(s, New System.Drawing.Font(Me.Font.FontFamily.Name, 8, FontStyle.Bold), crosshairBrush, New Point(CInt(thisPoint.X - rectdimActual.Width + padding), CInt(rbase.Top + rbase.Height - rectdimActual.Height + 1 + padding)))
+                    Using boldFont As New System.Drawing.Font(Me.Font.FontFamily.Name, 8, FontStyle.Bold)
+                        e.Graphics.DrawString(s, boldFont, crosshairBrush, New Point(CInt(thisPoint.X - rectdimActual.Width + padding), CInt(rbase.Top + rbase.Height - rectdimActual.Height + 1 + padding)))
+                    End Using
                 End If
             End If
+            End Using
 
         Catch
         End Try
@@ -260,7 +264,7 @@ Partial Friend Class GraphForm
         Try
             If tb_Gr_ShowJctOverlay.Checked = False Then Exit Try
 
-            Dim jct_font As New Font(Me.Font.FontFamily.Name, 8)
+            Using jct_font As New Font(Me.Font.FontFamily.Name, 8)
 
             For Each sp As SeriesPoint In Jseries.Points
 
@@ -312,6 +316,7 @@ Partial Friend Class GraphForm
                 e.Graphics.DrawRectangle(Pens.Orange, ownrect)
                 e.Graphics.DrawString(CStr(sp.Tag), jct_font, Brushes.Black, New PointF(ownrect.X + 1, ownrect.Y + 2))
             Next
+            End Using
         Catch ex As Exception
         End Try
 
@@ -323,7 +328,7 @@ Partial Friend Class GraphForm
                     Exit Try
                 Else
 
-                    Dim PFA_font As New Font(Me.Font.FontFamily.Name, 8)
+                    Using PFA_font As New Font(Me.Font.FontFamily.Name, 8)
 
                     For Each s As SeriesAndPointIndex In PFARecords
 
@@ -368,6 +373,7 @@ Partial Friend Class GraphForm
                             e.Graphics.DrawEllipse(Pens.DarkRed, rect)
                         End If
                     Next
+                    End Using
                 End If
             End If
         Catch
@@ -405,10 +411,10 @@ Partial Friend Class GraphForm
                         newRect.point = s
                         JCTrects.Add(newRect)
 
-                        Dim b As New SolidBrush(GRA_Data.Series.Item(s.Series).[View].Color)
-                        Dim p As New Pen(GRA_Data.Series.Item(s.Series).[View].Color, 2)
+                        Using b As New SolidBrush(GRA_Data.Series.Item(s.Series).[View].Color), p As New Pen(GRA_Data.Series.Item(s.Series).[View].Color, 2)
                         e.Graphics.DrawLine(p, rect.X, rect.Bottom, rect.Right, rect.Top)
                         e.Graphics.DrawLine(p, rect.X, rect.Y, rect.Right, rect.Bottom)
+                        End Using
 
                     End If
                 Next
