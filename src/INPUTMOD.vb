@@ -724,6 +724,7 @@ Module INPUTMOD
                         End If
                     Next J
                 End With    'LST1
+                System.Windows.Forms.Cursor.Current = Windows.Forms.Cursors.Default
             End If
 
             ' Cleared even when nothing is copied, so an earlier copy is not left behind.
@@ -1248,7 +1249,7 @@ RedoEntireScreen:
                 ' SetAddLossInfo(True) has just listed every known loss type, so every type gets a
                 ' column first; the unused ones are removed after filling. Grid column I, from 1
                 ' up, describes AddLossCats(I) and AddLossTypes(I); column 0 holds the pipe label.
-                .Cols = NumUniqueAddLoses
+                .Cols = NumUniqueAddLoses + 1
                 Call .InitAFTGrid(FORMInput.Name, True)
             End With
             Call GeneralPipeDataObj.ResetMDGridSize(FORMInput.GRD_PipeInput)
