@@ -32,11 +32,14 @@ Public Class MDIFormDockLayer
     ' color. It fills the 2-pixel top padding set in the designer.
     objBrushGrad = New System.Drawing.Drawing2D.LinearGradientBrush(New System.Drawing.Point(0, 0), New System.Drawing.Point(Me.TabbedView1.Bounds.Width, 2), System.Windows.Forms.ControlPaint.Dark(FORMMenus.MDIBackColor), FORMMDI.MDIBackColorLight)
     e.Graphics.FillRectangle(objBrushGrad, e.ClipRectangle)
+    objBrushGrad.Dispose()
 
     ' Fills the strip to the right of the tabbed view with the flat light color. Example: control
     ' width 1068 and view width 659 give x 659, width 409, height 2.
     Dim rect As Rectangle = New Rectangle(Me.TabbedView1.Bounds.Width, 0, Me.Width - Me.TabbedView1.Bounds.Width, 2)
-    e.Graphics.FillRectangle(New SolidBrush(FORMMDI.MDIBackColorLight), rect)
+    Using objBrushSolid As New SolidBrush(FORMMDI.MDIBackColorLight)
+      e.Graphics.FillRectangle(objBrushSolid, rect)
+    End Using
   End Sub
 
 #End Region
