@@ -150,6 +150,7 @@ Partial Friend Class MDI_Form
         ' The dialog is modal, so this sub returns only after the form closes. The result is not
         ' acted on.
         Hold = GraphFormattingFormLoc.ShowDialog
+        GraphFormattingFormLoc.Dispose()
         GraphFormattingFormLoc = Nothing
 
     End Sub
@@ -478,6 +479,7 @@ ErrorHandler:
             MsgBoxResp = .ShowDialog
             ' Cancel or close leaves every pipe and junction unchanged.
             If MsgBoxResp <> System.Windows.Forms.DialogResult.OK Then
+                OptionsForm.Dispose()
                 OptionsForm = Nothing
                 Exit Sub
             Else
@@ -593,6 +595,7 @@ ErrorHandler:
 
         End With
 
+        OptionsForm.Dispose()
         OptionsForm = Nothing
 
     End Sub
@@ -646,6 +649,7 @@ ErrorHandler:
             .HelpID = 564
             MsgBoxResp = .ShowDialog
             If MsgBoxResp <> System.Windows.Forms.DialogResult.OK Then
+                OptionsForm.Dispose()
                 OptionsForm = Nothing
                 Exit Sub
             Else
@@ -675,6 +679,7 @@ ErrorHandler:
 
         End With
 
+        OptionsForm.Dispose()
         OptionsForm = Nothing
     End Sub
 
