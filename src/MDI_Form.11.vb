@@ -111,7 +111,6 @@ Partial Friend Class MDI_Form
 			FORMWorkspace.DiagramRenumber.Visible = False
 			FORMWorkspace.DiagramRenumber.Enabled = False
 			FORMWorkspace.DiagramWS.Visible = True
-			FORMWorkspace.DiagramWS.Document.TopLeft = lastloc
 			' Restores the zoom held before renumbering, centred on the saved point.
 			FORMWorkspace.DiagramWS.RescaleWithCenter(lastzoom, lastloc)
 		End If
@@ -169,6 +168,7 @@ Partial Friend Class MDI_Form
                 RenumberWarning = -1        'return Cancel
             End If
 		End With
+		dlgOptions.Dispose()
 	End Function
 	
 	
@@ -403,6 +403,7 @@ Partial Friend Class MDI_Form
                         ' anything covering the graphs lands in the image. The capture is taken
                         ' before the options dialog opens, so the dialog is not in it.
                         ScreenGraphics.CopyFromScreen(CInt(BoundsPoint.X), CInt(BoundsPoint.Y), 0, 0, PositionRectangle.Size, Global.System.Drawing.CopyPixelOperation.SourceCopy)
+                        ScreenGraphics.Dispose()
                         Application.DoEvents()
                         'Reset the form.
                         .PrintPReview = False
@@ -426,10 +427,12 @@ Partial Friend Class MDI_Form
                                         ' above goes unused.
                                         Dim GraphImage As Global.System.Drawing.Bitmap = FORMGraph.GraphGetImage(Imaging.ImageFormat.Bmp)
                                         My.Computer.Clipboard.SetImage(GraphImage)
+                                        ScreenBitmap.Dispose()
                                     Case 1 'Copy all graphs in group as displayed as a single image
                                         My.Computer.Clipboard.SetImage(ScreenBitmap)
                                 End Select
                             Else
+                                ScreenBitmap.Dispose()
                                 Exit Sub
                             End If
                         End With
