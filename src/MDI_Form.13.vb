@@ -690,6 +690,9 @@ Partial Class MDI_Form
                                                                     ToolboxData(SelectIconForm.IconJctType).UserDefaultIcon, _
                                                                     CType(ToolboxData(SelectIconForm.IconJctType).UserDefaultRotation, System.Drawing.RotateFlipType), _
                                                                     ToolboxData(SelectIconForm.IconJctType).UserDefaultColor, False)
+            SelectedJct.IconIndex = -1
+            SelectedJct.WSLabelColor = Color.Empty
+            SelectedJct.IconRotation = -1
         End If
 
         SelectedJct = Nothing

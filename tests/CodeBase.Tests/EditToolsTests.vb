@@ -54,6 +54,27 @@ Public Class EditToolsTests
             End Sub)
     End Sub
 
+    ' Arrange > Select Icon, Default: the junction takes its type's icon again and keeps it (no
+    ' icon, rotation or colour of its own left to be saved or redrawn).
+    <Fact>
+    Public Sub TheDefaultIconChosenIsKept()
+        mSession.Run(
+            Sub()
+                OpenSimpleNetworkOnTheWorkspace()
+                Dim Jct As CodeBase.CJctCommon = CodeBase.GlobalMod.JctObj(1)
+                Jct.IconIndex = 2
+                Jct.IconRotation = 1
+                With CodeBase.GlobalMod.FORMWorkspace
+                    .DiagramWS.Selection.Clear()
+                    .DiagramWS.Selection.Add(Jct.GoJunction.Image)
+                    .SelectionArraysUpdate(.DiagramWS, 0)
+                End With
+                SettingsWindowsTests.OpenWindow(Of CodeBase.IconForm)(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_Edit_SelectIcon, Sub(F) F.BTN_Default.PerformClick())
+                Assert.Equal(-1, Jct.IconIndex)
+                Assert.Equal(-1, Jct.IconRotation)
+            End Sub)
+    End Sub
+
     ' View > Show Object Status: the reservoir (an infinite one, tank type 0) is defined, and so
     ' is the model.
     <Fact>
