@@ -282,11 +282,14 @@ Partial Friend Class MDI_Form
         ' above, even when the text would fit.
         If CurrentDPI = 96 Then
         Else
-            f = New Font(f.FontFamily.Name, 6.5)
+            If f IsNot FORMMDI.Font Then f.Dispose()
+            f = New Font(FORMMDI.Font.FontFamily.Name, 6.5)
         End If
 
         'Draw the words
         e.Graphics.DrawString(AlertText, f, TextColor, r, fmt)
+        If f IsNot FORMMDI.Font Then f.Dispose()
+        fmt.Dispose()
 
 
         'set the tootltip
