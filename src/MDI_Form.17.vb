@@ -342,6 +342,7 @@ Partial Friend Class MDI_Form
             SaveMDIStatusBarStyle = MDIStatusBarStyle
             SaveWorkspaceToolBarStyle = WorkspaceToolBarStyle
             SaveGridStyle = GridStyle
+            SaveScenarioPanelDock = ScenarioPanelDock
 
             ' The grid header and fixed column colours are saved too, so cancelling a
             ' preferences change also undoes colour edits.
