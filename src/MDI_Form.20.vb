@@ -170,9 +170,8 @@ Partial Class MDI_Form
                     b = True
                 End If
                 ' Below the smallest table value (5) there is no match, so the search runs until
-                ' it drops under zero and then sets the scale to 0.1.
+                ' it drops under zero and then leaves the scale as it is.
                 If zx < 0 Then
-                    vw.DocScale = 0.1
                     b = True
                 End If
                 zx = zx - 1
@@ -209,8 +208,9 @@ Partial Class MDI_Form
 
     Private Sub mnuAddRemoveButtons_Click(ByVal sender As Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles mnuAddRemoveButtons.Click
         ' Shown modally with this form as owner.
-        Dim custForm As New C1.Win.C1Command.C1CustomizerForm
-        custForm.ShowDialog(Me)
+        Using custForm As New C1.Win.C1Command.C1CustomizerForm
+            custForm.ShowDialog(Me)
+        End Using
 
     End Sub
 
