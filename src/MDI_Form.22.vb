@@ -32,9 +32,8 @@ Partial Friend Class MDI_Form
     End Sub
 
     Private Sub ts_Main_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles ts_Main.Paint
-        ' The line sits on the last pixel row of the repainted area, not of the menu. It matches
-        ' the menu's bottom edge only when the whole menu is repainted.
-        e.Graphics.DrawLine(Pens.DarkGray, ts_Main.Left, e.ClipRectangle.Bottom - 1, ts_Main.Width, e.ClipRectangle.Bottom - 1)
+        ' The line sits on the last pixel row of the menu, whatever part of the menu is repainted.
+        e.Graphics.DrawLine(Pens.DarkGray, ts_Main.Left, ts_Main.ClientSize.Height - 1, ts_Main.Width, ts_Main.ClientSize.Height - 1)
     End Sub
 
     Private Sub C1CommandDockTop_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles C1CommandDockTop.Paint
