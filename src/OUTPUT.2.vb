@@ -107,7 +107,7 @@ Partial Module OUTPUT
 
         GetTabIndex = 0
         With LocalTab
-            For I = 1 To .TabPages.Count
+            For I = 0 To .TabPages.Count - 1
                 ' A non-empty TabKey takes precedence over TabTag. The default -9999 means no tag
                 ' was given. When neither is given, or nothing matches, the result is 0.
                 If Len(TabKey) > 0 Then
@@ -652,7 +652,8 @@ Partial Module OUTPUT
                 ' is replaced and Math.Sign keeps the side. For example, UpJct = -7 with old tag 7
                 ' and new tag 12 becomes -12.
                 JctDeltas(J).UpJct = NewTagValue * Math.Sign(JctDeltas(J).UpJct)
-            ElseIf Math.Abs(JctDeltas(J).DownJct) = OldTagValue Then
+            End If
+            If Math.Abs(JctDeltas(J).DownJct) = OldTagValue Then
                 JctDeltas(J).DownJct = NewTagValue * Math.Sign(JctDeltas(J).DownJct)
             End If
         Next J
