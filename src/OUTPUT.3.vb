@@ -584,7 +584,7 @@ SkipPrint:
         Combo.BindStart()
         With PipeOutputParams(Index)
             ' A UnitType of -1 means no units, and the combo is not loaded.
-            If .UnitType = -1 Then Exit Sub
+            If .UnitType = -1 Then Combo.BindEnd() : Exit Sub
 
             'LOAD IT WITH THE CORRECT UNIT TYPE
             LoadUnitsInCombo(Combo, .UnitType)
@@ -626,7 +626,7 @@ SkipPrint:
 
         With PipeTransOutputParams(Index)
 
-            If .UnitType = -1 Then Exit Sub 'No Units
+            If .UnitType = -1 Then Combo.BindEnd() : Exit Sub 'No Units
 
             'LOAD IT WITH THE CORRECT UNIT TYPE
             LoadUnitsInCombo(Combo, .UnitType)
@@ -646,7 +646,7 @@ SkipPrint:
         Combo.BindStart()
         With JctOutputParams(Index)
 
-            If .UnitType = -1 Then Exit Sub 'No Units
+            If .UnitType = -1 Then Combo.BindEnd() : Exit Sub 'No Units
 
             'LOAD IT WITH THE CORRECT UNIT TYPE
             LoadUnitsInCombo(Combo, .UnitType)
