@@ -2321,7 +2321,7 @@ Partial Module OUTPUT
                     C.SetHeaderText("Cv")
                     C.Description = "Volumetric concentration of slurry in the pipe"
                     C.UnitType = UnitTypeEnum.UnitType_Percent
-                    C.AppDefault = 2
+                    C.AppDefault = 12
                 Case 3
                     C.OutputCtrlName = "Concentration Mass"
                     C.SetHeaderText("Cm")
