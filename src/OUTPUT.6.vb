@@ -284,14 +284,14 @@ Partial Module OUTPUT
                 ' The form font first takes the label's font name, then the label's bold and
                 ' italic flags. The label's size is applied last, once the style is settled.
                 .Font = New System.Drawing.Font(.LBL_TimeStep.Font.Name, .Font.Size, .Font.Style, .Font.Unit, .Font.GdiCharSet, .Font.GdiVerticalFont)
-                ' The flags are compared by equality, so each test is true only when the label
-                ' style is exactly that single flag.
-                If .LBL_TimeStep.Font.Style = System.Drawing.FontStyle.Bold Then
+                ' Each flag is tested on its own, so a label that is both bold and italic
+                ' passes both tests.
+                If (.LBL_TimeStep.Font.Style And System.Drawing.FontStyle.Bold) = System.Drawing.FontStyle.Bold Then
                     .Font = New System.Drawing.Font(.Font, .Font.Style Or System.Drawing.FontStyle.Bold)
                 Else
                     .Font = New System.Drawing.Font(.Font, .Font.Style And Not System.Drawing.FontStyle.Bold)
                 End If
-                If .LBL_TimeStep.Font.Style = System.Drawing.FontStyle.Italic Then
+                If (.LBL_TimeStep.Font.Style And System.Drawing.FontStyle.Italic) = System.Drawing.FontStyle.Italic Then
                     .Font = New System.Drawing.Font(.Font, .Font.Style Or System.Drawing.FontStyle.Italic)
                 Else
                     .Font = New System.Drawing.Font(.Font, .Font.Style And Not System.Drawing.FontStyle.Italic)
@@ -305,6 +305,7 @@ Partial Module OUTPUT
                 ' must be positive for the loop to advance.
                 For I = 0 To COMPDATA.TransientControl.TotalTimeSteps Step COMPDATA.TransientControl.Frequency
                     TimeString = TimeLabels & GlobalMod.FORMOutput.CurrentTimeText(I, True)
+                    tempWidth = Math.Max(tempWidth, System.Windows.Forms.TextRenderer.MeasureText(TimeString, .Font).Width)
                 Next
                 .LBL_TimeStep.Width = (tempWidth + 150)
             End With
