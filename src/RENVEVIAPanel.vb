@@ -420,6 +420,9 @@ Public Class RENVEVIAPanel
             e.Graphics.RotateTransform(90)
             e.Graphics.DrawString(Text, Font, brushSolid, 0.0F, 0.0F, StringFormat.GenericTypographic)
         End If
+        pentransparent.Dispose()
+        brushTransparent.Dispose()
+        brushSolid.Dispose()
     End Sub
 
     Sub PaintPanelBack(ByVal e As System.Windows.Forms.PaintEventArgs, ByVal IsHovering As Boolean)
@@ -488,7 +491,12 @@ Public Class RENVEVIAPanel
                     sf.LineAlignment = StringAlignment.Near
             End Select
             ' Empty text skips drawing entirely.
-            If Text.Length > 0 Then e.Graphics.DrawString(Text, Font, New SolidBrush(ForeColor), r2, sf)
+            If Text.Length > 0 Then
+                Using br As New SolidBrush(ForeColor)
+                    e.Graphics.DrawString(Text, Font, br, r2, sf)
+                End Using
+            End If
+            sf.Dispose()
         Catch ex As Exception
         End Try
     End Sub
@@ -537,6 +545,8 @@ Public Class RENVEVIAPanel
                 e.Graphics.DrawLine(fbc, 0, t + bs, l + rs, t + bs)
                 If mBorderColorDarkOnly = False Then e.Graphics.DrawLine(fwl, ll, t - 1 - bs, l + rl - rs, t - 1 - bs)
             End If
+            fwl.Dispose()
+            fbc.Dispose()
         Catch ex As Exception
         End Try
     End Sub
