@@ -391,7 +391,7 @@ Partial Module CommonControls
                                 If .RowData(RC) > 0 And RC < .Rows - 1 Then
                                     SkipRowBorder = 1
                                 Else
-                                    SkipRowBorder = 1
+                                    SkipRowBorder = 0
                                 End If
                                 .DrawOutlineBorder(.Row, .Col, 1)
                                 .DrawBottomBorder(.Row, .Col, SkipRowBorder)
