@@ -468,7 +468,7 @@ getout:
 
             ' This floor applies to every control visited, including types not listed above whose
             ' size was not changed.
-            If ctl.Font.SizeInPoints < 6.5 Then ctl.Font = New Font(ctl.Font.FontFamily.Name, 6.5F)
+            If ctl.Font.SizeInPoints < 6.5 Then ctl.Font = New Font(ctl.Font.FontFamily.Name, 6.5F, ctl.Font.Style)
         Next
     End Sub
 
