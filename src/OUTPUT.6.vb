@@ -312,12 +312,12 @@ Partial Module OUTPUT
         ElseIf PrimaryWindowIndex = 5 Then
             With GlobalMod.FORMVisual
                 .Font = New System.Drawing.Font(.LBL_TimeStep.Font.Name, .Font.Size, .Font.Style, .Font.Unit, .Font.GdiCharSet, .Font.GdiVerticalFont)
-                If .LBL_TimeStep.Font.Style = System.Drawing.FontStyle.Bold Then
+                If (.LBL_TimeStep.Font.Style And System.Drawing.FontStyle.Bold) = System.Drawing.FontStyle.Bold Then
                     .Font = New System.Drawing.Font(.Font, .Font.Style Or System.Drawing.FontStyle.Bold)
                 Else
                     .Font = New System.Drawing.Font(.Font, .Font.Style And Not System.Drawing.FontStyle.Bold)
                 End If
-                If .LBL_TimeStep.Font.Style = System.Drawing.FontStyle.Italic Then
+                If (.LBL_TimeStep.Font.Style And System.Drawing.FontStyle.Italic) = System.Drawing.FontStyle.Italic Then
                     .Font = New System.Drawing.Font(.Font, .Font.Style Or System.Drawing.FontStyle.Italic)
                 Else
                     .Font = New System.Drawing.Font(.Font, .Font.Style And Not System.Drawing.FontStyle.Italic)
@@ -329,6 +329,7 @@ Partial Module OUTPUT
 
                 For I = 0 To COMPDATA.TransientControl.TotalTimeSteps Step COMPDATA.TransientControl.Frequency
                     TimeString = TimeLabels & GlobalMod.FORMOutput.CurrentTimeText(I, True)
+                    tempWidth = Math.Max(tempWidth, System.Windows.Forms.TextRenderer.MeasureText(TimeString, .Font).Width)
                 Next
                 .LBL_TimeStep.Width = (tempWidth + 150)
             End With
