@@ -200,7 +200,8 @@ Partial Friend Class CScenario
 			' The sign of the tag is kept. With OldTagValue 5 and NewTagValue 8, -5 becomes -8.
 			If System.Math.Abs(ScenarioJctDeltas(JctDeltaIndex).UpJct) = OldTagValue Then
 				ScenarioJctDeltas(JctDeltaIndex).UpJct = NewTagValue * Math.Sign(ScenarioJctDeltas(JctDeltaIndex).UpJct)
-			ElseIf System.Math.Abs(ScenarioJctDeltas(JctDeltaIndex).DownJct) = OldTagValue Then
+			End If
+			If System.Math.Abs(ScenarioJctDeltas(JctDeltaIndex).DownJct) = OldTagValue Then
 				ScenarioJctDeltas(JctDeltaIndex).DownJct = NewTagValue * Math.Sign(ScenarioJctDeltas(JctDeltaIndex).DownJct)
 			End If
 		Next JctDeltaIndex
