@@ -465,9 +465,9 @@ Partial Friend Class GraphDataForm
             Dim PumpDP1 As Single
 
             FHS = PumpConfig.RunoutFlow / Flow * PumpSpeed * GlobalMod.JctObj(JctIndex).JPump.ImpellerRatio
-            ' When the stored speed is not 1 it replaces PumpSpeed here, even when Show100Percent
+            ' When the stored speed is not 1 it replaces PumpSpeed here, unless Show100Percent
             ' set PumpSpeed to 1.
-            If GlobalMod.JctObj(JctIndex).JPump.Speed <> 1 Then
+            If GlobalMod.JctObj(JctIndex).JPump.Speed <> 1 And Not Show100Percent Then
                 FHS = PumpConfig.RunoutFlow / Flow * GlobalMod.JctObj(JctIndex).JPump.Speed * GlobalMod.JctObj(JctIndex).JPump.ImpellerRatio
             Else
                 FHS = PumpConfig.RunoutFlow / Flow * PumpSpeed * GlobalMod.JctObj(JctIndex).JPump.ImpellerRatio
