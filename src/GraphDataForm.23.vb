@@ -316,6 +316,7 @@ Partial Friend Class GraphDataForm
             FORMGraph.GraphGrTransObj.SkipData = P
             ' The file stays open through PlotGradeline. The normal path closes it at 352 and the
             ' error exits close it at Err_L1.
+            On Error GoTo Err_Handler1
             TransOutFile.OpenFile(False, -1, False)
             With FORMGraph
                 ' The None entry is always first, so a count of 1 below means nothing real was
@@ -362,15 +363,11 @@ Partial Friend Class GraphDataForm
                     ErrorFlag = True
                     ErrString = "You need to select a Parameter (Max/Min, Animation, Steady-State) to show a graph."
                     MsgBoxtoErrorMsg(ErrString, MsgBoxStyle.Exclamation, AFTAppName)
-                    If Not CalcNumPlotsOnly Then
-                        GoTo Err_L1
-                    Else
-                        Exit Sub
-                    End If
+                    GoTo Err_L1
                 End If
                 ' Count-only callers return here, with the plot list and counts already filled in
                 ' GraphGrTransObj.
-                If CalcNumPlotsOnly Then Exit Sub
+                If CalcNumPlotsOnly Then GoTo Err_L1
 
                 SetDefaultLegend(ErrorFlag)
                 FORMGraph.GraphGrTransObj.PlotGradeline(0.0!, -1, True)
