@@ -519,6 +519,8 @@ Partial Friend Class GraphDataForm
         End If
 
 
+        On Error GoTo ErrorHandler
+
         ' The pumps are switched to fixed-flow mode for the system-curve solves. PumpType 1 is
         ' used for volumetric graph flow and 2 for mass flow, with DesignFlowHead in the graph's
         ' flow units. In parallel every pump gets a fixed flow. In series only the first pump
@@ -722,6 +724,7 @@ Partial Friend Class GraphDataForm
             SeriesList.Add(SysSery)
         End If
 
+        On Error GoTo 0
         TProgress = ""
         Graph.FormGraphCancel.DisplayStatus(TProgress, True)
 
@@ -1006,6 +1009,7 @@ CleanUpAndExit:
 ' only after the final solve, so the caller still sees the failure even if that solve clears the
 ' flag.
 GetTheHellOutOfHere:
+        On Error GoTo 0
 
         CompositePumpCurveData = Nothing
 
@@ -1033,6 +1037,7 @@ GetTheHellOutOfHere:
 
         Return SeriesList
 
+ErrorHandler:
         CompositePumpCurveData = Nothing
 
         ErrorFlag = True
