@@ -385,7 +385,7 @@ Partial Friend Class GraphForm
             ' cross is never moved for overlap, though its rect is still added to JCTrects.
             If GraphGraphset.GraphType = GraphDataForm.formusageEnum.formusagePumpSystemCurve Then
 
-                Dim Pump_font As New Font(Me.Font.FontFamily.Name, 8)
+                Using Pump_font As New Font(Me.Font.FontFamily.Name, 8)
 
                 For Each s As SeriesAndPointIndex In PFARecords
 
@@ -418,6 +418,7 @@ Partial Friend Class GraphForm
 
                     End If
                 Next
+                End Using
 
             End If
         Catch ex As Exception
