@@ -30,7 +30,7 @@ Partial Friend Class GraphForm
 
         ' During animation playback, on this graph or on the controller, the crosshair is skipped.
         ' The overlays below are still drawn.
-        If (AnimationMode = AnimationModeEnum.AnimationModePlay Or docGraphTiler.ControllerGraphAnimationMode = AnimationModeEnum.AnimationModePlay) Then
+        If (AnimationMode = AnimationModeEnum.AnimationModePlay Or (docGraphTiler IsNot Nothing AndAlso docGraphTiler.ControllerGraphAnimationMode = AnimationModeEnum.AnimationModePlay)) Then
         Else
 
             Try
