@@ -485,7 +485,7 @@ Partial Class GraphForm
         End If
 
         'the following two if statements deal with making sure the value annotations show above or below the gridlines and not run off the axis
-        If spVal.NumericalArgument < d / 2 Then
+        If spVal.NumericalArgument < GraphAxisX.VisualRange.MaxValue - d / 2 Then
             If spVal.Values(0) < GraphAxisY.VisualRange.MaxValue - c / 2 Then
                 RalativePos.Angle = 35
             Else
