@@ -55,7 +55,7 @@ Partial Friend Class GraphForm
             ' The previous point annotation is dropped so that at most one is shown.
             If CurrentPointAnnotation Is Nothing Then
             Else
-                GRA_Data.Annotations.Remove(CurrentPointAnnotation)
+                CType(CurrentPointAnnotation.Tag, DevExpress.XtraCharts.SeriesPoint).Annotations.Remove(CurrentPointAnnotation)
                 CurrentPointAnnotation = Nothing
             End If
 
@@ -159,7 +159,7 @@ Partial Friend Class GraphForm
                 ' Hiding the data panel also removes the point annotation.
                 If CurrentPointAnnotation Is Nothing Then
                 Else
-                    GRA_Data.Annotations.Remove(CurrentPointAnnotation)
+                    CType(CurrentPointAnnotation.Tag, DevExpress.XtraCharts.SeriesPoint).Annotations.Remove(CurrentPointAnnotation)
                     CurrentPointAnnotation = Nothing
                 End If
 
@@ -182,7 +182,7 @@ Partial Friend Class GraphForm
         Else
             ' Clicking the node that is already annotated clears its annotation.
             If CurrentPointAnnotation.Tag Is e.Node.Tag Then
-                GRA_Data.Annotations.Remove(CurrentPointAnnotation)
+                CType(CurrentPointAnnotation.Tag, DevExpress.XtraCharts.SeriesPoint).Annotations.Remove(CurrentPointAnnotation)
                 CurrentPointAnnotation = Nothing
             End If
         End If
