@@ -334,7 +334,7 @@ Partial Friend Class GraphForm
         ' Any previous peak label is removed before a new one is made.
         If CurrentPointAnnotation Is Nothing Then
         Else
-            GRA_Data.Annotations.Remove(CurrentPointAnnotation)
+            CType(CurrentPointAnnotation.Tag, SeriesPoint).Annotations.Remove(CurrentPointAnnotation)
             CurrentPointAnnotation = Nothing
         End If
         Dim rngMax As Long
