@@ -260,9 +260,9 @@ Partial Friend Class CJctValve
                     InitialTime = COMPDATA.TransientControl.StartTimeSeconds * UNITS.GetConversionFactor(UNITS.UnitTypeEnum.unitTypeTime, "seconds", COMPDATA.ParameterData.PreferredUnits(UNITS.UnitTypeEnum.unitTypeTime))
                     ' The start-time note is added only for a nonzero simulation start that
                     ' differs from the transient's first X value.
-                    If InitialTime <> TransientData(0).XValue(0) And InitialTime <> 0 Then
+                    If InitialTime <> TransientData(0).XValue(1) And InitialTime <> 0 Then
 
-                        ErrorMessage = ErrorMessage & vbCrLf & "Note: The junction transient start time (" & TransientData(0).XValue(0).ToString & " " & COMPDATA.ParameterData.PreferredUnits(UNITS.UnitTypeEnum.unitTypeTime) & ") is different than simulation start time (" & InitialTime.ToString & " " & COMPDATA.ParameterData.PreferredUnits(UNITS.UnitTypeEnum.unitTypeTime) & ")."
+                        ErrorMessage = ErrorMessage & vbCrLf & "Note: The junction transient start time (" & TransientData(0).XValue(1).ToString & " " & COMPDATA.ParameterData.PreferredUnits(UNITS.UnitTypeEnum.unitTypeTime) & ") is different than simulation start time (" & InitialTime.ToString & " " & COMPDATA.ParameterData.PreferredUnits(UNITS.UnitTypeEnum.unitTypeTime) & ")."
                     End If
                 End If
             Else
