@@ -270,10 +270,10 @@ Partial Friend Class CJctControlValve
                         GetConversionFactor(ParameterEnum.parameterTime, "seconds", COMPDATA.ParameterData.PreferredUnits(ParameterEnum.parameterTime))
                     ' This is an exact Single comparison. The note is added only for relative time
                     ' when the simulation start is nonzero and differs from the first X value.
-                    If Not (DefaultTransientStartTime = TransientData(0).XValue(0)) And _
+                    If Not (DefaultTransientStartTime = TransientData(0).XValue(1)) And _
                         Not (DefaultTransientStartTime = 0) Then
 
-                        ErrorMessage &= vbCrLf & "Note: The junction transient start time (" & TransientData(0).XValue(0).ToString & " " & COMPDATA.ParameterData.PreferredUnits(ParameterEnum.parameterTime) & ") is different than simulation start time (" & DefaultTransientStartTime.ToString & " " & COMPDATA.ParameterData.PreferredUnits(ParameterEnum.parameterTime) & ")."
+                        ErrorMessage &= vbCrLf & "Note: The junction transient start time (" & TransientData(0).XValue(1).ToString & " " & COMPDATA.ParameterData.PreferredUnits(ParameterEnum.parameterTime) & ") is different than simulation start time (" & DefaultTransientStartTime.ToString & " " & COMPDATA.ParameterData.PreferredUnits(ParameterEnum.parameterTime) & ")."
                     End If
                 End If
             Else
@@ -336,10 +336,10 @@ Partial Friend Class CJctControlValve
                     If AbsoluteTime = 0 Then
                         DefaultTransientStartTime = COMPDATA.TransientControl.StartTimeSeconds * _
                             GetConversionFactor(ParameterEnum.parameterTime, "seconds", COMPDATA.ParameterData.PreferredUnits(ParameterEnum.parameterTime))
-                        If Not (DefaultTransientStartTime = TransientData(0).XValue(0)) And _
+                        If Not (DefaultTransientStartTime = TransientData(0).XValue(1)) And _
                             Not (DefaultTransientStartTime = 0) Then
 
-                            ErrorMessage &= vbCrLf & "Note: The junction transient start time (" & TransientData(0).XValue(0).ToString & " " & COMPDATA.ParameterData.PreferredUnits(ParameterEnum.parameterTime) & ") is different than simulation start time (" & DefaultTransientStartTime.ToString & " " & COMPDATA.ParameterData.PreferredUnits(ParameterEnum.parameterTime) & ")."
+                            ErrorMessage &= vbCrLf & "Note: The junction transient start time (" & TransientData(0).XValue(1).ToString & " " & COMPDATA.ParameterData.PreferredUnits(ParameterEnum.parameterTime) & ") is different than simulation start time (" & DefaultTransientStartTime.ToString & " " & COMPDATA.ParameterData.PreferredUnits(ParameterEnum.parameterTime) & ")."
                         End If
                     End If
                 Else
