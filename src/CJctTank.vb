@@ -603,9 +603,9 @@ Partial Class CJctTank
                         ' The note is added only when the simulation start is non-zero and differs
                         ' from the table's first time. This points to a start-time mismatch as a
                         ' likely cause of the difference.
-                        If startTimeTransientSeconds <> Me(0).XValue(0) And startTimeTransientSeconds <> 0 Then
+                        If startTimeTransientSeconds <> Me(0).XValue(1) And startTimeTransientSeconds <> 0 Then
 
-                            ErrorMessage = ErrorMessage & vbNewLine & "Note: The junction transient start time (" & Me(0).XValue(0).ToString & " " & COMPDATA.ParameterData.PreferredUnits(24) & ") is different than simulation start time (" & startTimeTransientSeconds.ToString & " " & COMPDATA.ParameterData.PreferredUnits(24) & ")."
+                            ErrorMessage = ErrorMessage & vbNewLine & "Note: The junction transient start time (" & Me(0).XValue(1).ToString & " " & COMPDATA.ParameterData.PreferredUnits(24) & ") is different than simulation start time (" & startTimeTransientSeconds.ToString & " " & COMPDATA.ParameterData.PreferredUnits(24) & ")."
 
                         End If
                     End If
