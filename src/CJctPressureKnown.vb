@@ -1259,7 +1259,7 @@ NoCrit:
                     PrevLineNumber = i
                     Exit For
                 End If
-            ElseIf i = mvarNumPropDefs Then
+            ElseIf i = mvarNumPropDefs And PrevLineNumber >= 0 Then
                 PrevLineNumber = 0
                 DefinedString = ""
             End If
