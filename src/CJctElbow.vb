@@ -982,7 +982,7 @@ Friend Class CJctElbow
                     PrevLineNumber = Num
                     Exit For
                 End If
-            ElseIf Num = mvarNumPropDefs Then
+            ElseIf Num = mvarNumPropDefs And PrevLineNumber >= 0 Then
                 PrevLineNumber = 0
                 DefinedString = ""
             End If
