@@ -112,14 +112,14 @@ Partial Class CPipe
                     Exit Sub
                 End If
             Else
-                If i = mvarNumPropDefs Then
+                If i = mvarNumPropDefs And PrevLineNumber >= 0 Then
                     PrevLineNumber = 0 'End of definition terminal condition, array EOF
                     DefinedString = ""
                 End If
             End If
         Next i
 
-        ' Still negative only in counting mode, and only if no end-of-list write happened above.
+        ' Still negative only in counting mode.
         If PrevLineNumber < 0 Then 'No definitions found, so no new PrevLineNumber provided
             PrevLineNumber = Idx 'Return the number of items found
             DefinedString = ""
