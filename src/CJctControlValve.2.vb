@@ -264,6 +264,7 @@ Partial Friend Class CJctControlValve
         End If
         mvarConstraintName(I) = "" :             mvarNumConstraints = mvarNumConstraints - 1
         ReDim Preserve mvarConstraintName(mvarNumConstraints)
+        RemoveConstraint = True
 
     End Function
 
