@@ -532,6 +532,7 @@ Friend Class CJctElbow
         mvarNumConstraints = mvarNumConstraints - 1
 
         ReDim Preserve mvarConstraintName(mvarNumConstraints)
+        RemoveConstraint = True
 
     End Function
 
