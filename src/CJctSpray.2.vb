@@ -233,6 +233,7 @@ Partial Friend Class CJctSpray
         mvarConstraintName(cp) = ""
         mvarNumConstraints = mvarNumConstraints - 1
         ReDim Preserve mvarConstraintName(mvarNumConstraints)
+        RemoveConstraint = True
     End Function
     ''' <summary>
     ''' For goal seek on flow area, the solver gets Cd times area. For example, an area of 0.5 with
