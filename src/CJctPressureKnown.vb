@@ -2286,14 +2286,14 @@ DoNotReadElevDelta:
         ' Event lines appear for TypeFlag 2, or when an event-based start has at least one defined
         ' event. The second-event line also needs dual events or TypeFlag 2.
         If TypeFlag = 2 Or (AbsoluteTime >= 1 And (mvarEventParameter(0) >= 0 Or mvarEventParameter(1) >= 0)) Then
-            RowLine = RowLine + 1
+            If TypeFlag = 2 Or mvarEventParameter(0) >= 0 Then RowLine = RowLine + 1
             If mvarEventParameter(0) < 0 Then
                 If TypeFlag = 2 Then JctTypePopUpText(RowLine) = "First Event Undefined"
             Else
                 JctTypePopUpText(RowLine) = "First Event Defined " & AddParen(GetEventText(EventParameter(0), False), False)
             End If
             If AbsoluteTime >= 2 Or TypeFlag = 2 Then
-                RowLine = RowLine + 1
+                If TypeFlag = 2 Or mvarEventParameter(1) >= 0 Then RowLine = RowLine + 1
                 If mvarEventParameter(1) < 0 Then
                     If TypeFlag = 2 Then JctTypePopUpText(RowLine) = "Second Event Undefined"
                 Else
