@@ -174,7 +174,7 @@ Partial Friend Class CJctControlValve
             ' event initiation and at least one defined event parameter.
             If TypeFlag = 2 Or AbsoluteTime >= 1 And ( _
                     mvarEventParameter(0) >= 0 Or mvarEventParameter(1) >= 0) Then
-                Node = Node + 1
+                If TypeFlag = 2 Or mvarEventParameter(0) >= 0 Then Node = Node + 1
                 If mvarEventParameter(0) < 0 Then
                     If TypeFlag = 2 Then PopUpNodes(Node) = "First Event Undefined"
                 Else
@@ -183,7 +183,7 @@ Partial Friend Class CJctControlValve
                 End If
 
                 If AbsoluteTime >= 2 Or TypeFlag = 2 Then
-                    Node = Node + 1
+                    If TypeFlag = 2 Or mvarEventParameter(1) >= 0 Then Node = Node + 1
                     If mvarEventParameter(1) < 0 Then
                         If TypeFlag = 2 Then PopUpNodes(Node) = "Second Event Undefined"
                     Else
