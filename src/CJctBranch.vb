@@ -1682,7 +1682,7 @@ Friend Class CJctBranch
             If TypeFlag = 2 Or _
                     (AbsoluteTime >= 1 And (mvarEventParameter(0) >= 0 Or mvarEventParameter(1) >= 0)) Then
 
-                CurrentLine = CurrentLine + 1
+                If TypeFlag = 2 Or mvarEventParameter(0) >= 0 Then CurrentLine = CurrentLine + 1
                 If mvarEventParameter(0) < 0 Then
                     If TypeFlag = 2 Then PopUpLines(CurrentLine) = "First Event Undefined"
                 Else
@@ -1692,7 +1692,7 @@ Friend Class CJctBranch
                 ' The second event and second data set apply only to dual-event modes
                 ' (AbsoluteTime 2 or 3), unless TypeFlag 2 asks for every line.
                 If AbsoluteTime >= 2 Or TypeFlag = 2 Then
-                    CurrentLine = CurrentLine + 1
+                    If TypeFlag = 2 Or mvarEventParameter(1) >= 0 Then CurrentLine = CurrentLine + 1
                     If mvarEventParameter(1) < 0 Then
                         If TypeFlag = 2 Then PopUpLines(CurrentLine) = "Second Event Undefined"
                     Else
