@@ -297,8 +297,10 @@ Partial Friend Class CJctValve
         ' A negative event parameter means the event is undefined. AbsoluteTime of 1 or more uses
         ' events, and the second event is considered only at 2 or more.
         If TypeFlag = 2 Or (AbsoluteTime >= 1 And (mvarEventParameter(0) >= 0 Or mvarEventParameter(1) >= 0)) Then
-            Last = Last + 1
-            DI(Last) = 122
+            If TypeFlag = 2 Or mvarEventParameter(0) >= 0 Then
+                Last = Last + 1
+                DI(Last) = 122
+            End If
             If mvarEventParameter(0) < 0 Then
                 If TypeFlag = 2 Then
                     S(Last) = "First Event Undefined"
@@ -308,8 +310,10 @@ Partial Friend Class CJctValve
             End If
 
             If AbsoluteTime >= 2 Or TypeFlag = 2 Then
-                Last = Last + 1
-                DI(Last) = 123
+                If TypeFlag = 2 Or mvarEventParameter(1) >= 0 Then
+                    Last = Last + 1
+                    DI(Last) = 123
+                End If
                 If mvarEventParameter(1) < 0 Then
                     If TypeFlag = 2 Then
                         S(Last) = "Second Event Undefined"
