@@ -216,8 +216,10 @@ Partial Friend Class CJctSpray
         If TypeFlag = 2 Or AbsoluteTime >= 1 And _
             (mvarEventParameter(0) >= 0 Or mvarEventParameter(1) >= 0) Then
 
-            LineCount = LineCount + 1
-            ListItemData(LineCount) = 124
+            If TypeFlag = 2 Or mvarEventParameter(0) >= 0 Then
+                LineCount = LineCount + 1
+                ListItemData(LineCount) = 124
+            End If
             If mvarEventParameter(0) < 0 Then
                 If TypeFlag = 2 Then TempTypeStr(LineCount) = "First Event Undefined"
             Else
@@ -228,8 +230,10 @@ Partial Friend Class CJctSpray
             ' A second event exists only for the dual-event modes (AbsoluteTime 2 and 3). The full
             ' listing shows it anyway.
             If AbsoluteTime >= 2 Or TypeFlag = 2 Then
-                LineCount = LineCount + 1
-                ListItemData(LineCount) = 125
+                If TypeFlag = 2 Or mvarEventParameter(1) >= 0 Then
+                    LineCount = LineCount + 1
+                    ListItemData(LineCount) = 125
+                End If
                 If mvarEventParameter(1) < 0 Then
                     If TypeFlag = 2 Then TempTypeStr(LineCount) = "Second Event Undefined"
 
