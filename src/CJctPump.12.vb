@@ -490,11 +490,11 @@ Partial Friend Class CJctPump
 		' appear only for event-based initiation (AbsoluteTime 1 or more) with at least one event
 		' defined.
 		If TypeFlag = 2 Or (AbsoluteTime >= 1 And (mvarEventParameter(0) >= 0 Or mvarEventParameter(1) >= 0)) Then
-			NumDisItems = NumDisItems + 1
-            DisPointer(NumDisItems) = 148
+			If TypeFlag = 2 Or mvarEventParameter(0) >= 0 Then
+				NumDisItems = NumDisItems + 1
+				DisPointer(NumDisItems) = 148
+			End If
 			
-			' In short mode an undefined first event still uses a counted slot, but that slot has
-			' no text.
 			If mvarEventParameter(0) < 0 Then
 				If TypeFlag = 2 Then
 					TempList(NumDisItems) = "First Event Undefined"
@@ -506,8 +506,10 @@ Partial Friend Class CJctPump
 			' AbsoluteTime values of 2 or more are the dual-event modes, so only they use a second
 			' event.
 			If AbsoluteTime >= 2 Or TypeFlag = 2 Then
-				NumDisItems = NumDisItems + 1
-                DisPointer(NumDisItems) = 149
+				If TypeFlag = 2 Or mvarEventParameter(1) >= 0 Then
+					NumDisItems = NumDisItems + 1
+					DisPointer(NumDisItems) = 149
+				End If
 				
 				If mvarEventParameter(1) < 0 Then
 					If TypeFlag = 2 Then
