@@ -809,9 +809,8 @@ Friend Class CJctPressureKnown
             End If
             ' If selected, repeat transient flag set to yes, and time dependent event, illegal
         ElseIf RepeatTransient(0) = True Then
-            ' A repeating set must end on the value it starts with. Only one repeat check runs:
-            ' set 1 is checked only when set 0 is not repeating, and neither runs once the steady
-            ' check has failed.
+            ' A repeating set must end on the value it starts with. Neither repeat check runs once
+            ' the steady check has failed, and set 1 is checked only when set 0 passed.
             ShortPressureValue1 = mvarTransientData(0).YValue(1, 1)
             ShortPressureValue2 = mvarTransientData(0).YValue(mvarTransientData(0).NumDataPoints, 1)
             If NearRealNumbers(ShortPressureValue1, ShortPressureValue2, 0.99999) = False Then
@@ -821,7 +820,8 @@ Friend Class CJctPressureKnown
                 ErrorMessage = ErrorMessage & vbCrLf & "The first data point is " & FormatStandard(ShortPressureValue1, True) & "."
                 ErrorMessage = ErrorMessage & vbCrLf & "The last data point is " & FormatStandard(ShortPressureValue2, True) & "."
             End If
-        ElseIf RepeatTransient(1) = True And AbsoluteTime >= 2 Then
+        End If
+        If Not InputError And RepeatTransient(1) = True And AbsoluteTime >= 2 Then
             ' Set 1 counts only for dual-event initiation.
             ShortPressureValue1 = mvarTransientData(1).YValue(1, 1)
             ShortPressureValue2 = mvarTransientData(1).YValue(mvarTransientData(1).NumDataPoints, 1)
