@@ -744,9 +744,10 @@ Friend Class CJctBranch
                     ErrorMessage = ErrorMessage & vbCrLf & "The first data point is " & FormatStandard(val1, True) & "."
                     ErrorMessage = ErrorMessage & vbCrLf & "The last data point is " & FormatStandard(val2, True) & "."
                 End If
-            ElseIf Me.RepeatTransient(1) = True And AbsoluteTime >= 2 Then
+            End If
+            If Not InitialMatch And Me.RepeatTransient(1) = True And AbsoluteTime >= 2 Then
                 ' The second set is checked only in dual-event modes (AbsoluteTime 2 or 3), and
-                ' only when the first set is not marked to repeat.
+                ' only when the checks above passed.
                 val1 = Me.TransientData(1).YValue(1, 1)
                 val2 = Me.TransientData(1).YValue(Me.TransientData(1).NumDataPoints, 1)
                 If NearRealNumbers(val1, val2, 0.99999) = False Then
