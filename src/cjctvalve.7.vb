@@ -266,8 +266,9 @@ Partial Friend Class CJctValve
                     End If
                 End If
             Else
-                'If repeat was chosen, the first and last values must be identical
-                If RepeatTransient(0) Then
+                'If repeat was chosen, the first and last values must be identical. When both sets
+                ' repeat and the first passes, the second is checked below.
+                If RepeatTransient(0) And Not (RepeatTransient(1) And AbsoluteTime >= 2 And NearRealNumbers(TransientData(0).YValue(1, 1), TransientData(0).YValue(TransientData(0).NumDataPoints, 1), 0.999)) Then
                     ' Data points are indexed from 1, so (1, 1) is the first Y value and
                     ' (NumDataPoints, 1) the last.
                     InitialValue2 = Me.TransientData(0).YValue(1, 1)
