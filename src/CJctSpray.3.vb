@@ -424,9 +424,10 @@ Partial Friend Class CJctSpray
                     End If
 
                     'check for repeat transient
-                ElseIf RepeatTransient(0) Then
+                ElseIf RepeatTransient(0) And Not (RepeatTransient(1) And AbsoluteTime >= 2 And NearRealNumbers(mvarTransientData(0).YValue(1, 1), mvarTransientData(0).YValue(mvarTransientData(0).NumDataPoints, 1), 0.99999)) Then
                     ' A repeating table must end where it begins, so that each repeat continues
-                    ' without a jump.
+                    ' without a jump. When both tables repeat and the first passes, the second is
+                    ' checked below.
                     TransientStartValue = mvarTransientData(0).YValue(1, 1)
                     TransientCdA = mvarTransientData(0).YValue(mvarTransientData(0).NumDataPoints, 1)
                     If Not NearRealNumbers(TransientStartValue, TransientCdA, 0.99999) Then
