@@ -469,15 +469,14 @@ Partial Friend Class CJctPump
                             End If
                         End If
                     Else
-                        ' Only the first branch of this chain that applies runs, so when
-                        ' RepeatTransient(0) is set the second data set's repeat is never checked,
-                        ' and the percent-of-closed check runs only when neither repeat branch
-                        ' applies.
+                        ' Only the first branch of this chain that applies runs. When both data
+                        ' sets repeat and the first passes, the second set's branch checks it, and
+                        ' the percent-of-closed check runs only when neither repeat branch applies.
                         If SteadyCheckVal = 0 And ParentObj.SpecialCondition = STNone Then
                             ErrorMessage = "Steady-state Pump has zero speed. If the speed is zero, the Pump should have a Special Condition set."
                             Consistent = False
                             Exit Function
-                        ElseIf RepeatTransient(0) Then
+                        ElseIf RepeatTransient(0) And Not (RepeatTransient(1) And AbsoluteTime >= transientCyclicDoubleEvent And NearRealNumbers(TransientData(0).YValue(1, 1), TransientData(0).YValue(TransientData(0).NumDataPoints, 1), 0.99999)) Then
                             ' A repeating data set must end at its starting value, or each cycle
                             ' would begin with a jump.
                             TransCheckVal = TransientData(0).YValue(1, 1)
