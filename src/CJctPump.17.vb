@@ -696,7 +696,7 @@ Partial Friend Class CJctPump
                         NPSH2 = NPSH2 + PumpConfig.NPSHCurveFitConstantSolver(ImpellerArrayCounter) * mdot_pump ^ ImpellerArrayCounter
                     Next ImpellerArrayCounter
                 Else
-                    mdot_pump = mdot_pump / PumpCQ
+                    mdot_pump = mdot / NumberParallelPumps / PumpCQ
                     NPSH2 = mvarRawDataAdjusted(ImpArrayPtr2).GetInterpolatedValueSolverUnits(mdot_pump, 2, True, 0, False, False, False)
                 End If
 
@@ -837,7 +837,7 @@ Partial Friend Class CJctPump
                             Eff2 = Eff2 + PumpConfig.EffCurveFitConstantSolver(ImpellerArrayCounter) * mdot_pump ^ ImpellerArrayCounter
                         Next ImpellerArrayCounter
                     Else
-                        mdot_pump = mdot_pump / PumpCQ
+                        mdot_pump = mdot / NumberParallelPumps / PumpCQ
                         Eff2 = mvarRawDataAdjusted(ImpArrayPtr2).GetInterpolatedValueSolverUnits(mdot_pump, 3, True, 0, False, False, False)
                     End If
                     'Interpolate between the two determined values
