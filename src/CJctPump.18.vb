@@ -96,10 +96,10 @@ Partial Friend Class CJctPump
                 Else
                     'Find out which impellers we are between
                     UpperBound = 1
-                    While Not Me.ImpellerSizeSolver >= Me.mvarPumpConfigAdjusted(UpperBound).ImpellerDiaSolver
+                    While Not Me.ImpellerSizeSolver < Me.mvarPumpConfigAdjusted(UpperBound + 1).ImpellerDiaSolver
                         UpperBound = UpperBound + 1
                     End While
-                    ' LowerBound is the first configuration, counting from 1, whose diameter
+                    ' LowerBound is the last configuration, counting from 1, whose diameter
                     ' ImpellerSizeSolver reaches. UpperBound is the next index, so that
                     ' configuration must exist in mvarPumpConfigAdjusted and mvarRawDataAdjusted.
                     LowerBound = UpperBound
@@ -247,7 +247,7 @@ Partial Friend Class CJctPump
                 Else
                     'Find out which impellers we are between
                     LowerBound = 1
-                    While Not Me.ImpellerSizeSolver >= Me.mvarPumpConfigAdjusted(LowerBound).ImpellerDiaSolver
+                    While Not Me.ImpellerSizeSolver < Me.mvarPumpConfigAdjusted(LowerBound + 1).ImpellerDiaSolver
                         LowerBound = LowerBound + 1
                     End While
                     UpperBound = LowerBound + 1
