@@ -102,14 +102,14 @@ Partial Class CPipe
         'tag sort numerically, will agree with the printed evs data.
 
         If EXE_Mode Then On Error Resume Next
-        ' mvarNumber is set last, so during these calls it still holds the old tag. In EXE_Mode a
-        ' failing call is passed over and the new tag is still stored.
+        ' mvarNumber is set after these calls, so during them it still holds the old tag. In EXE_Mode
+        ' a failing call is passed over and the new tag is still stored.
         COMPDATA.PipeTagRegister.ChangeTag(0, vdata, COMPDATA.ScenarioMgr.CurrentPathName, PipeIndex, 0)
         COMPDATA.ScenarioMgr.Scenario(COMPDATA.ScenarioMgr.CurrentNumber).ChangeScenarioJctPipe(2, 0, vdata, mvarName, 0)
         COMPDATA.ScenarioMgr.ChangeChildrenTags(2, COMPDATA.ScenarioMgr.CurrentPathName, 0, vdata, mvarName, 0)
         GraphicsChange = True
-        UpdateLabel(True)
         mvarNumber = vdata
+        UpdateLabel(True)
     End Sub
 
     Public Sub RemoveVertex(ByRef VertexNum As Integer)
