@@ -612,7 +612,7 @@ Friend Class CJctBranch
 
         ' First change elevation to elevation and delete excess elevation values
         With GEGrid
-            For NewRowNum = 0 To .Rows - 1
+            For NewRowNum = .Rows - 1 To 0 Step -1
                 If .Cell(CellPropertySettings.flexcpText, NewRowNum, 3) = "Inlet Elevation" Then
                     .TextMatrix(NewRowNum, 3) = "Elevation"
                 ElseIf .Cell(CellPropertySettings.flexcpText, NewRowNum, 3) = "Outlet Elevation" Then
@@ -744,9 +744,10 @@ Friend Class CJctBranch
                     ErrorMessage = ErrorMessage & vbCrLf & "The first data point is " & FormatStandard(val1, True) & "."
                     ErrorMessage = ErrorMessage & vbCrLf & "The last data point is " & FormatStandard(val2, True) & "."
                 End If
-            ElseIf Me.RepeatTransient(1) = True And AbsoluteTime >= 2 Then
+            End If
+            If Not InitialMatch And Me.RepeatTransient(1) = True And AbsoluteTime >= 2 Then
                 ' The second set is checked only in dual-event modes (AbsoluteTime 2 or 3), and
-                ' only when the first set is not marked to repeat.
+                ' only when the checks above passed.
                 val1 = Me.TransientData(1).YValue(1, 1)
                 val2 = Me.TransientData(1).YValue(Me.TransientData(1).NumDataPoints, 1)
                 If NearRealNumbers(val1, val2, 0.99999) = False Then
@@ -1027,7 +1028,7 @@ Friend Class CJctBranch
                     Exit For
                 End If
             Else
-                If DefNum = mvarNumPropDefs Then
+                If DefNum = mvarNumPropDefs And PrevLineNumber >= 0 Then
                     PrevLineNumber = 0
                     DefinedString = ""
                 End If
@@ -1401,6 +1402,9 @@ Friend Class CJctBranch
                     ClipString = ClipString & ControlChars.Tab & "None"
                 End If
 
+            Case jctbranchlistItems.jctbranchlistCostDBDesc
+                ClipString = ClipString & ControlChars.Tab & Trim$(Me.JctCostDBDesc)
+
         End Select
 
     End Sub
@@ -1679,7 +1683,7 @@ Friend Class CJctBranch
             If TypeFlag = 2 Or _
                     (AbsoluteTime >= 1 And (mvarEventParameter(0) >= 0 Or mvarEventParameter(1) >= 0)) Then
 
-                CurrentLine = CurrentLine + 1
+                If TypeFlag = 2 Or mvarEventParameter(0) >= 0 Then CurrentLine = CurrentLine + 1
                 If mvarEventParameter(0) < 0 Then
                     If TypeFlag = 2 Then PopUpLines(CurrentLine) = "First Event Undefined"
                 Else
@@ -1689,7 +1693,7 @@ Friend Class CJctBranch
                 ' The second event and second data set apply only to dual-event modes
                 ' (AbsoluteTime 2 or 3), unless TypeFlag 2 asks for every line.
                 If AbsoluteTime >= 2 Or TypeFlag = 2 Then
-                    CurrentLine = CurrentLine + 1
+                    If TypeFlag = 2 Or mvarEventParameter(1) >= 0 Then CurrentLine = CurrentLine + 1
                     If mvarEventParameter(1) < 0 Then
                         If TypeFlag = 2 Then PopUpLines(CurrentLine) = "Second Event Undefined"
                     Else

@@ -532,6 +532,7 @@ Friend Class CJctElbow
         mvarNumConstraints = mvarNumConstraints - 1
 
         ReDim Preserve mvarConstraintName(mvarNumConstraints)
+        RemoveConstraint = True
 
     End Function
 
@@ -563,6 +564,8 @@ Friend Class CJctElbow
                 RetVal = AddGEGridRow(GEGrid, "Bend Type", "User Specified", 0, jctelbowlistItems.jctelbowlistElbowType, "")
             Case 4
                 RetVal = AddGEGridRow(GEGrid, "Bend Type", "3-K (Darby)", 0, jctelbowlistItems.jctelbowlistElbowType, "")
+            Case 5
+                RetVal = AddGEGridRow(GEGrid, "Bend Type", "Equivalent Length", 0, jctelbowlistItems.jctelbowlistElbowType, "")
         End Select
         '
         If ElbowType <> 4 Then
@@ -980,7 +983,7 @@ Friend Class CJctElbow
                     PrevLineNumber = Num
                     Exit For
                 End If
-            ElseIf Num = mvarNumPropDefs Then
+            ElseIf Num = mvarNumPropDefs And PrevLineNumber >= 0 Then
                 PrevLineNumber = 0
                 DefinedString = ""
             End If
@@ -1268,6 +1271,8 @@ Friend Class CJctElbow
                     Next index
                     ClipString = ClipString + vbTab & AllConstraints
                 End If
+            Case jctelbowlistItems.jctelbowlistCostDBDesc
+                ClipString = ClipString + vbTab & JctCostDBDesc
             Case Else
                 'not fully implemented
         End Select

@@ -373,7 +373,7 @@ Partial Friend Class CJctPump
             If (TypeFlag = 2 And MinPumpSpeed > 0) Then
                 NumDisItems = NumDisItems + 1
                 DisPointer(NumDisItems) = 180
-                If Speed > 0 Then
+                If MinPumpSpeed > 0 Then
                     ' MinPumpSpeed is a fraction, so 0.3 shows as "Minimum Speed= 30%".
                     TempList(NumDisItems) = "Minimum Speed= " & ToSTR(100 * MinPumpSpeed) & "%"
                 Else
@@ -464,9 +464,9 @@ Partial Friend Class CJctPump
             End If
         End If
 
-		' NumPumps 0 shows the parallel count only in full mode. Full mode always takes the
-		' parallel branch below, so the series line is reached only in other modes with NumPumps
-		' below -1.
+		' NumPumps 0 shows the parallel count only in full mode. Full mode takes the parallel
+		' branch below for a positive NumPumps and the series branch for a negative one; other
+		' modes show the series line only with NumPumps below -1.
 		If NumPumps = 0 Then
 			If TypeFlag = 2 Then
                 NumDisItems = NumDisItems + 1
@@ -474,7 +474,7 @@ Partial Friend Class CJctPump
 
                 TempList(NumDisItems) = "Number Of Parallel Pumps= " & ToSTR(NumberParallelPumps)
 			End If
-		ElseIf NumPumps > 1 Or TypeFlag = 2 Then
+		ElseIf NumPumps > 1 Or (TypeFlag = 2 And NumPumps > 0) Then
             NumDisItems = NumDisItems + 1
             DisPointer(NumDisItems) = 140
 
@@ -490,11 +490,11 @@ Partial Friend Class CJctPump
 		' appear only for event-based initiation (AbsoluteTime 1 or more) with at least one event
 		' defined.
 		If TypeFlag = 2 Or (AbsoluteTime >= 1 And (mvarEventParameter(0) >= 0 Or mvarEventParameter(1) >= 0)) Then
-			NumDisItems = NumDisItems + 1
-            DisPointer(NumDisItems) = 148
+			If TypeFlag = 2 Or mvarEventParameter(0) >= 0 Then
+				NumDisItems = NumDisItems + 1
+				DisPointer(NumDisItems) = 148
+			End If
 			
-			' In short mode an undefined first event still uses a counted slot, but that slot has
-			' no text.
 			If mvarEventParameter(0) < 0 Then
 				If TypeFlag = 2 Then
 					TempList(NumDisItems) = "First Event Undefined"
@@ -506,8 +506,10 @@ Partial Friend Class CJctPump
 			' AbsoluteTime values of 2 or more are the dual-event modes, so only they use a second
 			' event.
 			If AbsoluteTime >= 2 Or TypeFlag = 2 Then
-				NumDisItems = NumDisItems + 1
-                DisPointer(NumDisItems) = 149
+				If TypeFlag = 2 Or mvarEventParameter(1) >= 0 Then
+					NumDisItems = NumDisItems + 1
+					DisPointer(NumDisItems) = 149
+				End If
 				
 				If mvarEventParameter(1) < 0 Then
 					If TypeFlag = 2 Then

@@ -96,10 +96,10 @@ Partial Friend Class CJctPump
                 Else
                     'Find out which impellers we are between
                     UpperBound = 1
-                    While Not Me.ImpellerSizeSolver >= Me.mvarPumpConfigAdjusted(UpperBound).ImpellerDiaSolver
+                    While Not Me.ImpellerSizeSolver < Me.mvarPumpConfigAdjusted(UpperBound + 1).ImpellerDiaSolver
                         UpperBound = UpperBound + 1
                     End While
-                    ' LowerBound is the first configuration, counting from 1, whose diameter
+                    ' LowerBound is the last configuration, counting from 1, whose diameter
                     ' ImpellerSizeSolver reaches. UpperBound is the next index, so that
                     ' configuration must exist in mvarPumpConfigAdjusted and mvarRawDataAdjusted.
                     LowerBound = UpperBound
@@ -107,7 +107,7 @@ Partial Friend Class CJctPump
                     If Me.mvarPumpConfigAdjusted(LowerBound).CurveFitType = CurveFitTypeEnum.CONSTANT Then
                         With Me.mvarPumpConfigAdjusted(LowerBound)
                             CurvePower = 0
-                            For i = 0 To .NumEffCurveFitConsts
+                            For i = 0 To .NumEffCurveFitConsts - 1
                                 CurvePower = CurvePower + .EffCurveFitConstantSolver(i) * mdot_I ^ i
                             Next i
                         End With
@@ -120,12 +120,12 @@ Partial Friend Class CJctPump
                     If Me.mvarPumpConfigAdjusted(UpperBound).CurveFitType = CurveFitTypeEnum.CONSTANT Then
                         With Me.mvarPumpConfigAdjusted(UpperBound)
                             HighRefFlow = 0
-                            For i = 0 To .NumEffCurveFitConsts
+                            For i = 0 To .NumEffCurveFitConsts - 1
                                 HighRefFlow = HighRefFlow + .EffCurveFitConstantSolver(i) * mdot_I ^ i
                             Next i
                         End With
                     Else
-                        mdot_I = mdot_I / Me.PumpCQ
+                        mdot_I = mdot / Me.NumberParallelPumps / Me.PumpCQ
                         With Me.mvarRawDataAdjusted(UpperBound)
                             HighRefFlow = .GetInterpolatedValueSolverUnits(mdot_I, CommonConstants.ComputedParamEnum.PEFF, True, CommonConstants.TransientParamEnum.DIMENSIONLESS_FLOW, False, False, False)
                         End With
@@ -247,7 +247,7 @@ Partial Friend Class CJctPump
                 Else
                     'Find out which impellers we are between
                     LowerBound = 1
-                    While Not Me.ImpellerSizeSolver >= Me.mvarPumpConfigAdjusted(LowerBound).ImpellerDiaSolver
+                    While Not Me.ImpellerSizeSolver < Me.mvarPumpConfigAdjusted(LowerBound + 1).ImpellerDiaSolver
                         LowerBound = LowerBound + 1
                     End While
                     UpperBound = LowerBound + 1

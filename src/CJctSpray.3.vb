@@ -69,20 +69,20 @@ Partial Friend Class CJctSpray
                     Select Case EventParameterType(mvarEventParameter(ISet))
                         Case -1
                             result = result & vbNewLine & vbTab & "Event Location: Pipe " & ToSTR(mvarEventFirstObject(ISet))
-                            If mvarEventFirstLocation(0) = 1 Then
+                            If mvarEventFirstLocation(ISet) = 1 Then
                                 result = result & " inlet"
                             Else
                                 result = result & " outlet"
                             End If
                         Case -2
                             result = result & vbNewLine & vbTab & "Event First Location: Pipe " & ToSTR(mvarEventFirstObject(ISet))
-                            If mvarEventFirstLocation(0) = 1 Then
+                            If mvarEventFirstLocation(ISet) = 1 Then
                                 result = result & " inlet"
                             Else
                                 result = result & " outlet"
                             End If
                             result = result & vbNewLine & vbTab & "Event Second Location: Pipe " & ToSTR(mvarEventSecondObject(ISet))
-                            If mvarEventSecondLocation(0) = 0 Then
+                            If mvarEventSecondLocation(ISet) = 0 Then
                                 result = result & " inlet"
                             Else
                                 result = result & " outlet"
@@ -416,17 +416,18 @@ Partial Friend Class CJctSpray
 
                     If AbsoluteTime = 0 Then
                         StartTime = COMPDATA.TransientControl.StartTimeSeconds * GetConversionFactor(24, "seconds", COMPDATA.ParameterData.PreferredUnits(24))
-                        If StartTime <> mvarTransientData(0).XValue(0) And StartTime <> 0 Then
+                        If StartTime <> mvarTransientData(0).XValue(1) And StartTime <> 0 Then
                             ErrorMessage = ErrorMessage & vbNewLine & "Note: The junction transient start time (" &
-                                mvarTransientData(0).XValue(0).ToString & " " & COMPDATA.ParameterData.PreferredUnits(24) &
+                                mvarTransientData(0).XValue(1).ToString & " " & COMPDATA.ParameterData.PreferredUnits(24) &
                                 ") is different than simulation start time (" & StartTime.ToString & " " & COMPDATA.ParameterData.PreferredUnits(24) & ")."
                         End If
                     End If
 
                     'check for repeat transient
-                ElseIf RepeatTransient(0) Then
+                ElseIf RepeatTransient(0) And Not (RepeatTransient(1) And AbsoluteTime >= 2 And NearRealNumbers(mvarTransientData(0).YValue(1, 1), mvarTransientData(0).YValue(mvarTransientData(0).NumDataPoints, 1), 0.99999)) Then
                     ' A repeating table must end where it begins, so that each repeat continues
-                    ' without a jump.
+                    ' without a jump. When both tables repeat and the first passes, the second is
+                    ' checked below.
                     TransientStartValue = mvarTransientData(0).YValue(1, 1)
                     TransientCdA = mvarTransientData(0).YValue(mvarTransientData(0).NumDataPoints, 1)
                     If Not NearRealNumbers(TransientStartValue, TransientCdA, 0.99999) Then

@@ -297,8 +297,10 @@ Partial Friend Class CJctValve
         ' A negative event parameter means the event is undefined. AbsoluteTime of 1 or more uses
         ' events, and the second event is considered only at 2 or more.
         If TypeFlag = 2 Or (AbsoluteTime >= 1 And (mvarEventParameter(0) >= 0 Or mvarEventParameter(1) >= 0)) Then
-            Last = Last + 1
-            DI(Last) = 122
+            If TypeFlag = 2 Or mvarEventParameter(0) >= 0 Then
+                Last = Last + 1
+                DI(Last) = 122
+            End If
             If mvarEventParameter(0) < 0 Then
                 If TypeFlag = 2 Then
                     S(Last) = "First Event Undefined"
@@ -308,8 +310,10 @@ Partial Friend Class CJctValve
             End If
 
             If AbsoluteTime >= 2 Or TypeFlag = 2 Then
-                Last = Last + 1
-                DI(Last) = 123
+                If TypeFlag = 2 Or mvarEventParameter(1) >= 0 Then
+                    Last = Last + 1
+                    DI(Last) = 123
+                End If
                 If mvarEventParameter(1) < 0 Then
                     If TypeFlag = 2 Then
                         S(Last) = "Second Event Undefined"
@@ -408,8 +412,7 @@ Partial Friend Class CJctValve
         ' for any type.
         If OtherJct.JctType = 8 Then
             With OtherJct.JValve
-                ' CopyLevel 6 copies only the curve, units and reference density fields, then
-                ' returns.
+                ' CopyLevel 6 copies only the curve, units and reference density fields.
                 If CopyLevel = 6 Then
                     'Only copy type specific info for copying between solved engine model and Net
                     Me.PressureType = .PressureType
@@ -430,7 +433,6 @@ Partial Friend Class CJctValve
                     Me.RefDensityType = .RefDensityType
                     Me.RefDensityUserValue = .RefDensityUserValue
                     Me.RefDensityUserUnits = .RefDensityUserUnits
-                    Exit Sub
                 Else
                     mvarExitType = .ExitType
                     Me.LossType = .LossType

@@ -102,14 +102,14 @@ Partial Class CPipe
         'tag sort numerically, will agree with the printed evs data.
 
         If EXE_Mode Then On Error Resume Next
-        ' mvarNumber is set last, so during these calls it still holds the old tag. In EXE_Mode a
-        ' failing call is passed over and the new tag is still stored.
+        ' mvarNumber is set after these calls, so during them it still holds the old tag. In EXE_Mode
+        ' a failing call is passed over and the new tag is still stored.
         COMPDATA.PipeTagRegister.ChangeTag(0, vdata, COMPDATA.ScenarioMgr.CurrentPathName, PipeIndex, 0)
         COMPDATA.ScenarioMgr.Scenario(COMPDATA.ScenarioMgr.CurrentNumber).ChangeScenarioJctPipe(2, 0, vdata, mvarName, 0)
         COMPDATA.ScenarioMgr.ChangeChildrenTags(2, COMPDATA.ScenarioMgr.CurrentPathName, 0, vdata, mvarName, 0)
         GraphicsChange = True
-        UpdateLabel(True)
         mvarNumber = vdata
+        UpdateLabel(True)
     End Sub
 
     Public Sub RemoveVertex(ByRef VertexNum As Integer)
@@ -120,15 +120,16 @@ Partial Class CPipe
         ' The vertex number must lie in 1 to npoints, and a two-point link is left as it is.
         If VertexNum <= 0 Or VertexNum > npoints Or npoints = 2 Then Exit Sub
         ' Entries above VertexNum move down one place. For example, with 4 points and vertex 2,
-        ' entry 3 goes to 2 and entry 4 goes to 3.
+        ' entry 3 goes to 2, entry 4 goes to 3 and point 4 is dropped.
         For i = VertexNum To npoints - 1
             Me(i) = Me(i + 1)
             mvarY(i) = mvarY(i + 1)
             mvarZ(i) = mvarZ(i + 1)
         Next i
-        ReDim Preserve mvarXactual(npoints)
-        ReDim Preserve mvarYactual(npoints)
-        ReDim Preserve mvarZactual(npoints)
+        CType(mGoPipe.RealLink, Northwoods.Go.GoStroke).RemovePoint(npoints - 1)
+        ReDim Preserve mvarXactual(npoints - 1)
+        ReDim Preserve mvarYactual(npoints - 1)
+        ReDim Preserve mvarZactual(npoints - 1)
     End Sub
 
     Public Sub ReverseFlow()

@@ -465,9 +465,9 @@ Partial Friend Class GraphDataForm
             Dim PumpDP1 As Single
 
             FHS = PumpConfig.RunoutFlow / Flow * PumpSpeed * GlobalMod.JctObj(JctIndex).JPump.ImpellerRatio
-            ' When the stored speed is not 1 it replaces PumpSpeed here, even when Show100Percent
+            ' When the stored speed is not 1 it replaces PumpSpeed here, unless Show100Percent
             ' set PumpSpeed to 1.
-            If GlobalMod.JctObj(JctIndex).JPump.Speed <> 1 Then
+            If GlobalMod.JctObj(JctIndex).JPump.Speed <> 1 And Not Show100Percent Then
                 FHS = PumpConfig.RunoutFlow / Flow * GlobalMod.JctObj(JctIndex).JPump.Speed * GlobalMod.JctObj(JctIndex).JPump.ImpellerRatio
             Else
                 FHS = PumpConfig.RunoutFlow / Flow * PumpSpeed * GlobalMod.JctObj(JctIndex).JPump.ImpellerRatio
@@ -526,6 +526,8 @@ Partial Friend Class GraphDataForm
             DrawSeries.Add(PDPCurve1)
 
         End If
+
+        On Error GoTo ErrHandler
 
         ' These pump edits change the live junction, and the copy in TheJunction undoes them
         ' afterwards.
@@ -649,6 +651,7 @@ Partial Friend Class GraphDataForm
         End If
 
         ' All done ...reset data as was done before
+        On Error GoTo 0
         FormGraphCancel.DisplayStatus("", True)
 
         With GlobalMod.JctObj(JctIndex)
@@ -714,6 +717,7 @@ Partial Friend Class GraphDataForm
         Return DrawSeries
 
 Quitloop:
+        On Error GoTo 0
         Status = "Please wait for data to be reset."
         FormGraphCancel.DisplayStatus("", True)
 

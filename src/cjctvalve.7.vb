@@ -260,14 +260,15 @@ Partial Friend Class CJctValve
                     InitialTime = COMPDATA.TransientControl.StartTimeSeconds * UNITS.GetConversionFactor(UNITS.UnitTypeEnum.unitTypeTime, "seconds", COMPDATA.ParameterData.PreferredUnits(UNITS.UnitTypeEnum.unitTypeTime))
                     ' The start-time note is added only for a nonzero simulation start that
                     ' differs from the transient's first X value.
-                    If InitialTime <> TransientData(0).XValue(0) And InitialTime <> 0 Then
+                    If InitialTime <> TransientData(0).XValue(1) And InitialTime <> 0 Then
 
-                        ErrorMessage = ErrorMessage & vbCrLf & "Note: The junction transient start time (" & TransientData(0).XValue(0).ToString & " " & COMPDATA.ParameterData.PreferredUnits(UNITS.UnitTypeEnum.unitTypeTime) & ") is different than simulation start time (" & InitialTime.ToString & " " & COMPDATA.ParameterData.PreferredUnits(UNITS.UnitTypeEnum.unitTypeTime) & ")."
+                        ErrorMessage = ErrorMessage & vbCrLf & "Note: The junction transient start time (" & TransientData(0).XValue(1).ToString & " " & COMPDATA.ParameterData.PreferredUnits(UNITS.UnitTypeEnum.unitTypeTime) & ") is different than simulation start time (" & InitialTime.ToString & " " & COMPDATA.ParameterData.PreferredUnits(UNITS.UnitTypeEnum.unitTypeTime) & ")."
                     End If
                 End If
             Else
-                'If repeat was chosen, the first and last values must be identical
-                If RepeatTransient(0) Then
+                'If repeat was chosen, the first and last values must be identical. When both sets
+                ' repeat and the first passes, the second is checked below.
+                If RepeatTransient(0) And Not (RepeatTransient(1) And AbsoluteTime >= 2 And NearRealNumbers(TransientData(0).YValue(1, 1), TransientData(0).YValue(TransientData(0).NumDataPoints, 1), 0.999)) Then
                     ' Data points are indexed from 1, so (1, 1) is the first Y value and
                     ' (NumDataPoints, 1) the last.
                     InitialValue2 = Me.TransientData(0).YValue(1, 1)

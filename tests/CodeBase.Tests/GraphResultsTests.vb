@@ -89,6 +89,24 @@ Public Class GraphResultsTests
             End Sub)
     End Sub
 
+    ' The gradeline page's All button with the profile page set to groups: the gradeline page's
+    ' own path type, a single path, decides, so both pipes in its list are checked.
+    <Fact>
+    Public Sub TheGradelineAllButtonFollowsTheGradelinePathType()
+        mSession.Run(
+            Sub()
+                mSession.OpenAndRun()
+                ToGraphResults()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .cmb_ProfilePathType.SelectedIndex = 1
+                    .tab_Specs.SelectedTabPage = .tab_Gradeline
+                    Assert.Equal(0, .cmb_GradelinePathType.SelectedIndex)
+                    .btn_GradelineSelectList_All.PerformClick()
+                    Assert.Equal(2, .chklst_GradelinePipes.CheckedItems.Count)
+                End With
+            End Sub)
+    End Sub
+
     ' Two gradeline parameters ticked and drawn, the Output tab and back: the same two come back
     ' ticked (by their values, 0 and 3), and Generate draws them again.
     <Fact>
@@ -107,6 +125,80 @@ Public Class GraphResultsTests
                     Assert.True(CBool(.Generate(True)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
                 End With
                 Assert.Equal(2, DrawnSeries().Count)
+            End Sub)
+    End Sub
+
+    ' A note put on the gradelines whose text holds a semicolon: the graph's format, written and read
+    ' back as the model file keeps it, gives the note its text again.
+    <Fact>
+    Public Sub ANoteWithASemicolonKeepsItsTextInTheGraphsFormat()
+        mSession.Run(
+            Sub()
+                mSession.OpenAndRun()
+                ToGraphResults()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_Gradeline
+                    .btn_GradelineSelectList_All.PerformClick()
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                End With
+                Dim Note = CodeBase.GlobalMod.FORMGraph.GRA_Data.Annotations.AddTextAnnotation("A0", "Peak; see J2")
+                Note.AnchorPoint = New DevExpress.XtraCharts.PaneAnchorPoint
+                Note.ShapePosition = New DevExpress.XtraCharts.RelativePosition
+                Dim Written As New CodeBase.CGraphSetFormat
+                Written.SetProperties(CodeBase.GlobalMod.FORMGraph)
+                Dim Read As New CodeBase.CGraphSetFormat
+                Read.SetProperties(Written.GetProperties())
+                Assert.Equal("Peak; see J2", Read.Annotations.Single().Text)
+            End Sub)
+    End Sub
+
+    ' The first gradeline hidden (as the plot lines dialog's Visible box does) and the data list
+    ' shown: the second line listed, once picked, is still the one picked when the list is built
+    ' again.
+    <Fact>
+    Public Sub TheLinePickedInTheDataListStaysPickedBehindAHiddenOne()
+        mSession.Run(
+            Sub()
+                mSession.OpenAndRun()
+                ToGraphResults()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_Gradeline
+                    .btn_GradelineSelectList_All.PerformClick()
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                End With
+                Dim Drawn = DrawnSeries()
+                Drawn(0).Visible = False
+                With CodeBase.GlobalMod.FORMGraph
+                    .tb_gr_ShowData.Checked = True
+                    .ShowDataPointData(True)
+                    Assert.Equal(2, .lstData.Nodes.Count)
+                    .lstData.SelectedNode = .lstData.Nodes(1)
+                    .ShowDataPointData(True)
+                    Assert.Same(Drawn(2), .lstData.SelectedNode.Tag)
+                End With
+            End Sub)
+    End Sub
+
+    ' The format menu's X axis and then its Y axis on the drawn gradelines: with auto scale on, as
+    ' a new graph has it, the scale panel shows each axis's own range.
+    <Fact>
+    Public Sub TheFormatMenuShowsTheRangeOfEachAxis()
+        mSession.Run(
+            Sub()
+                mSession.OpenAndRun()
+                ToGraphResults()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_Gradeline
+                    .btn_GradelineSelectList_All.PerformClick()
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                End With
+                With CodeBase.GlobalMod.FORMGraph
+                    .SetupFormatMenu(CodeBase.GraphForm.GraphAreaEnum.XAxis)
+                    Assert.True(.chkAutoScale.Checked)
+                    Assert.Equal(CStr(.GraphAxisX.WholeRange.MaxValue), .txtMax.Text)
+                    .SetupFormatMenu(CodeBase.GraphForm.GraphAreaEnum.YAxis)
+                    Assert.Equal(CStr(.GraphAxisY.WholeRange.MaxValue), .txtMax.Text)
+                End With
             End Sub)
     End Sub
 
@@ -188,6 +280,26 @@ Public Class GraphResultsTests
                     .tab_Specs.SelectedTabPage = .tab_SystemCurve
                     Assert.Equal({"Volumetric", "Head"}, {.cmb_SystemFlowType.Text, .cmb_SystemPressureType.Text})
                 End With
+            End Sub)
+    End Sub
+
+    ' A system curve at the reservoir of SimpleNetwork.psm over 100 to 1,200 gal/min, the end flow
+    ' typed with a thousands separator: the range is taken, and the curve ends at 1200 gal/min.
+    <Fact>
+    Public Sub ASystemCurveTakesAnEndFlowWithAThousandsSeparator()
+        mSession.Run(
+            Sub()
+                mSession.OpenAndRun()
+                ToGraphResults()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_SystemCurve
+                    .cmb_SystemJunctions.SelectedIndex = 0
+                    .txt_SystemFlowStart.Text = "100"
+                    .txt_SystemFlowEnd.Text = "1,200"
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                End With
+                Dim Curve As DevExpress.XtraCharts.Series = CodeBase.GlobalMod.FORMGraph.GRA_Data.Series(0)
+                Assert.Equal(1200.0, Curve.Points(Curve.Points.Count - 1).NumericalArgument, 0)
             End Sub)
     End Sub
 
