@@ -46,6 +46,7 @@ Partial Module OUTPUT
             index = InStr(TimeString_Renamed, "d", CompareMethod.Text)
             If index > 0 Then
                Days = CommonNumbers.CSingle(Left(TimeString_Renamed, index - 1), False, False)
+               TimeString_Renamed = RightX(TimeString_Renamed, index)
             End If
 
             'Decimal time format
@@ -218,6 +219,7 @@ Partial Module OUTPUT
          End Try
       End If
 
+      AppUnitsForm.Dispose()
       Return success
    End Function
 
