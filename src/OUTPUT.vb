@@ -652,10 +652,12 @@ Public Function CreateDefaultOutfileName(Optional ByRef EXT As String = "dat") A
             ' first create OUT filename, then create default names for each scenario output file paths.  PLUS active scenario T out file.
             Index = Len(ProjectPathName)
 
-' This scans backward for the extension dot, so ProjectPathName is expected to contain one. For
-' example, "C:\P\Net.prj" with EXT "dat" gives "C:\P\Net.dat".
+' This scans backward for the extension dot; if there is none, a numbered name is taken as in
+' batch mode. For example, "C:\P\Net.prj" with EXT "dat" gives "C:\P\Net.dat".
 Entry:
-            If Mid(ProjectPathName, Index, 1) <> "." Then
+            If Index < 1 Then
+                CreateDefaultOutfileName = GetAvailableOutputFilename(EXT)
+            ElseIf Mid(ProjectPathName, Index, 1) <> "." Then
                 Index = Index - 1
                 GoTo Entry
             Else
