@@ -183,7 +183,7 @@ Partial Module Optimization
                 End With 'end of pipe size range data
             End If 'end testing if records exist for given pipe size range
 
-            If OrigFileAppNum = GlobalMod.appNumbers.appNumberMercury And OrigFileVer <= 7 Then
+            If OrigFileAppNum = GlobalMod.appNumbers.appNumberMercury And OrigFileVer <= 7 And Not BailOut Then
                 With PipeSizeRange(NumberOfProjectPipeSizeRanges)
                     'Mercury model files version 7 or less...convert the material to
                     'the source database, type, and material
