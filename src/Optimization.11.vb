@@ -195,8 +195,8 @@ Partial Module Optimization
         End With
 
         ' Keeps a copy of the solver parameters as set up for the discrete search.
-        Array.Copy(IPRM, IPRMSaveDiscrete, 20) 'added on 04/21/04
-        Array.Copy(RPRM, RPRMSaveDiscrete, 20)
+        Array.Copy(IPRM, IPRMSaveDiscrete, 21) 'added on 04/21/04
+        Array.Copy(RPRM, RPRMSaveDiscrete, 21)
 
     End Sub
 
@@ -221,18 +221,13 @@ Partial Module Optimization
         NumPopulationGA = 50
 
         NumObjectives = 1
-        NumDesignVariables = 10
-        NumConstraints = 10
         NumObjectives = 2
 
-        ReDim DesignVariableLowerBound(NumDesignVariables)
-        ReDim DesignVariableUpperBound(NumDesignVariables)
         ReDim X_Ref(9)
         ReDim DiscreteSetArray(0)
         ReDim X_Generated(199)
 
         ReDim X_Objectives(39)
-        ReDim ConstraintValue(200)
 
         ReDim IWK_GA(1369)
         ReDim WK_GA(999)
