@@ -97,6 +97,7 @@ Partial Module Optimization
             ' OpenMode.Output replaces any existing file with this name.
             FileOpen(f, BuildFilePath("BigDotArgs.txt", 7, 0), OpenMode.Output)
         End If
+        Try
         If ToFile Then
             ' Each line is written as a name, a comma and then the value, so the file splits into
             ' two columns.
@@ -149,10 +150,12 @@ Partial Module Optimization
                 End If
             Next i
             PrintLine(f, "NRIWK = ," & CStr(NRIWK))
+            If DISCRT IsNot Nothing Then
             PrintLine(f, "DISCRT Bound = ," & CStr(UBound(DISCRT)))
             For i = 1 To UBound(DISCRT)
                 PrintLine(f, "DISCRT (" & ToSTR(i) & ") = ," & DISCRT(i))
             Next i
+            End If
             PrintLine(f, "IDISCR Bound = ," & CStr(UBound(IDISCR)))
             For i = 1 To UBound(IDISCR)
                 PrintLine(f, "IDISCR (" & ToSTR(i) & ") = ," & IDISCR(i))
@@ -186,14 +189,18 @@ Partial Module Optimization
 
                 End If
             Next i
+            If DISCRT IsNot Nothing Then
             For i = 1 To UBound(DISCRT)
 
             Next i
+            End If
             For i = 1 To UBound(IDISCR)
 
             Next i
         End If
-        FileClose(f)
+        Finally
+            If ToFile Then FileClose(f)
+        End Try
     End Sub
     Sub SetupDuctDiscreteSizes(ByRef PipeRangeName As String)
         Dim PipeSizeNumber As Integer
