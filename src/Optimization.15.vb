@@ -326,9 +326,9 @@ Partial Module Optimization
             Case -1 : GetGSCGoalInOutType = False 'Channel
             Case 0 'pipe
                 Select Case GoalIndex
-                    Case 0, 1, 2, 5, 6, 9, 10, 11, 12, 14, 16, 19
+                    Case 0, 1, 2, 5, 6, 9, 10, 11, 12, 14, 16, 18, 19, 22
                         GetGSCGoalInOutType = False
-                    Case 3, 4, 7, 8, 13, 15, 17, 18, 23, 24, 25
+                    Case 3, 4, 7, 8, 13, 15, 17, 20, 21, 23, 24, 25, 26, 27
                         GetGSCGoalInOutType = True
                     Case Else
                         WriteLog()
