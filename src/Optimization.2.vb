@@ -123,6 +123,7 @@ Partial Module Optimization
             .ShowData(0, 0, False)
         End With
         InfoDlg.ShowDialog()
+        InfoDlg.Dispose()
 Comp2:
 
     End Sub
