@@ -401,5 +401,6 @@ Partial Module Optimization
 
         End If
         System.Windows.Forms.Cursor.Current = OldCursor
+        InfoFrm.Dispose()
     End Function
 End Module
