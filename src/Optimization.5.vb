@@ -944,7 +944,7 @@ Partial Module Optimization
                 ' In engineering mode ResultCol stays -1 when no column matches, and the ResultCol
                 ' > 0 tests below then skip the unshown rows.
                 For j1 = 1 To number_of_cr_cols
-                    If output_param_id(j1) = CostTypeSet(1) Then
+                    If grid_col_type(j1) = CostTypeSet(1) Then
                         ResultCol = j1
                         Exit For
                     End If
