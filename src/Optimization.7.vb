@@ -13,7 +13,7 @@ Partial Module Optimization
     'integer variables for the pipe sizing.
 #End Region
 
-    Private Sub DesignVariableValueDiscreteCheck(ByVal CheckDV As Long, ByVal DVValue As Double, ByVal IsDiscrete As Boolean, ByVal NextHigherDiscreteValue As Double, ByVal NextLowerDiscreteValue As Double) 'Update the Arrays
+    Private Sub DesignVariableValueDiscreteCheck(ByVal CheckDV As Long, ByVal DVValue As Double, ByRef IsDiscrete As Boolean, ByRef NextHigherDiscreteValue As Double, ByRef NextLowerDiscreteValue As Double) 'Update the Arrays
         Dim i As Integer
         Dim TMPDiameter As Single
         Dim RangeIdx As Integer
@@ -636,11 +636,11 @@ Partial Module Optimization
     Public Function RecurringCostItem(ByRef InString As String) As Boolean
 
         ' The name must carry the recurring suffix, e.g. "Maintenance (R)". Any type other than
-        ' the four listed is logged and returns False.
+        ' the five listed is logged and returns False.
         Select Case GetObjectiveCostTypeFromName(InString, True)
             Case optobjCostTypeEnum.optobjCostTypeMaterial, optobjCostTypeEnum.optobjCostTypeInstallation
                 RecurringCostItem = False
-            Case optobjCostTypeEnum.optobjCostTypeMaintenance, optobjCostTypeEnum.optobjCostTypeOperation
+            Case optobjCostTypeEnum.optobjCostTypeMaintenance, optobjCostTypeEnum.optobjCostTypeOperation, optobjCostTypeEnum.optobjCostTypeDowntime
                 RecurringCostItem = True
             Case Else
                 WriteLog()
