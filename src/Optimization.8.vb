@@ -964,7 +964,7 @@ ErrSkip:
                 TempString = VB6.Format(ValueOut, "0.00")
             ElseIf SigFig < -2 Then
                 ' Exponential representation
-                TempString = VB6.Format(ValueOut, "Standard")
+                TempString = VB6.Format(ValueOut, "Scientific")
             Else
                 ' Use SigFig+2 decimal places
                 TempString = VB6.Format(ValueOut, "0." & New String("0"c, SigFig + 3))
