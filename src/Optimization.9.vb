@@ -271,7 +271,7 @@ Partial Module Optimization
 
                         ShiftArrayBase(GSAV, GSAV_Base0, True, 0)
 
-                        DOT003(LocalGetGradient, NumDesignVariables, objective, DesignVariableValue_Base0(0), DesignVariableLowerBound_Base0(0), DesignVariableUpperBound_Base0(0), IPRM(20), IWK_Base0(0), ConstraintValue_Base0(0), GSAV_Base0(0), RPRM(9), RPRM(10), IPRM(1), WK(1), WK(NumDesignVariables + 1), XSAV, NXFD, OBJS, DX1)
+                        DOT003(LocalGetGradient, NumDesignVariables, objective, DesignVariableValue_Base0(0), DesignVariableLowerBound_Base0(0), DesignVariableUpperBound_Base0(0), IPRM(20), IWK_Base0(0), ConstraintValue_Base0(0), GSAV_Base0(0), RPRM(9), RPRM(10), IPRM(1), WK_Base0(0), WK_Base0(NumDesignVariables), XSAV, NXFD, OBJS, DX1)
 
                         ShiftArrayBase(DesignVariableValue, DesignVariableValue_Base0, False, NumDesignVariables)
                         ShiftArrayBase(DesignVariableLowerBound, DesignVariableLowerBound_Base0, False, NumDesignVariables)
@@ -410,7 +410,7 @@ Partial Module Optimization
         DataString = ""
         ' Comma-separated list of discrete values starting at index 1.
         DataString = ToSTR(DISCRT(1))
-        For i = 2 To UBound(IDISCR)
+        For i = 2 To UBound(DISCRT)
             DataString = DataString & "," & DISCRT(i)
         Next
         GetDiscreteSizeArray = DataString
@@ -465,8 +465,8 @@ Partial Module Optimization
 
         NRXBND = NumDesignVariables + 1
         ' XBND is shared as rows of NumDesignVariables + 1. For 4 design variables there are 5
-        ' rows and 2000 columns. CInt rounds to the nearest value rather than truncating.
-        NCXBND = CInt(SIZE_XBND / NRXBND)
+        ' rows and 2000 columns. The column count is truncated so rows times columns stays within SIZE_XBND.
+        NCXBND = CInt(Fix(SIZE_XBND / NRXBND))
         ReDim XBND(SIZE_XBND)
 
         IFIL = 6
