@@ -171,7 +171,7 @@ Partial Module Optimization
     'Entry Point for DOT700 comes from the doc.def file in the compilation directory. These functions given are case sensitive
     Private Declare Sub DOT700 Lib "visualdoc.dll" Alias "_DOT700@12" (ByRef mystring As String)
 
-    Private Declare Sub DOT701 Lib "visualdoc.dll" Alias "_DOT701@4" ()
+    Private Declare Sub DOT701 Lib "visualdoc.dll" Alias "_DOT701@4" (Optional ByRef Param1 As Integer = 0)
 
     'DOC - Entry Point is given in DOCDEF
     Private Declare Sub DOC Lib "DOCDiscr.dll" Alias "_DOC@192" ( _
