@@ -512,10 +512,10 @@ Partial Module Optimization
             ElseIf Magnitude < -2 Then
                 ObjectiveText = Format(ObjectiveValue, "Standard")
             Else
-                ' Magnitude runs from -2 to 1 here, and the pattern gets Magnitude + 3 decimals.
-                ' 0.5 (Magnitude 1) uses "0.0000", 0.05 (Magnitude 0) uses "0.000", and 0.0005
-                ' (Magnitude -2) uses "0.0".
-                ObjectiveText = Format(ObjectiveValue, "0." & String.Empty.PadRight(Magnitude + 3, "0"c))
+                ' Magnitude runs from -2 to 1 here, and the pattern gets 3 - Magnitude decimals.
+                ' 0.5 (Magnitude 1) uses "0.00", 0.05 (Magnitude 0) uses "0.000", and 0.0005
+                ' (Magnitude -2) uses "0.00000".
+                ObjectiveText = Format(ObjectiveValue, "0." & String.Empty.PadRight(3 - Magnitude, "0"c))
             End If
         Else
             ' Zero lands here, because GetObjectiveValue returns 0 for empty, oversized or
