@@ -1126,8 +1126,8 @@ Partial Module PRIMARY
                 ToolIsEnabled = 1
 
             Case FORMMenus.TB_ARRANGE_SEGMENTPIPE_MANAGER.Name
-                '*** always enable
-                ToolIsEnabled = 1
+                '*** enable only in the Input window with exactly one pipe selected
+                If PrimaryWindowIndex = PositionENUM.PRIMARY__WINDOW_INPUT_INDEX And NumberSelectedPipes = 1 Then ToolIsEnabled = -1
 
             Case FORMMenus.tb_Arrange_ReverseDirection.Name
 
