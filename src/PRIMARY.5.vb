@@ -25,9 +25,9 @@ Partial Module PRIMARY
          With DirectCast(tsi.Owner, ContextMenuStrip)
             For i = 0 To .Items.Count - 1
                Try
-                  ' Non-button items such as separators make the cast throw and are skipped,
+                  ' Items that are neither menu items nor buttons, such as separators, make the cast throw and are skipped,
                   ' but they still count toward the returned index.
-                  If DirectCast(.Items(i), ToolStripButton).Checked Then
+                  If If(TypeOf .Items(i) Is ToolStripMenuItem, DirectCast(.Items(i), ToolStripMenuItem).Checked, DirectCast(.Items(i), ToolStripButton).Checked) Then
                      Return i
                   End If
                Catch ex As Exception
