@@ -341,7 +341,7 @@ Public Class PSIMStartupForm
     Private Sub ConvertTemperaturesInTextBox()
 
         'Converts default value to something readable when switching units
-        If OldUnits <> NewUnits Then
+        If OldUnits <> NewUnits AndAlso IsNumeric(TXT_O1_Temperature.Text) Then
             Select Case (NewUnits)
                 Case "deg. F"
                     ' Snap the display default back to 70 rather than converting, because 21 deg.
