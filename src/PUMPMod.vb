@@ -91,7 +91,7 @@ Module PUMPMod
             ' Example: r = 20 gives 0.8.
             CalcCHSolids = 1.0 - r / 100.0
         Else
-            CalcCHSolids = 1.0
+            CalcCHSolids = 0.0
         End If
 
     End Function
@@ -1553,7 +1553,7 @@ Module PUMPMod
 
         If ViscousFlow = 0.0 Then
             'if flow x is zero, the efficiency is 100%
-            GetCE = 1.0
+            GetCE = 100.0
         Else
 
             ' ViscousFlow must be positive here for the logarithm; zero is handled above.
