@@ -46,7 +46,7 @@ Friend Class PumpGraphForm
 		Dim xAxisMax As Single = LocalConfig.MaxGraphX * UNITS.GetConversionFactor(4, LocalPump.FlowUnits, COMPDATA.ParameterData.PreferredUnits(4))
 
 		' Each ReDim discards the previous array, so the array that remains has NumCurveFitConsts
-		' elements and is reused for the NPSH and efficiency constants.
+		' elements. It is sized again before the NPSH and efficiency constants are copied.
 		ReDim dataTypeArr(LocalConfig.NumEffCurveFitConsts - 1)
 		ReDim dataTypeArr(LocalConfig.NumNPSHCurveFitConsts - 1)
 		ReDim dataTypeArr(LocalConfig.NumCurveFitConsts - 1)
@@ -72,6 +72,7 @@ Friend Class PumpGraphForm
 
 			If LocalConfig.NPSHDataExists Then
 				If LocalConfig.NPSHCurveFitType = 1 Then 'Curve type fit
+					ReDim dataTypeArr(LocalConfig.NumNPSHCurveFitConsts - 1)
 					For i = 0 To LocalConfig.NumNPSHCurveFitConsts - 1
 						dataTypeArr(i) = LocalConfig.NPSHCurveFitConstant(i)
 					Next i
@@ -115,6 +116,7 @@ Friend Class PumpGraphForm
 
 			If LocalConfig.EfficiencyDataExists Then
 				If LocalConfig.EffCurveFitType = 1 Then 'Curve type fit
+					ReDim dataTypeArr(LocalConfig.NumEffCurveFitConsts - 1)
 					For i = 0 To LocalConfig.NumEffCurveFitConsts - 1
 						dataTypeArr(i) = LocalConfig.EffCurveFitConstant(i)
 					Next i
