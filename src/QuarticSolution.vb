@@ -93,7 +93,7 @@ Module QuarticSolution
                 ' CT1 is kept.
                 AO = AO1
                 CT = CT1
-                GoTo POLYROOT3
+                GoTo POLYROOT9
             POLYROOT9:
                 ' After a root converges on the deflated polynomial, this swap loads the
                 ' undeflated one into P so the same Newton loop polishes the root (TP = 1). The
@@ -189,8 +189,15 @@ Module QuarticSolution
                 If Z1 > Z Then Z = Z1
         End Select
         Y1 = Math.Sqrt(Z)
-        N1 = (M + Z - N / Y1) / 2
-        N2 = (M + Z + N / Y1) / 2
+        ' A biquadratic (N = 0) splits as (y^2 + N1)(y^2 + N2), N1 + N2 = M, N1 * N2 = Y, when real.
+        If N = 0 And M * M - 4 * Y >= 0 Then
+            Y1 = 0
+            N1 = (M - Math.Sqrt(M * M - 4 * Y)) / 2
+            N2 = (M + Math.Sqrt(M * M - 4 * Y)) / 2
+        Else
+            N1 = (M + Z - N / Y1) / 2
+            N2 = (M + Z + N / Y1) / 2
+        End If
         QUADRATIC(1, Y1, N1, X1, X2, N01)
         ' Z1 is reused here as the fourth root.
         QUADRATIC(1, -Y1, N2, X3, Z1, N02)
@@ -258,7 +265,7 @@ Module QuarticSolution
         ' A double root (discriminant 0) gives nroot = 0.
         If (discr > 0) Then
             ' Taking the sign of C2 avoids cancellation. X2 follows from X1 * X2 = C3 / C1.
-            tempdubl = -0.5 * (C2 + Math.Sign(C2) * Math.Sqrt(discr))
+            tempdubl = -0.5 * (C2 + If(C2 < 0, -1, 1) * Math.Sqrt(discr))
             X1 = tempdubl / C1
             X2 = C3 / tempdubl
             nroot = 2
