@@ -169,7 +169,8 @@ Imports AFTDiagramGlobal
             If Me.Selection.Count = 0 Then
                 Dim collection As Northwoods.Go.GoCollection
 
-                collection = Me.PickObjectsInRectangle(True, False, New RectangleF(evt.X - 4, evt.Y - 4, 8, 8), Northwoods.Go.GoPickInRectangleStyle.AnyIntersectsBounds, Nothing, 1)
+                Dim docPoint As PointF = Me.ConvertViewToDoc(evt.Location)
+                collection = Me.PickObjectsInRectangle(True, False, New RectangleF(docPoint.X - 4, docPoint.Y - 4, 8, 8), Northwoods.Go.GoPickInRectangleStyle.AnyIntersectsBounds, Nothing, 1)
                 If collection.Count > 0 Then
                     Me.Selection.Add(collection.First)
                 End If
@@ -669,8 +670,8 @@ Imports AFTDiagramGlobal
 
         Dim rect1 As New RectangleF(xRect, yRect, width, height)
         Dim rect As RectangleF = RENVEVIABoundsAll
-        For mY = size To rect.Width Step size
-            For mX = size To rect.Height Step size
+        For mY = size To rect.Height Step size
+            For mX = size To rect.Width Step size
                 rect1.X = mX + startpoint.X
                 rect1.Y = mY + startpoint.Y
 
@@ -909,6 +910,7 @@ Imports AFTDiagramGlobal
     End Function
 
     Protected Overrides Sub OnResize(ByVal e As System.EventArgs)
+        MyBase.OnResize(e)
     End Sub
 
     ''' <summary>
@@ -970,6 +972,7 @@ Imports AFTDiagramGlobal
             ' slice start. Lowering c makes the loop test the next column again against the new
             ' slice. Later slices also lose the width of column 0.
             If g.ColumnCollection(c).Left - g.ColumnCollection(cStart).Left >= DivisionWidth Then
+                If c - 1 = cStart Then c = c + 1
                 ColumnCoord.Add(New Point(cStart, c - 2))
                 cStart = c - 1
                 c = c - 1
@@ -1135,7 +1138,7 @@ Imports AFTDiagramGlobal
                         If fitX > (e.MarginBounds.Width - RENVEVIACustomPagePadding) Then
                             fitX = e.MarginBounds.Width - RENVEVIACustomPagePadding
                         End If
-                        e.Graphics.DrawImage(img, nextHeight.X, nextHeight.Y, img.Width, img.Height)
+                        e.Graphics.DrawImage(img, nextHeight.X, nextHeight.Y, fitX, img.Height)
 
                         nextHeight.Y += img.Height + RENVEVIACustomItemPadding
                         FirstPage = False
