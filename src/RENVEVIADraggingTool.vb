@@ -58,7 +58,7 @@ Public Class RENVEVIADraggingTool
         ' Labels are dropped only when other items are also selected, so a lone label can still be
         ' dragged.
         If Me.Selection.Count > 1 Then
-            For Each o As GoObject In Me.Selection
+            For Each o As GoObject In Me.Selection.ToArray()
                 'only remove the label if there is more then one item selected
                 If TypeOf o Is AFTDiagramLabel Then
                     Me.Selection.Remove(o)
