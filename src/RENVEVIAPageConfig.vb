@@ -337,6 +337,7 @@ Class RENVEVIAPageConfig
 
         result.ExportAs = ExportAs
         result.PaperKind = PaperKind
+        result.Filename = Filename
         Return result
     End Function
 
@@ -415,6 +416,7 @@ Class RENVEVIAPageConfig
 
 
         End Select
+        pn.Dispose()
 
     End Sub
 
@@ -493,6 +495,7 @@ Class RENVEVIAPageConfig
                 s = BoxMiddleText
         End Select
         e.DrawString(s, BoxFont, Brushes.Black, rt2, sf)
+        sf.Dispose()
 
         If Image Is Nothing Then
         ElseIf StretchImage Then
