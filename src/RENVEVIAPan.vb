@@ -14,9 +14,10 @@ Public Class RENVEVIAPan
     Public Overrides Sub [Stop]()
     End Sub
     Public Overrides Sub DoMouseUp()
-        ' Mouse up only clears the diagram's scrolling flag. The view must be an RENVEVIADiagram
+        ' Mouse up clears the diagram's scrolling flag and ends the tool. The view must be an RENVEVIADiagram
         ' for the cast to succeed.
         CType(View, RENVEVIADiagram).Scrolling = False
+        StopTool()
 
     End Sub
 End Class
