@@ -82,7 +82,7 @@ Friend Class CGraphScenario
         Dim pA(), sA() As String
         If st.Trim = "" Then Exit Sub
         Try
-            pA = st.Split(";")
+            pA = st.Split(New Char() {";"c}, 2)
         Catch
 
         End Try
