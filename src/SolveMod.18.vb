@@ -1274,7 +1274,11 @@ Partial Module SolveMod
                             Else
                                 PressAmbient = 0
                             End If
-                            TempArray(i) = ConvertPressure(CType(TempValue, Single), "", Units, PressAmbient)
+                            If ConvertUnits Then
+                                TempArray(i) = ConvertPressure(CType(TempValue, Single), "", Units, PressAmbient)
+                            Else
+                                TempArray(i) = TempValue
+                            End If
                         Else
                             ' special flow code (such as 'NO FLOW'); leave as is
                             TempArray(i) = TempValue
