@@ -409,10 +409,9 @@ Partial Module SolveMod
                             ' plus its surface gauge pressure expressed as head.
                             dSumOfHeightAverage = dSumOfHeightAverage + JctObj(JctIndex).JTank.LiquidElevationFt(LiqLevelEnum.LiqLevelInitial) + (JctObj(JctIndex).OutputPressureStag - PresAtm) * PToH(PipeIndex, G)
 
+                            NumPressureSolverJcts = NumPressureSolverJcts + 1
                         End If
                     End With
-
-                    NumPressureSolverJcts = NumPressureSolverJcts + 1
 
                 Case JctTypeEnum.jcttypeInsulation
                     Exit Select
@@ -699,7 +698,7 @@ Partial Module SolveMod
                                         End If
                                     ElseIf (.InitialFlowType = PipeFlowTypeEnum.Velocity) Then
                                         dTemp = .rho * Convert_to_FPS(.InitialFlowUnits) * .InitialFlow * (.Area(diaChangeEnum.diaSolverReduced))
-                                        If dTemp > dFlow Then
+                                        If Abs(dTemp) > dFlow Then
                                             dFlow = dTemp
                                         End If
                                     End If
