@@ -26,6 +26,7 @@ Partial Module SolveMod
         Dim OutColIndex() As Integer
         Dim PipeNums(MaxPipeIndex) As Integer
         Dim PipeNumText(MaxPipeIndex) As String
+        Dim ShownPipeIndex(MaxPipeIndex) As Integer
         Dim ClosedLegRowIndices() As Integer
         Dim i, j, k, m As Integer
         Dim NumPipes, NumClosedPipeRows As Integer
@@ -68,6 +69,7 @@ Partial Module SolveMod
             If PipeObj(k).ShowInOutput Then
                 NumPipes = NumPipes + 1
                 PipeNums(NumPipes) = PipeObj(k).Number
+                ShownPipeIndex(NumPipes) = k
                 PipeNumText(NumPipes) = Format$(PipeNums(NumPipes), "###0")
                 If PipeObj(k).SpecialConditionSolver = SpecialConnectionEnum.speccondEndClosed Then
                     ' Pipes with a closed end get the closed junction symbol in front of their
@@ -214,7 +216,7 @@ Partial Module SolveMod
             For i = 1 To NumPipes - 1
                 .AddItem(PipeNumText(i) & vbTab & VarUnits(i))
                 .InitCellDataStructForRow(i)
-                .RowData(i) = PipeIndexFromRow(i)
+                .RowData(i) = ShownPipeIndex(i)
             Next i
             'add column headers
             For i = 1 To NumOutCols
@@ -299,6 +301,7 @@ Partial Module SolveMod
             .Col = -1
             .TopRow = 1
             .LeftCol = 1
+            .Visible = True
         End With
     End Sub
 
