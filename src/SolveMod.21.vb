@@ -351,7 +351,7 @@ Partial Module SolveMod
                     rho = Rhoarr(PipeIndex)
                 End If
 
-                If Abs(Flow) > MaxFlowInto Then
+                If (FlowType = 0 And Abs(Flow) / rho > MaxFlowInto) Or (FlowType <> 0 And Abs(Flow) > MaxFlowInto) Then
                     ' FlowType 0 returns a volume flow, found as the absolute flow divided by the
                     ' pipe density. Other values return the absolute flow unchanged.
                     If FlowType = 0 Then
@@ -569,6 +569,7 @@ Partial Module SolveMod
                             Height = Height * PipeObj(PipeIndex).rho
                         End If
 Escape1:
+                        MaxPumpMDot = Height
                     Else
                         MaxPumpMDot = 0
                     End If
