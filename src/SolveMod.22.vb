@@ -49,7 +49,7 @@ Partial Module SolveMod
             If FilePrint Then PrintLine(FNum, " ")
             For LegNum = 1 To NumSolverLegObjs
                 If FilePrint Then Print(FNum, "Leg=" & LegNum & ", Junctions: ")
-                If FilePrint Then PrintLine(FNum, JctObj(SolverLegObj(LegNum).FirstJctIndex).Number & JctObj(SolverLegObj(LegNum).LastJctIndex).Number)
+                If FilePrint Then PrintLine(FNum, JctObj(SolverLegObj(LegNum).FirstJctIndex).Number & ", " & JctObj(SolverLegObj(LegNum).LastJctIndex).Number)
             Next
             If FilePrint Then PrintLine(FNum, " ")
             For JctIndex = 1 To MaxJctIndex
@@ -259,6 +259,10 @@ Partial Module SolveMod
         XferSolutionVars(pipeinleg, True, True, False, 0)
 
         GetPumpDischargePressure = PipeObj(pipein).OutputPressureStag(1)
+        If ReturnStaticPressure = True Then
+            Dim mdot As Double = PipeObj(pipein).OutputFlowPipe
+            GetPumpDischargePressure -= DynPressureInPipe_Fathom(mdot, pipein)
+        End If
     End Function
 
     '************************************************************************************************
