@@ -200,7 +200,7 @@ Partial Module SolveMod
                     ' ft of head more than the source end, and a higher target end gets less.
                     PipeObj(pipeindex).OutputPressureStag(TargetEndOfPipe) = (PipeObj(pipeindex).OutputPressureStag(SourceEndOfPipe)) + _
                         HToP(pipeindex, G, True, 1) * (PipeObj(pipeindex).PipeElevationFeet(SourceEndOfPipe) - PipeObj(pipeindex).PipeElevationFeet(TargetEndOfPipe))
-                    If SourceEndOfPipe = 2 Then
+                    If TargetEndOfPipe = 2 Then
                         JctObj(NextJctIndex).OutputPressureStag = PipeObj(pipeindex).OutputPressureStag(TargetEndOfPipe)
                     Else
                         JctObj(NextJctIndex).OutputPressureStag = PipeObj(pipeindex).OutputPressureStag(TargetEndOfPipe) - _
@@ -438,7 +438,7 @@ Partial Module SolveMod
                         If SourceEndOfPipe = 1 Then
                             PipeObj(pipeindex).OutputPressureStag(SourceEndOfPipe) = StartPressure + PressureDiff - DP_JctHydro(BackwardsFromJctIndex)
                         Else
-                            PipeObj(pipeindex).OutputPressureStag(SourceEndOfPipe) = StartPressure - PressureDiff
+                            PipeObj(pipeindex).OutputPressureStag(SourceEndOfPipe) = StartPressure + PressureDiff
                         End If
 
                 End Select
