@@ -106,7 +106,6 @@ Partial Module SolveMod
                     Select Case SolverMethod
                         Case 0
                             GaussElimStandard(DF, f, NEQNS)
-                            GaussElimStandard(DF, f, NEQNS)
                         Case 2
                             LUD(DF, f, NEQNS)
                         Case 1
@@ -362,7 +361,7 @@ SPdoneIteratingFlow:
         Loop Until IterateToConvertSpecialJcts
 
         ' TotIteration covers only the last rerun of the outer Do, not the total over reruns.
-        If TotIteration >= maxIter Then
+        If TotIteration > maxIter AndAlso Not (PConvergenceFlag And QConvergenceFlag And FlowSolvedFlag And PressureSolvedFlag) Then
             If CBool(RunSolverFlag = runsolverEnum.runsolverGraph Or (FORMMDI.gscAccess = gscAccessEnum.gscAccessUse And TotalOptimizationCalls > 0) Or CurrentOptimizationStatus >= 1) Then
                 ErrorFlag = True ' solver was run from a graphic cell, termination was caused by a the user (ErrorFlag = true)
             Else
