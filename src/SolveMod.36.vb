@@ -16,7 +16,7 @@ Partial Module SolveMod
         Dim LossValue As Single
         Dim TVP As Single
         Dim BVP As Single
-        Dim DT As Single, D2PI As Single
+        Dim DT As Single = 1, D2PI As Single = 1
         'changed to user defined since it won't work with zero splits
         Dim MinF1 As Single
         ' Any user value outside 0 to 0.1 falls back to 0.001. The 0.1 ceiling keeps MinF1 below 1
