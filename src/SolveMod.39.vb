@@ -29,7 +29,7 @@ Partial Module SolveMod
 		Dim Node As Integer
 		Dim tb As Single
 
-        bWriteHeader = True
+        bWriteHeader = False
 
         ' When VariableProperties is 2 or less, the whole check is skipped if fluid 1 has no vapor
         ' data.
