@@ -128,7 +128,11 @@ Partial Module SolveMod
 							TempArray(i) = TempConvFact * PipeObj(PipeIndex).OutputFlowPipe / PipeObj(PipeIndex).rho
 						End If
 					Else
-						TempArray(i) = TempConvFact * AbsPressure
+						If AbsPressure > GetSpecialOutputFlags(0, True) Then
+							TempArray(i) = TempConvFact * AbsPressure
+						Else
+							TempArray(i) = AbsPressure
+						End If
 					End If
 				Next 
 				
@@ -146,7 +150,11 @@ Partial Module SolveMod
 							TempArray(i) = TempConvFact * PipeObj(PipeIndex).OutputFlowPipe
 						End If
 					Else
-						TempArray(i) = TempConvFact * AbsPressure
+						If AbsPressure > GetSpecialOutputFlags(0, True) Then
+							TempArray(i) = TempConvFact * AbsPressure
+						Else
+							TempArray(i) = AbsPressure
+						End If
 					End If
 				Next 
 				
@@ -809,7 +817,11 @@ Partial Module SolveMod
 							
 						End If
 					Else
-						TempArray(i) = TempConvFact * AbsPressure
+						If AbsPressure > GetSpecialOutputFlags(0, True) Then
+							TempArray(i) = TempConvFact * AbsPressure
+						Else
+							TempArray(i) = AbsPressure
+						End If
 					End If
 				Next 
 				
