@@ -204,10 +204,10 @@ Partial Module SolveMod
                                         ' tested and TimeText ends up holding the last step that
                                         ' exceeded runout.
                                         For k = 0 To COMPDATA.TransientControl.TotalTimeSteps Step COMPDATA.TransientControl.Frequency
-                                            RunoutSpeed = PumpSpeed(1, k)
-                                            RunoutFlow = GetRunoutFlow(i, RunoutSpeed)
+                                            RunoutFlow = GetRunoutFlow(i, CSng(PumpSpeed(1, k)))
                                             If PumpMassFlow(1, k) > RunoutFlow Then
                                                 Pass = False
+                                                RunoutSpeed = CSng(PumpSpeed(1, k))
                                                 TimeText = GlobalMod.FORMOutput.CurrentTimeText(k, False)
                                             End If
                                         Next k
@@ -217,7 +217,7 @@ Partial Module SolveMod
                                     ' The runout value in the message is rebuilt as RunoutFlow x
                                     ' speed x ImpellerRatio. For example, 500 x 0.9 x 1.0 gives
                                     ' 450. In a transient run the speed is the one from the last
-                                    ' sampled step, not necessarily the step that exceeded runout.
+                                    ' sampled step that exceeded runout.
                                     RunoutFlow = .RunoutFlow * RunoutSpeed * GlobalMod.JctObj(i).JPump.ImpellerRatio
                                     Hold = "***" & GlobalMod.LanguageObj.GetLangString(GlobalMod.LangGroupEnum.langgroupGENERAL, "WARNING", "", "", "", "") & "*** " & GlobalMod.LanguageObj.GetLangString(GlobalMod.LangGroupEnum.langgroupPUMP_INFO, "Junction xxxx Exceeded Runout Flow Rate of yyyy", GlobalMod.JctObj(i).NumberAndName(False, 1, True), FormattedNumber(RunoutFlow, RunoutFlow, RunoutFlow, COMPDATA.OutputData.Digits) & " " & .RunoutFlowUnits, "", "")
                                     If GlobalMod.FORMMDI.AnalysisType = GlobalMod.analysisTypeEnum.analysisTypeTransientXTS Then
