@@ -444,6 +444,7 @@ Partial Module SolveMod
 			Else
 				PressNotDefinedForm.ShowDialog()
 			End If
+			PressNotDefinedForm.Dispose()
 		End If
 	End Function
 
