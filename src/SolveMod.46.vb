@@ -169,6 +169,7 @@ Partial Module SolveMod
             'absolute pressure used due to vacuum pressures
             If SolutionData.FlowType <> FlowTypeLiquid Then
                 If PipeObj(PpIndex).OutputFlowPipe <> 0 Then SumOfAbsPipeFlows = SumOfAbsPipeFlows + AbsFlowTolerance
+                ExtraFlow = ExtraFlow + FlowTolerance * Abs(PipeObj(PpIndex).OutputFlowPipe)
             Else
                 SumOfAbsPipeFlows = SumOfAbsPipeFlows + FlowTolerance * Abs(PipeObj(PpIndex).OutputFlowPipe)
             End If
@@ -200,6 +201,7 @@ Partial Module SolveMod
         'add one absolute flow due to CV?
         If SolutionData.FlowType <> FlowTypeLiquid Then
             If SoleFlowFromNonIsentropicCV <> 0 Then SumOfAbsPipeFlows = SumOfAbsPipeFlows + AbsFlowTolerance
+            ExtraFlow = ExtraFlow + FlowTolerance * Abs(SoleFlowFromNonIsentropicCV)
         Else
             SumOfAbsPipeFlows = SumOfAbsPipeFlows + FlowTolerance * Abs(SoleFlowFromNonIsentropicCV)
         End If
@@ -220,7 +222,7 @@ Partial Module SolveMod
             Case FlowTypeStandardVolume
                 If AbsFlowDiff > SumOfAbsPipeFlows Then FlowImblnc = NetFlowIntoJunction(JctIndex, FlowType)
             Case FlowTypeLiquid
-                If AbsFlowDiff > ExtraFlow Then FlowImblnc = NetFlowIntoJunction(JctIndex, FlowType)
+                If AbsFlowDiff > SumOfAbsPipeFlows Then FlowImblnc = NetFlowIntoJunction(JctIndex, FlowType)
             Case FlowTypeStandardMass
                 If AbsFlowDiff > SumOfAbsPipeFlows And AbsFlowDiff > ExtraFlow Then FlowImblnc = NetFlowIntoJunction(JctIndex, FlowType)
             Case FlowTypeActualMass
