@@ -23,6 +23,7 @@ Partial Module SolveMod
         Dim RawValue, DP, JLoss As Double
         Dim Cv, Kv, Kfact As Single
         Dim PAmbient As Single
+        Dim JctElev As Single
         Dim OrificeArea As Single
 
         ' Steady and waterhammer-transient runs hold one solution, so the step is forced here. It
@@ -326,10 +327,11 @@ Partial Module SolveMod
                                         RawJctIndex = RowValveIndex(count)
                                     End If
                                     If count1 = 1 Then
-                                        GetJctIndexOrValueFromOutFile(Index, RawJctIndex, OutputTypeEnum.JctA_Elevation, TimeStep, UseOutputFile, JIndex, PAmbient)
+                                        GetJctIndexOrValueFromOutFile(Index, RawJctIndex, OutputTypeEnum.JctA_Elevation, TimeStep, UseOutputFile, JIndex, JctElev)
                                     Else
-                                        GetJctIndexOrValueFromOutFile(0, RawJctIndex, OutputTypeEnum.JctB_Elevation, TimeStep, UseOutputFile, JIndex, PAmbient)
+                                        GetJctIndexOrValueFromOutFile(0, RawJctIndex, OutputTypeEnum.JctB_Elevation, TimeStep, UseOutputFile, JIndex, JctElev)
                                     End If
+                                    PAmbient = GetPAmbientAt(GlobalMod.PressureAmbientLocationEnum.UseElevation, 0, 0, JctElev, 0)
                                 Else
                                     PAmbient = 0
                                 End If
@@ -622,6 +624,7 @@ Partial Module SolveMod
                                         TempArray(count) = JctObj(JIndex).JValve.GetOpenPctFromCV(Cv)
                                     Else
                                         Kv = Solver3.Kv_From_K_Fathom(RawJctIndex, Kfact, GlobalMod.diaChangeEnum.diaSolverReduced)
+                                        Cv = Solver3.Cv_From_K_Fathom(RawJctIndex, Kfact, GlobalMod.diaChangeEnum.diaSolverReduced)
                                         TempArray(count) = JctObj(JIndex).JValve.GetOpenPctFromCV(Kv)
                                     End If
                                     If Cv < 0 Then
