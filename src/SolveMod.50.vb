@@ -64,13 +64,15 @@ Partial Module SolveMod
                         .Items.Add(TextString2)
                         FORMOutput.LST_GeneralWarnings.Items.Add(TextString2)
                     End If
-                    ' This runs after the error block, so level 3 here replaces a level 4 set
-                    ' above. This warning goes only to the warnings list, not the general output.
+                    ' This runs after the error block; level 3 is set only when no solver error
+                    ' set level 4 above. This warning goes only to the warnings list, not the general output.
                     If UserStopGA = True Then
                         TextString2 = "***" & LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, "WARNING", "", "", "", "") & "*** " & LanguageObj.GetLangString(LangGroupEnum.langgroupSOLUTION_INFO, _
                                     "User prematurely terminated automated sizing. Results may not represent the best possible sizing solution.", "", "", "", "")
                         FORMOutput.LST_GeneralWarnings.Items.Add(TextString2)
-                        FORMOutput.WarningLevel = 3
+                        If SolverError = SolverErrorEnum.NO_ERRORS Then
+                            FORMOutput.WarningLevel = 3
+                        End If
                     End If
 
                     ' A blank line separates the header block from the run statistics.
