@@ -517,7 +517,7 @@ Partial Module SolveMod
         Dim OpenPct As Single
         Dim JctList(1) As Integer
         ReDim OutputVals(1)
-        BlankLineAdded = True
+        BlankLineAdded = False
         Dim Msg, TimeStr As String
         Dim InRange As Boolean
         Dim TimeData(,) As Double
