@@ -75,7 +75,7 @@ Partial Module SolveMod
         Dim MinPTime As String
         Dim AllPressures() As Double
         Dim FirstJct As Boolean
-        Dim IsInformationShown As Boolean = True
+        Dim IsInformationShown As Boolean = False
         FirstJct = True
         Dim JctIndex As Integer
         Dim Pres As Single
