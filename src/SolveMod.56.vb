@@ -41,6 +41,7 @@ Partial Module SolveMod
         Dim MergedResultsObj = FreeFile()
         ' Opened shared, so another process can still hold results.dat open while it is read.
         FileOpen(MergedResultsObj, OutputFileName, OpenMode.Input, OpenAccess.Default, OpenShare.Shared)
+        Try
 
         'Legs
         Dim LineRead As String
@@ -101,8 +102,10 @@ Partial Module SolveMod
             TempJctObj.rho = CDouble(LineRead, False, False)
             TempJctObj = Nothing
         Next JctIndex
+        Finally
         'Close output file
         FileClose(MergedResultsObj)
+        End Try
     End Sub
 
     Private Sub DbgPrintOutput()
