@@ -422,10 +422,10 @@ Partial Module SolveMod
                             End If
                         ElseIf JctObj(JctIndex).PipeIndex(2) = LegPipeNum And JctObj(JctIndex).NumberOfPipes = 2 Then
                             ' Crossing a two-pipe junction applies its DP_JctHydro.
-                            JctObj(JctIndex).OutputPressureStag = PipeObj(LegPipeNum).OutputPressureStag(FirstI) + DP_JctHydro(JctIndex)
+                            JctObj(JctIndex).OutputPressureStag = PipeObj(LegPipeNum).OutputPressureStag(FirstI) - DP_JctHydro(JctIndex)
                             SetPressureLoc = JctObj(JctIndex).OutputPressureStag
                         Else
-                            JctObj(JctIndex).OutputPressureStag = PipeObj(LegPipeNum).OutputPressureStag(SecondI) - HToP(LegPipeNum, G, True, False) * (JctObj(JctIndex).PipeElevationFeet(PipeObj(LegPipeNum).Number) - JctObj(JctIndex).JctElevation(1))
+                            JctObj(JctIndex).OutputPressureStag = PipeObj(LegPipeNum).OutputPressureStag(FirstI) + HToP(LegPipeNum, G, True, False) * (JctObj(JctIndex).PipeElevationFeet(PipeObj(LegPipeNum).Number) - JctObj(JctIndex).JctElevation(1))
                             SetPressureLoc = JctObj(JctIndex).OutputPressureStag
                         End If
                         JctObj(JctIndex).SolutionStatus = 0
