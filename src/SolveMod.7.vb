@@ -309,7 +309,7 @@ Partial Module SolveMod
                                         ' Most often this will come about because the inlet choice
                                         ' is greater than "hIn" and that end can often be the outlet,
                                         ' being that flow can switch direction.
-                                        OutValue = -OutValue
+                                        OutValue = Math.Abs(OutValue)
                                     Else
                                         ' Transient results don't match.
                                         OutValue = GetSpecialOutputFlags(3, False)
