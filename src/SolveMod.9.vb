@@ -148,7 +148,9 @@ Partial Module SolveMod
                 Next Row
 
             Case pumpsumOutputEnum.pumpsumSteadyCurveType
-                TempStrArray(Row) = GetSpecialOutputTextNA()
+                For Row = Startz To Stopz
+                    TempStrArray(Row) = GetSpecialOutputTextNA()
+                Next Row
             Case Else
                 For Row = Startz To Stopz
                     TempStrArray(Row) = GetSpecialOutputTextNA()
@@ -444,9 +446,8 @@ Partial Module SolveMod
             NewOutFileFullPath = BuildFilePath(NewOutfile, ComponentType.Pump, 0)
             FileCopy(OldOutFileNameFullPath, NewOutFileFullPath)
             If KillOldFile Then Kill(OldOutFileNameFullPath)
+            RenameOutFile = NewOutfile
         End If
-
-        RenameOutFile = NewOutfile
 
     End Function
 
