@@ -332,7 +332,7 @@ Friend Class StartForm
         End Try
 
         ' This runs after the Try block, including when an exception was caught and shown.
-        FORMMDI.SetAppEnabled(True)
+        If FORMMDI IsNot Nothing Then FORMMDI.SetAppEnabled(True)
 
         Exit Sub
 
