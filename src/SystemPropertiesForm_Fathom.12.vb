@@ -724,7 +724,6 @@ Partial Friend Class SystemPropertiesForm_Fathom
                         End If
                     End If
             End Select
-            TXT_ViscModelValue_n.Text = ToSTR(dblConvertedNum)
         End If
 
         ' Records the units now shown so the next change converts from them.
