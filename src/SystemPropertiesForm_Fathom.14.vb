@@ -385,6 +385,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 			' The table is copied back only when the dialog returns OK.
 			myDialog.XferGridRawData(mvarLocalPAmbientTable, 1, -1)
 		End If
+		myDialog.Dispose()
 	End Sub
 
 	Private Sub BTN_ATKFInfo_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles BTN_ATKFInfo.Click
