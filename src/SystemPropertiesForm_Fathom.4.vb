@@ -592,6 +592,7 @@ Form_Error:
 		If dialog_return = System.Windows.Forms.DialogResult.OK Then
 			DialogObj.XferGridRawData(COMPDATA.SystemData.VariableGTable, 1, 1)
 		End If
+		DialogObj.Dispose()
 
 
 	End Sub
