@@ -147,9 +147,11 @@ Partial Friend Class SystemPropertiesForm_Fathom
                     Density = Density * UNITS.Convert_To_lbm_ft3(UserDensityUnits) / UNITS.Convert_To_lbm_ft3(.Text)
                     TXT_PureFluidDensity.Text = ToSTR(Density)
                     'Convert SLurry Density if present
-                    Density = CSingle(TXT_SlurryDensity.Text, False, False)
-                    Density = Density * UNITS.Convert_To_lbm_ft3(UserDensityUnits) / UNITS.Convert_To_lbm_ft3(.Text)
-                    TXT_SlurryDensity.Text = ToSTR(Density)
+                    If Len(TXT_SlurryDensity.Text) > 0 Then
+                        Density = CSingle(TXT_SlurryDensity.Text, False, False)
+                        Density = Density * UNITS.Convert_To_lbm_ft3(UserDensityUnits) / UNITS.Convert_To_lbm_ft3(.Text)
+                        TXT_SlurryDensity.Text = ToSTR(Density)
+                    End If
                 End If
             End If
 
