@@ -564,9 +564,9 @@ End Sub
         Dim response As MsgBoxResult
         Dim mystr As String
         Dim NodeIndex As Integer
-        NodeIndex = TVW_ProjectFluids.SelectedNode.Index
+        If TVW_ProjectFluids.SelectedNode IsNot Nothing Then NodeIndex = TVW_ProjectFluids.SelectedNode.Index
 
-        If Err.Number > 0 Then
+        If Err.Number > 0 Or TVW_ProjectFluids.SelectedNode Is Nothing Then
             mystr = "No fluid is selected. Cannot remove."
             MsgBox(mystr, MsgBoxStyle.OkOnly + MsgBoxStyle.Information, AFTAppName)
             Exit Sub
