@@ -425,7 +425,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
             ' Empty or "None" names are shown as "User Specified". This writes the new names back
             ' to CurrentFluidObj.
             ElseIf .FluidType = UNSPECIFIEDTYPE Then
-                If Len(.FluidName) = 0 Or .FluidNameAlias = "None" Then
+                If Len(.FluidName) = 0 Or .FluidName = "None" Then
                     .FluidName = "User Specified"
                 End If
                 If Len(.FluidNameAlias) = 0 Or .FluidNameAlias = "None" Then
@@ -565,6 +565,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                         'but now since an error message will be displayed if the units do not
                         'exist as in English X2, I had to add this check.
                         LocalNSLCurveType = viscModelConsts.viscPowerLaw
+                        ReturnCode = False
 
                         ' K is shown only when its saved units exist and are accepted by the units
                         ' combo.
