@@ -350,10 +350,10 @@ Partial Friend Class SystemPropertiesForm_Fathom
                         lstData = New System.Windows.Forms.ListViewItem
                         lstData.Text = crdItem.FluidName
                         lstData.Tag = crdItem.DBSourceNum
-                        ' Count - 1 is used because the placeholder already sits at index 0. With
+                        ' Count is used as is because the placeholder already sits at index 0. With
                         ' one placeholder in the list, the first type-5 fluid gets "n1", the next
                         ' "n2", and so on. The placeholder alone keeps "n0".
-                        lstData.Tag = "n" & ToSTR(LocalListView.Items.Count - 1)
+                        lstData.Tag = "n" & ToSTR(LocalListView.Items.Count)
                         LocalListView.Items.Add(lstData)
                     End If
 
