@@ -34,7 +34,9 @@ Partial Friend Class SystemPropertiesForm_Fathom
 		Select Case CInt(GetOption(_FRM_TabFolder_0, -1))
 			Case 1
 				CustomName = TVW_ProjectFluids.Nodes(0).Text
+				Dim AlternateAliasName As String = CurrentFluidObj.FluidNameAlias
 				Call SetUpCustomFluidData(CustomName, CurrentFluidObj, 0, FoundAt)
+				CurrentFluidObj.FluidNameAlias = AlternateAliasName
 				' Only type 0 is a temperature and gets a unit conversion. Types 1 and 2 hold a
 				' value that TXT_Temperature_Leave limits to 0 to 100, and it is compared as
 				' typed. Any other type leaves FluidTemperature at 0.
