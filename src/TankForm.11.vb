@@ -529,7 +529,7 @@ Partial Friend Class TankForm
 				temp = temp & "cause previously entered pipe " & strLabel & " information to be lost" & vbCrLf & vbCrLf
 				For i = 1 To JctObj(CurrentJctIndex).NumberOfPipes
 
-					If GRD_PipeData(1, 6) = "" Then Exit For
+					If GRD_PipeData(i, 6) = "" Then Continue For
 					temp = temp & vbTab & "Pipe " & i & " " & strLabel & " = " & GRD_PipeData(i, 6) & " " & CMB_PipeDepthUnits.Text & vbCrLf
 				Next
 				temp = temp & vbCrLf & "All pipe " & strLabel & "s will be set to: " & GRD_PipeData(1, 6) & " " & CMB_PipeDepthUnits.Text
