@@ -488,8 +488,8 @@ Partial Friend Class TankForm
 
 		End If
 
-		' The flag is put back only if it was True on entry.
-		If TLast = True Then CloseFormFlag = True
+		' The flag is put back to its entry value unless the range check cleared it.
+		If CloseFormFlag = True Then CloseFormFlag = TLast
 
 	End Sub
 
