@@ -335,7 +335,7 @@ Partial Friend Class TankForm
     End Sub
 
     ''' <summary>
-    ''' The target grid depends on the selected tab. The pipe tab uses the volume grid. The
+    ''' The target grid depends on the selected tab. The reservoir tab uses the volume grid. The
     ''' transient tab uses whichever transient grid is visible.
     ''' </summary>
     Private Sub mEditGrid_ItemClicked(sender As Object, e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles mEditGrid.ItemClicked
@@ -344,7 +344,7 @@ Partial Friend Class TankForm
 
         Me.Cursor = Cursors.WaitCursor
 
-        If TAB_Specs.SelectedTab Is TAB_PipeDepthAndLossCoefficiencts Then
+        If TAB_Specs.SelectedTab Is TAB_ReservoirModel Then
             SpecialGrid = GRD_TankVolume
         Else
             If GRD_TransientData_FirstTransient.Visible Then
@@ -691,6 +691,7 @@ Partial Friend Class TankForm
             ErrMsg = ErrMsg & " Variable density can be selected in the System Properties window."
             MsgBox(ErrMsg, MsgBoxStyle.Information, AFTAppName)
             KeyCode = 0
+            eventArgs.SuppressKeyPress = True
         End If
 
     End Sub
