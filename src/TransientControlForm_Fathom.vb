@@ -363,7 +363,7 @@ Friend Class TransientControlForm_Fathom
         BTN_SameAsParent.Visible = False
         PIC_ButtonImage.Visible = False
         OPT_FiniteDifference_Forward.Enabled = False
-
+        Me.ShowDialog()
     End Sub
 
     Private Sub OPT_OutFileFrequency_Every_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles OPT_OutFileFrequency_Every.CheckedChanged
