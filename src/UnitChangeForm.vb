@@ -1275,6 +1275,12 @@ Friend Class UnitChangeForm
 				GrpParam = COMPDATA.PipeOutputParams(OutputParameter)
 			Case ObjectType.eJUNCTION
 				GrpParam = COMPDATA.JctOutputParams(OutputParameter)
+			Case ObjectType.eBRANCH_TRANS
+				GrpParam = COMPDATA.PipeTransOutputParams(OutputParameter)
+			Case ObjectType.eJUNCTION_TRANS
+				GrpParam = COMPDATA.JctTransOutputParams(OutputParameter)
+			Case ObjectType.eBRANCH_INTERNAL
+				GrpParam = COMPDATA.PipeInternalParams(OutputParameter)
 			Case ObjectType.eBRANCH_OPT
                 GrpParam = COMPDATA.PipeOptOutputParams(OutputParameter)
 			Case ObjectType.eBRANCH_HT
