@@ -664,6 +664,7 @@ Partial Module WORKMOD
         Dim filenum, idx As Integer
         Dim mymsg As String
         ErrorFlag = 0
+        On Error Resume Next
         filenum = FreeFile()
         FileOpen(filenum, INI_FileName, OpenMode.Input)
 
