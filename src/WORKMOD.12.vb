@@ -70,6 +70,7 @@ Partial Module WORKMOD
                 FORMWorkspace.WorkspacePipeIndex = 0
                 FORMWorkspace.WorkspaceJctIndex = 0
             End If
+            PipeFormVar.Dispose()
 
         End If
         If GeneralDebugFlag = gendebugEnum.gendebugSpecWinClose Then
@@ -477,7 +478,10 @@ Partial Module WORKMOD
                     ' result is True.
                     If j <> i AndAlso .Xwksp(i) = .Xwksp(j) And .Ywksp(i) = .Ywksp(j) Then
                         DuplicatePipeVertices = True
-                        If RemoveVertices Then .RemoveVertex(i)
+                        If RemoveVertices Then
+                            .RemoveVertex(i)
+                            Exit For
+                        End If
                     End If
                 Next j
             Next i
