@@ -213,15 +213,39 @@ Partial Module WORKMOD
         'affect those objects partially clipped by the bounding box for the
         'selected objects
 
+        'find the rectangle enclosing the selected pipes and junctions
+        selectedGrpRectangleLeft = Single.MaxValue
+        selectedGrpRectangleTop = Single.MaxValue
+        selectedGrpRectangleRight = Single.MinValue
+        selectedGrpRectangleBottom = Single.MinValue
+        For pipecount = 1 To NumberSelectedPipes
+            pipe = PipeObj(SelectPipeArray(pipecount))
+            For i = 1 To pipe.NumVerticies
+                selectedGrpRectangleLeft = Math.Min(selectedGrpRectangleLeft, pipe.Xwksp(i))
+                selectedGrpRectangleRight = Math.Max(selectedGrpRectangleRight, pipe.Xwksp(i))
+                selectedGrpRectangleTop = Math.Min(selectedGrpRectangleTop, pipe.Ywksp(i))
+                selectedGrpRectangleBottom = Math.Max(selectedGrpRectangleBottom, pipe.Ywksp(i))
+            Next
+            pipe = Nothing
+        Next
+        For jctcount = 1 To NumberSelectedJunctions
+            With JctObj(SelectJctArray(jctcount))
+                selectedGrpRectangleLeft = Math.Min(selectedGrpRectangleLeft, .CenterX)
+                selectedGrpRectangleRight = Math.Max(selectedGrpRectangleRight, .CenterX)
+                selectedGrpRectangleTop = Math.Min(selectedGrpRectangleTop, .CenterY)
+                selectedGrpRectangleBottom = Math.Max(selectedGrpRectangleBottom, .CenterY)
+            End With
+        Next
+
         'must set the value of new center of objects
         oldCenterX = (selectedGrpRectangleRight + selectedGrpRectangleLeft) / 2
         oldCenterY = (selectedGrpRectangleTop + selectedGrpRectangleBottom) / 2
 
         'reset "ACTUAL CHANGE" variables
-        MaxLeftChange = -1
-        MaxTopChange = -1
-        MaxRightChange = -1
-        MaxBottomChange = -1
+        MaxLeftChange = 0
+        MaxTopChange = 0
+        MaxRightChange = 0
+        MaxBottomChange = 0
 
         'rotate individual objects
         '-this results in an emulation of the rotated group of objects
@@ -252,20 +276,20 @@ Partial Module WORKMOD
                 '   the cluster...therefore the new values for Left, Right, Top, bottom
                 '   may be within 'current' bounds already as set up at the first,
                 '   possibly skipped over, unit
-                If pipe.Xwksp(i) < 0 Then
-                    Dim tempDbl As Single = Math.Abs(pipe.Xwksp(i))
+                If pipe.Xwksp(i) < selectedGrpRectangleLeft Then
+                    Dim tempDbl As Single = Math.Abs(selectedGrpRectangleLeft - pipe.Xwksp(i))
                     MaxLeftChange = CommonNumbers.Maximum(MaxLeftChange, tempDbl)
                 End If
-                If pipe.Xwksp(i) > selectedGrpRectangleWidth Then
-                    Dim tempDbl As Single = Math.Abs(pipe.Xwksp(i) - selectedGrpRectangleWidth)
+                If pipe.Xwksp(i) > selectedGrpRectangleRight Then
+                    Dim tempDbl As Single = Math.Abs(pipe.Xwksp(i) - selectedGrpRectangleRight)
                     MaxRightChange = CommonNumbers.Maximum(MaxRightChange, tempDbl)
                 End If
-                If pipe.Ywksp(i) < 0 Then
-                    Dim tempDbl As Single = Math.Abs(pipe.Ywksp(i))
+                If pipe.Ywksp(i) < selectedGrpRectangleTop Then
+                    Dim tempDbl As Single = Math.Abs(selectedGrpRectangleTop - pipe.Ywksp(i))
                     MaxTopChange = CommonNumbers.Maximum(MaxTopChange, tempDbl)
                 End If
-                If pipe.Ywksp(i) > selectedGrpRectangleHeight Then
-                    Dim tempDbl As Single = Math.Abs(pipe.Ywksp(i) - selectedGrpRectangleHeight)
+                If pipe.Ywksp(i) > selectedGrpRectangleBottom Then
+                    Dim tempDbl As Single = Math.Abs(pipe.Ywksp(i) - selectedGrpRectangleBottom)
                     MaxBottomChange = CommonNumbers.Maximum(MaxBottomChange, tempDbl)
                 End If
 
@@ -341,9 +365,9 @@ Partial Module WORKMOD
 
 UserCancel:
         undoString = ""
+        COMPDATA.WorkspacePref.SnapToGrid = LocalSnapToGridFlag
 
-
-        System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+        System.Windows.Forms.Cursor.Current = CursorObj
 
     End Sub
 
@@ -552,13 +576,24 @@ UserCancel:
         Else
             ObjString = "J" & CommonStrings.ToSTR(ObjTag)
         End If
-        ' The tag is "P" or "J" followed by the object number, matched case-insensitively anywhere
-        ' in the closed-by string.
-        If InStr(LocalClosedByString, ObjString, CompareMethod.Text) > 0 Then
+        ' The tag is "P" or "J" followed by the object number, matched case-insensitively in the
+        ' closed-by string where no further digit follows it, so "J1" is not found in "J12".
+        If ContainsObjTag(LocalClosedByString, ObjString) Then
             IsObjClosedByItself = True
         Else
             IsObjClosedByItself = False
         End If
+    End Function
+
+    ' True when ObjString (such as "J1") is a whole tag among the run-together tags of ClosedByString.
+    Friend Function ContainsObjTag(ByVal ClosedByString As String, ByVal ObjString As String) As Boolean
+        Dim pos As Integer = InStr(ClosedByString, ObjString, CompareMethod.Text)
+        Do While pos > 0
+            Dim nextPos As Integer = pos + ObjString.Length
+            If nextPos > ClosedByString.Length OrElse Not Char.IsDigit(ClosedByString(nextPos - 1)) Then Return True
+            pos = InStr(nextPos, ClosedByString, ObjString, CompareMethod.Text)
+        Loop
+        Return False
     End Function
 
     Public Sub SelectionMoved(ByVal Diagram As RENVEVIADiagram)
@@ -701,6 +736,7 @@ UserCancel:
         ' The internal index is shown only outside EXE_Mode.
         If EXE_Mode Then
             'don't show
+            htmlName = htmlName & "</b>"
         Else
             htmlName = htmlName & "</b>" & " (" & pipe.pipeIndex & ")"
         End If
@@ -754,6 +790,7 @@ UserCancel:
         htmlName = "<b>" & CommonStrings.ToUpperAFT(jct.NumberAndName(True, 1, False)).Replace("(", "- ").Replace(")", "")
         If EXE_Mode Then
             'don't show index
+            htmlName = htmlName & "</b>"
         Else
             htmlName = htmlName & "</b>" & " (" & jct.JctIndex & ") "
         End If
