@@ -548,9 +548,9 @@ Partial Module WORKMOD
             End If
             CurrentPipe = GlobalMod.PipeObj(CurrentPipeIndex)
             With CurrentPipe
-                ' ConnectStatus is overwritten for every pipe, so the SetModelStatus decision
-                ' below rests on the last pipe processed or on a special-condition override.
-                ConnectStatus = .SetConnectedJcts(True)
+                ' ConnectStatus is set once any processed pipe reports a connection change,
+                ' or by a special-condition override.
+                If .SetConnectedJcts(True) Then ConnectStatus = True
                 'Then check if all the necessary data has been entered
                 'and set the PIPE.ModelStatus to reflect the results
                 'NOTE that this is done for cases even when the pipes
