@@ -239,6 +239,7 @@ Partial Module WORKMOD
             End If
             If GeneralDebugFlag = gendebugEnum.gendebugSpecWinClose Then WriteDebugLineToFile("  Spec window unloaded", 0, "", 1, 0, False)
             If GeneralDebugFlag = gendebugEnum.gendebugSpecWinClose Then WriteDebugLineToFile("  Setting JctForm = nothing", 0, "", 1, 0, False)
+            JctForm.Dispose()
             JctForm = Nothing
             If GeneralDebugFlag = gendebugEnum.gendebugSpecWinClose Then _
                 WriteDebugLineToFile("  Setting specific form = nothing", 0, "", 1, 0, False)
