@@ -374,6 +374,7 @@ Partial Module WORKMOD
         ' The object's index is appended only outside EXE_Mode.
         OutputHead = "<b>" + ToUpperAFT(pipe.NumberAndName(True, 3, False)).Replace("(", "- ").Replace(")", "")
         If EXE_Mode Then
+            OutputHead = OutputHead & "</b>"
         Else
             OutputHead = OutputHead & "</b> (" & pipe.PipeIndex & ")"
         End If
@@ -427,6 +428,7 @@ Partial Module WORKMOD
 
         OutputHead = "<b>" + ToUpperAFT(jct.NumberAndName(True, 1, False)).Replace("(", "- ").Replace(")", "")
         If EXE_Mode Then
+            OutputHead = OutputHead & "</b>"
         Else
             OutputHead = OutputHead & "</b> (" & jct.JctIndex & ") "
         End If
