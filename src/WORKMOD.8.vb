@@ -104,7 +104,7 @@ Partial Module WORKMOD
             nProps.Insert(0, New String() {"<b>Undefined Items</b>"})
             nProps.Insert(0, New String() {""})
         Else
-            nProps.Insert(0, New String() {"<b>All Items Defined<b>"})
+            nProps.Insert(0, New String() {"<b>All Items Defined</b>"})
         End If
         Return nProps
     End Function
