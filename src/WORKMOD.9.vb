@@ -385,7 +385,7 @@ RestorePoint:
         Cursor.Current = Cursors.Default
         ' Error 14 is Visual Basic's out-of-string-space error, raised when the undo text grows
         ' too large to build.
-        If Err.Number = 14 Then
+        If errnumber = 14 Then
             'operation aborted, exceeds available memory
             CommandStr = "Information to undo the delete operation exceeds available memory. Continue"
             CommandStr = CommandStr & " without undo?"
@@ -393,11 +393,11 @@ RestorePoint:
             ' the deleted items cannot be undone.
             response = MsgBox(CommandStr, MsgBoxStyle.Question + MsgBoxStyle.YesNo, AFTAppName)
             'can to continue without undo information
-            If response = MsgBoxResult.Yes Then Resume ContinueDelete
+            If response = MsgBoxResult.Yes Then GoTo ContinueDelete
 
         Else
             CommandStr = "The following error occurred performing this operation:" & vbCrLf & vbCrLf
-            CommandStr = CommandStr & Space(6) & ErrorToString(Err.Number)
+            CommandStr = CommandStr & Space(6) & ErrorToString(errnumber)
             response = MsgBox(CommandStr, MsgBoxStyle.Information, AFTAppName)
         End If
     End Sub
