@@ -398,7 +398,7 @@ NextConfig:
         If NumSavedSelectedJunctions > 0 Then ReDim SelectJctArray(NumSavedSelectedJunctions) Else ReDim SelectJctArray(1)
         For JListIndex = 1 To NumSavedSelectedJunctions
             If SavedSelectJctArray(JListIndex) > 0 And SavedSelectJctArray(JListIndex) <= MaxJctIndex Then
-                If JctObj(SavedSelectJctArray(JListIndex)).Number <> SavedSelectJctArray(JListIndex) Then
+                If JctObj(SavedSelectJctArray(JListIndex)).Number <> SavedSelectJctTagArray(JListIndex) Then
                     'this picked up a bug but with b5.1D fixed
                     '11/21/1996
                     SavedSelectJctArray(JListIndex) = JctIndexFromTag(SavedSelectJctTagArray(JListIndex))
