@@ -171,9 +171,9 @@ Public Class RENVEVIAContentAlign
 
     Public Function ToBoolean() As Boolean
         If RENVEVIAAlignSelectStyle = RENVEVIAAlignSelectEnum.LeftOrRight Then
-            ' 1, 2 and 4 are the ContentAlignment values of the top row: TopLeft, TopCenter and
-            ' TopRight.
-            If Value = 1 OrElse Value = 2 OrElse Value = 4 Then
+            ' 1, 16 and 256 are the ContentAlignment values of the left column: TopLeft, MiddleLeft
+            ' and BottomLeft.
+            If Value = 1 OrElse Value = 16 OrElse Value = 256 Then
                 Return True
             Else
                 Return False
@@ -181,8 +181,8 @@ Public Class RENVEVIAContentAlign
         End If
         If RENVEVIAAlignSelectStyle = RENVEVIAAlignSelectEnum.TopOrBottom Then
             Select Case CType(Value, System.Drawing.ContentAlignment)
-                ' True for any value in the left column.
-                Case System.Drawing.ContentAlignment.TopLeft, System.Drawing.ContentAlignment.MiddleLeft, System.Drawing.ContentAlignment.BottomLeft
+                ' True for any value in the top row.
+                Case System.Drawing.ContentAlignment.TopLeft, System.Drawing.ContentAlignment.TopCenter, System.Drawing.ContentAlignment.TopRight
                     Return True
             End Select
             Return False
@@ -225,7 +225,7 @@ Public Class RENVEVIAContentAlign
                 vals = {System.Drawing.ContentAlignment.MiddleLeft, 0, System.Drawing.ContentAlignment.MiddleRight}
                 AddToolstripButtons(btns, vals)
                 btns = {"BottomLeft", "BottomCenter", "BottomRight"}
-                vals = {System.Drawing.ContentAlignment.BottomLeft, System.Drawing.ContentAlignment.MiddleCenter, System.Drawing.ContentAlignment.BottomRight}
+                vals = {System.Drawing.ContentAlignment.BottomLeft, System.Drawing.ContentAlignment.BottomCenter, System.Drawing.ContentAlignment.BottomRight}
                 AddToolstripButtons(btns, vals)
 
             Case RENVEVIAAlignSelectEnum.ContentAlignment
@@ -476,25 +476,25 @@ Public Class RENVEVIAComboBoxCustomDraw
             If Me.DroppedDown Then
                 If Mousedover Then
                     '// If its dropped down and the mouse is over it.
-                    ButtonRenderer.DrawButton(Me.CreateGraphics, New Rectangle(Me.ClientRectangle.X - 1, Me.ClientRectangle.Y - 1, Me.ClientRectangle.Width + 2, Me.ClientRectangle.Height + 2), VisualStyles.PushButtonState.Hot)
+                    ButtonRenderer.DrawButton(e.Graphics, New Rectangle(Me.ClientRectangle.X - 1, Me.ClientRectangle.Y - 1, Me.ClientRectangle.Width + 2, Me.ClientRectangle.Height + 2), VisualStyles.PushButtonState.Hot)
                     ' The drop-down arrow is drawn in the rightmost 18 pixels, on top of the
                     ' button face.
-                    ComboBoxRenderer.DrawDropDownButton(Me.CreateGraphics, New Rectangle(Me.ClientRectangle.Width - 18, Me.ClientRectangle.Y, 18, Me.ClientRectangle.Height), VisualStyles.ComboBoxState.Hot)
+                    ComboBoxRenderer.DrawDropDownButton(e.Graphics, New Rectangle(Me.ClientRectangle.Width - 18, Me.ClientRectangle.Y, 18, Me.ClientRectangle.Height), VisualStyles.ComboBoxState.Hot)
 
                 Else
                     '// If its dropped down and the mouse is not over it
-                    ButtonRenderer.DrawButton(Me.CreateGraphics, New Rectangle(Me.ClientRectangle.X - 1, Me.ClientRectangle.Y - 1, Me.ClientRectangle.Width + 2, Me.ClientRectangle.Height + 2), VisualStyles.PushButtonState.Pressed)
-                    ComboBoxRenderer.DrawDropDownButton(Me.CreateGraphics, New Rectangle(Me.ClientRectangle.Width - 18, Me.ClientRectangle.Y, 18, Me.ClientRectangle.Height), VisualStyles.ComboBoxState.Pressed)
+                    ButtonRenderer.DrawButton(e.Graphics, New Rectangle(Me.ClientRectangle.X - 1, Me.ClientRectangle.Y - 1, Me.ClientRectangle.Width + 2, Me.ClientRectangle.Height + 2), VisualStyles.PushButtonState.Pressed)
+                    ComboBoxRenderer.DrawDropDownButton(e.Graphics, New Rectangle(Me.ClientRectangle.Width - 18, Me.ClientRectangle.Y, 18, Me.ClientRectangle.Height), VisualStyles.ComboBoxState.Pressed)
                 End If
             Else
                 If Mousedover Then
                     '// If its not dropped down and the mouse is over it.
-                    ButtonRenderer.DrawButton(Me.CreateGraphics, New Rectangle(Me.ClientRectangle.X - 1, Me.ClientRectangle.Y - 1, Me.ClientRectangle.Width + 2, Me.ClientRectangle.Height + 2), VisualStyles.PushButtonState.Hot)
-                    ComboBoxRenderer.DrawDropDownButton(Me.CreateGraphics, New Rectangle(Me.ClientRectangle.Width - 18, Me.ClientRectangle.Y, 18, Me.ClientRectangle.Height), VisualStyles.ComboBoxState.Hot)
+                    ButtonRenderer.DrawButton(e.Graphics, New Rectangle(Me.ClientRectangle.X - 1, Me.ClientRectangle.Y - 1, Me.ClientRectangle.Width + 2, Me.ClientRectangle.Height + 2), VisualStyles.PushButtonState.Hot)
+                    ComboBoxRenderer.DrawDropDownButton(e.Graphics, New Rectangle(Me.ClientRectangle.Width - 18, Me.ClientRectangle.Y, 18, Me.ClientRectangle.Height), VisualStyles.ComboBoxState.Hot)
                 Else
                     '// If its not dropped down and the mouse isint over it.
-                    ButtonRenderer.DrawButton(Me.CreateGraphics, New Rectangle(Me.ClientRectangle.X - 1, Me.ClientRectangle.Y - 1, Me.ClientRectangle.Width + 2, Me.ClientRectangle.Height + 2), VisualStyles.PushButtonState.Normal)
-                    ComboBoxRenderer.DrawDropDownButton(Me.CreateGraphics, New Rectangle(Me.ClientRectangle.Width - 18, Me.ClientRectangle.Y, 18, Me.ClientRectangle.Height), VisualStyles.ComboBoxState.Normal)
+                    ButtonRenderer.DrawButton(e.Graphics, New Rectangle(Me.ClientRectangle.X - 1, Me.ClientRectangle.Y - 1, Me.ClientRectangle.Width + 2, Me.ClientRectangle.Height + 2), VisualStyles.PushButtonState.Normal)
+                    ComboBoxRenderer.DrawDropDownButton(e.Graphics, New Rectangle(Me.ClientRectangle.Width - 18, Me.ClientRectangle.Y, 18, Me.ClientRectangle.Height), VisualStyles.ComboBoxState.Normal)
                 End If
             End If
         Catch ex As Exception
