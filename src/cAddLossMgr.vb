@@ -210,6 +210,11 @@ Friend Class CAddLossMgr
             mvarLossCategory(LocalCategory).ShiftLossItemIndexes((LossIndex))
         Next
 
+        ' Stored used-loss positions after this one move down by 1 as well.
+        For LocalIndex = 1 To mvarNumUsedLosses
+            If mvarUsedLossIndex(LocalIndex) > LossIndex Then mvarUsedLossIndex(LocalIndex) = mvarUsedLossIndex(LocalIndex) - 1
+        Next
+
     End Sub
 
     Public Function GetAddLossCatFromRef(ByRef RefID As Integer) As CAddLoss.addlossCatEnum
@@ -365,7 +370,7 @@ Friend Class CAddLossMgr
                     found = 1
                     Exit Do
                 End If
-            Loop Until GetNewID >= MaxId - 1
+            Loop Until GetNewID >= MaxId
 
             If found = 0 Then
                 MsgBox("Error obtaining an unique ID for the new loss. Cannot add the loss to the database.", MsgBoxStyle.Exclamation, AFTAppName)
