@@ -638,7 +638,7 @@ Friend Class cGraphTransient
                                 End If
 
                                 Select Case TransOutputParameter
-                                    Case transFilePipeEnum.transFilePipeMassFlow, transFilePipeEnum.transFilePipeMassFlowUp
+                                    Case GraphProfileEnum.GraphProfilePressureStagnation, GraphProfileEnum.GraphProfilePressureStatic
                                         If Not IsPressAbsolute(strUnitsY2) Then
                                             If SystemData.AmbientPressureVariation = AmbientPressureVariationEnum.ConstantPressure Then
                                                 Pressure_Renamed = SystemData.PAmbientPSIA
@@ -956,7 +956,7 @@ Friend Class cGraphTransient
                             ' common pipe that is the last pipe on both paths moves the start.
                             ' Meeting at the first pipe of both, or anywhere else, leaves offset
                             ' 0.
-                            If Not FlowPathIndex1 = FlowPathIndex And ProfileFlowPaths(FlowPathIndex1).FlowPathLengthFeetOffSet < 0 Then
+                            If Not FlowPathIndex1 = FlowPathIndex AndAlso FlowPathIndex1 >= 0 AndAlso ProfileFlowPaths(FlowPathIndex1).FlowPathLengthFeetOffSet < 0 Then
                                 If ProfileFlowPaths(FlowPathIndex).PipeIndexCommon = ProfileFlowPaths(FlowPathIndex1).PipeIndexCommon Then
                                     DiagramChanged = True
                                     If ProfileFlowPaths(FlowPathIndex).PipeIndexCommon = ProfileFlowPaths(FlowPathIndex).PipeIndexFirst And ProfileFlowPaths(FlowPathIndex1).PipeIndexCommon = ProfileFlowPaths(FlowPathIndex1).PipeIndexFirst Then
@@ -989,7 +989,7 @@ Friend Class cGraphTransient
                         ' on.
                         For PlotIndex1 = 1 To NumProfilePlots
                             FlowPathIndex1 = ProfileFlowPathIndexForPlot(PlotIndex1)
-                            If Not FlowPathIndex1 = FlowPathIndex And ProfileFlowPaths(FlowPathIndex1).FlowPathLengthFeetOffSet < 0 Then
+                            If Not FlowPathIndex1 = FlowPathIndex AndAlso FlowPathIndex1 >= 0 AndAlso ProfileFlowPaths(FlowPathIndex1).FlowPathLengthFeetOffSet < 0 Then
                                 If ProfileFlowPaths(FlowPathIndex).PipeIndexCommon = ProfileFlowPaths(FlowPathIndex1).PipeIndexCommon Then
                                     If FirstDataPointFeet > 0 Then
                                         ProfileFlowPaths(FlowPathIndex1).FlowPathLengthFeetOffSet = FirstDataPointFeet - ProfileFlowPaths(FlowPathIndex1).PathLengthFeet
@@ -1094,6 +1094,13 @@ Friend Class cGraphTransient
                             ReDim PSIAOut(PipeIndex)
                             Call GetPipeOutputVars(PSIAOut, VarType, "", PipeIndex, False, False, -1, False, 3)
                             ParameterEnd = PSIAOut(PipeIndex)
+                        Else
+                            ObjType = TransObjTypeEnum.TransObjTypePipe
+                            ReturnInBaseUnits = True
+                            VarType = PipeProfileParameters(OutputParameter).InletPipeOutputType
+                            ParameterStart = TransOutFile.GetSingleValue(ObjType, PipeIndex, VarType, 0, TimeStep, "None", ReturnInBaseUnits, 0)
+                            VarType = PipeProfileParameters(OutputParameter).OutletPipeOutputType
+                            ParameterEnd = TransOutFile.GetSingleValue(ObjType, PipeIndex, VarType, 0, TimeStep, "None", ReturnInBaseUnits, 0)
                         End If
                         GetSingleValue = Interpolate_Y(.LengthCumulative(PipeSeg), 0, .LengthTotalFeet, ParameterStart, ParameterEnd)
                         Exit Function
@@ -1107,6 +1114,13 @@ Friend Class cGraphTransient
                             ReDim PSIAOut(PipeIndex)
                             Call GetPipeOutputVars(PSIAOut, VarType, "", PipeIndex, False, False, -1, False, 3)
                             ParameterEnd = PSIAOut(PipeIndex)
+                        Else
+                            ObjType = TransObjTypeEnum.TransObjTypePipe
+                            ReturnInBaseUnits = True
+                            VarType = PipeProfileParameters(OutputParameter).InletPipeOutputType
+                            ParameterStart = TransOutFile.GetSingleValue(ObjType, PipeIndex, VarType, 0, TimeStep, "None", ReturnInBaseUnits, 0)
+                            VarType = PipeProfileParameters(OutputParameter).OutletPipeOutputType
+                            ParameterEnd = TransOutFile.GetSingleValue(ObjType, PipeIndex, VarType, 0, TimeStep, "None", ReturnInBaseUnits, 0)
                         End If
                         ParameterCurrent = Interpolate_Y(.LengthCumulative(PipeSeg), 0, .LengthTotalFeet, ParameterStart, ParameterEnd)
                         ' Pressure gains a static head term. The elevation interpolated between
@@ -1259,7 +1273,7 @@ Friend Class cGraphTransient
                                         Next
                                     End With
                                 Case 0, 3
-                                    PipeOutputVar = PipeProfileParameters(OutputParameter).InletPipeOutputType
+                                    PipeOutputVar = PipeProfileParameters(GradelineParam).InletPipeOutputType
                                     value = OffSetY + FactorY * TransOutFile.GetMaxMinValue(TransObjTypeEnum.TransObjTypePipe, PipeIndex, PipeOutputVar, MaxMinEnum.MaxFlag, True, 0, -1, -1, -1, "None", True)
                                     If value > MaxYSoFar Then
                                         MaxYSoFar = value
@@ -1268,7 +1282,7 @@ Friend Class cGraphTransient
                                     If value < MinYSoFar Then
                                         MinYSoFar = value
                                     End If
-                                    PipeOutputVar = PipeProfileParameters(OutputParameter).OutletPipeOutputType
+                                    PipeOutputVar = PipeProfileParameters(GradelineParam).OutletPipeOutputType
                                     value = OffSetY + FactorY * TransOutFile.GetMaxMinValue(TransObjTypeEnum.TransObjTypePipe, PipeIndex, PipeOutputVar, MaxMinEnum.MaxFlag, True, 0, -1, -1, -1, "None", True)
                                     If value > MaxYSoFar Then
                                         MaxYSoFar = value
@@ -1914,7 +1928,7 @@ Friend Class cGraphTransient
                         Y_Integer = 1
                         ' With one axis the primary scan covers plots 1..NumProfilePlots. With two
                         ' axes it covers 1..2 * NumProfilePlots, and the secondary scan covers
-                        ' NumProfilePlots + 1..2 * NumProfilePlots.
+                        ' 1..NumProfilePlots.
                         If NumSeries = 1 Then
                             X_Integer = NumProfilePlots
                         Else
@@ -1923,8 +1937,8 @@ Friend Class cGraphTransient
                         OutputVar = OutputParameter
                         ThisFactorY = FactorY : ThisOffSetY = OffSetY
                     Else
-                        Y_Integer = NumProfilePlots + 1
-                        X_Integer = NumProfilePlots * 2
+                        Y_Integer = 1
+                        X_Integer = NumProfilePlots
                         OutputVar = OutputParameterY2
                         ThisFactorY = mvarFactorYY2 : ThisOffSetY = mvarOffSetYY2
                     End If
@@ -2088,6 +2102,8 @@ Friend Class cGraphTransient
                             Next
                         End With
                     Next
+                    YMax = MaxYSoFar
+                    YMin = MinYSoFar
             End Select
         Next
 
@@ -2232,7 +2248,7 @@ Friend Class cGraphTransient
         Dim GroupIndex As Integer
         Dim JunctionHash As New Hashtable
         ' ------------------- Make an array of values to be plotted.
-        ReDim YData(NumGradelinePlots, NumGradelinePoints)
+        ReDim YData((NumGradelinePlots) * GradelineGroups.Count, NumGradelinePoints)
         If FirstPlot Then
             ' LoadChart draws as many series as XData has rows.
             ReDim YData((NumGradelinePlots) * GradelineGroups.Count, NumGradelinePoints)
