@@ -35,7 +35,7 @@ Partial Module SolveMod
 
         lbCtrl = FORMOutput.LST_GeneralWarnings
         
-        bFirstLine = True
+        bFirstLine = False
         ' SpecialValveChange is used from index 1 to NumSpecialValveChange. Nothing is added when
         ' that count is 0.
         For il = 1 To NumSpecialValveChange
@@ -53,7 +53,7 @@ Partial Module SolveMod
             End If
         Next il
 
-        bFirstLine = True
+        bFirstLine = False
         
         ' Junctions are visited in row order through JctIndexFromRow, so warnings follow that
         ' order.
