@@ -173,9 +173,8 @@ Partial Module SolveMod
                             PClose = Right(PClose, (Len(PClose) - SLJ + 1))
                         End If
 
-                        ' Membership is a case-insensitive substring test against the whole
-                        ' accumulated string, not a per-tag match.
-                        If InStr(ClosedByTag, Cls, CompareMethod.Text) = 0 Then
+                        ' Membership is a per-tag match, so "J1" is not taken as in "J12".
+                        If Not ContainsObjTag(ClosedByTag, Cls) Then
                             ClosedByTag = ClosedByTag & Cls
                             Changed = -1
                         End If
