@@ -104,6 +104,20 @@ Public Class PumpSolveTests
             End Sub)
     End Sub
 
+    ' Whether a failed control valve closed its leg itself: the solver runs the tags of the
+    ' objects that close a leg together ("P5J12"), and junction 1 is among them only where its
+    ' own tag stands whole.
+    <Fact>
+    Public Sub AControlValveIsClosedByItselfOnlyWhereItsTagStandsWhole()
+        mSession.Run(
+            Sub()
+                Dim Jct As CodeBase.COMPDATA.objtypesEnum = CodeBase.COMPDATA.objtypesEnum.objtypeJct
+                Assert.False(CodeBase.WORKMOD.IsObjClosedByItself(Jct, 1, "P5J12"))
+                Assert.True(CodeBase.WORKMOD.IsObjClosedByItself(Jct, 1, "P5J1"))
+                Assert.True(CodeBase.WORKMOD.IsObjClosedByItself(Jct, 1, "J1P12"))
+            End Sub)
+    End Sub
+
     ' PressureReducingValveNetwork.psm: ControlValveNetwork.psm with the valve a pressure reducing
     ' valve holding 27 psia (stagnation) at its outlet, saved open as the program saves a new valve.
     ' The second pipe then carries what 27 less 24.696 psia drives through it, by hand 2.304 psi:
