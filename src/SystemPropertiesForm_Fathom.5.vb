@@ -178,9 +178,11 @@ Partial Friend Class SystemPropertiesForm_Fathom
                     Viscosity = Viscosity * UNITS.Convert_To_lbm_p_sec_ft(UserViscosityUnits) / UNITS.Convert_To_lbm_p_sec_ft(.Text)
                     TXT_PureFluidViscosity.Text = ToSTR(Viscosity)
                     'Convert Slurry Viscosity if present
-                    Viscosity = CSingle(TXT_SlurryViscosity.Text, False, False)
-                    Viscosity = Viscosity * UNITS.Convert_To_lbm_p_sec_ft(UserViscosityUnits) / UNITS.Convert_To_lbm_p_sec_ft(.Text)
-                    TXT_SlurryViscosity.Text = ToSTR(Viscosity)
+                    If Len(TXT_SlurryViscosity.Text) > 0 Then
+                        Viscosity = CSingle(TXT_SlurryViscosity.Text, False, False)
+                        Viscosity = Viscosity * UNITS.Convert_To_lbm_p_sec_ft(UserViscosityUnits) / UNITS.Convert_To_lbm_p_sec_ft(.Text)
+                        TXT_SlurryViscosity.Text = ToSTR(Viscosity)
+                    End If
                 End If
             End If
 
@@ -206,9 +208,11 @@ Partial Friend Class SystemPropertiesForm_Fathom
                     TXT_PureFluidVP.Text = ToSTR(VP)
 
                     'Convert Slurry Vapor Pressure if present
-                    VP = CSingle(TXT_SlurryVP.Text, False, False)
-                    VP = UNITS.ConvertPressure(VP, UserVPUnits, .Text)
-                    TXT_SlurryVP.Text = ToSTR(VP)
+                    If Len(TXT_SlurryVP.Text) > 0 Then
+                        VP = CSingle(TXT_SlurryVP.Text, False, False)
+                        VP = UNITS.ConvertPressure(VP, UserVPUnits, .Text)
+                        TXT_SlurryVP.Text = ToSTR(VP)
+                    End If
                 End If
             End If
 
