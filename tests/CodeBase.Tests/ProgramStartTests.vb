@@ -55,4 +55,31 @@ Public Class ProgramStartTests
             End Sub)
     End Sub
 
+    ' The start-up dialog's temperature emptied and the unit system switched to SI: the box stays
+    ' empty, and 100 typed in deg. C then shown in deg. F is 212.
+    <Fact>
+    Public Sub AnEmptiedStartUpTemperatureSurvivesAUnitSystemSwitch()
+        mSession.Run(
+            Sub()
+                Dim Shown As String = ""
+                Try
+                    CodeBase.COMPDATA.GeneralPref.ShowStartUpWindow = True
+                    SettingsWindowsTests.OpenWindow(Of CodeBase.PSIMStartupForm)(AddressOf CodeBase.COMMON.SetupPSIM,
+                        Sub(F)
+                            F.OPT_O1_UnitSystem_BothUS.Checked = True
+                            F.TXT_O1_Temperature.Text = ""
+                            F.OPT_O1_UnitSystem_BothMetric.Checked = True
+                            Shown = F.TXT_O1_Temperature.Text & "/" & F.CMB_O1_TemperatureUnits.Text
+                            F.TXT_O1_Temperature.Text = "100"
+                            CodeBase.CommonControls.Change_ComboBox_ListIndex(F.CMB_O1_TemperatureUnits, "deg. F")
+                            Shown &= " " & F.TXT_O1_Temperature.Text
+                            F.Close()
+                        End Sub)
+                Finally
+                    CodeBase.COMPDATA.GeneralPref.ShowStartUpWindow = False
+                End Try
+                Assert.Equal("/deg. C 212", Shown)
+            End Sub)
+    End Sub
+
 End Class
