@@ -69,6 +69,27 @@ Public Class GraphResultsTests
             End Sub)
     End Sub
 
+    ' A static pressure profile in psig: the line starts at the first pipe's inlet static
+    ' pressure less the 1 atm (14.696 psia) ambient of the model.
+    <Fact>
+    Public Sub AStaticPressureProfileInGaugeUnitsIsDrawnLessTheAmbient()
+        mSession.Run(
+            Sub()
+                mSession.OpenAndRun()
+                ToGraphResults()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_Profile
+                    .cmb_ProfilePathType.SelectedIndex = 0
+                    For i As Integer = 0 To .chklst_ProfilePipes.Items.Count - 1
+                        .chklst_ProfilePipes.SetItemChecked(i, True)
+                    Next
+                    .tvw_ProfileParameters.SetGraphs(New List(Of CodeBase.GraphMultiParms) From {New CodeBase.GraphMultiParms With {.Y1 = CodeBase.GlobalMod.GraphProfileEnum.GraphProfilePressureStatic, .Y1Units = "psig", .Y1Show = True, .Y1SteadyState = True}})
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                End With
+                Assert.Equal(CodeBase.SolveMod.MaxMinPipePress(1, 1) - 14.696, DrawnSeries()(0).Points(0).Values(0), 2)
+            End Sub)
+    End Sub
+
     ' The gradeline page with its All button: energy and hydraulic gradelines and the elevation
     ' along both pipes.
     <Fact>
