@@ -164,6 +164,26 @@ Public Class FileExitTests
             End Sub)
     End Sub
 
+    ' A model file named without an extension, run with the output written to a file: the run
+    ' writes a file of its own name (numbered, in the working folder, as in batch mode).
+    <Fact>
+    Public Sub AModelFileWithoutAnExtensionRunsToAFile()
+        mSession.Run(
+            Sub()
+                CodeBase.GlobalMod.ModelSavedFlag = True
+                Dim Name As String = "NoExtension" & Guid.NewGuid().ToString("N")
+                IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(ProgramSession).Assembly.Location), "SimpleNetwork.psm"), IO.Path.Combine(mSession.TempDir, Name))
+                CodeBase.GlobalMod.ProjectPathName = IO.Path.Combine(mSession.TempDir, Name)
+                CodeBase.GlobalMod.ProjectName = Name
+                CodeBase.Dialog.OpenNamedBuildFile()
+                RunToFile()
+                CodeBase.COMPDATA.OutputData.OutputToFile = 0
+                Assert.Contains("Output sent to file", mSession.DialogsShown.Last())
+                Assert.Contains(Name, mSession.DialogsShown.Last())
+                IO.File.Delete(Name & "_1.dat")
+            End Sub)
+    End Sub
+
     ' File > Save As: the window title shows the file name, as after File > Open.
     <Fact>
     Public Sub SaveAsTitlesTheWindowWithTheFileName()
