@@ -132,7 +132,7 @@ Partial Module SolveMod
                     End If
                 Loop
                 TotalPIterations = TotalPIterations + Piter
-                If Piter > maxIter Then
+                If Piter > maxIter AndAlso Not PConvergenceFlag Then
                     If CBool(RunSolverFlag = runsolverEnum.runsolverGraph Or (FORMMDI.gscAccess = gscAccessEnum.gscAccessUse And TotalOptimizationCalls > 0) Or CurrentOptimizationStatus >= 1) Then
                         ' solver was run from a graphic cell, termination was caused by a the user (ErrorFlag = true)
                         ErrorFlag = True
