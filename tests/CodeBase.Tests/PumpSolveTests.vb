@@ -311,6 +311,21 @@ Public Class PumpSolveTests
             End Sub)
     End Sub
 
+    ' TeeNetwork.psm: ThreeWayNetwork.psm with a wye (type 3, 90 deg) for the valve, the outlet
+    ' pipes its run and branch. Each takes K = (1 + (1 - 0.36) 0.5^2 - 2 0.5 cos 45) (v / v out)^2
+    ' = 1.8116 of its velocity head (Ks' 0.36 at 45 deg): by hand 13.975 lbm/s in (100.68 gal/min,
+    ' 8.930 psi lost), the wye at 36.328 - 8.930 = 27.399 psia, each outlet pipe 0.322 psi lower.
+    <Fact>
+    Public Sub AWyeSplittingTheFlowTakesItsLossOnEachOutlet()
+        mSession.Run(
+            Sub()
+                OpenAndSolve("TeeNetwork")
+                Assert.Equal(100.68, CDbl(Cell(CodeBase.GlobalMod.FORMOutput.GRD_PipeOutput, 1, "Vol." & vbCrLf & "Flow Rate")), 0.05)
+                Assert.Equal(27.399, CodeBase.GlobalMod.JctObj(2).OutputPressureStag, 0.01)
+                Assert.Equal(27.077, CodeBase.GlobalMod.PipeObj(3).OutputPressureStag(1), 0.01)
+            End Sub)
+    End Sub
+
     ' SimpleNetwork.psm with an additional K of 10 entered in the window of its first pipe: by hand
     ' the pipes' friction and K rho V^2 / 2 gc take the 11.632 psi at 9.4258 lbm/s, 67.91 gal/min.
     <Fact>
