@@ -78,6 +78,27 @@ Public Class SolveTests
             End Sub)
     End Sub
 
+    ' Maximum Iterations set to the passes the solve takes, as the Solution Control window sets it:
+    ' the last allowed pass converges, so the run is complete, with no message, at the flow above.
+    <Fact>
+    Public Sub ARunThatConvergesOnItsLastAllowedPassIsComplete()
+        mSession.Run(
+            Sub()
+                OpenSimpleNetwork()
+                Dim DialogsBefore As Integer = mSession.DialogsShown.Count
+                For Each LastPass As Boolean In {False, True}
+                    If LastPass Then CodeBase.COMPDATA.SolutionData.MaxIterations = CodeBase.SolveMod.TotalFlowIterations
+                    CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
+                    CodeBase.GlobalMod.FORMIterate.Show()
+                    Application.DoEvents()
+                    Assert.Equal("Solution Progress - Complete", CodeBase.GlobalMod.FORMIterate.Text)
+                    CodeBase.GlobalMod.FORMIterate.Close()
+                Next
+                Assert.Empty(mSession.DialogsShown.Skip(DialogsBefore))
+                Assert.Equal(11.179, CodeBase.GlobalMod.PipeObj(1).OutputFlowPipe, 0.03)
+            End Sub)
+    End Sub
+
     ' A reservoir added to the model is saved with its type's data version and read back with
     ' its level; and the solver's set-up finds each junction's pipes from their tags.
     <Fact>
