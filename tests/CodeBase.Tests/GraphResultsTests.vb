@@ -173,6 +173,28 @@ Public Class GraphResultsTests
             End Sub)
     End Sub
 
+    ' Pump vs. System on PumpNetwork.psm with the pump's legend text typed with a semicolon (as the
+    ' Plot Lines/Legend Text dialog sets it): the graph's scenario copy, written and read back as
+    ' the model file keeps it, gives back both lines with their texts.
+    <Fact>
+    Public Sub ALegendWithASemicolonKeepsEveryLineInTheGraphsScenarioCopy()
+        mSession.Run(
+            Sub()
+                mSession.OpenAndRun("PumpNetwork")
+                ToGraphResults()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_PvS
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                End With
+                CodeBase.GlobalMod.FORMGraph.GRA_Data.Series(0).LegendText = "Pump; new impeller"
+                Dim Written As New CodeBase.CGraphScenario With {.ScenarioFullPath = "Base"}
+                Written.AddAllSeries(CodeBase.GlobalMod.FORMGraph.GRA_Data.Series, CodeBase.GlobalMod.FORMGraph.GraphGraphset)
+                Dim Read As New CodeBase.CGraphScenario
+                Read.SetProperties(Written.GetProperties())
+                Assert.Equal({"Pump; new impeller", "System Curve"}, Read.Series.Select(Function(S) S.LegendText))
+            End Sub)
+    End Sub
+
     ' The first gradeline hidden (as the plot lines dialog's Visible box does) and the data list
     ' shown: the second line listed, once picked, is still the one picked when the list is built
     ' again.
