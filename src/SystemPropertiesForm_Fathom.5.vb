@@ -147,9 +147,11 @@ Partial Friend Class SystemPropertiesForm_Fathom
                     Density = Density * UNITS.Convert_To_lbm_ft3(UserDensityUnits) / UNITS.Convert_To_lbm_ft3(.Text)
                     TXT_PureFluidDensity.Text = ToSTR(Density)
                     'Convert SLurry Density if present
-                    Density = CSingle(TXT_SlurryDensity.Text, False, False)
-                    Density = Density * UNITS.Convert_To_lbm_ft3(UserDensityUnits) / UNITS.Convert_To_lbm_ft3(.Text)
-                    TXT_SlurryDensity.Text = ToSTR(Density)
+                    If Len(TXT_SlurryDensity.Text) > 0 Then
+                        Density = CSingle(TXT_SlurryDensity.Text, False, False)
+                        Density = Density * UNITS.Convert_To_lbm_ft3(UserDensityUnits) / UNITS.Convert_To_lbm_ft3(.Text)
+                        TXT_SlurryDensity.Text = ToSTR(Density)
+                    End If
                 End If
             End If
 
@@ -176,9 +178,11 @@ Partial Friend Class SystemPropertiesForm_Fathom
                     Viscosity = Viscosity * UNITS.Convert_To_lbm_p_sec_ft(UserViscosityUnits) / UNITS.Convert_To_lbm_p_sec_ft(.Text)
                     TXT_PureFluidViscosity.Text = ToSTR(Viscosity)
                     'Convert Slurry Viscosity if present
-                    Viscosity = CSingle(TXT_SlurryViscosity.Text, False, False)
-                    Viscosity = Viscosity * UNITS.Convert_To_lbm_p_sec_ft(UserViscosityUnits) / UNITS.Convert_To_lbm_p_sec_ft(.Text)
-                    TXT_SlurryViscosity.Text = ToSTR(Viscosity)
+                    If Len(TXT_SlurryViscosity.Text) > 0 Then
+                        Viscosity = CSingle(TXT_SlurryViscosity.Text, False, False)
+                        Viscosity = Viscosity * UNITS.Convert_To_lbm_p_sec_ft(UserViscosityUnits) / UNITS.Convert_To_lbm_p_sec_ft(.Text)
+                        TXT_SlurryViscosity.Text = ToSTR(Viscosity)
+                    End If
                 End If
             End If
 
@@ -204,9 +208,11 @@ Partial Friend Class SystemPropertiesForm_Fathom
                     TXT_PureFluidVP.Text = ToSTR(VP)
 
                     'Convert Slurry Vapor Pressure if present
-                    VP = CSingle(TXT_SlurryVP.Text, False, False)
-                    VP = UNITS.ConvertPressure(VP, UserVPUnits, .Text)
-                    TXT_SlurryVP.Text = ToSTR(VP)
+                    If Len(TXT_SlurryVP.Text) > 0 Then
+                        VP = CSingle(TXT_SlurryVP.Text, False, False)
+                        VP = UNITS.ConvertPressure(VP, UserVPUnits, .Text)
+                        TXT_SlurryVP.Text = ToSTR(VP)
+                    End If
                 End If
             End If
 

@@ -69,6 +69,27 @@ Public Class GraphResultsTests
             End Sub)
     End Sub
 
+    ' A static pressure profile in psig: the line starts at the first pipe's inlet static
+    ' pressure less the 1 atm (14.696 psia) ambient of the model.
+    <Fact>
+    Public Sub AStaticPressureProfileInGaugeUnitsIsDrawnLessTheAmbient()
+        mSession.Run(
+            Sub()
+                mSession.OpenAndRun()
+                ToGraphResults()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_Profile
+                    .cmb_ProfilePathType.SelectedIndex = 0
+                    For i As Integer = 0 To .chklst_ProfilePipes.Items.Count - 1
+                        .chklst_ProfilePipes.SetItemChecked(i, True)
+                    Next
+                    .tvw_ProfileParameters.SetGraphs(New List(Of CodeBase.GraphMultiParms) From {New CodeBase.GraphMultiParms With {.Y1 = CodeBase.GlobalMod.GraphProfileEnum.GraphProfilePressureStatic, .Y1Units = "psig", .Y1Show = True, .Y1SteadyState = True}})
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                End With
+                Assert.Equal(CodeBase.SolveMod.MaxMinPipePress(1, 1) - 14.696, DrawnSeries()(0).Points(0).Values(0), 2)
+            End Sub)
+    End Sub
+
     ' The gradeline page with its All button: energy and hydraulic gradelines and the elevation
     ' along both pipes.
     <Fact>
@@ -149,6 +170,28 @@ Public Class GraphResultsTests
                 Dim Read As New CodeBase.CGraphSetFormat
                 Read.SetProperties(Written.GetProperties())
                 Assert.Equal("Peak; see J2", Read.Annotations.Single().Text)
+            End Sub)
+    End Sub
+
+    ' Pump vs. System on PumpNetwork.psm with the pump's legend text typed with a semicolon (as the
+    ' Plot Lines/Legend Text dialog sets it): the graph's scenario copy, written and read back as
+    ' the model file keeps it, gives back both lines with their texts.
+    <Fact>
+    Public Sub ALegendWithASemicolonKeepsEveryLineInTheGraphsScenarioCopy()
+        mSession.Run(
+            Sub()
+                mSession.OpenAndRun("PumpNetwork")
+                ToGraphResults()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_PvS
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                End With
+                CodeBase.GlobalMod.FORMGraph.GRA_Data.Series(0).LegendText = "Pump; new impeller"
+                Dim Written As New CodeBase.CGraphScenario With {.ScenarioFullPath = "Base"}
+                Written.AddAllSeries(CodeBase.GlobalMod.FORMGraph.GRA_Data.Series, CodeBase.GlobalMod.FORMGraph.GraphGraphset)
+                Dim Read As New CodeBase.CGraphScenario
+                Read.SetProperties(Written.GetProperties())
+                Assert.Equal({"Pump; new impeller", "System Curve"}, Read.Series.Select(Function(S) S.LegendText))
             End Sub)
     End Sub
 

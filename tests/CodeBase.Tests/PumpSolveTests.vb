@@ -104,6 +104,20 @@ Public Class PumpSolveTests
             End Sub)
     End Sub
 
+    ' Whether a failed control valve closed its leg itself: the solver runs the tags of the
+    ' objects that close a leg together ("P5J12"), and junction 1 is among them only where its
+    ' own tag stands whole.
+    <Fact>
+    Public Sub AControlValveIsClosedByItselfOnlyWhereItsTagStandsWhole()
+        mSession.Run(
+            Sub()
+                Dim Jct As CodeBase.COMPDATA.objtypesEnum = CodeBase.COMPDATA.objtypesEnum.objtypeJct
+                Assert.False(CodeBase.WORKMOD.IsObjClosedByItself(Jct, 1, "P5J12"))
+                Assert.True(CodeBase.WORKMOD.IsObjClosedByItself(Jct, 1, "P5J1"))
+                Assert.True(CodeBase.WORKMOD.IsObjClosedByItself(Jct, 1, "J1P12"))
+            End Sub)
+    End Sub
+
     ' PressureReducingValveNetwork.psm: ControlValveNetwork.psm with the valve a pressure reducing
     ' valve holding 27 psia (stagnation) at its outlet, saved open as the program saves a new valve.
     ' The second pipe then carries what 27 less 24.696 psia drives through it, by hand 2.304 psi:
@@ -294,6 +308,21 @@ Public Class PumpSolveTests
                                                                          End Sub)
                 Solve()
                 Assert.Equal(107.79, CDbl(Cell(Pipes, 2, "Vol." & vbCrLf & "Flow Rate")), 0.05)
+            End Sub)
+    End Sub
+
+    ' TeeNetwork.psm: ThreeWayNetwork.psm with a wye (type 3, 90 deg) for the valve, the outlet
+    ' pipes its run and branch. Each takes K = (1 + (1 - 0.36) 0.5^2 - 2 0.5 cos 45) (v / v out)^2
+    ' = 1.8116 of its velocity head (Ks' 0.36 at 45 deg): by hand 13.975 lbm/s in (100.68 gal/min,
+    ' 8.930 psi lost), the wye at 36.328 - 8.930 = 27.399 psia, each outlet pipe 0.322 psi lower.
+    <Fact>
+    Public Sub AWyeSplittingTheFlowTakesItsLossOnEachOutlet()
+        mSession.Run(
+            Sub()
+                OpenAndSolve("TeeNetwork")
+                Assert.Equal(100.68, CDbl(Cell(CodeBase.GlobalMod.FORMOutput.GRD_PipeOutput, 1, "Vol." & vbCrLf & "Flow Rate")), 0.05)
+                Assert.Equal(27.399, CodeBase.GlobalMod.JctObj(2).OutputPressureStag, 0.01)
+                Assert.Equal(27.077, CodeBase.GlobalMod.PipeObj(3).OutputPressureStag(1), 0.01)
             End Sub)
     End Sub
 
