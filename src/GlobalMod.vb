@@ -3,7 +3,7 @@ Option Strict Off
 Option Explicit On
 ''' <summary>
 ''' The program's global state, windows, names, limits, enums and constants. This piece holds
-''' what needs no class of the program; GlobalMod.2.vb and GlobalMod.3.vb hold the globals typed
+''' what needs no class of the program; GlobalMod.ModelObjects.vb and GlobalMod.FormObjects.vb hold the globals typed
 ''' with the program's classes and windows.
 ''' </summary>
 Partial Module GlobalMod
