@@ -1,6 +1,6 @@
 Option Compare Text
 
-' A text built piece by piece (the general data lines of an output archive); clsString.2.vb holds
+' A text built piece by piece (the general data lines of an output archive); clsString.ArrayItems.vb holds
 ' its list of items.
 Partial Friend Class clsString
 
