@@ -1,5 +1,0 @@
-Imports Northwoods.Go
-Partial Class MDI_Form
-    Inherits System.Windows.Forms.Form
-
-End Class

@@ -1,5 +1,0 @@
-Option Explicit On
-
-Partial Class MDI_Form
-    Inherits System.Windows.Forms.Form
-End Class
