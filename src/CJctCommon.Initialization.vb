@@ -342,7 +342,7 @@ Partial Class CJctCommon
 
     Public Sub AddTransientMessage(ByRef NewMessage As String, ByRef CurrentTime As Single)
 
-        ' bug5840 - all changes relating to a capping the messages per junction is purely global
+        ' all changes relating to a capping the messages per junction is purely global
 
         If Len(NewMessage) = 0 Then Exit Sub
 

@@ -411,7 +411,7 @@ Partial Friend Class CPipe
         End If
         PipeCostDBDesc = "NA"
 
-        '(#430)new cost multipliers
+        'new cost multipliers
         NumSeg = 0
         Call GetIntegerData(DataString, TextLine, ReadFromVertex, NumSeg, ErrCode)
         If NumSeg > 0 Then
@@ -529,7 +529,7 @@ Partial Friend Class CPipe
             PipeTagRegister.UpdateTagIndexMap(mvarNumber, PipeIndex)
         End If
 
-        'have to set charachteristic Diameter & Area for option feature(#305)
+        'have to set charachteristic Diameter & Area for option feature
         CalcPipeArea(diaChangeEnum.diaInput)
 
         'make sure the rough value is in Roughness

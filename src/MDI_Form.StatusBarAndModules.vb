@@ -131,7 +131,7 @@ Partial Friend Class MDI_Form
             FORMWorkspace.pnlUndefined.Visible = True
             FORMWorkspace.DiagramWS.Dock = DockStyle.Fill
 
-            '*/ Fix bug 5132: undefined listbox not at front
+            '*/ undefined listbox not at front
             FORMWorkspace.DiagramWS.BringToFront()
             FORMWorkspace.DiagramWS.Refresh()
 
