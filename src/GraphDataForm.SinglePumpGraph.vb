@@ -235,7 +235,7 @@ Partial Friend Class GraphDataForm
             Select Case cmb_PVSFlowType.SelectedIndex
                 Case 0
                     If cmb_PvSXUnits.SelectedIndex >= 0 Then
-                        Units = CStr(cmb_PvSXUnits.Text)
+                        Units = cmb_PvSXUnits.Text
                     Else
                         Units = COMPDATA.ParameterData.PreferredUnits(4)
                     End If
@@ -251,7 +251,7 @@ Partial Friend Class GraphDataForm
                     End If
                 Case 1
                     If cmb_PvSXUnits.SelectedIndex >= 0 Then
-                        Units = CStr(cmb_PvSXUnits.Text)
+                        Units = cmb_PvSXUnits.Text
                     Else
                         Units = COMPDATA.ParameterData.PreferredUnits(5)
                     End If
@@ -367,8 +367,8 @@ Partial Friend Class GraphDataForm
             End With
         Next i
 
-        Xunit = CStr(cmb_PvSXUnits.Text)
-        Yunit = CStr(cmb_PvSYUnits.Text)
+        Xunit = cmb_PvSXUnits.Text
+        Yunit = cmb_PvSYUnits.Text
         FlowType = cmb_PVSFlowType.SelectedIndex
         PressureType = cmb_PvSPressureType.SelectedIndex
 
@@ -381,7 +381,7 @@ Partial Friend Class GraphDataForm
         PumpSpeed = GetPumpSpeedLocal(JctIndex, False) ' Since no transients, assume speed at the current time only
 
         If Show100Percent Then PumpSpeed = 1
-        valuechar = CStr(cmb_PvSDataPoints.Text)
+        valuechar = cmb_PvSDataPoints.Text
         ' NumPoints counts intervals, one less than the data points, so at least two points are
         ' needed.
         NumPoints = CInteger(valuechar, False) - 1
@@ -408,16 +408,16 @@ Partial Friend Class GraphDataForm
                     Case 0
                         Select Case FlowType
                             Case 0
-                                Flow = Convert_From_CFS(TheJunction.JPump.FlowUnits) * Convert_To_CFS(CStr(cmb_PvSXUnits.Text))
+                                Flow = Convert_From_CFS(TheJunction.JPump.FlowUnits) * Convert_To_CFS(cmb_PvSXUnits.Text)
                             Case 1
-                                Flow = Convert_From_CFS(TheJunction.JPump.FlowUnits) * (Convert_To_lbm_s(CStr(cmb_PvSXUnits.Text)) / SystemDensity)
+                                Flow = Convert_From_CFS(TheJunction.JPump.FlowUnits) * (Convert_To_lbm_s(cmb_PvSXUnits.Text) / SystemDensity)
                         End Select
                     Case 1
                         Select Case FlowType
                             Case 0
-                                Flow = Convert_from_lbm_s(TheJunction.JPump.FlowUnits) * (Convert_To_CFS(CStr(cmb_PvSXUnits.Text)) * SystemDensity)
+                                Flow = Convert_from_lbm_s(TheJunction.JPump.FlowUnits) * (Convert_To_CFS(cmb_PvSXUnits.Text) * SystemDensity)
                             Case 1
-                                Flow = Convert_from_lbm_s(TheJunction.JPump.FlowUnits) * Convert_To_lbm_s(CStr(cmb_PvSXUnits.Text))
+                                Flow = Convert_from_lbm_s(TheJunction.JPump.FlowUnits) * Convert_To_lbm_s(cmb_PvSXUnits.Text)
                         End Select
                 End Select
         End Select
@@ -428,16 +428,16 @@ Partial Friend Class GraphDataForm
             Case 0
                 Select Case PressureType
                     Case 0
-                        dP = Convert_To_Feet(TheJunction.JPump.PressureUnits) * Convert_From_Feet(CStr(cmb_PvSYUnits.Text))
+                        dP = Convert_To_Feet(TheJunction.JPump.PressureUnits) * Convert_From_Feet(cmb_PvSYUnits.Text)
                     Case 1
-                        dP = Convert_To_Feet(TheJunction.JPump.PressureUnits) * dPCV * ConvertPressure(1.0#, "", CStr(cmb_PvSYUnits.Text), -1)
+                        dP = Convert_To_Feet(TheJunction.JPump.PressureUnits) * dPCV * ConvertPressure(1.0#, "", cmb_PvSYUnits.Text, -1)
                 End Select
             Case 1
                 Select Case PressureType
                     Case 0
-                        dP = ConvertPressure(1.0#, TheJunction.JPump.PressureUnits, "", -1) / dPCV * Convert_From_Feet(CStr(cmb_PvSYUnits.Text))
+                        dP = ConvertPressure(1.0#, TheJunction.JPump.PressureUnits, "", -1) / dPCV * Convert_From_Feet(cmb_PvSYUnits.Text)
                     Case 1
-                        dP = ConvertPressure(1.0#, TheJunction.JPump.PressureUnits, CStr(cmb_PvSYUnits.Text), -1)
+                        dP = ConvertPressure(1.0#, TheJunction.JPump.PressureUnits, cmb_PvSYUnits.Text, -1)
                 End Select
 
         End Select
@@ -446,16 +446,16 @@ Partial Friend Class GraphDataForm
         ' receive.
         Select Case FlowType
             Case 0
-                FlowPT = Convert_To_CFS(CStr(cmb_PvSXUnits.Text)) * SystemDensity
+                FlowPT = Convert_To_CFS(cmb_PvSXUnits.Text) * SystemDensity
             Case 1
-                FlowPT = Convert_To_lbm_s(CStr(cmb_PvSXUnits.Text))
+                FlowPT = Convert_To_lbm_s(cmb_PvSXUnits.Text)
         End Select
 
         Select Case PressureType
             Case 0
-                DP1 = Convert_From_Feet(CStr(cmb_PvSYUnits.Text)) / dPCV
+                DP1 = Convert_From_Feet(cmb_PvSYUnits.Text) / dPCV
             Case 1
-                DP1 = ConvertPressure(1.0#, "", CStr(cmb_PvSYUnits.Text), -1)
+                DP1 = ConvertPressure(1.0#, "", cmb_PvSYUnits.Text, -1)
         End Select
 
         'For the pump
@@ -594,7 +594,7 @@ Partial Friend Class GraphDataForm
                     & ", Flow = " _
                     & ToSTR(PumpFH) _
                     & " " _
-                    & CStr(cmb_PvSXUnits.Text)
+                    & cmb_PvSXUnits.Text
 
 
                 FormGraphCancel.DisplayStatus(Status & " Point " _
@@ -604,7 +604,7 @@ Partial Friend Class GraphDataForm
                                               & ", Flow = " _
                                               & ToSTR(PumpFH) _
                                               & " " _
-                                              & CStr(cmb_PvSXUnits.Text),
+                                              & cmb_PvSXUnits.Text,
                                               True)
                 ' This lets the cancel button be handled between solves.
                 Application.DoEvents()
