@@ -294,7 +294,7 @@ Public Class MDIFormDockLayer
     e.Cancel = True
 
     ' Panels are identified by Name.
-    If CStr(CType(e.Panel, Control).Name) = CStr(Me.DockPanelScenario.Name) Then
+    If e.Panel.Name = Me.DockPanelScenario.Name Then
       e.Panel.Dock = DevExpress.XtraBars.Docking.DockingStyle.Right
     Else
       e.Panel.DockedAsTabbedDocument = True
@@ -320,7 +320,7 @@ Public Class MDIFormDockLayer
   End Sub
 
   Private Sub DockManager1_EndDocking(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.Docking.EndDockingEventArgs) Handles DockManager1.EndDocking
-    If CStr(CType(e.Panel, Control).Name) = CStr(Me.DockPanelScenario.Name) Then
+    If e.Panel.Name = Me.DockPanelScenario.Name Then
       If e.Panel.Dock = DevExpress.XtraBars.Docking.DockingStyle.Float Then
         e.Panel.Options.ShowCloseButton = True
       Else
@@ -347,7 +347,7 @@ Public Class MDIFormDockLayer
   ''' EndDocking and SetTabStyles turn activation back on while tsb_Workspace is enabled.
   ''' </summary>
   Private Sub DockManager1_StartDocking(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.Docking.DockPanelCancelEventArgs) Handles DockManager1.StartDocking
-    If CStr(CType(e.Panel, Control).Name) = CStr(Me.DockPanelScenario.Name) Then
+    If e.Panel.Name = Me.DockPanelScenario.Name Then
       ' Saves the window that was active before the drag so VisibilityChanged can restore it.
       LastForm = FORMMDI.PrimaryWindowActive
 
