@@ -98,15 +98,15 @@ Partial Class CJctPump
             ' matching GSC variable type, so values the junction already holds are left untouched.
             With GlobalMod.JctObj(ParentJctIndex)
                 ' Speed: 0 - Pump Speed RPM
-                CalcPump = Not .IsGSCVariableTypeUsed(CInt(0))
+                CalcPump = Not .IsGSCVariableTypeUsed(0)
                 ' Impeller: 3 - Impeller Ratio
-                CalcImpeller = Not .IsGSCVariableTypeUsed(CInt(3))
+                CalcImpeller = Not .IsGSCVariableTypeUsed(3)
                 ' Control Point: 4 - Pump Control Point
-                CalcControl = Not .IsGSCVariableTypeUsed(CInt(4))
+                CalcControl = Not .IsGSCVariableTypeUsed(4)
                 ' Flowrate: 1 - Jct Pump Flowrate
-                CalcFlow = Not .IsGSCVariableTypeUsed(CInt(1))
+                CalcFlow = Not .IsGSCVariableTypeUsed(1)
                 ' Pressure Rise: 2 - Jct Pump Pressure Rise
-                CalcPressure = Not .IsGSCVariableTypeUsed(CInt(2))
+                CalcPressure = Not .IsGSCVariableTypeUsed(2)
             End With
         End If
 
