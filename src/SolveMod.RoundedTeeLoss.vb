@@ -367,7 +367,7 @@ Partial Module SolveMod
             Case 0
                 loopform.Text = "Solution Progress - Complete"
 
-                loopform.LST_Message.Items.Add(CStr(" "))
+                loopform.LST_Message.Items.Add(" ")
                 ' Any recorded valve change replaces the normal completion text with a prompt to
                 ' check valve status.
                 If (NumSpecialValveChange > 0) Then
@@ -379,7 +379,7 @@ Partial Module SolveMod
                 End If
             Case 1
                 loopform.Text = "Solution Progress - Continuous Sizing Complete"
-                loopform.LST_Message.Items.Add(CStr(" "))
+                loopform.LST_Message.Items.Add(" ")
                 If (NumSpecialValveChange > 0) Then
                     Dim str1 As String = "Calculations complete. Check for control/check valve status in General Output"
                     Solver3.AddMessageToIterateForm(str1)
@@ -389,7 +389,7 @@ Partial Module SolveMod
                 End If
             Case 2
                 loopform.Text = "Solution Progress - Discrete Sizing Complete"
-                loopform.LST_Message.Items.Add(CStr(" "))
+                loopform.LST_Message.Items.Add(" ")
                 If (NumSpecialValveChange > 0) Then
                     Dim str1 As String = "Calculations complete. Check for control/check valve status in General Output"
                     Solver3.AddMessageToIterateForm(str1)
