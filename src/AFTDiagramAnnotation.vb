@@ -153,7 +153,7 @@ Friend Class AFTDiagramAnnotation
                         Dim spl() As String
                         ' Keeps only the last backslash segment, so "C:\old\pics\a.png" is retried
                         ' as ProjectDir & "\a.png".
-                        spl = CType(value, String).Split("\"c)
+                        spl = value.Split("\"c)
                         Img = New Bitmap(ProjectDir & "\" & spl(spl.Length - 1))
                     Catch ex2 As Exception
                         Img = Nothing
