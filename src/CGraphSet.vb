@@ -1684,7 +1684,7 @@ Friend Class CGraphSet
 
     Function GetConvertString(ByVal ss As String()) As String
         Try
-            GetConvertString = CStr(ss(2))
+            GetConvertString = ss(2)
         Catch ex As Exception
             ' With Option Strict Off the 0 becomes "0", the same as the XUnits and YUnits default.
             GetConvertString = 0
