@@ -352,10 +352,10 @@ Friend Partial Class GraphForm
             Dim SeriesColor As Color
 
             ' A missing Tag passes an empty title, so the palette colour is kept.
-            If CObj(dss.Tag) Is Nothing Then
+            If dss.Tag Is Nothing Then
                 SeriesColor = GetColorforSeries("", entries(icount).Color)
             Else
-                SeriesColor = GetColorforSeries(CObj(dss.Tag).ToString, entries(icount).Color)
+                SeriesColor = GetColorforSeries(dss.Tag.ToString, entries(icount).Color)
             End If
 
 
@@ -368,11 +368,11 @@ Friend Partial Class GraphForm
             lineSeriesView.LineMarkerOptions.Size = 6
             ' Markers are set up but hidden.
             lineSeriesView.MarkerVisibility = Utils.DefaultBoolean.False
-            If CObj(dss.Tag) Is Nothing Then
+            If dss.Tag Is Nothing Then
             Else
-                dss.LegendText = CObj(dss.Tag).ToString
-                If (CObj(dss.Tag).ToString.ToUpper.Contains("MIN") Or _
-                    CObj(dss.Tag).ToString.ToUpper.Contains("MAX")) And _
+                dss.LegendText = dss.Tag.ToString
+                If (dss.Tag.ToString.ToUpper.Contains("MIN") Or _
+                    dss.Tag.ToString.ToUpper.Contains("MAX")) And _
                    (Me.GraphGraphset.GraphType = GraphDataForm.formusageEnum.formusageGraphGradeline Or _
                     Me.GraphGraphset.GraphType = GraphDataForm.formusageEnum.formusageGraphProfile) Then
                     ' Max and min lines are dashed only when animation is in use.
@@ -380,7 +380,7 @@ Friend Partial Class GraphForm
                         lineSeriesView.LineStyle.DashStyle = DashStyle.Dash
                     End If
                 End If
-                If CObj(dss.Tag).ToString.ToUpper.Contains("100%") And _
+                If dss.Tag.ToString.ToUpper.Contains("100%") And _
                     Me.GraphGraphset.GraphType = GraphDataForm.formusageEnum.formusagePumpSystemCurve Then
                     lineSeriesView.LineStyle.DashStyle = DashStyle.Dash
                 End If
@@ -392,28 +392,28 @@ Friend Partial Class GraphForm
             Dim entries As PaletteEntry() = Me.GRA_Data.GetPaletteEntries(Me.GRA_Data.Series.Count)
 
             Dim SeriesColor As Color
-            If CObj(dss.Tag) Is Nothing Then
+            If dss.Tag Is Nothing Then
                 SeriesColor = GetColorforSeries("", entries(icount).Color)
             Else
-                SeriesColor = GetColorforSeries(CObj(dss.Tag).ToString, entries(icount).Color)
+                SeriesColor = GetColorforSeries(dss.Tag.ToString, entries(icount).Color)
             End If
 
             dsV.Color = SeriesColor
             dsV.LineStyle.DashStyle = DashStyle.Solid
 
 
-            If CObj(dss.Tag) Is Nothing Then
+            If dss.Tag Is Nothing Then
             Else
-                dss.LegendText = CObj(dss.Tag).ToString
-                If (CObj(dss.Tag).ToString.ToUpper.Contains("MIN") Or _
-                    CObj(dss.Tag).ToString.ToUpper.Contains("MAX")) And _
+                dss.LegendText = dss.Tag.ToString
+                If (dss.Tag.ToString.ToUpper.Contains("MIN") Or _
+                    dss.Tag.ToString.ToUpper.Contains("MAX")) And _
                    (Me.GraphGraphset.GraphType = GraphDataForm.formusageEnum.formusageGraphGradeline Or _
                     Me.GraphGraphset.GraphType = GraphDataForm.formusageEnum.formusageGraphProfile) Then
                     If Me.GraphGraphset.ShowAnimationUsing > 0 Then
                         dsV.LineStyle.DashStyle = DashStyle.Dash
                     End If
                 End If
-                If CObj(dss.Tag).ToString.ToUpper.Contains("100%") And _
+                If dss.Tag.ToString.ToUpper.Contains("100%") And _
                     Me.GraphGraphset.GraphType = GraphDataForm.formusageEnum.formusagePumpSystemCurve Then
                     dsV.LineStyle.DashStyle = DashStyle.Dash
                     ' The 100% pump curve takes the previous series' palette colour, so icount
@@ -422,12 +422,12 @@ Friend Partial Class GraphForm
                 End If
                 ' These checks run in order and each overwrites the style and colour, so a title
                 ' matching several keywords ends with the last match.
-                If CObj(dss.Tag).ToString.ToUpper.Contains("AOR") And _
+                If dss.Tag.ToString.ToUpper.Contains("AOR") And _
                      Me.GraphGraphset.GraphType = GraphDataForm.formusageEnum.formusagePumpSystemCurve Then
                     dsV.LineStyle.DashStyle = DashStyle.DashDotDot
                     dsV.Color = Color.Green
                 End If
-                If CObj(dss.Tag).ToString.ToUpper.Contains("POR") And _
+                If dss.Tag.ToString.ToUpper.Contains("POR") And _
                      Me.GraphGraphset.GraphType = GraphDataForm.formusageEnum.formusagePumpSystemCurve Then
                     dsV.LineStyle.DashStyle = DashStyle.DashDot
                     dsV.Color = Color.Red
