@@ -250,7 +250,7 @@ Partial Friend Class MDI_Form
             End Try
             Try
                 ' The tab icon is rescaled to 16x16 whatever the source image size.
-                SmallImg = New System.Drawing.Bitmap(CType(SmallImg, Image), New Size(16, 16))
+                SmallImg = New System.Drawing.Bitmap(SmallImg, New Size(16, 16))
                 '*/ Don't fill in new data if it's the same as the last time.
                 If NewLabel = LastCaption And ForceRefresh = False Then
                 Else
@@ -267,7 +267,7 @@ Partial Friend Class MDI_Form
                     If SmallImg Is Nothing Then
                         FORMMDIControls.tbProperties.Image = My.Resources.aft16_text_columns
                     Else
-                        FORMMDIControls.tbProperties.Image = CType(SmallImg, System.Drawing.Image)
+                        FORMMDIControls.tbProperties.Image = SmallImg
                     End If
                     LastCaption = NewLabel
                 End If
