@@ -185,7 +185,7 @@ Partial Class GraphForm
         g2.CopyFromScreen(screenPoint.X, screenPoint.Y, 0, 0, r.Size, Drawing.CopyPixelOperation.SourceCopy)
 
         g2.Dispose()
-        Return CType(grImage, Image)
+        Return grImage
     End Function
 
     Public Function ImageStack(images As SortedList(Of Integer, Bitmap)) As Bitmap
