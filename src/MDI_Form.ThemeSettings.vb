@@ -117,7 +117,7 @@ Partial Friend Class MDI_Form
         'change  the visual style fo the graph list toolstrip
         FORMMenus.tsb_GraphList.VisualStyle = MDIStyle
 
-        CType(FORMMenus.ts_GraphList, C1.Win.C1Command.C1CommandMenu).VisualStyle = MDIStyle
+        FORMMenus.ts_GraphList.VisualStyle = MDIStyle
 
         FORMWorkspace.C1DockingTab1.VisualStyle = MDIStyle
         FORMWorkspace.SetToolstripStyle()

@@ -13,17 +13,17 @@ Partial Module PRIMARY
         ' every window switch. AddHandler alone would attach vc again on each call, and it would
         ' then fire once per earlier call. Removing a handler that is not attached does nothing,
         ' so the first call works too.
-        RemoveHandler CType(FORMMenus.ts_Analysis, C1.Win.C1Command.C1CommandMenu).CommandLinks.Item(1).Command.VisibleChanged, AddressOf vc
-        AddHandler CType(FORMMenus.ts_Analysis, C1.Win.C1Command.C1CommandMenu).CommandLinks.Item(1).Command.VisibleChanged, AddressOf vc
+        RemoveHandler FORMMenus.ts_Analysis.CommandLinks.Item(1).Command.VisibleChanged, AddressOf vc
+        AddHandler FORMMenus.ts_Analysis.CommandLinks.Item(1).Command.VisibleChanged, AddressOf vc
 
         ' All zoom checks are cleared first. Only the workspace and visual report cases call a
         ' zoom menu update below, so in the other windows no zoom item stays checked.
-        CType(FORMMenus.tb_View_Zoom25, C1.Win.C1Command.C1Command).Checked = False
-        CType(FORMMenus.tb_View_Zoom50, C1.Win.C1Command.C1Command).Checked = False
-        CType(FORMMenus.tb_View_Zoom75, C1.Win.C1Command.C1Command).Checked = False
-        CType(FORMMenus.tb_View_ZoomCustom, C1.Win.C1Command.C1Command).Checked = False
-        CType(FORMMenus.tb_View_ZoomFit, C1.Win.C1Command.C1Command).Checked = False
-        CType(FORMMenus.tb_View_ZoomNormal, C1.Win.C1Command.C1Command).Checked = False
+        FORMMenus.tb_View_Zoom25.Checked = False
+        FORMMenus.tb_View_Zoom50.Checked = False
+        FORMMenus.tb_View_Zoom75.Checked = False
+        FORMMenus.tb_View_ZoomCustom.Checked = False
+        FORMMenus.tb_View_ZoomFit.Checked = False
+        FORMMenus.tb_View_ZoomNormal.Checked = False
 
 
         '''''''''''''''''''''''''''''''''
@@ -764,10 +764,10 @@ Partial Module PRIMARY
                 Next
             End If
             If pressed Then
-                CType(FORMMenus.tb_Edit_specialconditions, C1.Win.C1Command.C1Command).Pressed = True
+                FORMMenus.tb_Edit_specialconditions.Pressed = True
                 FORMMenus.tb_Workspace_spec_cond.Pressed = True
             Else
-                CType(FORMMenus.tb_Edit_specialconditions, C1.Win.C1Command.C1Command).Pressed = False
+                FORMMenus.tb_Edit_specialconditions.Pressed = False
                 FORMMenus.tb_Workspace_spec_cond.Pressed = False
             End If
             FORMMenus.tb_Edit_specialconditions.Text = LanguageObj.GetLangString(LangGroupEnum.langgroupMENUS, "Specia&l Conditions", "", "", "", "")

@@ -378,7 +378,7 @@ Partial Module SolveMod
                 ChangeMenus(3)
             End If
 
-            CType(FORMMenus.tb_View_SelectGraphData, C1.Win.C1Command.C1Command).Enabled = True
+            FORMMenus.tb_View_SelectGraphData.Enabled = True
 
             ' Level 0 adds a "No Warnings" line. Levels 0 and 1 move the view off the Warnings
             ' tab. Level 2 and above inserts a help line and a blank line at the top and shows the
