@@ -283,8 +283,7 @@ Public Class AFTGrid
         ' and white text.
         Dim bgDelta As Int32 = Convert.ToInt32((bg.R * 0.299) + (bg.G * 0.587) + (bg.B * 0.114))
 
-        Dim foreColor As Color = If((255 - bgDelta) < nThreshold, Color.Black, Color.White)
-        Return foreColor
+        Return If((255 - bgDelta) < nThreshold, Color.Black, Color.White)
     End Function
 
     Public Sub New()

@@ -304,8 +304,7 @@ Partial Module Optimization
     Public Function GetDesignVariableValue(ByRef Index As Integer) As Double
 
         ' This throws if the array has not been allocated or Index lies outside its bounds.
-        Dim VariableValue As Double = DesignVariableValue(Index)
-        Return VariableValue
+        Return DesignVariableValue(Index)
 
     End Function
     '*********************************************************************************************************

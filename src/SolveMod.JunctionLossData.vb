@@ -354,8 +354,7 @@ Partial Module SolveMod
     End Sub
 
     Private Function ControlValveXTSRegainControl(ByRef JctIndex As Integer, ByRef CurrentTime As Single) As Boolean
-        Dim Regained As Boolean = False
-        Return Regained
+        Return False
     End Function
 
     Private Function FiniteTanksConverged() As Boolean
