@@ -498,8 +498,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                 End If
             End If
         End If
-        Dim MsgText As String = "Do you want to add '" & NewFluidName & "' to the fluid database?"
-        Msg = MsgBox(MsgText, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, GlobalMod.AFTAppName)
+        Msg = MsgBox("Do you want to add '" & NewFluidName & "' to the fluid database?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, GlobalMod.AFTAppName)
         If Msg = MsgBoxResult.Yes Then
             System.Windows.Forms.Cursor.Current = Windows.Forms.Cursors.WaitCursor
             'all good to add fluid
@@ -521,8 +520,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
                 Else
                     System.Windows.Forms.Cursor.Current = Windows.Forms.Cursors.Default
-                    Dim Msgs As String = "Could not find fluid in database."
-                    MsgBox(Msgs, MsgBoxStyle.Exclamation, GlobalMod.AFTAppName)
+                    MsgBox("Could not find fluid in database.", MsgBoxStyle.Exclamation, GlobalMod.AFTAppName)
                     Exit Sub
                 End If
             End With

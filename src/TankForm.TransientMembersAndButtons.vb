@@ -753,8 +753,7 @@ Partial Friend Class TankForm
 
         ' Any index of 0 or less is treated as not found.
         If I <= 0 Then
-            Dim temp_string As String = "Could not find specified custom junction type in user database."
-            MsgBox(temp_string, MsgBoxStyle.Information, AFTAppName)
+            MsgBox("Could not find specified custom junction type in user database.", MsgBoxStyle.Information, AFTAppName)
             LoadFlag = False
             Exit Sub
         End If
