@@ -1901,7 +1901,7 @@ Friend Class CJctBranch
         Dim index As Integer
 
         If EXE_Mode = True Then On Error Resume Next
-        If OtherJct.JctType = 1 Then
+        If OtherJct.JctType = JunctionTypeEnum.BRANCH Then
             With OtherJct.JBranch
                 BoundaryFlowType = .BoundaryFlowType
                 BoundaryFlow = .BoundaryFlow

@@ -261,7 +261,7 @@ Partial Friend Class CJctControlValve
 
         ' The copy runs only when the other junction is also type 9, the type set in
         ' Class_Initialize_Renamed. For any other type this returns without changing anything.
-        If OtherJct.JctType <> 9 Then Exit Sub
+        If OtherJct.JctType <> JunctionTypeEnum.CONTROL_VALVE Then Exit Sub
         Dim i As Integer
 
         With OtherJct.JControlValve

@@ -1855,7 +1855,7 @@ Friend Class CJctElbow
         '  applicable data needed for the grid, this is not a one to one mapping,
         '  use CopyJctType, instead of 'OBJ' = OtherJct.Obj
 
-        If OtherJct.JctType = 6 Then
+        If OtherJct.JctType = JunctionTypeEnum.ELBOW Then
             With OtherJct.JElbow
                 ElbowType = .ElbowType
                 Angle = .Angle

@@ -2391,7 +2391,7 @@ TranListDone:
         If EXE_Mode Then On Error Resume Next
         ' 4 is the same type index Class_Initialize_Renamed passes to JunctionTypeText. Any other
         ' type leaves this object unchanged.
-        If OtherJct.JctType = 4 Then 'Make sure both are the same type before transferring
+        If OtherJct.JctType = JunctionTypeEnum.PRESSURE_KNOWN Then 'Make sure both are the same type before transferring
             With OtherJct.JPresKnown 'This object
                 Stagnation = .Stagnation
                 Pressure = .Pressure

@@ -21,7 +21,7 @@ Partial Friend Class CJctPump
         If EXE_Mode Then On Error GoTo Trap1
 		
 		' Only a type 17 junction is copied from; any other type leaves this pump unchanged.
-		If OtherJct.JctType <> 17 Then Exit Sub
+		If OtherJct.JctType <> JunctionTypeEnum.Pump Then Exit Sub
 		
 		' The caller's LoadFlag is kept in FullCopy and LoadFlag is held True while the properties
 		' below are assigned. It is restored only after the solver variables are set.

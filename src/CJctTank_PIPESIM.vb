@@ -163,7 +163,7 @@ Partial Class CJctTank
 		' gives no error.
 		If EXE_Mode Then On Error Resume Next
 
-		If OtherJct.JctType = 2 Then
+		If OtherJct.JctType = JunctionTypeEnum.TANK Then
 
 			OtherTank = OtherJct.JTank
 

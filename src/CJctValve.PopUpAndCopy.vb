@@ -410,7 +410,7 @@ Partial Friend Class CJctValve
 
         ' Settings are copied only when the other junction's JctType is 8. CalcBaseArea still runs
         ' for any type.
-        If OtherJct.JctType = 8 Then
+        If OtherJct.JctType = JunctionTypeEnum.VALVE Then
             With OtherJct.JValve
                 ' CopyLevel 6 copies only the curve, units and reference density fields.
                 If CopyLevel = 6 Then
