@@ -13,10 +13,6 @@ Partial Friend Class CJctCommon
     'Auxiliary Variables
 
     'Junction output variables
-    '########## JLIQ-178 ##########
-    '########## JLIQ-178 ##########
-    ''########## JLIQ-389 ##########
-    ''########## JLIQ-389 ##########
 
     'Transient modeling variables
 
@@ -91,7 +87,7 @@ Partial Friend Class CJctCommon
                     Select Case .BaseAreaType
                         Case GlobalMod.BaseAreaTypeEnum.baseareaUpstream
                             'Changed on 3/28/13 to return 1 if the area or baseareaFt2 didn't make sense.
-                            If PipeIdx > 0 And BaseAreaFt2 > 0 Then 'JLIQ-819: added check here for JTypes where the next pipe is not downstream
+                            If PipeIdx > 0 And BaseAreaFt2 > 0 Then 'added check here for JTypes where the next pipe is not downstream
                                 ' Valves and three-way valves leave here with a ratio of 1 in the
                                 ' upstream mode.
                                 Select Case JctType
@@ -118,7 +114,7 @@ Partial Friend Class CJctCommon
                             End If
                             PipeIdx = WORKMOD.PipeIndexFromTag(PipeNum)
                             If PipeIdx > 0 And BaseAreaFt2 > 0 Then
-                                'JLIQ-822 - changed valve check to downstream (valves can have two pipes downstream from it, must check jtype)
+                                'changed valve check to downstream (valves can have two pipes downstream from it, must check jtype)
                                 Select Case JctType
                                     Case modJctCommon.jcttypesfromSimulate.jctVALVE, modJctCommon.jcttypesfromSimulate.jctTHREEWAYVALVE
                                         ' The downstream modes use the diaSolver area over the
@@ -203,9 +199,7 @@ Partial Friend Class CJctCommon
         OutputMassFlowAcc = 0
         OutputVolFlowAcc = 0
         OutputMassFlowThruAcc = 0
-        '########## JLIQ-178 ##########
         OutputVolFlowThruAcc = 0
-        '########## JLIQ-178 ##########
         Select Case JctType
             Case modJctCommon.jcttypesfromSimulate.jctCONTROLVALVE
                 With JControlValve
@@ -223,9 +217,7 @@ Partial Friend Class CJctCommon
                     .OutputVolFlowAcc = 0
                     .OutputMassFlowAcc = 0
                     .OutputOverallPowerAcc = 0
-                    '########## JLIQ-341 ##########
                     .OutputIdealPowerAcc = 0
-                    '########## JLIQ-341 ##########
                     .OutputShaftPowerAcc = 0
                     .OutputMotorPowerAcc = 0
                 End With

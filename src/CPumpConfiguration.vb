@@ -342,7 +342,7 @@ Friend Class CPumpConfiguration
             GetSingleData(DataString, IPos, SepType, MaxGraphX, ErrFlag)
             GetIntegerData(DataString, IPos, SepType, CurveFitType, ErrFlag)
 
-            'Bug fix JSJR-4057. Default value for CurveFitType
+            'Default value for CurveFitType
             'was not saving/passing through a data string properly and 
             'if value was zero then should be 1 for VBTLB11:
             If CurveFitType = 0 Then CurveFitType = CURVE_FIT_TYPES.EXPON_POLY_CF
