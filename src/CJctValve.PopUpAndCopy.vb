@@ -130,9 +130,9 @@ Partial Friend Class CJctValve
 
             Case 1  'K factor
                 If ValveSource = GlobalMod.valveSourceEnum.valveSourceDarby3K Then
-                    ' Type 16 shows the user-entered K1, Ki and Kd. Any other type fills K, T and
-                    ' M from Darby3KLossTypeValues_Elbows and always shows all three.
-                    If Darby3KLossType = 16 Then
+                    ' Type 11 shows the user-entered K1, Ki and Kd. Any other type fills K, T and
+                    ' M from Darby3KLossTypeValues_Valves and always shows all three.
+                    If Darby3KLossType = 11 Then
                         If mvarUserLossValue >= 0 Then
                             Last = Last + 1
                             DI(Last) = 103
@@ -149,7 +149,7 @@ Partial Friend Class CJctValve
                             S(Last) = "Kd= " & mvarUserLossValue3
                         End If
                     Else
-                        Darby3KLossTypeValues_Elbows(Darby3KLossType, K, T, M)
+                        Darby3KLossTypeValues_Valves(Darby3KLossType, K, T, M)
                         KString = CStr(K)
                         TString = CStr(T)
                         MString = CStr(M)

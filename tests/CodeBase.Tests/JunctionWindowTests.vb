@@ -237,6 +237,26 @@ Public Class JunctionWindowTests
         Return F.TBL_Data.GetControlFromPosition(2, F.TBL_Data.GetRow(Label))
     End Function
 
+    ' A valve of 3-K loss, as a model file gives it, shows the constants of its own type on the
+    ' workspace: a standard globe valve's 1500, 1.7 and 3.6; the user's type (11) only what was entered.
+    <Fact>
+    Public Sub AValveOf3KLossShowsTheConstantsOfItsValveType()
+        mSession.Run(
+            Sub()
+                CodeBase.GlobalMod.ModelSavedFlag = True
+                CodeBase.GlobalMod.FORMMDI.MNU_FileNew()
+                CodeBase.GlobalMod.FORMWorkspace.IMG_Toolbox(CodeBase.GlobalMod.JunctionTypeEnum.VALVE).PerformClick()
+                Dim Jct As CodeBase.CJctCommon = CodeBase.GlobalMod.JctObj(CodeBase.GlobalMod.MaxJctIndex)
+                Jct.JValve.ValveSource = CodeBase.GlobalMod.valveSourceEnum.valveSourceDarby3K
+                Jct.JValve.LossType = 1
+                Jct.JValve.Darby3KLossType = 2
+                Dim Shown As Func(Of String) = Function() String.Join("/", CodeBase.WORKMOD.FillPopupJctData(Jct, CodeBase.GlobalMod.PopUpConstants.popupSelectData, False).Where(Function(R) R(0).StartsWith("K")).Select(Function(R) R(0) & R(1)))
+                Assert.Equal("K1 1500/Ki 1.7/Kd 3.6", Shown())
+                Jct.JValve.Darby3KLossType = 11
+                Assert.Equal("", Shown())
+            End Sub)
+    End Sub
+
     <Fact>
     Public Sub AHeatExchangerFromTheToolboxIsPlacedWithItsLabel()
         mSession.Run(
