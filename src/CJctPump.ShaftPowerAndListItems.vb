@@ -22,10 +22,10 @@ Partial Friend Class CJctPump
         mdot_I = mdot / Me.NumberParallelPumps
 
         ' A constant pressure or head rise is shared evenly by the series pumps, then converted
-        ' with GetHtoP before the power factor is applied.
+        ' to head with GetHtoP before the power factor is applied.
         If Me.PumpType = PumpTypeEnum.JPPcompconst_PRESSURE_RISE Or Me.PumpType = PumpTypeEnum.JPPcompconst_HEAD_RISE Then
             PumpHead = Me.PressureRiseSolver / Me.NumberSeriesPumps
-            PumpHead = PumpHead * GetHtoP()
+            PumpHead = PumpHead / GetHtoP()
             PumpPower = (PumpHead * mdot_I) * 0.00128506746
             ' With a non-positive nominal efficiency the hydraulic power is returned as is, which
             ' avoids dividing by zero. Otherwise it is divided by both the nominal efficiency and
@@ -36,8 +36,8 @@ Partial Friend Class CJctPump
         ElseIf Me.PumpType = PumpTypeEnum.JPPcompconst_VOL_FLOW Or Me.PumpType = PumpTypeEnum.JPPcompconst_MASS_FLOW Then
             'Convert pressure rise to power
             DP = Me.GetPumpDP(mdot) / GetHtoP()
-            ' GetPumpDP works on the total flow. Its result is divided by GetHtoP, the reverse of
-            ' the constant-rise branch, and then shared over the series pumps.
+            ' GetPumpDP works on the total flow. Its result is divided by GetHtoP, as in the
+            ' constant-rise branch, and then shared over the series pumps.
             DP = DP / Me.NumberSeriesPumps
             PumpPower = (DP * mdot_I) * 0.00128506746
             If Me.NominalEfficiencyDecimal > 0 Then
