@@ -340,13 +340,10 @@ Partial Friend Class GraphDataForm
                         FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.HGLMax)
                         FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.HGLMin)
                     End If
-                End If
-                If chk_GradelineMax.Checked Then
+                ElseIf chk_GradelineMax.Checked Then
                     If chklst_GradelineParameters.AFTListItemDataIsChecked(0) = True Then FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.EGLMax)
                     If chklst_GradelineParameters.AFTListItemDataIsChecked(3) = True Then FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.HGLMax)
-                End If
-
-                If chk_GradelineMin.Checked Then
+                ElseIf chk_GradelineMin.Checked Then
                     If chklst_GradelineParameters.AFTListItemDataIsChecked(0) = True Then FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.EGLMin)
                     If chklst_GradelineParameters.AFTListItemDataIsChecked(3) = True Then FORMGraph.GraphGrTransObj.GradelinePlots.Add(paramValGradelineEnum.HGLMin)
                 End If

@@ -110,6 +110,28 @@ Public Class GraphResultsTests
             End Sub)
     End Sub
 
+    ' The gradelines with both Maximum and Minimum ticked (as a transient run sets them): the EGL
+    ' and HGL each give the plot list one maximum and one minimum line.
+    <Fact>
+    Public Sub TheGradelineMaximumAndMinimumArePlottedOnceEach()
+        mSession.Run(
+            Sub()
+                mSession.OpenAndRun()
+                ToGraphResults()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_Gradeline
+                    .btn_GradelineSelectList_All.PerformClick()
+                    .chk_GradelineMax.Checked = True
+                    .chk_GradelineMin.Checked = True
+                    .Generate(False)
+                End With
+                Dim Plots = CodeBase.GlobalMod.FORMGraph.GraphGrTransObj.GradelinePlots
+                For Each Line In {CodeBase.GlobalMod.paramValGradelineEnum.EGLMax, CodeBase.GlobalMod.paramValGradelineEnum.EGLMin, CodeBase.GlobalMod.paramValGradelineEnum.HGLMax, CodeBase.GlobalMod.paramValGradelineEnum.HGLMin}
+                    Assert.Equal(1, Plots.Where(Function(P) P = Line).Count())
+                Next
+            End Sub)
+    End Sub
+
     ' The gradeline page's All button with the profile page set to groups: the gradeline page's
     ' own path type, a single path, decides, so both pipes in its list are checked.
     <Fact>
