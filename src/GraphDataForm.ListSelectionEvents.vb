@@ -540,6 +540,11 @@ LoadDone:
                         JctObj(JctIndexFromTag(selection_index)).JPump.PORUpper > -1 Then
                         chk_PVSShowPOR.Enabled = True
                     End If
+                    ' AOR likewise needs both full-speed flows above -1.
+                    If JctObj(JctIndexFromTag(selection_index)).JPump.AORLowFlowFullSpeed > -1 And _
+                        JctObj(JctIndexFromTag(selection_index)).JPump.AORHighFlowFullSpeed > -1 Then
+                        chk_PVSShowAOR.Enabled = True
+                    End If
                 Next
             Else
                 selection_index = lst_PvSSinglePumps.AFTListSelectedValue
@@ -548,6 +553,10 @@ LoadDone:
                 If JctObj(JctIndexFromTag(selection_index)).JPump.PORLower > -1 And _
                     JctObj(JctIndexFromTag(selection_index)).JPump.PORUpper > -1 Then
                     chk_PVSShowPOR.Enabled = True
+                End If
+                If JctObj(JctIndexFromTag(selection_index)).JPump.AORLowFlowFullSpeed > -1 And _
+                    JctObj(JctIndexFromTag(selection_index)).JPump.AORHighFlowFullSpeed > -1 Then
+                    chk_PVSShowAOR.Enabled = True
                 End If
             End If
         End If

@@ -348,6 +348,22 @@ Public Class GraphResultsTests
             End Sub)
     End Sub
 
+    ' Pump vs. System on PumpRangeNetwork.psm, PumpNetwork.psm's pump given an efficiency curve and
+    ' an allowable operating range of 40 to 130 gal/min at full speed: the AOR box is offered.
+    <Fact>
+    Public Sub APumpWithAnAllowableOperatingRangeOffersToShowIt()
+        mSession.Run(
+            Sub()
+                mSession.OpenAndRun("PumpRangeNetwork")
+                ToGraphResults()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_PvS
+                    Assert.True(.chk_PVSShowAOR.Enabled)
+                    Assert.False(.chk_PVSShowPOR.Enabled)
+                End With
+            End Sub)
+    End Sub
+
     ' A system curve at the reservoir of SimpleNetwork.psm over 100 to 1,200 gal/min, the end flow
     ' typed with a thousands separator: the range is taken, and the curve ends at 1200 gal/min.
     <Fact>
