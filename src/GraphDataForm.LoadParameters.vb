@@ -773,8 +773,8 @@ Partial Friend Class GraphDataForm
                     Me.opt_XTSTimeRange_UserSpecified.Checked = True
                 End If
 
-                Me.txt_PvSFlowStart.Text = CStr(DataGraphSet.FlowRateStart)
-                Me.txt_PvSFlowEnd.Text = CStr(DataGraphSet.FlowRateEnd)
+                Me.txt_XTSTimeRangeStart.Text = CStr(DataGraphSet.FlowRateStart)
+                Me.txt_XTSTimeRangeStop.Text = CStr(DataGraphSet.FlowRateEnd)
                 Me.cmb_XTSParameterFilter.SelectedIndex = DataGraphSet.ParameterFilter
                 ' The filter handler runs before the Y parameter is chosen so the selection
                 ' applies to the filtered list.
