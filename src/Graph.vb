@@ -434,6 +434,8 @@ Module Graph
 
             Dim PumpSpeed As Single = 0
             Dim key As String = GetKey(PumpJctIndex, Percent100, Modified)
+            valAORLx.Add(key, JctObj(PumpJctIndex).JPump.AORLowFlowFullSpeed * UNITS.Convert_To_CFS(JctObj(PumpJctIndex).JPump.AORFlowUnits) * UNITS.Convert_From_CFS(unitName))
+            valAORUx.Add(key, JctObj(PumpJctIndex).JPump.AORHighFlowFullSpeed * UNITS.Convert_To_CFS(JctObj(PumpJctIndex).JPump.AORFlowUnits) * UNITS.Convert_From_CFS(unitName))
             valPORLx.Add(key, PumpSpeed * JctObj(PumpJctIndex).JPump.PORLower / 100 * UNITS.Convert_From_CFS(unitName))
             valPORUx.Add(key, PumpSpeed * JctObj(PumpJctIndex).JPump.PORUpper / 100 * UNITS.Convert_From_CFS(unitName))
             valAORLy.Add(key, 0)
