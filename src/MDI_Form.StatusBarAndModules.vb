@@ -421,7 +421,7 @@ Partial Friend Class MDI_Form
         FORMWorkspace.DiagramWS.AbortTransaction()
 
         '*/ Rotate selected objects
-        FORMWorkspace.DiagramWS.RENVEVIARotateSelection(True)
+        FORMWorkspace.DiagramWS.RENVEVIARotateSelection(False)
 
         '*/ Call sub to properly update data
         SelectionMoved(FORMWorkspace.DiagramWS)

@@ -75,6 +75,22 @@ Public Class EditToolsTests
             End Sub)
     End Sub
 
+    ' Arrange > Rotate Selection Left on the whole row J1, J2, J3: a quarter turn against the clock,
+    ' so J3, right of J1, ends above it.
+    <Fact>
+    Public Sub RotateSelectionLeftTurnsAgainstTheClock()
+        mSession.Run(
+            Sub()
+                OpenSimpleNetworkOnTheWorkspace()
+                CodeBase.GlobalMod.FORMMDI.MNU_EditSelectAll()
+                CodeBase.GlobalMod.FORMMDI.MNU_ArrangeRotateObjectsLeft()
+                Dim J1 As PointF = CodeBase.GlobalMod.JctObj(1).GoJunction.Image.Center
+                Dim J3 As PointF = CodeBase.GlobalMod.JctObj(3).GoJunction.Image.Center
+                Assert.Equal(J1.X, J3.X)
+                Assert.True(J3.Y < J1.Y - 300, J3.ToString() & " not above " & J1.ToString())
+            End Sub)
+    End Sub
+
     ' View > Show Object Status: the reservoir (an infinite one, tank type 0) is defined, and so
     ' is the model.
     <Fact>
