@@ -59,15 +59,15 @@ Partial Module WORKMOD
                         Case AlignObjectsEnum.Centers
                             'get midpoint of group and move junctions accordingly
                             sngValue = ((b.Right - b.Left) / 2 + b.Left)
-                            ' Both branches add the same signed amount, midpoint minus image left,
-                            ' to X. E.g. bounds 100 to 300 give midpoint 200, and an image left of
+                            ' Both branches add the same signed amount, midpoint minus image centre,
+                            ' to X. E.g. bounds 100 to 300 give midpoint 200, and an image centre of
                             ' 150 moves by +50.
-                            If sngValue > ObjJct.Image.Left Then
-                                sngValue = sngValue - ObjJct.Image.Left
+                            If sngValue > ObjJct.Image.Center.X Then
+                                sngValue = sngValue - ObjJct.Image.Center.X
                                 'move this object
                                 doMove(Diagram, ObjJct, New PointF(ObjJct.Location.X + sngValue, ObjJct.Location.Y))
                             Else
-                                sngValue = ObjJct.Image.Left - sngValue
+                                sngValue = ObjJct.Image.Center.X - sngValue
                                 'move this object
                                 doMove(Diagram, ObjJct, New PointF(ObjJct.Location.X - sngValue, ObjJct.Location.Y))
                             End If
@@ -80,12 +80,12 @@ Partial Module WORKMOD
                             'get midpoint of group and move junctions accordingly
                             sngValueY = ((b.bottom - b.Top) / 2 + b.Top)
                             'move this object
-                            If sngValueY > ObjJct.Image.Top Then
-                                sngValueY = sngValueY - ObjJct.Image.Top
+                            If sngValueY > ObjJct.Image.Center.Y Then
+                                sngValueY = sngValueY - ObjJct.Image.Center.Y
                                 'move this object
                                 doMove(Diagram, ObjJct, New PointF(ObjJct.Location.X, ObjJct.Location.Y + sngValueY))
                             Else
-                                sngValueY = ObjJct.Image.Top - sngValueY
+                                sngValueY = ObjJct.Image.Center.Y - sngValueY
                                 'move this object
                                 doMove(Diagram, ObjJct, New PointF(ObjJct.Location.X, ObjJct.Location.Y - sngValueY))
                             End If

@@ -91,6 +91,29 @@ Public Class EditToolsTests
             End Sub)
     End Sub
 
+    ' Arrange > Align > Junctions > Centers, then Middles, on J2 and J3 moved below it: both icons
+    ' end centred on the middle of the selection's bounds.
+    <Fact>
+    Public Sub AlignedJunctionsAreCentredOnTheMiddleOfTheSelection()
+        mSession.Run(
+            Sub()
+                OpenSimpleNetworkOnTheWorkspace()
+                Dim J2 As CodeBase.AFTDiagramJunction = CodeBase.GlobalMod.JctObj(2).GoJunction
+                Dim J3 As CodeBase.AFTDiagramJunction = CodeBase.GlobalMod.JctObj(3).GoJunction
+                J3.Center = New PointF(J3.Center.X, J3.Center.Y + 200)
+                Dim Middle As New PointF((J2.Image.Left + J3.Image.Right) / 2, (J2.Image.Top + J3.Image.Bottom) / 2)
+                With CodeBase.GlobalMod.FORMWorkspace.DiagramWS
+                    .Selection.Clear()
+                    .Selection.Add(J2.Image)
+                    .Selection.Add(J3.Image)
+                End With
+                CodeBase.WORKMOD.AlignObjects(CodeBase.COMPDATA.objtypesEnum.objtypeJct, CodeBase.WORKMOD.AlignObjectsEnum.Centers, Nothing)
+                CodeBase.WORKMOD.AlignObjects(CodeBase.COMPDATA.objtypesEnum.objtypeJct, CodeBase.WORKMOD.AlignObjectsEnum.Middles, Nothing)
+                Assert.Equal(Middle, J2.Image.Center)
+                Assert.Equal(Middle, J3.Image.Center)
+            End Sub)
+    End Sub
+
     ' View > Show Object Status: the reservoir (an infinite one, tank type 0) is defined, and so
     ' is the model.
     <Fact>
