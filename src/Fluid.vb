@@ -603,29 +603,31 @@ SubError:
                                                   False)
         End If
         CPInfoRF = FreeFile()
-        ' Record length 40 matches the 0 To 39 byte arrays below, so one FileGet fills one field.
-        FileOpen(CPInfoRF, CPFluidInfoFilename, OpenMode.Random, , , 40)
-        If Err.Number > 0 Then
+        ' Random mode would make a missing file, so each file is looked for before it is opened.
+        If Not FileExists(CPFluidInfoFilename) Then
             msgText = "Cannot find Chempak data file " & CPFluidInfoFilename & ". Chempak fluids cannot be loaded."
             MsgBox(msgText, MsgBoxStyle.Exclamation, AFTAppName)
             ' Leaves the list empty so that later loops over NumChempakFluids do nothing.
             NumChempakFluids = 0
             Exit Sub
         End If
+        ' Record length 40 matches the 0 To 39 byte arrays below, so one FileGet fills one field.
+        FileOpen(CPInfoRF, CPFluidInfoFilename, OpenMode.Random, , , 40)
 
         If GlobalMod.GeneralDebugFlag = gendebugEnum.gendebugCPLoad Then
             Call CommonFiles.WriteDebugLineToFile("Opening CPConstantsFilename = " & CPConstantsFilename, 0, "", 1, 0,
                                                   False)
         End If
         CPConstRF = FreeFile()
-        ' Record length 2 matches the Short type read at each position.
-        FileOpen(CPConstRF, CPConstantsFilename, OpenMode.Random, , , 2)
-        If Err.Number > 0 Then
+        If Not FileExists(CPConstantsFilename) Then
             msgText = "Cannot find Chempak data file " & CPConstantsFilename & ". Chempak fluids cannot be loaded."
             MsgBox(msgText, MsgBoxStyle.Exclamation, AFTAppName)
+            FileClose(CPInfoRF)
             NumChempakFluids = 0
             Exit Sub
         End If
+        ' Record length 2 matches the Short type read at each position.
+        FileOpen(CPConstRF, CPConstantsFilename, OpenMode.Random, , , 2)
 
         For i = 1 To NumChempakFluids
             ' Fluid i owns five consecutive 40-byte records in CP18.DTR, addressed with the RF

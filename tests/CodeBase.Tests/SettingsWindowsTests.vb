@@ -168,6 +168,29 @@ Public Class SettingsWindowsTests
             End Sub)
     End Sub
 
+    ' Chempak's fluids read from a folder that lacks its data files: a message says so and the
+    ' list stays empty, and no empty data file is made there.
+    <Fact>
+    Public Sub MissingChempakDataFilesAreReported()
+        mSession.Run(
+            Sub()
+                Dim Folder As String = IO.Path.Combine(mSession.TempDir, "chempak")
+                Dim ChempakPath As CodeBase.CPathObj = CodeBase.GlobalMod.PathObj(CodeBase.CommonFiles.PathTypeEnum.ChemPakObj)
+                Dim OldFolder As String = ChempakPath.CurrentPath
+                IO.Directory.CreateDirectory(Folder)
+                Dim DialogsBefore As Integer = mSession.DialogsShown.Count
+                ChempakPath.SetUpPathObj("CHEMPAK", "", Folder)
+                Try
+                    CodeBase.Fluid.LoadChempakFluidsFromDisk()
+                Finally
+                    ChempakPath.SetUpPathObj("CHEMPAK", "", OldFolder)
+                End Try
+                Assert.Equal(0, CodeBase.Fluid.NumChempakFluids)
+                Assert.Contains(mSession.DialogsShown.Skip(DialogsBefore), Function(D) D.Contains("Cannot find Chempak data file"))
+                Assert.Empty(IO.Directory.GetFiles(Folder))
+            End Sub)
+    End Sub
+
     ' The number checks as the settings windows call them: a bound a value must pass with 1 (a
     ' density 0, 1 refuses 0), one it may equal with 0, no maximum with 2.
     <Fact>
