@@ -539,6 +539,14 @@ Public Function GetOutputParameterOrder(ByRef ObjType As objtypesEnum, ByRef Che
                 End If
             Next P
 
+        Case objtypesEnum.objtypePipeInternal
+            For P = 1 To OutputData.NumPipeInternalParamsUsed
+                If OutputData.DisplayOrderPipeInternal(P).ParamID = CheckParamID Then
+                    GetOutputParameterOrder = P
+                    Exit For
+                End If
+            Next P
+
         Case objtypesEnum.objtypeSlurryOutput
             For P = 1 To OutputData.NumSlurryParamsUsed
                 If OutputData.DisplayOrderSlurry(P).ParamID = CheckParamID Then
