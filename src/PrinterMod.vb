@@ -121,8 +121,9 @@ Module PrinterMod
             StartCol = 1
 
             ' The first strip ends at the last column whose right edge still fits in the
-            ' printable width.
-            For i = 1 To Grid1.Cols - 1
+            ' printable width. Each strip holds at least its first column, even one too wide
+            ' for the page, so that StartCol always moves on.
+            For i = 2 To Grid1.Cols - 1
                 If LTotalLength(i) > .PageWidth - .MarginLeft - .MarginRight Then
                     Exit For
                 End If
@@ -247,7 +248,7 @@ Module PrinterMod
                 .CurrentY = .CurrentY + (LCharHeight * 0.25)
 
                 If StartCol <= Grid1.Cols - 1 Then
-                    For i = StartCol To Grid1.Cols - 1
+                    For i = StartCol + 1 To Grid1.Cols - 1
                         ' Example: printable width 1000 and edges 300, 800 and 1200. Strip one
                         ' holds column 1, because 800 fits and 1200 does not. Strip two holds
                         ' column 2, which measures 1200 - 800 + 300 = 700.
