@@ -54,7 +54,7 @@ Public Class RENVEVIAPanel
     End Property
 
     <System.ComponentModel.Category("_RENVEVIA")> _
-    <System.ComponentModel.DefaultValue(ContentAlignment.MiddleCenter)> _
+    <System.ComponentModel.DefaultValue(ContentAlignment.MiddleLeft)> _
     Public Property TextAlign() As ContentAlignment
         Get
             Return mTextAlign
