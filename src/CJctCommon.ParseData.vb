@@ -505,7 +505,7 @@ ProcessOK:
                         Call GetIntegerData(DataString, localsep, sepchar, loadint2, error_number)
                         Call GetIntegerData(DataString, localsep, sepchar, loadint3, error_number)
                         Call GetIntegerData(DataString, localsep, sepchar, loadint4, error_number)
-                        Call AddDesignAlert(loadint2, 2, loadint4)
+                        Call AddDesignAlert(loadint2, loadint3, loadint4)
                     Next j
                 Case Else
                     ' not defined here

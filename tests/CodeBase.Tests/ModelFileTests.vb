@@ -65,6 +65,20 @@ Public Class ModelFileTests
             End Sub)
     End Sub
 
+    ' A junction's design alert keeps its saved version (the field between set ID and object type).
+    <Fact>
+    Public Sub AJunctionsDesignAlertVersionIsReadBackAfterSaveAndOpen()
+        mSession.Run(
+            Sub()
+                mSession.OpenModel("SimpleNetwork")
+                CodeBase.GlobalMod.JctObj(1).AddDesignAlert(3, 1, CodeBase.COMPDATA.objtypesEnum.objtypeJct)
+                CodeBase.Dialog.SaveBuildFile(0, 0, True)
+                CodeBase.Dialog.OpenNamedBuildFile()
+                Assert.Equal(3, CodeBase.GlobalMod.JctObj(1).DesignAlertSetID(1))
+                Assert.Equal(1, CodeBase.GlobalMod.JctObj(1).DesignAlertVersion(1))
+            End Sub)
+    End Sub
+
     <Fact>
     Public Sub AFileThatIsNotAModelIsRefused()
         mSession.Run(
