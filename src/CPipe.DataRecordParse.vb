@@ -263,7 +263,7 @@ Partial Friend Class CPipe
             End Select
             Call GetSingleData(DataString, TextLine, ReadFromVertex, X, ErrCode)
             Call GetStringData(DataString, TextLine, ReadFromVertex, Text, ErrCode)
-            If Indx = 2 Then AddDesignAlert(ReadFromSign, 2)
+            AddDesignAlert(ReadFromSign, Indx)
         Next sCount
         Call GetIntegerData(DataString, TextLine, ReadFromVertex, NumSeg, ErrCode)
         If NumSeg > 0 And TextLine + NumSeg - 1 <= Len(DataString) Then

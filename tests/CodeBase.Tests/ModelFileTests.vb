@@ -65,17 +65,21 @@ Public Class ModelFileTests
             End Sub)
     End Sub
 
-    ' A junction's design alert keeps its saved version (the field between set ID and object type).
+    ' Design alerts of a junction and of a pipe (as the pipe window adds them) keep their saved
+    ' version (the field after the set ID).
     <Fact>
-    Public Sub AJunctionsDesignAlertVersionIsReadBackAfterSaveAndOpen()
+    Public Sub DesignAlertsAreReadBackWithTheirVersionAfterSaveAndOpen()
         mSession.Run(
             Sub()
                 mSession.OpenModel("SimpleNetwork")
                 CodeBase.GlobalMod.JctObj(1).AddDesignAlert(3, 1, CodeBase.COMPDATA.objtypesEnum.objtypeJct)
+                CodeBase.GlobalMod.PipeObj(1).AddDesignAlert(4, 1)
                 CodeBase.Dialog.SaveBuildFile(0, 0, True)
                 CodeBase.Dialog.OpenNamedBuildFile()
                 Assert.Equal(3, CodeBase.GlobalMod.JctObj(1).DesignAlertSetID(1))
                 Assert.Equal(1, CodeBase.GlobalMod.JctObj(1).DesignAlertVersion(1))
+                Assert.Equal(1, CodeBase.GlobalMod.PipeObj(1).NumDesignAlerts)
+                Assert.Equal(1, CodeBase.GlobalMod.PipeObj(1).DesignAlertVersion(1))
             End Sub)
     End Sub
 
