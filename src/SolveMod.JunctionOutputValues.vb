@@ -467,13 +467,15 @@ Partial Module SolveMod
                         If IsHeatTransferModeled() = False Then
                             TempArray(I) = GetSpecialOutputFlags(3, False)
                         Else
-                            ' Heat rate uses outlet minus inlet temperature times flow in the
-                            ' first connected pipe. It is computed only when both temperatures are
-                            ' above the threshold.
+                            ' Heat rate uses outlet minus inlet temperature times the specific
+                            ' heat at the outlet temperature and the flow in the first connected
+                            ' pipe. It is computed only when both temperatures are above the
+                            ' threshold.
                             If InOutJctTemp(JctNum, "Inlet", False) > GetSpecialOutputFlags(0, True) And InOutJctTemp(JctNum, "Outlet", False) > GetSpecialOutputFlags(0, True) Then
                                 MO = JctObj(JctNum).PipeIndex(1)
                                 Temperature = InOutJctTemp(JctNum, "Outlet", False)
                                 DT = Temperature - InOutJctTemp(JctNum, "Inlet", False)
+                                CP = Solver3.CP_Fathom(Temperature, JctObj(JctNum).OutputPressureStag, PipeObj(MO).FluidIndex)
                                 TempArray(I) = FlowConversion * DT * CP * PipeObj(MO).OutputFlowPipe
                             Else
                                 ' When either temperature is at or below the threshold, the
