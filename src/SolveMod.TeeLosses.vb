@@ -26,6 +26,8 @@ Partial Module SolveMod
         Else
             MinFlowSplit = 0.001
         End If
+        ' The flow splits are taken against the common flow, as in TeeStraightLossRounded.
+        rho_tjc = TEEMod.CommonNumberInMiller
 
         If JctObj(JctIndex).JTeeWye.LossType = 2 Then 'straight loss applied
             'straight loss is assumed to be negligible, since the straight junction usually consists
@@ -293,6 +295,8 @@ Partial Module SolveMod
         Else
             MinFlowSplit = 0.001
         End If
+        ' The flow splits are taken against the common flow, as in TeeStraightLossRounded.
+        rho_tjc = TEEMod.CommonNumberInMiller
 
         If JctObj(JctIndex).JTeeWye.LossType = 2 Then 'straight loss applied
             'straight loss is assumed to be zero, since the straight junction usually consists
