@@ -75,6 +75,45 @@ Public Class EditToolsTests
             End Sub)
     End Sub
 
+    ' Arrange > Rotate Selection Left on the whole row J1, J2, J3: a quarter turn against the clock,
+    ' so J3, right of J1, ends above it.
+    <Fact>
+    Public Sub RotateSelectionLeftTurnsAgainstTheClock()
+        mSession.Run(
+            Sub()
+                OpenSimpleNetworkOnTheWorkspace()
+                CodeBase.GlobalMod.FORMMDI.MNU_EditSelectAll()
+                CodeBase.GlobalMod.FORMMDI.MNU_ArrangeRotateObjectsLeft()
+                Dim J1 As PointF = CodeBase.GlobalMod.JctObj(1).GoJunction.Image.Center
+                Dim J3 As PointF = CodeBase.GlobalMod.JctObj(3).GoJunction.Image.Center
+                Assert.Equal(J1.X, J3.X)
+                Assert.True(J3.Y < J1.Y - 300, J3.ToString() & " not above " & J1.ToString())
+            End Sub)
+    End Sub
+
+    ' Arrange > Align > Junctions > Centers, then Middles, on J2 and J3 moved below it: both icons
+    ' end centred on the middle of the selection's bounds.
+    <Fact>
+    Public Sub AlignedJunctionsAreCentredOnTheMiddleOfTheSelection()
+        mSession.Run(
+            Sub()
+                OpenSimpleNetworkOnTheWorkspace()
+                Dim J2 As CodeBase.AFTDiagramJunction = CodeBase.GlobalMod.JctObj(2).GoJunction
+                Dim J3 As CodeBase.AFTDiagramJunction = CodeBase.GlobalMod.JctObj(3).GoJunction
+                J3.Center = New PointF(J3.Center.X, J3.Center.Y + 200)
+                Dim Middle As New PointF((J2.Image.Left + J3.Image.Right) / 2, (J2.Image.Top + J3.Image.Bottom) / 2)
+                With CodeBase.GlobalMod.FORMWorkspace.DiagramWS
+                    .Selection.Clear()
+                    .Selection.Add(J2.Image)
+                    .Selection.Add(J3.Image)
+                End With
+                CodeBase.WORKMOD.AlignObjects(CodeBase.COMPDATA.objtypesEnum.objtypeJct, CodeBase.WORKMOD.AlignObjectsEnum.Centers, Nothing)
+                CodeBase.WORKMOD.AlignObjects(CodeBase.COMPDATA.objtypesEnum.objtypeJct, CodeBase.WORKMOD.AlignObjectsEnum.Middles, Nothing)
+                Assert.Equal(Middle, J2.Image.Center)
+                Assert.Equal(Middle, J3.Image.Center)
+            End Sub)
+    End Sub
+
     ' View > Show Object Status: the reservoir (an infinite one, tank type 0) is defined, and so
     ' is the model.
     <Fact>
