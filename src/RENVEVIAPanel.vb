@@ -33,8 +33,8 @@ Public Class RENVEVIAPanel
     Private mBorderColorLight As Color = SystemColors.Window
 
     ''' <summary>
-    ''' Set by the panel's own or a child's enter/hover events, and cleared only by the panel's
-    ''' MouseLeave.
+    ''' Set by the panel's own or a child's enter/hover events, and cleared by the panel's
+    ''' MouseLeave or by a child's MouseLeave that ends outside the panel.
     ''' </summary>
     Private MouseOver As Boolean = False
 
@@ -303,12 +303,19 @@ Public Class RENVEVIAPanel
 
     ''' <summary>
     ''' The panel receives MouseLeave when the pointer moves onto a child. These handlers set the
-    ''' hover state again so the hover gradient stays.
+    ''' hover state again so the hover gradient stays, and clear it when the pointer leaves a child
+    ''' at the panel's edge straight to the outside, where the panel gets no MouseLeave.
     ''' </summary>
     Protected Overrides Sub OnControlAdded(ByVal e As System.Windows.Forms.ControlEventArgs)
         MyBase.OnControlAdded(e)
         AddHandler e.Control.MouseEnter, AddressOf ChildMouseEnter
         AddHandler e.Control.MouseHover, AddressOf ChildMouseHover
+        AddHandler e.Control.MouseLeave, AddressOf ChildMouseLeave
+    End Sub
+
+    Sub ChildMouseLeave(ByVal o As Object, ByVal e As System.EventArgs)
+        MouseOver = ClientRectangle.Contains(PointToClient(MousePosition))
+        Invalidate()
     End Sub
 
     Sub ChildMouseEnter(ByVal o As Object, ByVal e As System.EventArgs)

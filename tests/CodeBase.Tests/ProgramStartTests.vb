@@ -82,4 +82,49 @@ Public Class ProgramStartTests
             End Sub)
     End Sub
 
+    ' The start-up dialog's quick start panel lights up while the pointer is over its banner, the
+    ' child along its top edge; pressed there and dragged up out of the dialog, the pointer leaves
+    ' the panel straight from the banner, and the panel goes back to its normal gradient.
+    <Fact>
+    Public Sub TheQuickStartPanelsHoverEndsWhenThePointerLeavesByItsTopBanner()
+        mSession.Run(
+            Sub()
+                Dim Lit As String = ""
+                Try
+                    CodeBase.COMPDATA.GeneralPref.ShowStartUpWindow = True
+                    SettingsWindowsTests.OpenWindow(Of CodeBase.PSIMStartupForm)(AddressOf CodeBase.COMMON.SetupPSIM,
+                        Sub(F)
+                            Dim Pnl As CodeBase.RENVEVIAPanel = F.PNL_QuickStartOptions
+                            Dim Bottom As New Point(Pnl.Width \ 2, Pnl.Height - 3)
+                            Dim Shot As Func(Of Boolean) =
+                                Function()
+                                    Using Pic As New Bitmap(Pnl.Width, Pnl.Height)
+                                        Pnl.DrawToBitmap(Pic, New Rectangle(0, 0, Pnl.Width, Pnl.Height))
+                                        Return Pic.GetPixel(Bottom.X, Bottom.Y).ToArgb() = SystemColors.Info.ToArgb()
+                                    End Using
+                                End Function
+                            Dim MoveTo As Action(Of Point) =
+                                Sub(P)
+                                    System.Windows.Forms.Cursor.Position = P
+                                    For i As Integer = 1 To 20
+                                        System.Windows.Forms.Application.DoEvents()
+                                        Threading.Thread.Sleep(10)
+                                    Next
+                                End Sub
+                            MoveTo(F.PNL_QuickStartBanner.PointToScreen(New Point(40, 10)))
+                            Lit = Shot().ToString()
+                            F.PNL_QuickStartBanner.Capture = True
+                            MoveTo(F.PNL_QuickStartBanner.PointToScreen(New Point(40, -60)))
+                            F.PNL_QuickStartBanner.Capture = False
+                            MoveTo(F.PNL_QuickStartBanner.PointToScreen(New Point(40, -60)))
+                            Lit &= " " & Shot().ToString()
+                            F.Close()
+                        End Sub)
+                Finally
+                    CodeBase.COMPDATA.GeneralPref.ShowStartUpWindow = False
+                End Try
+                Assert.Equal("True False", Lit)
+            End Sub)
+    End Sub
+
 End Class
