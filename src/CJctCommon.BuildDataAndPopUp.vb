@@ -648,7 +648,7 @@ Partial Friend Class CJctCommon
         JctSupportsSpecialConditions = mvarInternalType.JctSupportsSpecialCondition
     End Function
     Public Function JctSupportsTransientDataInOutfile() As Boolean
-        JctSupportsTransientDataInOutfile = JctSupportsTransientDataInOutfile
+        JctSupportsTransientDataInOutfile = mvarInternalType.JctSupportsTransientDataInOutfile
     End Function
 
 End Class
