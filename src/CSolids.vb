@@ -749,7 +749,7 @@ Friend Class CSolids
             Dummy = OverrideBulkModulusValue
             If (OverrideBulkModulusUnits = BulkModulusUnits = False) Then
                 'Get the Conversion  factor
-                Dummy = Dummy * Convert_To_lbm_ft3(OverrideBulkModulusUnits) * Convert_From_lbm_ft3(BulkModulusUnits)
+                Dummy = Dummy * Convert_To_psid(OverrideBulkModulusUnits) * Convert_From_psid(BulkModulusUnits)
             End If
         ElseIf (mvarNumBulkModulusCurveFitConstants = 1 Or UnitsExist(CurveFitTemperatureUnits) = False) Then
             Dummy = mvarBulkModulusConstant(0)
