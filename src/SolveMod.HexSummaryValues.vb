@@ -736,7 +736,7 @@ Partial Module SolveMod
 
                 ' Heat Accum (Btu)
             Case SHexOut.HeatAcc
-                If ConvertUnits Then Conv = UNITS.Convert_From_Btu_p_s(UnitsStr)
+                If ConvertUnits Then Conv = UNITS.GetConversionFactor(UNITS.UnitTypeEnum.UnitType_Energy, "Btu", UnitsStr)
                 For i = StartRowIndex To StopRowIndex
                     GetHexSumJctIndexOrValueFromOutFile(Index, i, RowHexIndex, OutType, _
                                 TimeStep, GetDataFromTransientFile, JctIndex, TransValue)
