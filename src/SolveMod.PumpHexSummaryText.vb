@@ -475,9 +475,7 @@ Partial Module SolveMod
             Case EventOperatorEnum.eventTriggerOpLessThan  ' LT
                 If CurrentValue < ThresholdValue Then TestEvent = True
             Case EventOperatorEnum.eventTriggerOpChgSign  ' SgnChng
-                ' CInt rounds halves to even, so 2.5 and 2.4 both become 2 and match, while 2.6
-                ' becomes 3 and does not.
-                If CInt(CurrentValue) = CInt(ThresholdValue) Then TestEvent = True
+                If Math.Sign(CurrentValue) <> Math.Sign(ThresholdValue) Then TestEvent = True
         End Select
 
     End Function
