@@ -639,6 +639,8 @@ Module PrinterMod
 
                 End Try
 
+                FORMVisual.DiagramVR.RENVEVIAPageConfiguration = PrintPageConfigs(5).Clone
+                FORMVisual.DiagramVR.RENVEVIAPageConfiguration.ExportAs = exportAs
                 If FORMVisual.DiagramVR.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Top Then
                     FORMVisual.DiagramVR.RENVEVIAPageConfiguration.marginTop -= FORMVisual.DiagramVR.RENVEVIAPageConfiguration.BoxHeight
                 ElseIf FORMVisual.DiagramVR.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Bottom Then
@@ -647,8 +649,6 @@ Module PrinterMod
 
 
                 FORMVisual.DiagramVR.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.None
-                FORMVisual.DiagramVR.RENVEVIAPageConfiguration = PrintPageConfigs(5).Clone
-                FORMVisual.DiagramVR.RENVEVIAPageConfiguration.ExportAs = exportAs
 
                 FORMVisual.DiagramVR.Print()
 

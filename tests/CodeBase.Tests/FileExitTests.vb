@@ -3,7 +3,8 @@ Option Compare Text
 Imports System.Windows.Forms
 
 ' The program's end and the File menu's files: closing the main window, reopening the open model,
-' the recent files, the output file, the title after Save As, the web links and printing a new model.
+' the recent files, the output file, the title after Save As, the web links and printing (a new model, the
+' Visual Report).
 <Collection("Program")>
 Public Class FileExitTests
 
@@ -267,6 +268,25 @@ Public Class FileExitTests
                     End Sub)
                 Assert.Equal({"preview", "print"}, Printed)
                 Assert.DoesNotContain(Application.OpenForms.OfType(Of CodeBase.CancelForm)(), Function(C) C.Visible)
+            End Sub)
+    End Sub
+
+    ' File > Print of the Visual Report after a run: as for the Workspace, the title box goes back into the
+    ' bottom margin (1.75 in less the 1 in box) and is switched off.
+    <Fact>
+    Public Sub TheVisualReportPrintsWithItsTitleBoxInTheMargin()
+        mSession.Run(
+            Sub()
+                mSession.OpenAndRun()
+                Dim Options As New CodeBase.VisualOptionsForm
+                Options.Show()
+                Options.BTN_OK.PerformClick()
+                CodeBase.GlobalMod.FORMMDI.SetActiveForm(CodeBase.GlobalMod.FORMVisual)
+                SettingsWindowsTests.OpenWindow(Of CodeBase.PrinterForm)(AddressOf CodeBase.GlobalMod.FORMMDI.MNU_FilePrint,
+                    Sub(F)
+                        Assert.Equal({"0.75", "None"}, {F.TXT_MarginBottom.Text, F.CMB_BoxPosition.Text})
+                        F.BTN_Cancel.PerformClick()
+                    End Sub)
             End Sub)
     End Sub
 
