@@ -617,7 +617,7 @@ Module PrinterMod
                         'do nothing
                     Else
                         'background image for export types. only one allowed at a time
-                        BackgroundPic1 = CType(FORMWorkspace.DiagramWS.BackgroundImage, Drawing.Bitmap)
+                        BackgroundPic1 = CType(FORMVisual.DiagramVR.BackgroundImage, Drawing.Bitmap)
                         textTop1 = New GoText()
                         textBottom1 = New GoText()
                         textBottom1.Bordered = False
