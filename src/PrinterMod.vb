@@ -140,7 +140,7 @@ Module PrinterMod
                 LEndRow = StartRow
             End If
 
-            xx = 0
+            xx = LStartRow - 1
 
             Do While StartCol <= Grid1.Cols - 1
                 Do While LStartRow <= LEndRow
@@ -241,8 +241,8 @@ Module PrinterMod
                     LStartRow = xx + 1
                 Loop
 
-                ' The next strip starts after the last printed column. Row 1 and xx are reset,
-                ' so every strip prints all rows.
+                ' The next strip starts after the last printed column. The first row and xx are
+                ' reset, so every strip prints the same rows.
                 StartCol = LEndCol + 1
 
                 .CurrentY = .CurrentY + (LCharHeight * 0.25)
@@ -257,8 +257,8 @@ Module PrinterMod
                         End If
                     Next i
                     LEndCol = i - 1
-                    LStartRow = 1
-                    xx = 0
+                    If StartRow = 0 Then LStartRow = 1 Else LStartRow = StartRow
+                    xx = LStartRow - 1
                 End If
 
             Loop
