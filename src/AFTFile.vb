@@ -44,8 +44,9 @@ Public Class AFTFile
     End Property
     Public Sub New(ByVal filenum As Integer, ByVal path As String, ByRef errorMsg As String)
         Headers = New Generic.Dictionary(Of String, Integer)
+        Dim file As StreamReader = Nothing
         Try
-            Dim file As StreamReader = New StreamReader(path, Encoding.Default)
+            file = New StreamReader(path, Encoding.Default)
             Dim sData As String
             Dim sngLineNumber As Integer
             Dim listLineNumber As List(Of String) = New List(Of String)
@@ -71,6 +72,7 @@ Public Class AFTFile
         Catch ex As Exception
             ' On failure mLines stays Nothing, so callers must check errorMsg before using Lines.
             errorMsg = ex.Message
+            If file IsNot Nothing Then file.Close()
         End Try
     End Sub
 

@@ -107,4 +107,14 @@ Public Class ModelFileReaderTests
         End Using
     End Sub
 
+    ' A file whose loading stops (a heading given twice) is not held either.
+    <Fact>
+    Public Sub AFileThatFailsToLoadCanBeWrittenOver()
+        Dim FileName As String = IO.Path.Combine(mDir, "twice.txt")
+        IO.File.WriteAllLines(FileName, {"[APPLICATION]", "[APPLICATION]"})
+        Assert.NotEqual("", CodeBase.READMOD.NewFileOpen(CodeBase.READMOD.newFreeFile(), FileName, OpenMode.Input))
+        Using Writer As New IO.FileStream(FileName, IO.FileMode.Create, IO.FileAccess.Write, IO.FileShare.None)
+        End Using
+    End Sub
+
 End Class
