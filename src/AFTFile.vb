@@ -98,9 +98,9 @@ Public Class AFTFile
         Dim item As String
         If part = True Then
             For Each item In Headers.Keys
-                If ToUpperAFT(item).StartsWith(ToUpperAFT(item)) Then
-                    s = item
-                    Exit For
+                If ToUpperAFT(item).StartsWith(ToUpperAFT(s).Trim()) Then
+                    mCurrentLine = Headers.Item(item)
+                    Return mCurrentLine
                 End If
             Next
             Return -1
