@@ -47,7 +47,7 @@ Friend Class CGraphGroup
             ' and later fields still load. Shorter strings with fewer fields also parse, and the
             ' missing properties keep their current values.
             Try
-                If Str2.Length >= 1 Then Name = Str2(0)
+                If Str2.Length >= 1 Then Name = Str2(0).Replace(Chr(18), ";")
             Catch
             End Try
             Try
@@ -57,11 +57,11 @@ Friend Class CGraphGroup
             Try
                 ' Line breaks are stored as "~~" to keep the record on one line, so "x" &
                 ' vbNewLine & "y" is saved as "x~~y".
-                If Str2.Length >= 3 Then Layout = Str2(2).Replace("~~", vbNewLine)
+                If Str2.Length >= 3 Then Layout = Str2(2).Replace("~~", vbNewLine).Replace(Chr(18), ";")
             Catch
             End Try
             Try
-                If Str2.Length >= 4 Then DisplayName = Str2(3).Replace("~~", vbNewLine)
+                If Str2.Length >= 4 Then DisplayName = Str2(3).Replace("~~", vbNewLine).Replace(Chr(18), ";")
             Catch
             End Try
             Try
@@ -73,7 +73,7 @@ Friend Class CGraphGroup
             Catch
             End Try
             Try
-                If Str2.Length >= 7 Then ExcelPath = Str2(6)
+                If Str2.Length >= 7 Then ExcelPath = Str2(6).Replace(Chr(18), ";")
             Catch
             End Try
             Try
@@ -82,8 +82,8 @@ Friend Class CGraphGroup
             End Try
             Try
                 ' Format's own text uses semicolons, so it is stored with Chr(18) in their place
-                ' and restored here before parsing; otherwise the outer split would break it
-                ' apart.
+                ' (as are those in the names, layout and Excel path) and restored here before
+                ' parsing; otherwise the outer split would break it apart.
                 If Str2.Length >= 9 Then Format.SetProperties(Str2(8).Replace(Chr(18), ";"))
             Catch
             End Try
@@ -106,9 +106,9 @@ Friend Class CGraphGroup
     Public Function GetProperties() As String
         Dim Str As String = "", sblank As String = ""
 
-        Str = sblank & Name & ";" & GraphCount & ";" & Layout.Replace(vbNewLine, "~~") & ";" & DisplayName.Replace(vbNewLine, "~~")
+        Str = sblank & Name.Replace(";", Chr(18)) & ";" & GraphCount & ";" & Layout.Replace(vbNewLine, "~~").Replace(";", Chr(18)) & ";" & DisplayName.Replace(vbNewLine, "~~").Replace(";", Chr(18))
         ' The field order here must match the indexes read in SetProperties.
-        Str = Str & ";" & Index & ";" & MultiScenario & ";" & ExcelPath & ";" & ShowHeaders & ";" & Format.GetProperties.Replace(";", Chr(18))
+        Str = Str & ";" & Index & ";" & MultiScenario & ";" & ExcelPath.Replace(";", Chr(18)) & ";" & ShowHeaders & ";" & Format.GetProperties.Replace(";", Chr(18))
         Str = Str & ";" & ShowColorChecks & ";" & ShowScenarioFullPath
 
         GetProperties = Str

@@ -765,7 +765,7 @@ Friend Class CGraphSet
 
             Try
                 If pa.Length >= 30 Then
-                    Group = pa(29)
+                    Group = pa(29).Replace(Chr(21), ";")
                 End If
             Catch ex As Exception
             End Try
@@ -1816,9 +1816,8 @@ Friend Class CGraphSet
         s &= ComponentsFilter & ";"
         s &= AutoRun & ";"
         s &= SearchMethod & ";"
-        ' Group is written as it stands, so a semicolon in it would shift every later field by one
-        ' position.
-        s &= Group & ";"
+        ' A semicolon in Group is swapped for Chr(21), so it cannot shift the later fields.
+        s &= Group.Replace(";", Chr(21)) & ";"
         s &= Index & ";"
 
         properties = ""

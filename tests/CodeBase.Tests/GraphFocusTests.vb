@@ -3,6 +3,7 @@ Option Compare Text
 Imports System.Windows.Forms
 
 ' Graph Results after a graph was drawn and its chart clicked: the next model opened keeps a graph.
+' The Graph List's folders as the model file keeps them.
 <Collection("Program")>
 Public Class GraphFocusTests
 
@@ -65,6 +66,31 @@ Public Class GraphFocusTests
                 End Try
                 Assert.Empty(Faults)
                 Assert.Same(CodeBase.GlobalMod.FORMMDIControls.tbProperties, CodeBase.GlobalMod.FORMMDIControls.tabTop.SelectedTabPage)
+            End Sub)
+    End Sub
+
+    ' A graph folder named with a semicolon (as Graph List > Add New Group makes it) holding a
+    ' graph, its layout kept (Save Group Layout), the model saved and opened again: the folder
+    ' keeps its name and layout, and the graph stays in it.
+    <Fact>
+    Public Sub AGraphFolderNamedWithASemicolonIsReadBackAfterSaveAndOpen()
+        mSession.Run(
+            Sub()
+                OpenAndRun()
+                Dim Folder As New CodeBase.CGraphGroup("")
+                Folder.Name = "Pumps; valves"
+                Folder.DisplayName = Folder.Name
+                CodeBase.Graph.CurrentGraphGroups.Add(Folder.Name, Folder)
+                CodeBase.GlobalMod.CurrentGraphSets.Add(New CodeBase.CGraphSet With {.Name = "Heads", .Group = Folder.Name})
+                CodeBase.GlobalMod.FORMMDI.GraphList.GraphStateLoadList("Heads")
+                CodeBase.GlobalMod.FORMMDI.GraphList.menuSaveGroupLayout()
+                Dim Layout As String = Folder.Layout
+                CodeBase.Dialog.SaveBuildFile(0, 0, True)
+                CodeBase.Dialog.OpenNamedBuildFile()
+                Folder = CodeBase.Graph.CurrentGraphGroups("Pumps; valves")
+                Assert.Equal("Pumps; valves", Folder.DisplayName)
+                Assert.Equal(Layout, Folder.Layout)
+                Assert.Equal(Folder.Name, CodeBase.GlobalMod.CurrentGraphSets.Single().Group)
             End Sub)
     End Sub
 
