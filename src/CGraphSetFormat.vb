@@ -966,8 +966,8 @@ Friend Class CGraphSetFormat
         Try
             ' The string has three sections split by Chr(20): general fields, then plots, then
             ' annotations. Each is a ";"-separated list, and plot and annotation items split their
-            ' own fields by ":".
-            strList = st.Split(Chr(20))
+            ' own fields by ":". A note's ":" is kept as Chr(20), so only the first two split.
+            strList = st.Split(New Char() {Chr(20)}, 3)
         Catch
 
         End Try
@@ -1693,7 +1693,7 @@ Friend Class CGraphSetFormat
         ' BorderThickness is last, at position 15.
         For Each item As Annotation In Annotations
             Try
-                st = st & "" & item.Text.Replace(";", Chr(21)) & ":"
+                st = st & "" & item.Text.Replace(";", Chr(21)).Replace(":", Chr(20)) & ":"
                 st = st & CType(item.ShapeKind, Integer) & ":"
                 st = st & CType(item.ConnectorStyle, Integer) & ":"
                 st = st & ColorTranslator.ToOle(item.BackColor) & ":"

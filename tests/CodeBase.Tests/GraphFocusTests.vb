@@ -3,7 +3,7 @@ Option Compare Text
 Imports System.Windows.Forms
 
 ' Graph Results after a graph was drawn and its chart clicked: the next model opened keeps a graph.
-' The Graph List's folders as the model file keeps them.
+' The Graph List's folders and a graph's notes as the model file keeps them.
 <Collection("Program")>
 Public Class GraphFocusTests
 
@@ -91,6 +91,31 @@ Public Class GraphFocusTests
                 Assert.Equal("Pumps; valves", Folder.DisplayName)
                 Assert.Equal(Layout, Folder.Layout)
                 Assert.Equal(Folder.Name, CodeBase.GlobalMod.CurrentGraphSets.Single().Group)
+            End Sub)
+    End Sub
+
+    ' A note whose text holds a colon: the graph's format, written and read back as the model file
+    ' keeps it, gives the note its text and size again.
+    <Fact>
+    Public Sub ANoteWithAColonKeepsItsTextInTheGraphsFormat()
+        mSession.Run(
+            Sub()
+                OpenAndRun()
+                With CodeBase.GlobalMod.FORMGraphData
+                    .tab_Specs.SelectedTabPage = .tab_Gradeline
+                    .btn_GradelineSelectList_All.PerformClick()
+                    Assert.True(CBool(.Generate(False)), CodeBase.GlobalMod.FORMGraph.lblError.Text)
+                End With
+                Dim Note = CodeBase.GlobalMod.FORMGraph.GRA_Data.Annotations.AddTextAnnotation("A0", "Peak: see J2")
+                Note.AnchorPoint = New DevExpress.XtraCharts.PaneAnchorPoint
+                Note.ShapePosition = New DevExpress.XtraCharts.RelativePosition
+                Note.Width = 120
+                Dim Written As New CodeBase.CGraphSetFormat
+                Written.SetProperties(CodeBase.GlobalMod.FORMGraph)
+                Dim Read As New CodeBase.CGraphSetFormat
+                Read.SetProperties(Written.GetProperties())
+                Assert.Equal("Peak: see J2", Read.Annotations.Single().Text)
+                Assert.Equal(120.0F, Read.Annotations.Single().Width)
             End Sub)
     End Sub
 
