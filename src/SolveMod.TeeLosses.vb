@@ -28,6 +28,8 @@ Partial Module SolveMod
         End If
         ' The flow splits are taken against the common flow, as in TeeStraightLossRounded.
         rho_tjc = TEEMod.CommonNumberInMiller
+        ' Velocities are taken with this pipe's density.
+        rho = PipeObj(PipeIndex).rho
 
         If JctObj(JctIndex).JTeeWye.LossType = 2 Then 'straight loss applied
             'straight loss is assumed to be negligible, since the straight junction usually consists
@@ -103,6 +105,9 @@ Partial Module SolveMod
                     V_pipe = FlowPipeTee(2) / (PipeObj(PipeIndex).Area(diaChangeEnum.diaSolverReduced) * rho)
 
                 End If
+
+                ' The coefficient is on the velocity of the reference pipe.
+                V_tee = FlowPipeTee(1) / (PipeObj(Node).Area(diaChangeEnum.diaSolverReduced) * rho)
 
                 ' Guards the squared velocity ratio against division by a zero or near-zero pipe
                 ' velocity.
@@ -207,6 +212,8 @@ Partial Module SolveMod
                     V_pipe = FlowPipeTee(1) / (PipeObj(pIin).Area(diaChangeEnum.diaSolverReduced) * rho)
 
                 End If
+
+                V_tee = FlowPipeTee(2) / (PipeObj(Node).Area(diaChangeEnum.diaSolverReduced) * rho)
 
                 If Abs(V_pipe) > 1.0E-10 Then
                     TeeAreaChangeLoss = K4 * (V_tee / V_pipe) ^ 2

@@ -127,4 +127,44 @@ Public Class SolveTests
             End Sub)
     End Sub
 
+    ' TeeNetwork.psm (see PumpSolveTests): the reservoir's pipe 1 in the tee's third place, pipe 2
+    ' to the first 10 psig assigned pressure (junction 3) in its first, pipe 3 to the second
+    ' (junction 4) in its second. Solved with the tee of type TeeType (as the file sets it) and
+    ' junction Jct at Psig, as Analysis > Run Model does; cleared before and after, as File > Open
+    ' clears the model.
+    Private Sub SolveTee(ByVal TeeType As Integer, ByVal Jct As Integer, ByVal Psig As Single, ByVal Check As Action)
+        CodeBase.WORKMOD.ClearModelObjects()
+        CodeBase.WORKMOD.InitializeProjectObjects()
+        mSession.OpenModel("TeeNetwork")
+        CodeBase.GlobalMod.JctObj(2).JTeeWye.TYType = TeeType
+        If Jct > 0 Then CodeBase.GlobalMod.JctObj(Jct).JPresKnown.Pressure = Psig
+        Dim DialogsBefore As Integer = mSession.DialogsShown.Count
+        CodeBase.GlobalMod.FORMIterate = New CodeBase.IterateForm
+        CodeBase.GlobalMod.FORMIterate.Show()
+        Application.DoEvents()
+        Assert.Equal("Solution Progress - Complete", CodeBase.GlobalMod.FORMIterate.Text)
+        CodeBase.GlobalMod.FORMIterate.Close()
+        Assert.Empty(mSession.DialogsShown.Skip(DialogsBefore))
+        Check()
+        CodeBase.WORKMOD.ClearModelObjects()
+        CodeBase.WORKMOD.InitializeProjectObjects()
+    End Sub
+
+    ' An area-change tee (type 2), junction 3 at 50 psig, so pipe 2 feeds the tee (pattern 1). All
+    ' pipes of one area at 90 deg: the branch (pipe 1, back to the reservoir) takes K = 1 on the
+    ' velocity head of pipe 2, the run (pipe 3) 0.4 q^2, q the branch's share. By hand 23.706 lbm/s
+    ' in (170.78 gal/min), q = 0.2266, the tee at 39.826 psia and pipe 1 2.045 psi below it.
+    <Fact>
+    Public Sub AnAreaChangeTeeTakesItsLossOnTheVelocityOfThePipeFeedingIt()
+        mSession.Run(
+            Sub()
+                SolveTee(2, 3, 50,
+                    Sub()
+                        Assert.Equal(-23.706, CodeBase.GlobalMod.PipeObj(2).OutputFlowPipe, 0.03)
+                        Assert.Equal(39.826, CodeBase.GlobalMod.JctObj(2).OutputPressureStag, 0.01)
+                        Assert.Equal(2.045, CodeBase.GlobalMod.JctObj(2).OutputPressureStag - CodeBase.GlobalMod.PipeObj(1).OutputPressureStag(2), 0.01)
+                    End Sub)
+            End Sub)
+    End Sub
+
 End Class
