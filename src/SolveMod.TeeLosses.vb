@@ -304,6 +304,8 @@ Partial Module SolveMod
         End If
         ' The flow splits are taken against the common flow, as in TeeStraightLossRounded.
         rho_tjc = TEEMod.CommonNumberInMiller
+        ' Velocities are taken with this pipe's density.
+        rho = PipeObj(PipeIndex).rho
 
         If JctObj(JctIndex).JTeeWye.LossType = 2 Then 'straight loss applied
             'straight loss is assumed to be zero, since the straight junction usually consists
@@ -354,11 +356,18 @@ Partial Module SolveMod
 
                     K = TEEMod.APrime(VRatio, RArea, Angle) * (1 + (VRatio / RArea) ^ 2 - 2 * (VRatio / RArea) * Cos(AngleRad))
 
+                    V_pipe = FlowPipeTee(3) / (PipeObj(pRin).Area(diaChangeEnum.diaSolverReduced) * rho)
+
                 ElseIf PipeIndex = pIout Then
 
                     K = TEEMod.TAU(VRatio, RArea) * (VRatio) ^ 2
 
+                    V_pipe = FlowPipeTee(2) / (PipeObj(pIout).Area(diaChangeEnum.diaSolverReduced) * rho)
+
                 End If
+
+                ' The coefficient is on the velocity of the reference pipe.
+                V_tee = FlowPipeTee(1) / (PipeObj(Node).Area(diaChangeEnum.diaSolverReduced) * rho)
 
                 If Abs(V_pipe) > 1.0E-10 Then
                     TeeStraightLoss = K * (V_tee / V_pipe) ^ 2
@@ -448,11 +457,17 @@ Partial Module SolveMod
 
                     K = TEEMod.APrime(VRatio, RArea, Angle) * (1 + (VRatio / RArea) ^ 2 - 2 * (VRatio / RArea) * Cos(AngleRad))
 
+                    V_pipe = FlowPipeTee(3) / (PipeObj(pRin).Area(diaChangeEnum.diaSolverReduced) * rho)
+
                 ElseIf PipeIndex = pIin Then
 
                     K = TEEMod.TAU(VRatio, RArea) * (VRatio) ^ 2
 
+                    V_pipe = FlowPipeTee(1) / (PipeObj(pIin).Area(diaChangeEnum.diaSolverReduced) * rho)
+
                 End If
+
+                V_tee = FlowPipeTee(2) / (PipeObj(Node).Area(diaChangeEnum.diaSolverReduced) * rho)
 
                 If Abs(V_pipe) > 1.0E-10 Then
                     TeeStraightLoss = K * (V_tee / V_pipe) ^ 2

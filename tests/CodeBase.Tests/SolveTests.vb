@@ -167,4 +167,22 @@ Public Class SolveTests
             End Sub)
     End Sub
 
+    ' A sharp tee (type 0), junction 4 at 50 psig, so pipe 3 feeds the tee (pattern 3). The branch
+    ' (pipe 1) takes A' (1 + q^2) on the velocity head of pipe 3 (A' = 1 here), the run (pipe 2)
+    ' Tau q^2 = 2 (2q - 1) q^2 on it, a gain below q = 0.5. By hand 23.690 lbm/s in (170.67
+    ' gal/min), q = 0.2212, the tee at 39.858 psia, pipe 1 2.143 psi below it and pipe 2 0.111 above.
+    <Fact>
+    Public Sub ASharpTeeTakesItsBranchAndRunLossesOnTheVelocityOfThePipeFeedingIt()
+        mSession.Run(
+            Sub()
+                SolveTee(0, 4, 50,
+                    Sub()
+                        Assert.Equal(-23.69, CodeBase.GlobalMod.PipeObj(3).OutputFlowPipe, 0.03)
+                        Assert.Equal(39.858, CodeBase.GlobalMod.JctObj(2).OutputPressureStag, 0.01)
+                        Assert.Equal(2.143, CodeBase.GlobalMod.JctObj(2).OutputPressureStag - CodeBase.GlobalMod.PipeObj(1).OutputPressureStag(2), 0.01)
+                        Assert.Equal(-0.111, CodeBase.GlobalMod.JctObj(2).OutputPressureStag - CodeBase.GlobalMod.PipeObj(2).OutputPressureStag(1), 0.01)
+                    End Sub)
+            End Sub)
+    End Sub
+
 End Class
