@@ -593,6 +593,9 @@ Partial Module SolveMod
                     K = TEEMod.MillerTeeBranchFlow(1, 1)
                 End If
 
+                ' The coefficient is on the velocity of the third pipe.
+                V_tee = FlowPipeTee(3) / (PipeObj(Node).Area(diaChangeEnum.diaSolverReduced) * rho)
+
                 If V_pipe <> 0 Then 'apply u-bend formulas
                     TeeStraightLoss = K * (V_tee / V_pipe) ^ 2
                 Else
@@ -650,6 +653,8 @@ Partial Module SolveMod
                 Else
                     K = TEEMod.MillerTeeBranchFlow(3, 1)
                 End If
+
+                V_tee = FlowPipeTee(3) / (PipeObj(Node).Area(diaChangeEnum.diaSolverReduced) * rho)
 
                 If V_pipe <> 0 Then 'apply u-bend formulas
                     TeeStraightLoss = K * (V_tee / V_pipe) ^ 2

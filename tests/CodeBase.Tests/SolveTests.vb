@@ -185,4 +185,21 @@ Public Class SolveTests
             End Sub)
     End Sub
 
+    ' TeeNetwork.psm as it is, its tee sharp (type 0): pipe 1, in its third place, feeds the tee
+    ' (pattern 5), and each outlet takes Miller's K = 1 + 0.3 q^2 on the velocity head of pipe 1,
+    ' (1.075) (2)^2 = 4.3 on its own at q = 0.5. By hand 13.707 lbm/s in (98.74 gal/min), the tee at
+    ' 27.726 psia and each outlet pipe 0.735 psi below it.
+    <Fact>
+    Public Sub ASharpTeeFedByItsThirdPipeTakesItsLossOnEachOutlet()
+        mSession.Run(
+            Sub()
+                SolveTee(0, 0, 0,
+                    Sub()
+                        Assert.Equal(13.707, CodeBase.GlobalMod.PipeObj(1).OutputFlowPipe, 0.03)
+                        Assert.Equal(27.726, CodeBase.GlobalMod.JctObj(2).OutputPressureStag, 0.01)
+                        Assert.Equal(0.735, CodeBase.GlobalMod.JctObj(2).OutputPressureStag - CodeBase.GlobalMod.PipeObj(2).OutputPressureStag(1), 0.01)
+                    End Sub)
+            End Sub)
+    End Sub
+
 End Class
