@@ -302,8 +302,12 @@ Partial Module WORKMOD
             jctindex = SelectJctArray(jctcount)
 
             With JctObj(jctindex)
+                Xwksp = .CenterX - oldCenterX
+                Ywksp = .CenterY - oldCenterY
                 objdY = -Direction * Ywksp
                 objdX = Direction * Xwksp
+                .CenterX = oldCenterX + objdY
+                .CenterY = oldCenterY + objdX
             End With
 
         Next
@@ -329,6 +333,8 @@ Partial Module WORKMOD
             'junctions
             For jctcount = 1 To NumberSelectedJunctions
                 jctindex = SelectJctArray(jctcount)
+                JctObj(jctindex).CenterX = JctObj(jctindex).CenterX + MaxLeftChange - MaxRightChange
+                JctObj(jctindex).CenterY = JctObj(jctindex).CenterY + MaxTopChange - MaxBottomChange
             Next
 
         End If

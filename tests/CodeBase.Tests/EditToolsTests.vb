@@ -91,6 +91,28 @@ Public Class EditToolsTests
             End Sub)
     End Sub
 
+    ' The group rotation (RotateObjects), a quarter turn with the clock, on the whole row J1, J2, J3
+    ' moved clear of the top edge: the junctions turn with their pipes, so J3 ends below J1.
+    <Fact>
+    Public Sub RotatedSelectionTakesItsJunctionsAlong()
+        mSession.Run(
+            Sub()
+                OpenSimpleNetworkOnTheWorkspace()
+                For J As Integer = 1 To 3
+                    With CodeBase.GlobalMod.JctObj(J).GoJunction
+                        .Center = New PointF(.Center.X, .Center.Y + 300)
+                    End With
+                Next
+                CodeBase.GlobalMod.FORMMDI.MNU_EditSelectAll()
+                CodeBase.WORKMOD.RotateObjects(1)
+                Dim J1 As PointF = CodeBase.GlobalMod.JctObj(1).GoJunction.Center
+                Dim J3 As PointF = CodeBase.GlobalMod.JctObj(3).GoJunction.Center
+                Assert.Equal(J1.X, J3.X)
+                Assert.True(J3.Y > J1.Y + 300, J3.ToString() & " not below " & J1.ToString())
+                Assert.Equal(J3, CodeBase.GlobalMod.PipeObj(2).PointEnd)
+            End Sub)
+    End Sub
+
     ' Arrange > Align > Junctions > Centers, then Middles, on J2 and J3 moved below it: both icons
     ' end centred on the middle of the selection's bounds.
     <Fact>
