@@ -123,7 +123,7 @@ Partial Module WORKMOD
                         ' 180.
                         Case AlignObjectsEnum.Centers
                             'get midpoint of group and move Pipes accordingly
-                            sngValue = (Diagram.RENVEVIABoundsSelectedPipes.Right - b.Left) / 2 + b.Left
+                            sngValue = (b.Right - b.Left) / 2 + b.Left
                             'move this object
                             doMove(Diagram, ObjPipe, New PointF(sngValue - ObjPipe.RealLink.Width / 2, ObjPipe.RealLink.Top))
                         Case AlignObjectsEnum.Lefts
@@ -137,7 +137,7 @@ Partial Module WORKMOD
                         ' middle lands on the midpoint.
                         Case AlignObjectsEnum.Middles
                             'get midpoint of group and move Pipes accordingly
-                            sngValueY = (Diagram.RENVEVIABoundsSelectedPipes.bottom - b.Top) / 2 + b.Top
+                            sngValueY = (b.bottom - b.Top) / 2 + b.Top
                             'move this object
                             doMove(Diagram, ObjPipe, New PointF(ObjPipe.RealLink.Left, sngValueY - ObjPipe.RealLink.Height / 2))
 

@@ -136,6 +136,29 @@ Public Class EditToolsTests
             End Sub)
     End Sub
 
+    ' Arrange > Align > Both > Centers, then Middles, on J3 moved down and a new pipe not yet joined,
+    ' above and left of it: the pipe's middle and J3's centre end on the same point.
+    <Fact>
+    Public Sub AlignedPipeAndJunctionShareTheMiddleOfTheSelection()
+        mSession.Run(
+            Sub()
+                OpenSimpleNetworkOnTheWorkspace()
+                Dim Workspace As CodeBase.WorkspaceForm = CodeBase.GlobalMod.FORMWorkspace
+                Dim J3 As CodeBase.AFTDiagramJunction = CodeBase.GlobalMod.JctObj(3).GoJunction
+                J3.Center = New PointF(J3.Center.X, J3.Center.Y + 240)
+                GetType(CodeBase.WorkspaceForm).GetMethod("AddPipeFromToolbox", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Workspace, New Object() {New PointF(304, 96), New PointF(368, 96)})
+                Dim Pipe As CodeBase.AFTDiagramPipe = CodeBase.GlobalMod.PipeObj(3).GoPipe
+                With Workspace.DiagramWS
+                    .Selection.Clear()
+                    .Selection.Add(J3.Image)
+                    .Selection.Add(Pipe)
+                End With
+                CodeBase.WORKMOD.AlignObjects(CodeBase.COMPDATA.objtypesEnum.objtypeBoth, CodeBase.WORKMOD.AlignObjectsEnum.Centers, Nothing)
+                CodeBase.WORKMOD.AlignObjects(CodeBase.COMPDATA.objtypesEnum.objtypeBoth, CodeBase.WORKMOD.AlignObjectsEnum.Middles, Nothing)
+                Assert.Equal(J3.Image.Center, New PointF(Pipe.RealLink.Left + Pipe.RealLink.Width / 2, Pipe.RealLink.Top + Pipe.RealLink.Height / 2))
+            End Sub)
+    End Sub
+
     ' View > Show Object Status: the reservoir (an infinite one, tank type 0) is defined, and so
     ' is the model.
     <Fact>
