@@ -475,13 +475,36 @@ Partial Module WORKMOD
         Dim JctCount As Integer, PipeCount As Integer, AnnotCount As Integer,
             WorkHi As Single, WorkWd As Single
         Dim Lowx, LowY, HiX, HiY As Single, XRatio As Single, YRatio As Single
-        If MaxPipeIndex + MaxJctIndex <> 0 Then
+        If MaxPipeIndex + MaxJctIndex = 0 Then
         Else
             Dim Pipe_Index_Array(1) As Integer, Jct_Index_Array(1) As Integer,
                 Annot_Index_Array(1) As Integer
             FillPipeArray(ObjSelectEnum.ObjSelectWorkspaceVisible, Pipe_Index_Array, PipeCount, False, -1) 'find all pipe visible on screen
             FillJctArray(ObjSelectEnum.ObjSelectWorkspaceVisible, Jct_Index_Array, JctCount, False, -1, 0) 'fill junction array; all visible junction
             FillAnnotArray(ObjSelectEnum.ObjSelectWorkspaceVisible, Annot_Index_Array, AnnotCount) 'fill annoation array
+            ' The extents of the visible pipes' vertices and junctions' centres.
+            Lowx = Single.MaxValue
+            LowY = Single.MaxValue
+            HiX = Single.MinValue
+            HiY = Single.MinValue
+            For PipeNum As Integer = 1 To PipeCount
+                With PipeObj(Pipe_Index_Array(PipeNum))
+                    For Vertex As Integer = 1 To .NumVerticies
+                        Lowx = Math.Min(Lowx, .Xwksp(Vertex))
+                        HiX = Math.Max(HiX, .Xwksp(Vertex))
+                        LowY = Math.Min(LowY, .Ywksp(Vertex))
+                        HiY = Math.Max(HiY, .Ywksp(Vertex))
+                    Next
+                End With
+            Next
+            For JctNum As Integer = 1 To JctCount
+                With JctObj(Jct_Index_Array(JctNum))
+                    Lowx = Math.Min(Lowx, .CenterX)
+                    HiX = Math.Max(HiX, .CenterX)
+                    LowY = Math.Min(LowY, .CenterY)
+                    HiY = Math.Max(HiY, .CenterY)
+                End With
+            Next
             WorkHi = FORMWorkspace.Height
             WorkWd = (FORMWorkspace.Width - FORMWorkspace.PIC_ToolboxBckgrnd.Width)
             ' The guards avoid division by zero; a zero span leaves that ratio at 0.

@@ -159,6 +159,21 @@ Public Class EditToolsTests
             End Sub)
     End Sub
 
+    ' The zoom that fits the Workspace's drawing (ZoomFitToWorkspace), with J3 moved to (1000, 600):
+    ' the pipes' 904 by 504 extent, less a 5 % margin, fills the window beside the toolbox.
+    <Fact>
+    Public Sub TheWorkspaceFitZoomFitsTheDrawing()
+        mSession.Run(
+            Sub()
+                OpenSimpleNetworkOnTheWorkspace()
+                CodeBase.GlobalMod.JctObj(3).GoJunction.Center = New PointF(1000, 600)
+                With CodeBase.GlobalMod.FORMWorkspace
+                    Dim Fit As Single = Math.Min(CSng(.Width - .PIC_ToolboxBckgrnd.Width) / 904, CSng(.Height) / 504)
+                    Assert.Equal(CInt(95 * Fit), CodeBase.WORKMOD.ZoomFitToWorkspace())
+                End With
+            End Sub)
+    End Sub
+
     ' View > Show Object Status: the reservoir (an infinite one, tank type 0) is defined, and so
     ' is the model.
     <Fact>
