@@ -15,7 +15,7 @@ Partial Module WORKMOD
     ''' </summary>
     Function ZoomFitToVR() As Integer
         Dim n As Integer = 100
-        If GlobalMod.MaxPipeIndex + MaxJctIndex <> 0 Then
+        If GlobalMod.MaxPipeIndex + MaxJctIndex = 0 Then
         Else
             Dim pipes(1) As Integer
             Dim nPipe As Integer
@@ -40,6 +40,25 @@ Partial Module WORKMOD
 
                 winheight = GlobalMod.FORMVisual.Height
                 winwidth = GlobalMod.FORMVisual.Width
+                ' The extents of the shown pipes' vertices and junctions' centres.
+                minx = Single.MaxValue
+                miny = Single.MaxValue
+                maxx = Single.MinValue
+                maxy = Single.MinValue
+                For i As Integer = 1 To nPipe
+                    For k As Integer = 1 To PipeObj(pipes(i)).NumVerticies
+                        minx = Min(minx, PipeObj(pipes(i)).Xwksp(k))
+                        maxx = Max(maxx, PipeObj(pipes(i)).Xwksp(k))
+                        miny = Min(miny, PipeObj(pipes(i)).Ywksp(k))
+                        maxy = Max(maxy, PipeObj(pipes(i)).Ywksp(k))
+                    Next
+                Next
+                For i As Integer = 1 To nJct
+                    minx = Min(minx, JctObj(jcts(i)).CenterX)
+                    maxx = Max(maxx, JctObj(jcts(i)).CenterX)
+                    miny = Min(miny, JctObj(jcts(i)).CenterY)
+                    maxy = Max(maxy, JctObj(jcts(i)).CenterY)
+                Next
 
                 If (maxx <> minx) Then
                     w1 = winwidth / (maxx - minx)

@@ -174,6 +174,21 @@ Public Class EditToolsTests
             End Sub)
     End Sub
 
+    ' The zoom that fits the Visual Report's drawing (ZoomFitToVR), with J3 moved to (1000, 600): the
+    ' pipes' 904 by 504 extent, less a 5 % margin, fills the report's window.
+    <Fact>
+    Public Sub TheVisualReportFitZoomFitsTheDrawing()
+        mSession.Run(
+            Sub()
+                OpenSimpleNetworkOnTheWorkspace()
+                CodeBase.GlobalMod.JctObj(3).GoJunction.Center = New PointF(1000, 600)
+                With CodeBase.GlobalMod.FORMVisual
+                    Dim Fit As Single = Math.Min(CSng(.Width) / 904, CSng(.Height) / 504)
+                    Assert.Equal(CInt(95 * Fit), CodeBase.WORKMOD.ZoomFitToVR())
+                End With
+            End Sub)
+    End Sub
+
     ' View > Show Object Status: the reservoir (an infinite one, tank type 0) is defined, and so
     ' is the model.
     <Fact>
