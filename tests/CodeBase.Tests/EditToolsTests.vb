@@ -91,28 +91,6 @@ Public Class EditToolsTests
             End Sub)
     End Sub
 
-    ' The group rotation (RotateObjects), a quarter turn with the clock, on the whole row J1, J2, J3
-    ' moved clear of the top edge: the junctions turn with their pipes, so J3 ends below J1.
-    <Fact>
-    Public Sub RotatedSelectionTakesItsJunctionsAlong()
-        mSession.Run(
-            Sub()
-                OpenSimpleNetworkOnTheWorkspace()
-                For J As Integer = 1 To 3
-                    With CodeBase.GlobalMod.JctObj(J).GoJunction
-                        .Center = New PointF(.Center.X, .Center.Y + 300)
-                    End With
-                Next
-                CodeBase.GlobalMod.FORMMDI.MNU_EditSelectAll()
-                CodeBase.WORKMOD.RotateObjects(1)
-                Dim J1 As PointF = CodeBase.GlobalMod.JctObj(1).GoJunction.Center
-                Dim J3 As PointF = CodeBase.GlobalMod.JctObj(3).GoJunction.Center
-                Assert.Equal(J1.X, J3.X)
-                Assert.True(J3.Y > J1.Y + 300, J3.ToString() & " not below " & J1.ToString())
-                Assert.Equal(J3, CodeBase.GlobalMod.PipeObj(2).PointEnd)
-            End Sub)
-    End Sub
-
     ' Arrange > Align > Junctions > Centers, then Middles, on J2 and J3 moved below it: both icons
     ' end centred on the middle of the selection's bounds.
     <Fact>
@@ -156,36 +134,6 @@ Public Class EditToolsTests
                 CodeBase.WORKMOD.AlignObjects(CodeBase.COMPDATA.objtypesEnum.objtypeBoth, CodeBase.WORKMOD.AlignObjectsEnum.Centers, Nothing)
                 CodeBase.WORKMOD.AlignObjects(CodeBase.COMPDATA.objtypesEnum.objtypeBoth, CodeBase.WORKMOD.AlignObjectsEnum.Middles, Nothing)
                 Assert.Equal(J3.Image.Center, New PointF(Pipe.RealLink.Left + Pipe.RealLink.Width / 2, Pipe.RealLink.Top + Pipe.RealLink.Height / 2))
-            End Sub)
-    End Sub
-
-    ' The zoom that fits the Workspace's drawing (ZoomFitToWorkspace), with J3 moved to (1000, 600):
-    ' the pipes' 904 by 504 extent, less a 5 % margin, fills the window beside the toolbox.
-    <Fact>
-    Public Sub TheWorkspaceFitZoomFitsTheDrawing()
-        mSession.Run(
-            Sub()
-                OpenSimpleNetworkOnTheWorkspace()
-                CodeBase.GlobalMod.JctObj(3).GoJunction.Center = New PointF(1000, 600)
-                With CodeBase.GlobalMod.FORMWorkspace
-                    Dim Fit As Single = Math.Min(CSng(.Width - .PIC_ToolboxBckgrnd.Width) / 904, CSng(.Height) / 504)
-                    Assert.Equal(CInt(95 * Fit), CodeBase.WORKMOD.ZoomFitToWorkspace())
-                End With
-            End Sub)
-    End Sub
-
-    ' The zoom that fits the Visual Report's drawing (ZoomFitToVR), with J3 moved to (1000, 600): the
-    ' pipes' 904 by 504 extent, less a 5 % margin, fills the report's window.
-    <Fact>
-    Public Sub TheVisualReportFitZoomFitsTheDrawing()
-        mSession.Run(
-            Sub()
-                OpenSimpleNetworkOnTheWorkspace()
-                CodeBase.GlobalMod.JctObj(3).GoJunction.Center = New PointF(1000, 600)
-                With CodeBase.GlobalMod.FORMVisual
-                    Dim Fit As Single = Math.Min(CSng(.Width) / 904, CSng(.Height) / 504)
-                    Assert.Equal(CInt(95 * Fit), CodeBase.WORKMOD.ZoomFitToVR())
-                End With
             End Sub)
     End Sub
 

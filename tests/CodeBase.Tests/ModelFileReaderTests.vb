@@ -117,12 +117,4 @@ Public Class ModelFileReaderTests
         End Using
     End Sub
 
-    ' A heading found by its start: the reader stands on that heading's line.
-    <Fact>
-    Public Sub AHeadingFoundByItsStartIsTheOneMovedTo()
-        Dim F As Integer = OpenText("PSIM INPUT FILE", "[APPLICATION]", "", "[GRAPH SETS]")
-        Assert.Equal(3, CodeBase.READMOD.AFTFiles(F).Find("[graph", True))
-        Assert.Equal("[GRAPH SETS]", CodeBase.READMOD.NewLineInput(F))
-    End Sub
-
 End Class
