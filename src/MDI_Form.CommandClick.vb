@@ -789,9 +789,9 @@ Partial Friend Class MDI_Form
             Case (FORMMenus.tb_Help_UserGuides_SlurryModules_SI).Name
                 FORMMDI.MNU_HelpSlurryModuleGuide(unitsystemEnum.unitsystemSI)
             Case FORMMenus.tb_Help_ShowWalkThru.Name
-                FORMMDI.MNU_HelpSlurryModuleGuide(unitsystemEnum.unitsystemEnglish)
+                FORMMDI.MNU_HelpShowWalkThru(unitsystemEnum.unitsystemEnglish)
             Case FORMMenus.tb_Help_ShowWalkThru.Name
-                FORMMDI.MNU_HelpSlurryModuleGuide(unitsystemEnum.unitsystemSI)
+                FORMMDI.MNU_HelpShowWalkThru(unitsystemEnum.unitsystemSI)
             Case (tb_Help_UserForum).Name
                 Dim webSite As String
                 Dim flag As Integer
