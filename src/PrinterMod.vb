@@ -140,7 +140,7 @@ Module PrinterMod
                 LEndRow = StartRow
             End If
 
-            xx = 0
+            xx = LStartRow - 1
 
             Do While StartCol <= Grid1.Cols - 1
                 Do While LStartRow <= LEndRow
@@ -241,8 +241,8 @@ Module PrinterMod
                     LStartRow = xx + 1
                 Loop
 
-                ' The next strip starts after the last printed column. Row 1 and xx are reset,
-                ' so every strip prints all rows.
+                ' The next strip starts after the last printed column. The first row and xx are
+                ' reset, so every strip prints the same rows.
                 StartCol = LEndCol + 1
 
                 .CurrentY = .CurrentY + (LCharHeight * 0.25)
@@ -257,8 +257,8 @@ Module PrinterMod
                         End If
                     Next i
                     LEndCol = i - 1
-                    LStartRow = 1
-                    xx = 0
+                    If StartRow = 0 Then LStartRow = 1 Else LStartRow = StartRow
+                    xx = LStartRow - 1
                 End If
 
             Loop
@@ -617,7 +617,7 @@ Module PrinterMod
                         'do nothing
                     Else
                         'background image for export types. only one allowed at a time
-                        BackgroundPic1 = CType(FORMWorkspace.DiagramWS.BackgroundImage, Drawing.Bitmap)
+                        BackgroundPic1 = CType(FORMVisual.DiagramVR.BackgroundImage, Drawing.Bitmap)
                         textTop1 = New GoText()
                         textBottom1 = New GoText()
                         textBottom1.Bordered = False
@@ -639,6 +639,8 @@ Module PrinterMod
 
                 End Try
 
+                FORMVisual.DiagramVR.RENVEVIAPageConfiguration = PrintPageConfigs(5).Clone
+                FORMVisual.DiagramVR.RENVEVIAPageConfiguration.ExportAs = exportAs
                 If FORMVisual.DiagramVR.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Top Then
                     FORMVisual.DiagramVR.RENVEVIAPageConfiguration.marginTop -= FORMVisual.DiagramVR.RENVEVIAPageConfiguration.BoxHeight
                 ElseIf FORMVisual.DiagramVR.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.Bottom Then
@@ -647,8 +649,6 @@ Module PrinterMod
 
 
                 FORMVisual.DiagramVR.RENVEVIAPageConfiguration.BoxPosition = PrinterForm.BoxPositionEnum.None
-                FORMVisual.DiagramVR.RENVEVIAPageConfiguration = PrintPageConfigs(5).Clone
-                FORMVisual.DiagramVR.RENVEVIAPageConfiguration.ExportAs = exportAs
 
                 FORMVisual.DiagramVR.Print()
 

@@ -28,6 +28,8 @@ Partial Module SolveMod
         End If
         ' The flow splits are taken against the common flow, as in TeeStraightLossRounded.
         rho_tjc = TEEMod.CommonNumberInMiller
+        ' Velocities are taken with this pipe's density.
+        rho = PipeObj(PipeIndex).rho
 
         If JctObj(JctIndex).JTeeWye.LossType = 2 Then 'straight loss applied
             'straight loss is assumed to be negligible, since the straight junction usually consists
@@ -103,6 +105,9 @@ Partial Module SolveMod
                     V_pipe = FlowPipeTee(2) / (PipeObj(PipeIndex).Area(diaChangeEnum.diaSolverReduced) * rho)
 
                 End If
+
+                ' The coefficient is on the velocity of the reference pipe.
+                V_tee = FlowPipeTee(1) / (PipeObj(Node).Area(diaChangeEnum.diaSolverReduced) * rho)
 
                 ' Guards the squared velocity ratio against division by a zero or near-zero pipe
                 ' velocity.
@@ -208,6 +213,8 @@ Partial Module SolveMod
 
                 End If
 
+                V_tee = FlowPipeTee(2) / (PipeObj(Node).Area(diaChangeEnum.diaSolverReduced) * rho)
+
                 If Abs(V_pipe) > 1.0E-10 Then
                     TeeAreaChangeLoss = K4 * (V_tee / V_pipe) ^ 2
                 Else
@@ -297,6 +304,8 @@ Partial Module SolveMod
         End If
         ' The flow splits are taken against the common flow, as in TeeStraightLossRounded.
         rho_tjc = TEEMod.CommonNumberInMiller
+        ' Velocities are taken with this pipe's density.
+        rho = PipeObj(PipeIndex).rho
 
         If JctObj(JctIndex).JTeeWye.LossType = 2 Then 'straight loss applied
             'straight loss is assumed to be zero, since the straight junction usually consists
@@ -347,11 +356,18 @@ Partial Module SolveMod
 
                     K = TEEMod.APrime(VRatio, RArea, Angle) * (1 + (VRatio / RArea) ^ 2 - 2 * (VRatio / RArea) * Cos(AngleRad))
 
+                    V_pipe = FlowPipeTee(3) / (PipeObj(pRin).Area(diaChangeEnum.diaSolverReduced) * rho)
+
                 ElseIf PipeIndex = pIout Then
 
                     K = TEEMod.TAU(VRatio, RArea) * (VRatio) ^ 2
 
+                    V_pipe = FlowPipeTee(2) / (PipeObj(pIout).Area(diaChangeEnum.diaSolverReduced) * rho)
+
                 End If
+
+                ' The coefficient is on the velocity of the reference pipe.
+                V_tee = FlowPipeTee(1) / (PipeObj(Node).Area(diaChangeEnum.diaSolverReduced) * rho)
 
                 If Abs(V_pipe) > 1.0E-10 Then
                     TeeStraightLoss = K * (V_tee / V_pipe) ^ 2
@@ -441,11 +457,17 @@ Partial Module SolveMod
 
                     K = TEEMod.APrime(VRatio, RArea, Angle) * (1 + (VRatio / RArea) ^ 2 - 2 * (VRatio / RArea) * Cos(AngleRad))
 
+                    V_pipe = FlowPipeTee(3) / (PipeObj(pRin).Area(diaChangeEnum.diaSolverReduced) * rho)
+
                 ElseIf PipeIndex = pIin Then
 
                     K = TEEMod.TAU(VRatio, RArea) * (VRatio) ^ 2
 
+                    V_pipe = FlowPipeTee(1) / (PipeObj(pIin).Area(diaChangeEnum.diaSolverReduced) * rho)
+
                 End If
+
+                V_tee = FlowPipeTee(2) / (PipeObj(Node).Area(diaChangeEnum.diaSolverReduced) * rho)
 
                 If Abs(V_pipe) > 1.0E-10 Then
                     TeeStraightLoss = K * (V_tee / V_pipe) ^ 2
@@ -571,6 +593,9 @@ Partial Module SolveMod
                     K = TEEMod.MillerTeeBranchFlow(1, 1)
                 End If
 
+                ' The coefficient is on the velocity of the third pipe.
+                V_tee = FlowPipeTee(3) / (PipeObj(Node).Area(diaChangeEnum.diaSolverReduced) * rho)
+
                 If V_pipe <> 0 Then 'apply u-bend formulas
                     TeeStraightLoss = K * (V_tee / V_pipe) ^ 2
                 Else
@@ -628,6 +653,8 @@ Partial Module SolveMod
                 Else
                     K = TEEMod.MillerTeeBranchFlow(3, 1)
                 End If
+
+                V_tee = FlowPipeTee(3) / (PipeObj(Node).Area(diaChangeEnum.diaSolverReduced) * rho)
 
                 If V_pipe <> 0 Then 'apply u-bend formulas
                     TeeStraightLoss = K * (V_tee / V_pipe) ^ 2
