@@ -1137,8 +1137,8 @@ Friend Class cGraphTransient
     ''' <summary>
     ''' Finds the Y extremes of the whole-run max/min envelopes along the plotted paths and widens
     ''' them with every finite point already on Graph1. From these it derives rounded limits
-    ''' ExpandedMinY and ExpandedMaxY and a minor-interval count lowint. PlotType 0 means profile
-    ''' and 1 means grade line.
+    ''' ExpandedMinY and ExpandedMaxY and an interval count lowint, and sets Graph1's Y axis to
+    ''' them. PlotType 0 means profile and 1 means grade line.
     ''' </summary>
     Public Sub SetupMaxMinScale(ByRef Graph1 As DevExpress.XtraCharts.ChartControl, ByRef PlotType As Integer)
         Dim PipeIndex As Integer
@@ -1882,6 +1882,12 @@ Friend Class cGraphTransient
                     End If
                 End If
             End If
+            ' The rounded limits go to the chart's Y axis, split into lowint intervals.
+            With CType(Graph1.Diagram, XYDiagram2D).AxisY
+                .WholeRange.SetMinMaxValues(ExpandedMinY, ExpandedMaxY)
+                .VisualRange.SetMinMaxValues(ExpandedMinY, ExpandedMaxY)
+                .NumericScaleOptions.GridSpacing = (ExpandedMaxY - ExpandedMinY) / lowint
+            End With
         End If
     End Sub
     ''' <summary>
